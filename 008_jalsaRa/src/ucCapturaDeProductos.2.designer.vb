@@ -1,0 +1,50 @@
+Partial Class ucCapturaDeProductos
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents dtpFechaFactura As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents tbOrdenDeCompra As System.Windows.Forms.TextBox
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents tbNota As System.Windows.Forms.TextBox
+    Friend WithEvents TabInformacion As C1.Win.C1Command.C1DockingTab
+    Friend WithEvents tabProductos As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents dgvProductos As System.Windows.Forms.DataGridView
+    Friend WithEvents tabPagos As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents tabVerificarInformacion As C1.Win.C1Command.C1DockingTabPage
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents tbTotal As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents tbOtros As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents tbDescuento As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents tbSubTotal As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents tbSaldo As System.Windows.Forms.TextBox
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents tbTotalPagado As System.Windows.Forms.TextBox
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents tbTotalAPagar As System.Windows.Forms.TextBox
+    Friend WithEvents dgvDetalleDePagos As System.Windows.Forms.DataGridView
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents tbSerie As System.Windows.Forms.TextBox
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents tbFactura As System.Windows.Forms.TextBox
+    Friend WithEvents btnLeerXML As System.Windows.Forms.Button
+    Friend WithEvents btnAceptar As System.Windows.Forms.Button
+    Friend WithEvents btnCancelar As System.Windows.Forms.Button
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents tbImpuestosT As System.Windows.Forms.TextBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label18 As System.Windows.Forms.Label
+    Friend WithEvents numAPagarEn As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label17 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents dtpAPartirDe As System.Windows.Forms.DateTimePicker
+    Friend WithEvents Label19 As System.Windows.Forms.Label
+    Friend WithEvents cmbPeriodoDeTiempo As System.Windows.Forms.ComboBox
+    Friend WithEvents tbCreditoPor As System.Windows.Forms.TextBox
+    Friend WithEvents tbAnticipo As System.Windows.Forms.TextBox
+End Class

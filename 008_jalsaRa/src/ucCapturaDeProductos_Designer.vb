@@ -1,0 +1,4 @@
+Partial Class ucCapturaDeProductos
+    Inherits System.Windows.Forms.UserControl
+
+End Class

@@ -1,0 +1,49 @@
+Partial Class ucPaginaWeb
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents Label33 As Label
+    Friend WithEvents PictureBox5 As PictureBox
+    Friend WithEvents Label26 As Label
+    Friend WithEvents PictureBox6 As PictureBox
+    Friend WithEvents Label28 As Label
+    Friend WithEvents PictureBox7 As PictureBox
+    Friend WithEvents Label30 As Label
+    Friend WithEvents GroupBox5 As GroupBox
+    Friend WithEvents PictureBox4 As PictureBox
+    Friend WithEvents Label23 As Label
+    Friend WithEvents PictureBox3 As PictureBox
+    Friend WithEvents Label21 As Label
+    Friend WithEvents PictureBox1 As PictureBox
+    Friend WithEvents Label19 As Label
+    Friend WithEvents chbContactoYPDP As CheckBox
+    Friend WithEvents GroupBox7 As GroupBox
+    Friend WithEvents txtPais As TextBox
+    Friend WithEvents txtEstado As TextBox
+    Friend WithEvents txtMunicipio As TextBox
+    Friend WithEvents txtColonia As TextBox
+    Friend WithEvents txtDomicilio As TextBox
+    Friend WithEvents txtCorreo As TextBox
+    Friend WithEvents txtGooglePlus As TextBox
+    Friend WithEvents txtTwitter As TextBox
+    Friend WithEvents txtFacebook As TextBox
+    Friend WithEvents txtTelefono2 As TextBox
+    Friend WithEvents txtTelefono1 As TextBox
+    Friend WithEvents txtWhatsApp As TextBox
+    Friend WithEvents txtUbicacionGoogleMaps As TextBox
+    Friend WithEvents txtCodigoDePais As TextBox
+    Friend WithEvents tpQSyOportunidades As TabPage
+    Friend WithEvents SplitContainer1 As SplitContainer
+    Friend WithEvents SplitContainer5 As SplitContainer
+    Friend WithEvents Label2 As Label
+    Friend WithEvents SplitContainer6 As SplitContainer
+    Friend WithEvents Label7 As Label
+    Friend WithEvents Panel5 As Panel
+    Friend WithEvents txtDPR7 As TextBox
+    Friend WithEvents txtDPR6 As TextBox
+    Friend WithEvents txtDPR5 As TextBox
+    Friend WithEvents txtDPR4 As TextBox
+    Friend WithEvents txtDPR3 As TextBox
+    Friend WithEvents txtDPR2 As TextBox
+    Friend WithEvents btnBorrarDPR As Button
+    Friend WithEvents btnEditarDPR As Button
+End Class

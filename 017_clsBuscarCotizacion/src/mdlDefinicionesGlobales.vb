@@ -1,0 +1,15 @@
+Module mdlDefinicionesGlobales
+
+    ' ************  CONSTANTES
+
+    Public Const CeroPesos As String = "$0.00"
+    Public Const MascaraCantidad As String = "###,###,###,##0.000"
+    Public Const MascaraMoneda As String = "$###,###,###,##0.00"
+    Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
+    ''' <summary>
+    ''' hh is the 12-hour clock with no AM/PM, so 13:05:00 displays as 01:05:00.
+    ''' </summary>
+    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraPuntos As String = "###,###,###,##0.00"
+
+End Module

@@ -1,0 +1,8 @@
+Public Class frmClientes
+    ''' <summary>
+    ''' Exit only hides the form, so the instance and its control state survive reuse.
+    ''' </summary>
+    Private Sub UcClientes1_EventoSalir() Handles UcClientes1.EventoSalir
+        Me.Hide()
+    End Sub
+End Class

@@ -1,0 +1,10 @@
+Module mdlDefinicionesGlobales
+    Public Const CeroPesos As String = "$0.00"
+    ''' <summary>
+    ''' Always three decimals with culture separators: 1234.5 gives 1,234.500.
+    ''' </summary>
+    Public Const MascaraCantidad As String = "###,###,###,##0.000"
+    Public Const MascaraMoneda As String = "$###,###,###,##0.00"
+    Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
+    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+End Module

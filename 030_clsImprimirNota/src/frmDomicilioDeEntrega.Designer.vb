@@ -1,0 +1,260 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmDomicilioDeEntrega
+    Inherits System.Windows.Forms.Form
+
+    'Form reemplaza a Dispose para limpiar la lista de componentes.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Requerido por el Diseñador de Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    'NOTA: el Diseñador de Windows Forms necesita el siguiente procedimiento
+    'Se puede modificar usando el Diseñador de Windows Forms.  
+    'No lo modifique con el editor de código.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmDomicilioDeEntrega))
+        Me.Label1 = New System.Windows.Forms.Label()
+        Me.tbDomicilio = New System.Windows.Forms.TextBox()
+        Me.tbEntreCalles = New System.Windows.Forms.TextBox()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.tbColonia = New System.Windows.Forms.TextBox()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.tbMunicipio = New System.Windows.Forms.TextBox()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.tbEstado = New System.Windows.Forms.TextBox()
+        Me.Label5 = New System.Windows.Forms.Label()
+        Me.tbReferencia = New System.Windows.Forms.TextBox()
+        Me.Label6 = New System.Windows.Forms.Label()
+        Me.tbRecibe = New System.Windows.Forms.TextBox()
+        Me.Label7 = New System.Windows.Forms.Label()
+        Me.tbObservaciones = New System.Windows.Forms.TextBox()
+        Me.Label8 = New System.Windows.Forms.Label()
+        Me.btnRegistrar = New System.Windows.Forms.Button()
+        Me.btnEliminar = New System.Windows.Forms.Button()
+        Me.SuspendLayout()
+        '
+        'Label1
+        '
+        Me.Label1.AutoSize = True
+        Me.Label1.Location = New System.Drawing.Point(3, 9)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(49, 13)
+        Me.Label1.TabIndex = 0
+        Me.Label1.Text = "Domicilio"
+        '
+        'tbDomicilio
+        '
+        Me.tbDomicilio.Location = New System.Drawing.Point(70, 6)
+        Me.tbDomicilio.MaxLength = 254
+        Me.tbDomicilio.Name = "tbDomicilio"
+        Me.tbDomicilio.Size = New System.Drawing.Size(656, 20)
+        Me.tbDomicilio.TabIndex = 1
+        '
+        'tbEntreCalles
+        '
+        Me.tbEntreCalles.Location = New System.Drawing.Point(70, 29)
+        Me.tbEntreCalles.MaxLength = 254
+        Me.tbEntreCalles.Name = "tbEntreCalles"
+        Me.tbEntreCalles.Size = New System.Drawing.Size(656, 20)
+        Me.tbEntreCalles.TabIndex = 3
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.Location = New System.Drawing.Point(3, 32)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(62, 13)
+        Me.Label2.TabIndex = 2
+        Me.Label2.Text = "Entre calles"
+        '
+        'tbColonia
+        '
+        Me.tbColonia.Location = New System.Drawing.Point(70, 52)
+        Me.tbColonia.MaxLength = 254
+        Me.tbColonia.Name = "tbColonia"
+        Me.tbColonia.Size = New System.Drawing.Size(656, 20)
+        Me.tbColonia.TabIndex = 5
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.Location = New System.Drawing.Point(3, 55)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(42, 13)
+        Me.Label3.TabIndex = 4
+        Me.Label3.Text = "Colonia"
+        '
+        'tbMunicipio
+        '
+        Me.tbMunicipio.Location = New System.Drawing.Point(70, 75)
+        Me.tbMunicipio.MaxLength = 100
+        Me.tbMunicipio.Name = "tbMunicipio"
+        Me.tbMunicipio.Size = New System.Drawing.Size(291, 20)
+        Me.tbMunicipio.TabIndex = 7
+        '
+        'Label4
+        '
+        Me.Label4.AutoSize = True
+        Me.Label4.Location = New System.Drawing.Point(3, 78)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(52, 13)
+        Me.Label4.TabIndex = 6
+        Me.Label4.Text = "Municipio"
+        '
+        'tbEstado
+        '
+        Me.tbEstado.Location = New System.Drawing.Point(414, 75)
+        Me.tbEstado.MaxLength = 60
+        Me.tbEstado.Name = "tbEstado"
+        Me.tbEstado.Size = New System.Drawing.Size(312, 20)
+        Me.tbEstado.TabIndex = 9
+        '
+        'Label5
+        '
+        Me.Label5.AutoSize = True
+        Me.Label5.Location = New System.Drawing.Point(368, 78)
+        Me.Label5.Name = "Label5"
+        Me.Label5.Size = New System.Drawing.Size(40, 13)
+        Me.Label5.TabIndex = 8
+        Me.Label5.Text = "Estado"
+        '
+        'tbReferencia
+        '
+        Me.tbReferencia.Location = New System.Drawing.Point(70, 98)
+        Me.tbReferencia.MaxLength = 254
+        Me.tbReferencia.Name = "tbReferencia"
+        Me.tbReferencia.Size = New System.Drawing.Size(656, 20)
+        Me.tbReferencia.TabIndex = 11
+        '
+        'Label6
+        '
+        Me.Label6.AutoSize = True
+        Me.Label6.Location = New System.Drawing.Point(3, 101)
+        Me.Label6.Name = "Label6"
+        Me.Label6.Size = New System.Drawing.Size(59, 13)
+        Me.Label6.TabIndex = 10
+        Me.Label6.Text = "Referencia"
+        '
+        'tbRecibe
+        '
+        Me.tbRecibe.Location = New System.Drawing.Point(70, 121)
+        Me.tbRecibe.MaxLength = 254
+        Me.tbRecibe.Name = "tbRecibe"
+        Me.tbRecibe.Size = New System.Drawing.Size(656, 20)
+        Me.tbRecibe.TabIndex = 13
+        '
+        'Label7
+        '
+        Me.Label7.AutoSize = True
+        Me.Label7.Location = New System.Drawing.Point(3, 124)
+        Me.Label7.Name = "Label7"
+        Me.Label7.Size = New System.Drawing.Size(41, 13)
+        Me.Label7.TabIndex = 12
+        Me.Label7.Text = "Recibe"
+        '
+        'tbObservaciones
+        '
+        Me.tbObservaciones.Location = New System.Drawing.Point(70, 161)
+        Me.tbObservaciones.MaxLength = 254
+        Me.tbObservaciones.Multiline = True
+        Me.tbObservaciones.Name = "tbObservaciones"
+        Me.tbObservaciones.Size = New System.Drawing.Size(656, 66)
+        Me.tbObservaciones.TabIndex = 15
+        '
+        'Label8
+        '
+        Me.Label8.AutoSize = True
+        Me.Label8.Location = New System.Drawing.Point(342, 145)
+        Me.Label8.Name = "Label8"
+        Me.Label8.Size = New System.Drawing.Size(78, 13)
+        Me.Label8.TabIndex = 14
+        Me.Label8.Text = "Observaciones"
+        '
+        'btnRegistrar
+        '
+        Me.btnRegistrar.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnRegistrar.BackColor = System.Drawing.SystemColors.Control
+        Me.btnRegistrar.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.btnRegistrar.Location = New System.Drawing.Point(599, 233)
+        Me.btnRegistrar.Name = "btnRegistrar"
+        Me.btnRegistrar.Size = New System.Drawing.Size(62, 50)
+        Me.btnRegistrar.TabIndex = 27
+        Me.btnRegistrar.Text = "&Registrar"
+        Me.btnRegistrar.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.btnRegistrar.UseVisualStyleBackColor = True
+        '
+        'btnEliminar
+        '
+        Me.btnEliminar.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnEliminar.BackColor = System.Drawing.SystemColors.Control
+        Me.btnEliminar.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.btnEliminar.Location = New System.Drawing.Point(664, 233)
+        Me.btnEliminar.Name = "btnEliminar"
+        Me.btnEliminar.Size = New System.Drawing.Size(62, 50)
+        Me.btnEliminar.TabIndex = 46
+        Me.btnEliminar.Text = "&Eliminar"
+        Me.btnEliminar.TextAlign = System.Drawing.ContentAlignment.BottomCenter
+        Me.btnEliminar.UseVisualStyleBackColor = True
+        '
+        'frmDomicilioDeEntrega
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(729, 283)
+        Me.Controls.Add(Me.btnEliminar)
+        Me.Controls.Add(Me.btnRegistrar)
+        Me.Controls.Add(Me.tbObservaciones)
+        Me.Controls.Add(Me.Label8)
+        Me.Controls.Add(Me.tbRecibe)
+        Me.Controls.Add(Me.Label7)
+        Me.Controls.Add(Me.tbReferencia)
+        Me.Controls.Add(Me.Label6)
+        Me.Controls.Add(Me.tbEstado)
+        Me.Controls.Add(Me.Label5)
+        Me.Controls.Add(Me.tbMunicipio)
+        Me.Controls.Add(Me.Label4)
+        Me.Controls.Add(Me.tbColonia)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.tbEntreCalles)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.tbDomicilio)
+        Me.Controls.Add(Me.Label1)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmDomicilioDeEntrega"
+        Me.Text = "Domicilio de Entrega"
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents tbDomicilio As System.Windows.Forms.TextBox
+    Friend WithEvents tbEntreCalles As System.Windows.Forms.TextBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents tbColonia As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents tbMunicipio As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents tbEstado As System.Windows.Forms.TextBox
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents tbReferencia As System.Windows.Forms.TextBox
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents tbRecibe As System.Windows.Forms.TextBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents tbObservaciones As System.Windows.Forms.TextBox
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents btnRegistrar As System.Windows.Forms.Button
+    Friend WithEvents btnEliminar As System.Windows.Forms.Button
+End Class

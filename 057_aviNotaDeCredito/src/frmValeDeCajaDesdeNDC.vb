@@ -1,0 +1,6 @@
+''' <summary>
+''' Layout lives in the designer part; the hosted panel starts with empty connection values.
+''' </summary>
+Public Class frmValeDeCajaDesdeNDC
+
+End Class
