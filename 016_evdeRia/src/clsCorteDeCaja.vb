@@ -7,7 +7,7 @@ Imports System.Data.SqlClient
 ''' </summary>
 Public Class clsCorteDeCaja
 #Region "Corte de caja" '(31-05-15)
-    Public Function CorteDeCajaCajero(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, HoraDesde, HoraHasta) As SqlDataReader
+    Public Function CorteDeCajaCajero(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -40,7 +40,7 @@ Public Class clsCorteDeCaja
         Return cmd.ExecuteReader
     End Function
 
-    Public Function CorteDeCajaFondoDeCaja(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, HoraDesde, HoraHasta) As SqlDataReader
+    Public Function CorteDeCajaFondoDeCaja(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -62,7 +62,7 @@ Public Class clsCorteDeCaja
     ''' <summary>
     ''' No time window is sent, only store, register and date.
     ''' </summary>
-    Public Function CorteDeCajaDesgloseDeIncrementos(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha) As SqlDataReader
+    Public Function CorteDeCajaDesgloseDeIncrementos(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -79,7 +79,7 @@ Public Class clsCorteDeCaja
         Return cmd.ExecuteReader
     End Function
 
-    Public Function CorteDeCajaMovimientosDiarios(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, HoraDesde, HoraHasta) As SqlDataReader
+    Public Function CorteDeCajaMovimientosDiarios(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -101,7 +101,7 @@ Public Class clsCorteDeCaja
     ''' <summary>
     ''' Keyed by Operacion alone, with no date or time.
     ''' </summary>
-    Public Function CorteDeCajaFacturasPorVenta(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion) As SqlDataReader
+    Public Function CorteDeCajaFacturasPorVenta(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -124,7 +124,7 @@ Public Class clsCorteDeCaja
     ''' The NDC functions select by date and time window, whereas the CDC credit-note functions
     ''' below select by Operacion.
     ''' </summary>
-    Public Function CorteDeCajaNDCNormales(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, HoraDesde, HoraHasta) As SqlDataReader
+    Public Function CorteDeCajaNDCNormales(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -143,7 +143,7 @@ Public Class clsCorteDeCaja
         Return cmd.ExecuteReader
     End Function
 
-    Public Function CorteDeCajaNDCPorSobrante(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, HoraDesde, HoraHasta) As SqlDataReader
+    Public Function CorteDeCajaNDCPorSobrante(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -162,7 +162,7 @@ Public Class clsCorteDeCaja
         Return cmd.ExecuteReader
     End Function
 
-    Public Function CorteDeCajaValesDeCaja(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, HoraDesde, HoraHasta) As SqlDataReader
+    Public Function CorteDeCajaValesDeCaja(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -185,7 +185,7 @@ Public Class clsCorteDeCaja
     ''' Same window as the other queries plus TpoDeRegistro, which is sent as Int and converted when
     ''' the command runs.
     ''' </summary>
-    Public Function CorteDeCajaDetalleDePagos(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, HoraDesde, HoraHasta, TpoDeRegistro) As SqlDataReader
+    Public Function CorteDeCajaDetalleDePagos(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object, TpoDeRegistro As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -205,7 +205,7 @@ Public Class clsCorteDeCaja
         Return cmd.ExecuteReader
     End Function
 
-    Public Function CorteDeCajaAbonosACreditos(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, HoraDesde, HoraHasta) As SqlDataReader
+    Public Function CorteDeCajaAbonosACreditos(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -229,7 +229,7 @@ Public Class clsCorteDeCaja
     ''' CorteDeCajaNotasDeCreditoPorSobrante take identical parameters and differ only in the
     ''' procedure they call.
     ''' </summary>
-    Public Function CorteDeCajaNotasDeCredito(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion, Aplicadas As Integer) As SqlDataReader
+    Public Function CorteDeCajaNotasDeCredito(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Object, Aplicadas As Integer) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -249,7 +249,7 @@ Public Class clsCorteDeCaja
         Return cmd.ExecuteReader
     End Function
 
-    Public Function CorteDeCajaAcumuladoNotasDeCredito(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion, Aplicadas As Integer) As SqlDataReader
+    Public Function CorteDeCajaAcumuladoNotasDeCredito(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Object, Aplicadas As Integer) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -267,7 +267,7 @@ Public Class clsCorteDeCaja
         Return cmd.ExecuteReader
     End Function
 
-    Public Function CorteDeCajaNotasDeCreditoPorSobrante(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion, Aplicadas As Integer) As SqlDataReader
+    Public Function CorteDeCajaNotasDeCreditoPorSobrante(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Object, Aplicadas As Integer) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -285,7 +285,7 @@ Public Class clsCorteDeCaja
         Return cmd.ExecuteReader
     End Function
 
-    Public Function CorteDeCajaDetalleDeDocumentos(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, HoraDesde, HoraHasta) As SqlDataReader
+    Public Function CorteDeCajaDetalleDeDocumentos(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -304,7 +304,7 @@ Public Class clsCorteDeCaja
         Return cmd.ExecuteReader
     End Function
 
-    Public Function CorteDeCajaTicketsCancelados(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, HoraDesde, HoraHasta) As SqlDataReader
+    Public Function CorteDeCajaTicketsCancelados(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -329,7 +329,7 @@ Public Class clsCorteDeCaja
     ''' and increments 200, 100, 0, 0, 0, 0 the parts add up to 800, but whatever Total holds is
     ''' what is sent.
     ''' </summary>
-    Public Function InsertaRegistrosEn28V03(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, HoraDeInicio, Fondo As Decimal, Hora1, Incremento1 As Decimal, Hora2, Incremento2 As Decimal, Hora3, Incremento3 As Decimal, Hora4, Incremento4 As Decimal, Hora5, Incremento5 As Decimal, Hora6, Incremento6 As Decimal, Total As Decimal, FechaDeCierre, HoraDeCierre) As SqlDataReader
+    Public Function InsertaRegistrosEn28V03(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDeInicio As Object, Fondo As Decimal, Hora1 As Object, Incremento1 As Decimal, Hora2 As Object, Incremento2 As Decimal, Hora3 As Object, Incremento3 As Decimal, Hora4 As Object, Incremento4 As Decimal, Hora5 As Object, Incremento5 As Decimal, Hora6 As Object, Incremento6 As Decimal, Total As Decimal, FechaDeCierre As Object, HoraDeCierre As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -370,7 +370,7 @@ Public Class clsCorteDeCaja
     ''' <summary>
     ''' Sends one operation's totals, keyed by store, register, date, Operacion and Consecutivo.
     ''' </summary>
-    Public Function InsertaRegistrosEn28V04(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, Operacion, Consecutivo, ConsecutivoParaAbonoACredito, Letra, Factura, Hora, Cliente As Integer, Nombre, TotalImporteDeVenta As Decimal, TotalPagoEnEfectivo As Decimal, TotalCambio As Decimal, TotalEfectivo As Decimal, TotalDocumentos As Decimal, TotalCredito As Decimal, TotalVales As Decimal, TotalMonedaExtranjera As Decimal, TotalNotasDeCredito As Decimal, NotasDeCreditoPorSobrante As Decimal) As SqlDataReader
+    Public Function InsertaRegistrosEn28V04(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, Operacion As Object, Consecutivo As Object, ConsecutivoParaAbonoACredito As Object, Letra As Object, Factura As Object, Hora As Object, Cliente As Integer, Nombre As Object, TotalImporteDeVenta As Decimal, TotalPagoEnEfectivo As Decimal, TotalCambio As Decimal, TotalEfectivo As Decimal, TotalDocumentos As Decimal, TotalCredito As Decimal, TotalVales As Decimal, TotalMonedaExtranjera As Decimal, TotalNotasDeCredito As Decimal, NotasDeCreditoPorSobrante As Decimal) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -411,7 +411,7 @@ Public Class clsCorteDeCaja
     ''' <summary>
     ''' Same parameter list and types as InsertaRegistrosEn28V04; only the stored procedure differs.
     ''' </summary>
-    Public Function InsertaRegistrosEn28V05(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, Operacion, Consecutivo, ConsecutivoParaAbonoACredito, Letra, Factura, Hora, Cliente As Integer, Nombre, TotalImporteDeVenta As Decimal, TotalPagoEnEfectivo As Decimal, TotalCambio As Decimal, TotalEfectivo As Decimal, TotalDocumentos As Decimal, TotalCredito As Decimal, TotalVales As Decimal, TotalMonedaExtranjera As Decimal, TotalNotasDeCredito As Decimal, NotasDeCreditoPorSobrante As Decimal) As SqlDataReader
+    Public Function InsertaRegistrosEn28V05(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, Operacion As Object, Consecutivo As Object, ConsecutivoParaAbonoACredito As Object, Letra As Object, Factura As Object, Hora As Object, Cliente As Integer, Nombre As Object, TotalImporteDeVenta As Decimal, TotalPagoEnEfectivo As Decimal, TotalCambio As Decimal, TotalEfectivo As Decimal, TotalDocumentos As Decimal, TotalCredito As Decimal, TotalVales As Decimal, TotalMonedaExtranjera As Decimal, TotalNotasDeCredito As Decimal, NotasDeCreditoPorSobrante As Decimal) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -450,7 +450,7 @@ Public Class clsCorteDeCaja
     ''' Valor is a Decimal sent as Float, like the other amounts, and Folio is typed Integer at the
     ''' call.
     ''' </summary>
-    Public Function InsertaRegistrosEn28V06(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, Folio As Integer, Cliente, Concepto, Valor As Decimal) As SqlDataReader
+    Public Function InsertaRegistrosEn28V06(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, Folio As Integer, Cliente As Object, Concepto As Object, Valor As Decimal) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -473,7 +473,7 @@ Public Class clsCorteDeCaja
         Return cmd.ExecuteReader
     End Function
 
-    Public Function InsertaRegistrosEn28V07(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, Institucion, Documento As Integer, Valor As Decimal, Cliente As Integer, Nombre, Operacion As Integer, Consecutivo As Decimal) As SqlDataReader
+    Public Function InsertaRegistrosEn28V07(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, Institucion As Object, Documento As Integer, Valor As Decimal, Cliente As Integer, Nombre As Object, Operacion As Integer, Consecutivo As Decimal) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -501,7 +501,7 @@ Public Class clsCorteDeCaja
         Return cmd.ExecuteReader
     End Function
 
-    Public Function InsertaRegistrosEn28V08(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha, Operacion, Consecutivo) As SqlDataReader
+    Public Function InsertaRegistrosEn28V08(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, Operacion As Object, Consecutivo As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -525,7 +525,7 @@ Public Class clsCorteDeCaja
     ''' <summary>
     ''' Takes store, register and date only, with no time window.
     ''' </summary>
-    Public Function LimpiaTablasParaCorte(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha) As SqlDataReader
+    Public Function LimpiaTablasParaCorte(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmd As New SqlCommand
 
@@ -545,4 +545,12 @@ Public Class clsCorteDeCaja
         Return cmd.ExecuteReader
     End Function
 #End Region
+    ''' <summary>
+    ''' Cadena de conexión a la base y el servidor que dejó fijos la última llamada a evdeRia.
+    ''' </summary>
+    Public ReadOnly Property ConexionAVI As String
+        Get
+            Return CadenaDeConexion(BaseDeDatos)
+        End Get
+    End Property
 End Class

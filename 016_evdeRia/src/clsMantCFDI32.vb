@@ -45,7 +45,7 @@ Public Class clsMantCFDI32
     ''' <summary>
     ''' Reads an invoice header by folio and series instead of by the four-part key.
     ''' </summary>
-    Public Function ConsultaDatosComprobante32FS(BdD As String, Srvr As String, Folio As Long, ByVal Serie) As SqlClient.SqlDataReader
+    Public Function ConsultaDatosComprobante32FS(BdD As String, Srvr As String, Folio As Long, ByVal Serie As Object) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -481,7 +481,7 @@ Public Class clsMantCFDI32
 
     End Function
     Public Function GrabarDatosConceptos32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                            Consecutivo As Integer, Secuencia As Integer, cantidad As Decimal, unidad, noIdentificacion, descripcion, valorUnitario As Decimal, Importe As Decimal, cuentaPredial) As SqlClient.SqlDataReader
+                                            Consecutivo As Integer, Secuencia As Integer, cantidad As Decimal, unidad As Object, noIdentificacion As Object, descripcion As Object, valorUnitario As Decimal, Importe As Decimal, cuentaPredial As Object) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -521,8 +521,8 @@ Public Class clsMantCFDI32
     ''' not reach the procedure.
     ''' </summary>
     Public Function GrabarDatosInformacionAduanera32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                                      Consecutivo As Integer, SecuenciaIA As Integer, IANumero, IAFecha, IAAduana,
-                                                      valorUnitario As Decimal, Importe As Decimal, cuentaPredial, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
+                                                      Consecutivo As Integer, SecuenciaIA As Integer, IANumero As Object, IAFecha As Object, IAAduana As Object,
+                                                      valorUnitario As Decimal, Importe As Decimal, cuentaPredial As Object, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
         Dim oRS As SqlClient.SqlDataReader
@@ -551,8 +551,8 @@ Public Class clsMantCFDI32
     ''' Saves one part, identified by SecuenciaP, under the concept given by Consecutivo.
     ''' </summary>
     Public Function GrabarDatosParte32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                                Consecutivo As Integer, SecuenciaP As Integer, PCantidad As Decimal, PUnidad, PNoIdentificacion,
-                                                PDescripcion, PValorUnitario As Decimal, PImporte As Decimal) As SqlClient.SqlDataReader
+                                                Consecutivo As Integer, SecuenciaP As Integer, PCantidad As Decimal, PUnidad As Object, PNoIdentificacion As Object,
+                                                PDescripcion As Object, PValorUnitario As Decimal, PImporte As Decimal) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -584,8 +584,8 @@ Public Class clsMantCFDI32
     ''' Saves a customs entry for a part. Both SecuenciaP and SecuenciaIA are needed to place it.
     ''' </summary>
     Public Function GrabarDatosPInformacionAduanera32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                                      Consecutivo As Integer, SecuenciaP As Integer, SecuenciaIA As Integer, IANumero, IAFecha, IAAduana,
-                                                      valorUnitario As Decimal, Importe As Decimal, cuentaPredial, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
+                                                      Consecutivo As Integer, SecuenciaP As Integer, SecuenciaIA As Integer, IANumero As Object, IAFecha As Object, IAAduana As Object,
+                                                      valorUnitario As Decimal, Importe As Decimal, cuentaPredial As Object, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
         Dim oRS As SqlClient.SqlDataReader
@@ -613,7 +613,7 @@ Public Class clsMantCFDI32
     ''' </summary>
     Public Function GrabarDatosImpuestosRT32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
                                              Consecutivo As Integer, Secuencia As Integer, SecuenciaRT As Integer,
-                                             TipoDeImpuesto As String, impuesto, tasa As Decimal, importe As Decimal) As SqlClient.SqlDataReader
+                                             TipoDeImpuesto As String, impuesto As Object, tasa As Decimal, importe As Decimal) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -645,7 +645,7 @@ Public Class clsMantCFDI32
     End Function
     '' Adenda-------
     Public Function GrabarDatosAdenda32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                       Consecutivo As Integer, Adenda) As SqlClient.SqlDataReader
+                                       Consecutivo As Integer, Adenda As Object) As SqlClient.SqlDataReader
 
         ' Saves the addendum text of one Consecutivo.
         Dim oConexion As New SqlClient.SqlConnection
@@ -672,7 +672,7 @@ Public Class clsMantCFDI32
     End Function
     ''XML------------------
     Public Function GrabarDatosXML32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                       Consecutivo As Integer, XML) As SqlClient.SqlDataReader
+                                       Consecutivo As Integer, XML As Object) As SqlClient.SqlDataReader
         ' Saves the invoice XML as binary.
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -742,13 +742,13 @@ Public Class clsMantCFDI32
     ''' </summary>
     Public Function TSGrabarFactura(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
                                     Consecutivo As Integer, TipoDeFactura As String,
-                                    cSecuencia As Integer, cCantidad As Decimal, cUnidad, cNoIdentificacion, cDescripcion, cValorUnitario As Decimal,
-                                    cImporte As Decimal, cCuentaPredial, SecuenciaIA As Integer, IANumero, IAFecha, IAAduana, IAValorUnitario As Decimal,
-                                    IAImporte As Decimal, IACuentaPredial, IAIR_Importe As Decimal, IAIT_Importe As Decimal, SecuenciaP As Integer, PCantidad As Decimal,
-                                    PUnidad, PNoIdentificacion, PDescripcion, PValorUnitario As Decimal, PImporte As Decimal, SecuenciaPIA As Integer,
-                                    PIASecuenciaIA As Integer, PIANumero, PIAFecha, PIAAduana, PIAValorUnitario As Decimal, PIAImporte As Decimal,
-                                    PIACuentaPredial, PIAIR_Importe As Decimal, PIAIT_Importe As Decimal, SecuenciaI As Integer,
-                                    iSecuenciaRT As Integer, iTipoDeImpuesto As String, iImpuesto, iTasa As Decimal, iImporte As Decimal, Adenda, XML) As DataSet
+                                    cSecuencia As Integer, cCantidad As Decimal, cUnidad As Object, cNoIdentificacion As Object, cDescripcion As Object, cValorUnitario As Decimal,
+                                    cImporte As Decimal, cCuentaPredial As Object, SecuenciaIA As Integer, IANumero As Object, IAFecha As Object, IAAduana As Object, IAValorUnitario As Decimal,
+                                    IAImporte As Decimal, IACuentaPredial As Object, IAIR_Importe As Decimal, IAIT_Importe As Decimal, SecuenciaP As Integer, PCantidad As Decimal,
+                                    PUnidad As Object, PNoIdentificacion As Object, PDescripcion As Object, PValorUnitario As Decimal, PImporte As Decimal, SecuenciaPIA As Integer,
+                                    PIASecuenciaIA As Integer, PIANumero As Object, PIAFecha As Object, PIAAduana As Object, PIAValorUnitario As Decimal, PIAImporte As Decimal,
+                                    PIACuentaPredial As Object, PIAIR_Importe As Decimal, PIAIT_Importe As Decimal, SecuenciaI As Integer,
+                                    iSecuenciaRT As Integer, iTipoDeImpuesto As String, iImpuesto As Object, iTasa As Decimal, iImporte As Decimal, Adenda As Object, XML As Object) As DataSet
 
         Dim Resultado As DataSet = Nothing
         Dim oConexion As New SqlClient.SqlConnection
@@ -902,10 +902,10 @@ Public Class clsMantCFDI32
     ''' Rewrites every header field of an existing invoice under its key.
     ''' </summary>
     Public Function RegrabarDatosComprobante32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                               Consecutivo As Integer, version, serie, folio, fecha, sello, formaDePago, noCertificado, Certificado,
-                                               condicionesDePago, subtotal As Decimal, descuento As Decimal, motivoDescuento, TipoCambio, Moneda,
-                                               total As Decimal, ImporteEnLetra, tipoDeComprobante, metodoDePago, lugarExpedicion, NumCtaPago,
-                                               FolioFiscalOrig, SerieFolioFiscalOrig, FechaFolioFiscalOrig, MontoFolioFiscalOrig, Observaciones) As SqlClient.SqlDataReader
+                                               Consecutivo As Integer, version As Object, serie As Object, folio As Object, fecha As Object, sello As Object, formaDePago As Object, noCertificado As Object, Certificado As Object,
+                                               condicionesDePago As Object, subtotal As Decimal, descuento As Decimal, motivoDescuento As Object, TipoCambio As Object, Moneda As Object,
+                                               total As Decimal, ImporteEnLetra As Object, tipoDeComprobante As Object, metodoDePago As Object, lugarExpedicion As Object, NumCtaPago As Object,
+                                               FolioFiscalOrig As Object, SerieFolioFiscalOrig As Object, FechaFolioFiscalOrig As Object, MontoFolioFiscalOrig As Object, Observaciones As Object) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -963,8 +963,8 @@ Public Class clsMantCFDI32
     ''' Rewrites the issuer's data and tax address for the invoice.
     ''' </summary>
     Public Function RegrabarDatosEmisor32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                          Consecutivo As Integer, Numero As Integer, rfc, nombre, calle, noExterior, noInterior, colonia,
-                                          localidad, referencia, municipio, estado, pais, CodigoPostal, Telefono) As SqlClient.SqlDataReader
+                                          Consecutivo As Integer, Numero As Integer, rfc As Object, nombre As Object, calle As Object, noExterior As Object, noInterior As Object, colonia As Object,
+                                          localidad As Object, referencia As Object, municipio As Object, estado As Object, pais As Object, CodigoPostal As Object, Telefono As Object) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -1006,8 +1006,8 @@ Public Class clsMantCFDI32
     ''' name or phone.
     ''' </summary>
     Public Function RegrabarDatosEmisorEX32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                            Consecutivo As Integer, Numero As Integer, calle, noExterior, noInterior, colonia,
-                                            localidad, referencia, municipio, estado, pais, CodigoPostal) As SqlClient.SqlDataReader
+                                            Consecutivo As Integer, Numero As Integer, calle As Object, noExterior As Object, noInterior As Object, colonia As Object,
+                                            localidad As Object, referencia As Object, municipio As Object, estado As Object, pais As Object, CodigoPostal As Object) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -1041,7 +1041,7 @@ Public Class clsMantCFDI32
     ''' Saves the issuer's tax regimes as one comma-separated string.
     ''' </summary>
     Public Function RegrabarDatosEmisorRF32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                            Consecutivo As Integer, RegimenFiscal) As SqlClient.SqlDataReader
+                                            Consecutivo As Integer, RegimenFiscal As Object) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -1084,8 +1084,8 @@ Public Class clsMantCFDI32
     ''' Rewrites the receiver's data, with the same sizes as the issuer's.
     ''' </summary>
     Public Function RegrabarDatosReceptor32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                            Consecutivo As Integer, Numero As Integer, rfc, nombre, calle, noExterior, noInterior, colonia,
-                                            localidad, referencia, municipio, estado, pais, CodigoPostal, Telefono) As SqlClient.SqlDataReader
+                                            Consecutivo As Integer, Numero As Integer, rfc As Object, nombre As Object, calle As Object, noExterior As Object, noInterior As Object, colonia As Object,
+                                            localidad As Object, referencia As Object, municipio As Object, estado As Object, pais As Object, CodigoPostal As Object, Telefono As Object) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -1147,8 +1147,8 @@ Public Class clsMantCFDI32
     ''' Rewrites the stamp data. Every text field is passed to ValidaNulosCampoA with False.
     ''' </summary>
     Public Function RegrabarDatosComplemento32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                               Consecutivo As Integer, version, UUID, FechaTimbrado, selloCFD, noCertificadoSAT, selloSAT,
-                                               CodigoQR, CadenaOriginal) As SqlClient.SqlDataReader
+                                               Consecutivo As Integer, version As Object, UUID As Object, FechaTimbrado As Object, selloCFD As Object, noCertificadoSAT As Object, selloSAT As Object,
+                                               CodigoQR As Object, CadenaOriginal As Object) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -1185,8 +1185,8 @@ Public Class clsMantCFDI32
     ''' GrabarDatosConceptos32, it also sends the retained and transferred amounts.
     ''' </summary>
     Public Function RegrabarDatosConceptos32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                             Consecutivo As Integer, cantidad As Decimal, unidad, noIdentificacion, descripcion,
-                                             valorUnitario As Decimal, Importe As Decimal, cuentaPredial, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
+                                             Consecutivo As Integer, cantidad As Decimal, unidad As Object, noIdentificacion As Object, descripcion As Object,
+                                             valorUnitario As Decimal, Importe As Decimal, cuentaPredial As Object, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -1220,8 +1220,8 @@ Public Class clsMantCFDI32
     ''' reach the procedure.
     ''' </summary>
     Public Function RegrabarDatosInformacionAduanera32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                                       Consecutivo As Integer, SecuenciaIA As Integer, IANumero, IAFecha, IAAduana,
-                                                       valorUnitario As Decimal, Importe As Decimal, cuentaPredial, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
+                                                       Consecutivo As Integer, SecuenciaIA As Integer, IANumero As Object, IAFecha As Object, IAAduana As Object,
+                                                       valorUnitario As Decimal, Importe As Decimal, cuentaPredial As Object, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -1248,8 +1248,8 @@ Public Class clsMantCFDI32
     ''' Rewrites one part with the same sizes as GrabarDatosParte32.
     ''' </summary>
     Public Function RegrabarDatosParte32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                         Consecutivo As Integer, SecuenciaP As Integer, PCantidad As Decimal, PUnidad, PNoIdentificacion,
-                                         PDescripcion, PValorUnitario As Decimal, PImporte As Decimal) As SqlClient.SqlDataReader
+                                         Consecutivo As Integer, SecuenciaP As Integer, PCantidad As Decimal, PUnidad As Object, PNoIdentificacion As Object,
+                                         PDescripcion As Object, PValorUnitario As Decimal, PImporte As Decimal) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -1280,8 +1280,8 @@ Public Class clsMantCFDI32
     ''' are not sent.
     ''' </summary>
     Public Function RegrabarDatosPInformacionAduanera32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                                        Consecutivo As Integer, SecuenciaP As Integer, SecuenciaIA As Integer, IANumero, IAFecha, IAAduana,
-                                                        valorUnitario As Decimal, Importe As Decimal, cuentaPredial, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
+                                                        Consecutivo As Integer, SecuenciaP As Integer, SecuenciaIA As Integer, IANumero As Object, IAFecha As Object, IAAduana As Object,
+                                                        valorUnitario As Decimal, Importe As Decimal, cuentaPredial As Object, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -1311,7 +1311,7 @@ Public Class clsMantCFDI32
     ''' </summary>
     Public Function RegrabarDatosImpuestosRT32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
                                                Consecutivo As Integer, Secuencia As Integer, SecuenciaRT As Integer,
-                                               TipoDeImpuesto As String, impuesto, tasa As Decimal, importe As Decimal) As SqlClient.SqlDataReader
+                                               TipoDeImpuesto As String, impuesto As Object, tasa As Decimal, importe As Decimal) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -1340,7 +1340,7 @@ Public Class clsMantCFDI32
     ''' Rewrites the addendum text, which is limited to 4000 characters.
     ''' </summary>
     Public Function RegrabarDatosAdenda32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                          Consecutivo As Integer, Adenda) As SqlClient.SqlDataReader
+                                          Consecutivo As Integer, Adenda As Object) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand
@@ -1364,7 +1364,7 @@ Public Class clsMantCFDI32
     ''' Rewrites the XML. A Nothing value leaves the parameter unsent instead of storing NULL.
     ''' </summary>
     Public Function RegrabarDatosXML32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
-                                       Consecutivo As Integer, XML) As SqlClient.SqlDataReader
+                                       Consecutivo As Integer, XML As Object) As SqlClient.SqlDataReader
 
         Dim oConexion As New SqlClient.SqlConnection
         Dim oComando As New SqlClient.SqlCommand

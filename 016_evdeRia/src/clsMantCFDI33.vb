@@ -50,7 +50,7 @@ Public Class clsMantCFDI33
     ''' Looks up the header by folio and series instead of by the four key values.
     ''' </summary>
     Public Function ConsultaDatosComprobante33FS(ByVal BdD As String, ByVal Srvr As String, ByVal Folio As Long, _
-                        ByVal Serie) As SqlDataReader
+                        ByVal Serie As Object) As SqlDataReader
         Dim conxFS As New SqlConnection
         Dim cmd As New SqlCommand
         conxFS = Nothing
@@ -404,8 +404,8 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function GrabarDatosConcepto33(ByVal BdD As String, ByVal Srvr As String, _
                     ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Secuencia As Integer,
-                    ByVal ClaveProdServ, ByVal NoIdentificacion, ByVal Cantidad As Decimal, ByVal ClaveUnidad, ByVal Unidad, ByVal Descripcion, _
-                    ByVal ValorUnitario As Decimal, ByVal Importe As Decimal, ByVal Descuento As Decimal, ByVal CuentaPredial) As SqlDataReader
+                    ByVal ClaveProdServ As Object, ByVal NoIdentificacion As Object, ByVal Cantidad As Decimal, ByVal ClaveUnidad As Object, ByVal Unidad As Object, ByVal Descripcion As Object, _
+                    ByVal ValorUnitario As Decimal, ByVal Importe As Decimal, ByVal Descuento As Decimal, ByVal CuentaPredial As Object) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing
@@ -469,7 +469,7 @@ Public Class clsMantCFDI33
     Public Function GrabarDatosComplementoTFD33(ByVal BdD As String, ByVal Srvr As String, _
                            ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Version As String,
                            ByVal UUID As String, ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String,
-                           ByVal SelloCFD, ByVal NoCertificadoSAT, ByVal SelloSAT, ByVal CodigoQR As Byte, ByVal CadenaOriginal) As SqlDataReader
+                           ByVal SelloCFD As Object, ByVal NoCertificadoSAT As Object, ByVal SelloSAT As Object, ByVal CodigoQR As Byte, ByVal CadenaOriginal As Object) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing
@@ -508,7 +508,7 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function GrabarDatosInformacionAduanera33(ByVal BdD As String, ByVal Srvr As String, _
                           ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Secuencia As Integer, _
-                          ByVal IANumeroDePedimento) As SqlDataReader
+                          ByVal IANumeroDePedimento As Object) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing
@@ -532,7 +532,7 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function GrabarDatosParte33(ByVal BdD As String, ByVal Srvr As String, _
                          ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Secuencia As Integer,
-                         ByVal PCantidad As Decimal, ByVal PClaveProdServ, ByVal PUnidad, ByVal PNoIdentificacion, ByVal PDescripcion, _
+                         ByVal PCantidad As Decimal, ByVal PClaveProdServ As Object, ByVal PUnidad As Object, ByVal PNoIdentificacion As Object, ByVal PDescripcion As Object, _
                          ByVal PValorUnitario As Decimal, ByVal PImporte As Decimal) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
@@ -563,7 +563,7 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function GrabarDatosIAPorParte33(ByVal BdD As String, ByVal Srvr As String, _
                        ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Secuencia As Integer, _
-                       ByVal PIANumeroDePedimento) As SqlDataReader
+                       ByVal PIANumeroDePedimento As Object) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing
@@ -586,8 +586,8 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function GrabarDatosImpuestosRT33(ByVal BdD As String, ByVal Srvr As String, _
                        ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Secuencia As Integer, _
-                       ByVal Base As Decimal, ByVal TipoDeImpuesto As String, ByVal impuesto, ByVal TipoFactor, ByVal tasa As Decimal, ByVal importe As Decimal, _
-                       ByVal ClaveImpuesto, ByVal Porcentaje As Integer) As SqlDataReader
+                       ByVal Base As Decimal, ByVal TipoDeImpuesto As String, ByVal impuesto As Object, ByVal TipoFactor As Object, ByVal tasa As Decimal, ByVal importe As Decimal, _
+                       ByVal ClaveImpuesto As Object, ByVal Porcentaje As Integer) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing
@@ -618,7 +618,7 @@ Public Class clsMantCFDI33
     End Function
     Public Function GrabarDatosAdenda33(ByVal BdD As String, ByVal Srvr As String, _
                              ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, _
-                             ByVal Adenda) As SqlDataReader
+                             ByVal Adenda As Object) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing
@@ -638,7 +638,7 @@ Public Class clsMantCFDI33
     End Function
     Public Function GrabarDatosXML33(ByVal BdD As String, ByVal Srvr As String, _
                                 ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, _
-                                ByVal XML) As SqlDataReader
+                                ByVal XML As Object) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing
@@ -756,19 +756,19 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function TSGrabarFactura33(ByVal BdD As String, ByVal Srvr As String, _
                          ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal TipoDeFactura As String,
-                     ByVal cSecuencia As Integer, ByVal cCantidad As Decimal, ByVal cUnidad, ByVal cNoIdentificacion, ByVal cDescripcion, _
-                         ByVal cValorUnitario As Decimal, ByVal cImporte As Decimal, ByVal cCuentaPredial, _
-                         ByVal SecuenciaIA As Integer, ByVal IANumero, ByVal IAFecha, ByVal IAAduana, _
-                         ByVal IAValorUnitario As Decimal, ByVal IAImporte As Decimal, ByVal IACuentaPredial, ByVal IAIR_Importe As Decimal, _
+                     ByVal cSecuencia As Integer, ByVal cCantidad As Decimal, ByVal cUnidad As Object, ByVal cNoIdentificacion As Object, ByVal cDescripcion As Object, _
+                         ByVal cValorUnitario As Decimal, ByVal cImporte As Decimal, ByVal cCuentaPredial As Object, _
+                         ByVal SecuenciaIA As Integer, ByVal IANumero As Object, ByVal IAFecha As Object, ByVal IAAduana As Object, _
+                         ByVal IAValorUnitario As Decimal, ByVal IAImporte As Decimal, ByVal IACuentaPredial As Object, ByVal IAIR_Importe As Decimal, _
                          ByVal IAIT_Importe As Decimal, _
-                         ByVal SecuenciaP As Integer, ByVal PCantidad As Decimal, ByVal PUnidad, ByVal PNoIdentificacion, ByVal PDescripcion, _
+                         ByVal SecuenciaP As Integer, ByVal PCantidad As Decimal, ByVal PUnidad As Object, ByVal PNoIdentificacion As Object, ByVal PDescripcion As Object, _
                          ByVal PValorUnitario As Decimal, ByVal PImporte As Decimal, _
-                         ByVal SecuenciaPIA As Integer, ByVal PIASecuenciaIA As Integer, ByVal PIANumero, ByVal PIAFecha, ByVal PIAAduana, _
-                         ByVal PIAValorUnitario As Decimal, ByVal PIAImporte As Decimal, ByVal PIACuentaPredial, ByVal PIAIR_Importe As Decimal, _
+                         ByVal SecuenciaPIA As Integer, ByVal PIASecuenciaIA As Integer, ByVal PIANumero As Object, ByVal PIAFecha As Object, ByVal PIAAduana As Object, _
+                         ByVal PIAValorUnitario As Decimal, ByVal PIAImporte As Decimal, ByVal PIACuentaPredial As Object, ByVal PIAIR_Importe As Decimal, _
                          ByVal PIAIT_Importe As Decimal, _
                          ByVal SecuenciaI As Integer, _
-                         ByVal iSecuenciaRT As Integer, ByVal iTipoDeImpuesto As String, ByVal iImpuesto, ByVal iTasa As Decimal, ByVal iImporte As Decimal, _
-                         ByVal Adenda, ByVal XML) As DataSet
+                         ByVal iSecuenciaRT As Integer, ByVal iTipoDeImpuesto As String, ByVal iImpuesto As Object, ByVal iTasa As Decimal, ByVal iImporte As Decimal, _
+                         ByVal Adenda As Object, ByVal XML As Object) As DataSet
         Dim ds As DataSet = Nothing
         ' cn is never opened. It only supplies the connection string for cnt.
         Dim cn As New SqlConnection
@@ -903,10 +903,10 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function RegrabarDatosComprobante33(ByVal BdD As String, ByVal Srvr As String, _
                                 ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, _
-                                ByVal version, ByVal serie, ByVal folio, ByVal fecha, ByVal sello, ByVal formaDePago, ByVal noCertificado, _
-                                ByVal Certificado, ByVal condicionesDePago, ByVal subtotal As Decimal, ByVal descuento As Decimal, _
-                                ByVal TipoCambio, ByVal Moneda, ByVal total As Decimal, ByVal ImporteEnLetra, ByVal tipoDeComprobante, _
-                                ByVal metodoDePago, ByVal lugarExpedicion, ByVal Confirmacion, ByVal TotalDeImpuestosRetenidos As Decimal, _
+                                ByVal version As Object, ByVal serie As Object, ByVal folio As Object, ByVal fecha As Object, ByVal sello As Object, ByVal formaDePago As Object, ByVal noCertificado As Object, _
+                                ByVal Certificado As Object, ByVal condicionesDePago As Object, ByVal subtotal As Decimal, ByVal descuento As Decimal, _
+                                ByVal TipoCambio As Object, ByVal Moneda As Object, ByVal total As Decimal, ByVal ImporteEnLetra As Object, ByVal tipoDeComprobante As Object, _
+                                ByVal metodoDePago As Object, ByVal lugarExpedicion As Object, ByVal Confirmacion As Object, ByVal TotalDeImpuestosRetenidos As Decimal, _
                                 ByVal TotalDeImpuestosTrasladados As Decimal) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
@@ -956,7 +956,7 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function RegrabarDatosEmisor33(ByVal BdD As String, ByVal Srvr As String, _
                                            ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, _
-                                           ByVal Numero As Integer, ByVal rfc, ByVal nombre, ByVal RegimenFiscal) As SqlDataReader
+                                           ByVal Numero As Integer, ByVal rfc As Object, ByVal nombre As Object, ByVal RegimenFiscal As Object) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing
@@ -983,7 +983,7 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function RegrabarDatosReceptor33(ByVal BdD As String, ByVal Srvr As String, _
                                      ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, _
-                                     ByVal Numero As Integer, ByVal rfc, ByVal nombre, ByVal ResidenciaFiscal, ByVal NumRegIdTrib, ByVal UsoCFDI) As SqlDataReader
+                                     ByVal Numero As Integer, ByVal rfc As Object, ByVal nombre As Object, ByVal ResidenciaFiscal As Object, ByVal NumRegIdTrib As Object, ByVal UsoCFDI As Object) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing
@@ -1036,7 +1036,7 @@ Public Class clsMantCFDI33
     Public Function RegrabarDatosComplementoTFD33(ByVal BdD As String, ByVal Srvr As String, _
                           ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Version As String, _
                           ByVal UUID As String, ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String, _
-                          ByVal SelloCFD, ByVal NoCertificadoSAT, ByVal SelloSAT, ByVal CodigoQR, ByVal CadenaOriginal) As SqlDataReader
+                          ByVal SelloCFD As Object, ByVal NoCertificadoSAT As Object, ByVal SelloSAT As Object, ByVal CodigoQR As Object, ByVal CadenaOriginal As Object) As SqlDataReader
 
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
@@ -1070,8 +1070,8 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function RegrabarDatosConceptos33(ByVal BdD As String, ByVal Srvr As String, _
                                        ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, _
-                                       ByVal Consecutivo As Integer, ByVal cantidad As Decimal, ByVal unidad, ByVal noIdentificacion, _
-                                       ByVal descripcion, ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial, _
+                                       ByVal Consecutivo As Integer, ByVal cantidad As Decimal, ByVal unidad As Object, ByVal noIdentificacion As Object, _
+                                       ByVal descripcion As Object, ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial As Object, _
                                        ByVal IR_Importe As Decimal, ByVal IT_Importe As Decimal) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
@@ -1104,8 +1104,8 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function RegrabarDatosInformacionAduanera33(ByVal BdD As String, ByVal Srvr As String, _
                                 ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, _
-                                ByVal Consecutivo As Integer, ByVal SecuenciaIA As Integer, ByVal IANumero, ByVal IAFecha, ByVal IAAduana, _
-                                ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial, _
+                                ByVal Consecutivo As Integer, ByVal SecuenciaIA As Integer, ByVal IANumero As Object, ByVal IAFecha As Object, ByVal IAAduana As Object, _
+                                ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial As Object, _
                                 ByVal IR_Importe As Decimal, ByVal IT_Importe As Decimal) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
@@ -1133,7 +1133,7 @@ Public Class clsMantCFDI33
     Public Function RegrabarDatosParte33(ByVal BdD As String, ByVal Srvr As String, _
                            ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, _
                            ByVal Consecutivo As Integer, ByVal SecuenciaP As Integer, ByVal PCantidad As Decimal, _
-                           ByVal PUnidad, ByVal PNoIdentificacion, ByVal PDescripcion, ByVal PValorUnitario As Decimal, ByVal PImporte As Decimal) As SqlDataReader
+                           ByVal PUnidad As Object, ByVal PNoIdentificacion As Object, ByVal PDescripcion As Object, ByVal PValorUnitario As Decimal, ByVal PImporte As Decimal) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing
@@ -1161,8 +1161,8 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function RegrabarDatosPInformacionAduanera33(ByVal BdD As String, ByVal Srvr As String, _
                        ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, _
-                       ByVal Consecutivo As Integer, ByVal SecuenciaP As Integer, ByVal SecuenciaIA As Integer, ByVal IANumero, ByVal IAFecha, ByVal IAAduana, _
-                       ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial, _
+                       ByVal Consecutivo As Integer, ByVal SecuenciaP As Integer, ByVal SecuenciaIA As Integer, ByVal IANumero As Object, ByVal IAFecha As Object, ByVal IAAduana As Object, _
+                       ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial As Object, _
                        ByVal IR_Importe As Decimal, ByVal IT_Importe As Decimal) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
@@ -1190,7 +1190,7 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function RegrabarDatosImpuestosRT33(ByVal BdD As String, ByVal Srvr As String, _
                 ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, _
-                      ByVal Consecutivo As Integer, ByVal Secuencia As Integer, ByVal SecuenciaRT As Integer, ByVal TipoDeImpuesto As String, ByVal impuesto, ByVal tasa As Decimal, ByVal importe As Decimal) As SqlDataReader
+                      ByVal Consecutivo As Integer, ByVal Secuencia As Integer, ByVal SecuenciaRT As Integer, ByVal TipoDeImpuesto As String, ByVal impuesto As Object, ByVal tasa As Decimal, ByVal importe As Decimal) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing
@@ -1219,7 +1219,7 @@ Public Class clsMantCFDI33
     ''' </summary>
     Public Function RegrabarDatosAdenda33(ByVal BdD As String, ByVal Srvr As String, _
                                  ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, _
-                                 ByVal Adenda) As SqlDataReader
+                                 ByVal Adenda As Object) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing
@@ -1238,7 +1238,7 @@ Public Class clsMantCFDI33
     End Function
     Public Function RegrabarDatosXML33(ByVal BdD As String, ByVal Srvr As String, _
                                 ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, _
-                        ByVal XML) As SqlDataReader
+                        ByVal XML As Object) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing

@@ -48,7 +48,7 @@ Public Class clsMantCFDI33G
     ''' Looks the comprobante up by Folio and Serie instead of by the Almacen, Caja and Operacion
     ''' key.
     ''' </summary>
-    Public Function ConsultaDatosComprobante33FS(ByVal BdD As String, ByVal Srvr As String, ByVal Folio As Long, ByVal Serie) As SqlDataReader
+    Public Function ConsultaDatosComprobante33FS(ByVal BdD As String, ByVal Srvr As String, ByVal Folio As Long, ByVal Serie As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -548,10 +548,10 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Writes one concept line keyed by Serie, Folio and Secuencia.
     ''' </summary>
-    Public Function GrabarDatosConcepto33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie, ByVal Folio,
-                                           ByVal Secuencia As Integer, ByVal ClaveProdServ, ByVal NoIdentificacion, ByVal Cantidad As Decimal,
-                                           ByVal ClaveUnidad, ByVal Unidad, ByVal Descripcion, ByVal ValorUnitario As Decimal, ByVal Importe As Decimal,
-                                           ByVal Descuento As Decimal, ByVal CuentaPredial) As SqlDataReader
+    Public Function GrabarDatosConcepto33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie As Object, ByVal Folio As Object,
+                                           ByVal Secuencia As Integer, ByVal ClaveProdServ As Object, ByVal NoIdentificacion As Object, ByVal Cantidad As Decimal,
+                                           ByVal ClaveUnidad As Object, ByVal Unidad As Object, ByVal Descripcion As Object, ByVal ValorUnitario As Decimal, ByVal Importe As Decimal,
+                                           ByVal Descuento As Decimal, ByVal CuentaPredial As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -594,7 +594,7 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' The function has no As clause, so it returns the reader typed as Object.
     ''' </summary>
-    Public Function GrabarUUIDRelacionados33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie, ByVal Folio,
+    Public Function GrabarUUIDRelacionados33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie As Object, ByVal Folio As Object,
                                            ByVal Secuencia As Integer, ByVal TipoDeRelacion As String,
                                            ByVal UUID As String)
         Dim Conexion As New SqlConnection
@@ -627,7 +627,7 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Stores the stamp data for one comprobante keyed by Almacen, Caja, Operacion and Consecutivo.
     ''' </summary>
-    Public Function GrabarDatosComplementoTFD33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Version As String, ByVal UUID As String, ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String, SelloCFD, NoCertificadoSAT, SelloSAT, ByVal CodigoQR As Byte, ByVal CadenaOriginal) As SqlDataReader
+    Public Function GrabarDatosComplementoTFD33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Version As String, ByVal UUID As String, ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String, SelloCFD As Object, NoCertificadoSAT As Object, SelloSAT As Object, ByVal CodigoQR As Byte, ByVal CadenaOriginal As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -673,8 +673,8 @@ Public Class clsMantCFDI33G
     ''' </summary>
     Public Function GrabarDatosDoctoRelacionado33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Integer,
                                                     ByVal NumeroDePago As Integer, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer,
-                                                    ByVal IdDocumento, ByVal Serie, ByVal Folio, ByVal MonedaDR, ByVal TipoCambioDR As Decimal,
-                                                    ByVal MetodoDePagoDR, ByVal ImpSaldAnt As Decimal, ByVal ImpPagado As Decimal,
+                                                    ByVal IdDocumento As Object, ByVal Serie As Object, ByVal Folio As Object, ByVal MonedaDR As Object, ByVal TipoCambioDR As Decimal,
+                                                    ByVal MetodoDePagoDR As Object, ByVal ImpSaldAnt As Decimal, ByVal ImpPagado As Decimal,
                                                     ByVal ImpSaldoInsoluto As Decimal) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
@@ -718,7 +718,7 @@ Public Class clsMantCFDI33G
     ''' method.
     ''' </summary>
     Public Function GrabarDatosInformacionAduanera33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer,
-         ByVal IANumeroDePedimento) As SqlDataReader
+         ByVal IANumeroDePedimento As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -749,7 +749,7 @@ Public Class clsMantCFDI33G
     ''' Writes one part keyed by Credito, NumeroDeAbono and Secuencia.
     ''' </summary>
     Public Function GrabarDatosParte33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer,
-        ByVal PCantidad As Decimal, ByVal PClaveProdServ, ByVal PUnidad, ByVal PNoIdentificacion, ByVal PDescripcion, ByVal PValorUnitario As Decimal,
+        ByVal PCantidad As Decimal, ByVal PClaveProdServ As Object, ByVal PUnidad As Object, ByVal PNoIdentificacion As Object, ByVal PDescripcion As Object, ByVal PValorUnitario As Decimal,
         ByVal PImporte As Decimal) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
@@ -789,9 +789,9 @@ Public Class clsMantCFDI33G
     ''' columns.
     ''' </summary>
     Public Function GrabarDatosComplementoPago33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Integer,
-        ByVal FechaPago, ByVal FormaDePagoP, ByVal Moneda, ByVal TipoCambioP As Decimal, ByVal Monto As Decimal, ByVal NumOperacion, ByVal RfcEmisorCtaOrd,
-        ByVal Institucion, ByVal CtaOrdenante, ByVal RfcEmisorCtaBen, ByVal CtaBeneficiario, ByVal TipoCadPago, ByVal CertPago, ByVal CadPago,
-        ByVal SelloPago) As SqlDataReader
+        ByVal FechaPago As Object, ByVal FormaDePagoP As Object, ByVal Moneda As Object, ByVal TipoCambioP As Decimal, ByVal Monto As Decimal, ByVal NumOperacion As Object, ByVal RfcEmisorCtaOrd As Object,
+        ByVal Institucion As Object, ByVal CtaOrdenante As Object, ByVal RfcEmisorCtaBen As Object, ByVal CtaBeneficiario As Object, ByVal TipoCadPago As Object, ByVal CertPago As Object, ByVal CadPago As Object,
+        ByVal SelloPago As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -845,7 +845,7 @@ Public Class clsMantCFDI33G
     End Function
 
     Public Function GrabarDatosIAPorParte33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer,
-     ByVal PIANumeroDePedimento) As SqlDataReader
+     ByVal PIANumeroDePedimento As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -873,9 +873,9 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Writes one tax row keyed by Serie, Folio and Secuencia.
     ''' </summary>
-    Public Function GrabarDatosImpuestosRT33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie, ByVal Folio,
-                                              ByVal Secuencia As Integer, ByVal [Base] As Decimal, ByVal TipoDeImpuesto As String, ByVal impuesto,
-                                              ByVal TipoFactor, ByVal tasa As Decimal, ByVal importe As Decimal, ByVal ClaveImpuesto,
+    Public Function GrabarDatosImpuestosRT33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie As Object, ByVal Folio As Object,
+                                              ByVal Secuencia As Integer, ByVal [Base] As Decimal, ByVal TipoDeImpuesto As String, ByVal impuesto As Object,
+                                              ByVal TipoFactor As Object, ByVal tasa As Decimal, ByVal importe As Decimal, ByVal ClaveImpuesto As Object,
                                               ByVal Porcentaje As Integer) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
@@ -914,7 +914,7 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Stores the addendum for one comprobante keyed down to Consecutivo.
     ''' </summary>
-    Public Function GrabarDatosAdenda33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Adenda) As SqlDataReader
+    Public Function GrabarDatosAdenda33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Adenda As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -946,7 +946,7 @@ Public Class clsMantCFDI33G
     ''' Stores the XML for one comprobante. The value goes into an Image parameter as passed, with
     ''' no null mapping.
     ''' </summary>
-    Public Function GrabarDatosXML33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal XML) As SqlDataReader
+    Public Function GrabarDatosXML33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal XML As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -976,7 +976,7 @@ Public Class clsMantCFDI33G
     ''' Stores up to three files with their names for one Serie and Folio through
     ''' sp_GrabarFacturaPDF_XML_XMLC_G. Any of the byte arrays may be Nothing.
     ''' </summary>
-    Public Function GrabarPDFyXML33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie, ByVal Folio,
+    Public Function GrabarPDFyXML33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie As Object, ByVal Folio As Object,
                                      ByVal NombrePDF As String, ByVal FacturaPDF() As Byte,
                                      ByVal NombreXML As String, ByVal FacturaXML() As Byte,
                                      ByVal NombreXMLC As String, ByVal XMLCancelacion() As Byte) As Boolean
@@ -1024,17 +1024,17 @@ Public Class clsMantCFDI33G
                                  ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer,
                                  ByVal TipoDeFactura As String,
                                  ByVal cSecuencia As Integer, ByVal cCantidad As Decimal,
-                                 ByVal cUnidad, ByVal cNoIdentificacion, ByVal cDescripcion,
+                                 ByVal cUnidad As Object, ByVal cNoIdentificacion As Object, ByVal cDescripcion As Object,
                                  ByVal cValorUnitario As Decimal, ByVal cImporte As Decimal,
-                                 ByVal cCuentaPredial, ByVal SecuenciaIA As Integer,
-                                 ByVal IANumero, ByVal IAFecha, ByVal IAAduana,
+                                 ByVal cCuentaPredial As Object, ByVal SecuenciaIA As Integer,
+                                 ByVal IANumero As Object, ByVal IAFecha As Object, ByVal IAAduana As Object,
                                  ByVal IAValorUnitario As Decimal, ByVal IAImporte As Decimal,
-                                 ByVal IACuentaPredial, ByVal IAIR_Importe As Decimal, ByVal IAIT_Importe As Decimal,
-                                 ByVal SecuenciaP As Integer, ByVal PCantidad As Decimal, ByVal PUnidad, ByVal PNoIdentificacion,
-                                 ByVal PDescripcion, ByVal PValorUnitario As Decimal,
-                                 ByVal PImporte As Decimal, ByVal SecuenciaPIA As Integer, ByVal PIASecuenciaIA As Integer, ByVal PIANumero, ByVal PIAFecha, ByVal PIAAduana, ByVal PIAValorUnitario As Decimal, ByVal PIAImporte As Decimal,
-                                 ByVal PIACuentaPredial, ByVal PIAIR_Importe As Decimal, ByVal PIAIT_Importe As Decimal, ByVal SecuenciaI As Integer, ByVal iSecuenciaRT As Integer, ByVal iTipoDeImpuesto As String, ByVal iImpuesto, ByVal iTasa As Decimal, ByVal iImporte As Decimal,
-                                 ByVal Adenda, ByVal XML) As DataSet 'Nuevos Campos
+                                 ByVal IACuentaPredial As Object, ByVal IAIR_Importe As Decimal, ByVal IAIT_Importe As Decimal,
+                                 ByVal SecuenciaP As Integer, ByVal PCantidad As Decimal, ByVal PUnidad As Object, ByVal PNoIdentificacion As Object,
+                                 ByVal PDescripcion As Object, ByVal PValorUnitario As Decimal,
+                                 ByVal PImporte As Decimal, ByVal SecuenciaPIA As Integer, ByVal PIASecuenciaIA As Integer, ByVal PIANumero As Object, ByVal PIAFecha As Object, ByVal PIAAduana As Object, ByVal PIAValorUnitario As Decimal, ByVal PIAImporte As Decimal,
+                                 ByVal PIACuentaPredial As Object, ByVal PIAIR_Importe As Decimal, ByVal PIAIT_Importe As Decimal, ByVal SecuenciaI As Integer, ByVal iSecuenciaRT As Integer, ByVal iTipoDeImpuesto As String, ByVal iImpuesto As Object, ByVal iTasa As Decimal, ByVal iImporte As Decimal,
+                                 ByVal Adenda As Object, ByVal XML As Object) As DataSet 'Nuevos Campos
         Dim Data As DataSet = Nothing
 
         Dim Conex As New SqlConnection
@@ -1173,11 +1173,11 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Rewrites the header fields for one Serie and Folio.
     ''' </summary>
-    Public Function RegrabarDatosComprobante33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie, ByVal Folio,
-                                                ByVal Version, ByVal Fecha, ByVal Sello, ByVal FormaDePago, ByVal NoCertificado,
-                                                ByVal Certificado, ByVal CondicionesDePago, ByVal Subtotal As Decimal, ByVal Descuento As Decimal,
-                                                ByVal TipoCambio, ByVal Moneda, ByVal Total As Decimal, ByVal ImporteEnLetra, ByVal TipoDeComprobante, ByVal MetodoDePago,
-                                                ByVal LugarExpedicion, ByVal Confirmacion, ByVal TotalDeImpuestosRetenidos As Decimal,
+    Public Function RegrabarDatosComprobante33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie As Object, ByVal Folio As Object,
+                                                ByVal Version As Object, ByVal Fecha As Object, ByVal Sello As Object, ByVal FormaDePago As Object, ByVal NoCertificado As Object,
+                                                ByVal Certificado As Object, ByVal CondicionesDePago As Object, ByVal Subtotal As Decimal, ByVal Descuento As Decimal,
+                                                ByVal TipoCambio As Object, ByVal Moneda As Object, ByVal Total As Decimal, ByVal ImporteEnLetra As Object, ByVal TipoDeComprobante As Object, ByVal MetodoDePago As Object,
+                                                ByVal LugarExpedicion As Object, ByVal Confirmacion As Object, ByVal TotalDeImpuestosRetenidos As Decimal,
                                                 ByVal TotalDeImpuestosTrasladados As Decimal) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
@@ -1230,8 +1230,8 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Rewrites the issuer for one Serie and Folio.
     ''' </summary>
-    Public Function RegrabarDatosEmisor33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie, ByVal Folio, ByVal Numero As Integer,
-                                           ByVal rfc, ByVal nombre, ByVal RegimenFiscal) As SqlDataReader
+    Public Function RegrabarDatosEmisor33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie As Object, ByVal Folio As Object, ByVal Numero As Integer,
+                                           ByVal rfc As Object, ByVal nombre As Object, ByVal RegimenFiscal As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -1262,8 +1262,8 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Rewrites the receiver for one Serie and Folio.
     ''' </summary>
-    Public Function RegrabarDatosReceptor33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie, ByVal Folio, ByVal Numero As Integer,
-                                           ByVal Rfc, ByVal Nombre, ByVal ResidenciaFiscal, ByVal NumRegIdTrib, ByVal UsoCFDI) As SqlDataReader
+    Public Function RegrabarDatosReceptor33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie As Object, ByVal Folio As Object, ByVal Numero As Integer,
+                                           ByVal Rfc As Object, ByVal Nombre As Object, ByVal ResidenciaFiscal As Object, ByVal NumRegIdTrib As Object, ByVal UsoCFDI As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -1327,7 +1327,7 @@ Public Class clsMantCFDI33G
     ''' Rewrites the stamp data by Serie and Folio instead of by the Almacen key used in
     ''' GrabarDatosComplementoTFD33.
     ''' </summary>
-    Public Function RegrabarDatosComplementoTFD33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie, ByVal Folio, ByVal Version As String, ByVal UUID As String, ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String, ByVal SelloCFD, ByVal NoCertificadoSAT, ByVal SelloSAT, ByVal CodigoQR, ByVal CadenaOriginal) As SqlDataReader
+    Public Function RegrabarDatosComplementoTFD33G(ByVal BdD As String, ByVal Srvr As String, ByVal Serie As Object, ByVal Folio As Object, ByVal Version As String, ByVal UUID As String, ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String, ByVal SelloCFD As Object, ByVal NoCertificadoSAT As Object, ByVal SelloSAT As Object, ByVal CodigoQR As Object, ByVal CadenaOriginal As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -1363,7 +1363,7 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Rewrites one concept keyed down to Consecutivo.
     ''' </summary>
-    Public Function RegrabarDatosConceptos33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal cantidad As Decimal, ByVal unidad, ByVal noIdentificacion, ByVal descripcion, ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial, ByVal IR_Importe As Decimal, ByVal IT_Importe As Decimal) As SqlDataReader
+    Public Function RegrabarDatosConceptos33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal cantidad As Decimal, ByVal unidad As Object, ByVal noIdentificacion As Object, ByVal descripcion As Object, ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial As Object, ByVal IR_Importe As Decimal, ByVal IT_Importe As Decimal) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -1403,7 +1403,7 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Rewrites one customs entry of a concept, keyed down to SecuenciaIA.
     ''' </summary>
-    Public Function RegrabarDatosInformacionAduanera33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal SecuenciaIA As Integer, ByVal IANumero, ByVal IAFecha, ByVal IAAduana, ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial, ByVal IR_Importe As Decimal, ByVal IT_Importe As Decimal) As SqlDataReader
+    Public Function RegrabarDatosInformacionAduanera33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal SecuenciaIA As Integer, ByVal IANumero As Object, ByVal IAFecha As Object, ByVal IAAduana As Object, ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial As Object, ByVal IR_Importe As Decimal, ByVal IT_Importe As Decimal) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -1436,7 +1436,7 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Rewrites one part keyed down to SecuenciaP.
     ''' </summary>
-    Public Function RegrabarDatosParte33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, Caja As Integer, Operacion As Long, ByVal Consecutivo As Integer, SecuenciaP As Integer, ByVal PCantidad As Decimal, ByVal PUnidad, ByVal PNoIdentificacion, ByVal PDescripcion, ByVal PValorUnitario As Decimal, ByVal PImporte As Decimal) As SqlDataReader
+    Public Function RegrabarDatosParte33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, Caja As Integer, Operacion As Long, ByVal Consecutivo As Integer, SecuenciaP As Integer, ByVal PCantidad As Decimal, ByVal PUnidad As Object, ByVal PNoIdentificacion As Object, ByVal PDescripcion As Object, ByVal PValorUnitario As Decimal, ByVal PImporte As Decimal) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -1472,9 +1472,9 @@ Public Class clsMantCFDI33G
     ''' </summary>
     Public Function RegrabarDatosPInformacionAduanera33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer,
                                                         ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal SecuenciaP As Integer,
-                                                        ByVal SecuenciaIA As Integer, ByVal IANumero, ByVal IAFecha,
-                                                        ByVal IAAduana, ByVal valorUnitario As Decimal, ByVal Importe As Decimal,
-                                                        ByVal cuentaPredial, ByVal IR_Importe As Decimal, ByVal IT_Importe As Decimal) As SqlDataReader
+                                                        ByVal SecuenciaIA As Integer, ByVal IANumero As Object, ByVal IAFecha As Object,
+                                                        ByVal IAAduana As Object, ByVal valorUnitario As Decimal, ByVal Importe As Decimal,
+                                                        ByVal cuentaPredial As Object, ByVal IR_Importe As Decimal, ByVal IT_Importe As Decimal) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -1507,7 +1507,7 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Rewrites one tax row keyed by Secuencia and SecuenciaRT.
     ''' </summary>
-    Public Function RegrabarDatosImpuestosRT33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, Caja As Integer, Operacion As Long, ByVal Consecutivo As Integer, ByVal Secuencia As Integer, SecuenciaRT As Integer, ByVal TipoDeImpuesto As String, ByVal impuesto, ByVal tasa As Decimal, ByVal importe As Decimal) As SqlDataReader
+    Public Function RegrabarDatosImpuestosRT33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, Caja As Integer, Operacion As Long, ByVal Consecutivo As Integer, ByVal Secuencia As Integer, SecuenciaRT As Integer, ByVal TipoDeImpuesto As String, ByVal impuesto As Object, ByVal tasa As Decimal, ByVal importe As Decimal) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -1542,7 +1542,7 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Rewrites the addendum of one comprobante, cut at 4000 characters like GrabarDatosAdenda33.
     ''' </summary>
-    Public Function RegrabarDatosAdenda33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Adenda) As SqlDataReader
+    Public Function RegrabarDatosAdenda33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Adenda As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
@@ -1571,7 +1571,7 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Rewrites the stored XML. The value goes into an Image parameter as passed.
     ''' </summary>
-    Public Function RegrabarDatosXML33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal XML) As SqlDataReader
+    Public Function RegrabarDatosXML33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal XML As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 

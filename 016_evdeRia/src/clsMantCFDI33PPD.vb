@@ -43,7 +43,7 @@ Public Class clsMantCFDI33PPD
     ''' <summary>
     ''' Looks up voucher data by folio and series instead of by the operation key.
     ''' </summary>
-    Public Function ConsultaDatosComprobante33FS(ByVal BdD As String, ByVal Srvr As String, ByVal Folio As Long, ByVal Serie) As SqlClient.SqlDataReader
+    Public Function ConsultaDatosComprobante33FS(ByVal BdD As String, ByVal Srvr As String, ByVal Folio As Long, ByVal Serie As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -360,10 +360,10 @@ Public Class clsMantCFDI33PPD
     ''' <summary>
     ''' Stores one concept of the payment voucher at position Secuencia.
     ''' </summary>
-    Public Function GrabarDatosConcepto33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer, ByVal ClaveProdServ, ByVal NoIdentificacion, ByVal Cantidad As Decimal, ByVal ClaveUnidad, ByVal Unidad, ByVal Descripcion, ByVal ValorUnitario As Decimal,
+    Public Function GrabarDatosConcepto33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer, ByVal ClaveProdServ As Object, ByVal NoIdentificacion As Object, ByVal Cantidad As Decimal, ByVal ClaveUnidad As Object, ByVal Unidad As Object, ByVal Descripcion As Object, ByVal ValorUnitario As Decimal,
                                                 ByVal Importe As Decimal,
                                                 ByVal Descuento As Decimal,
-                                                ByVal CuentaPredial) As SqlClient.SqlDataReader
+                                                ByVal CuentaPredial As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -421,7 +421,7 @@ Public Class clsMantCFDI33PPD
     ''' </summary>
     Public Function GrabarDatosComplementoTFD33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Version As String, ByVal UUID As String,
                                                 ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String,
-                                                ByVal SelloCFD, ByVal NoCertificadoSAT, ByVal SelloSAT, ByVal CodigoQR As Byte, ByVal CadenaOriginal) As SqlClient.SqlDataReader
+                                                ByVal SelloCFD As Object, ByVal NoCertificadoSAT As Object, ByVal SelloSAT As Object, ByVal CodigoQR As Byte, ByVal CadenaOriginal As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -455,7 +455,7 @@ Public Class clsMantCFDI33PPD
     ''' Stores one document settled by a payment, linked to the customer, the payment number and the
     ''' installment.
     ''' </summary>
-    Public Function GrabarDatosDoctoRelacionado33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Integer, ByVal NumeroDePago As Integer, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal IdDocumento, ByVal Serie, ByVal Folio, ByVal MonedaDR, ByVal TipoCambioDR As Decimal, ByVal MetodoDePagoDR, ByVal ImpSaldAnt As Decimal, ByVal ImpPagado As Decimal, ByVal ImpSaldoInsoluto As Decimal) As SqlClient.SqlDataReader
+    Public Function GrabarDatosDoctoRelacionado33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Integer, ByVal NumeroDePago As Integer, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal IdDocumento As Object, ByVal Serie As Object, ByVal Folio As Object, ByVal MonedaDR As Object, ByVal TipoCambioDR As Decimal, ByVal MetodoDePagoDR As Object, ByVal ImpSaldAnt As Decimal, ByVal ImpPagado As Decimal, ByVal ImpSaldoInsoluto As Decimal) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -487,7 +487,7 @@ Public Class clsMantCFDI33PPD
         GrabarDatosDoctoRelacionado33PPD = CmGeneral.ExecuteReader
     End Function
 
-    Public Function GrabarDatosInformacionAduanera33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer, ByVal IANumeroDePedimento) As SqlClient.SqlDataReader
+    Public Function GrabarDatosInformacionAduanera33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer, ByVal IANumeroDePedimento As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -505,7 +505,7 @@ Public Class clsMantCFDI33PPD
     ''' <summary>
     ''' Stores one part of a payment-voucher concept at position Secuencia.
     ''' </summary>
-    Public Function GrabarDatosParte33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer, ByVal PCantidad As Decimal, ByVal PClaveProdServ, ByVal PUnidad, ByVal PNoIdentificacion, ByVal PDescripcion, ByVal PValorUnitario As Decimal,
+    Public Function GrabarDatosParte33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer, ByVal PCantidad As Decimal, ByVal PClaveProdServ As Object, ByVal PUnidad As Object, ByVal PNoIdentificacion As Object, ByVal PDescripcion As Object, ByVal PValorUnitario As Decimal,
                                                 ByVal PImporte As Decimal) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
@@ -537,14 +537,14 @@ Public Class clsMantCFDI33PPD
     Public Function GrabarDatosComplementoPago33PPD(ByVal BdD As String,
                                                     ByVal Srvr As String,
                                                     ByVal Cliente As Integer,
-                                                    ByVal FechaPago,
-                                                    ByVal FormaDePagoP,
-                                                    ByVal Moneda,
+                                                    ByVal FechaPago As Object,
+                                                    ByVal FormaDePagoP As Object,
+                                                    ByVal Moneda As Object,
                                                     ByVal TipoCambioP As Decimal,
                                                     ByVal Monto As Decimal,
-                                                    ByVal NumOperacion,
-                                                    ByVal RfcEmisorCtaOrd,
-                                                    ByVal Institucion, ByVal CtaOrdenante, ByVal RfcEmisorCtaBen, ByVal CtaBeneficiario, ByVal TipoCadPago, ByVal CertPago, ByVal CadPago, ByVal SelloPago) As SqlClient.SqlDataReader
+                                                    ByVal NumOperacion As Object,
+                                                    ByVal RfcEmisorCtaOrd As Object,
+                                                    ByVal Institucion As Object, ByVal CtaOrdenante As Object, ByVal RfcEmisorCtaBen As Object, ByVal CtaBeneficiario As Object, ByVal TipoCadPago As Object, ByVal CertPago As Object, ByVal CadPago As Object, ByVal SelloPago As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -582,7 +582,7 @@ Public Class clsMantCFDI33PPD
         GrabarDatosComplementoPago33PPD = CmGeneral.ExecuteReader
     End Function
 
-    Public Function GrabarDatosIAPorParte33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer, ByVal PIANumeroDePedimento) As SqlClient.SqlDataReader
+    Public Function GrabarDatosIAPorParte33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer, ByVal PIANumeroDePedimento As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -600,7 +600,7 @@ Public Class clsMantCFDI33PPD
     ''' <summary>
     ''' Stores one tax row of a payment-voucher concept.
     ''' </summary>
-    Public Function GrabarDatosImpuestosRT33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer, ByVal Base As Decimal, ByVal TipoDeImpuesto As String, ByVal impuesto, ByVal TipoFactor, ByVal tasa As Decimal, ByVal importe As Decimal, ByVal ClaveImpuesto, ByVal Porcentaje As Integer) As SqlClient.SqlDataReader
+    Public Function GrabarDatosImpuestosRT33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer, ByVal Base As Decimal, ByVal TipoDeImpuesto As String, ByVal impuesto As Object, ByVal TipoFactor As Object, ByVal tasa As Decimal, ByVal importe As Decimal, ByVal ClaveImpuesto As Object, ByVal Porcentaje As Integer) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -629,7 +629,7 @@ Public Class clsMantCFDI33PPD
     ''' <summary>
     ''' Stores the addenda of one invoice; text past 4000 characters is cut.
     ''' </summary>
-    Public Function GrabarDatosAdenda33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Adenda) As SqlClient.SqlDataReader
+    Public Function GrabarDatosAdenda33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Adenda As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -648,7 +648,7 @@ Public Class clsMantCFDI33PPD
     ''' <summary>
     ''' Stores the XML of one invoice as Image, so XML has to be a byte array.
     ''' </summary>
-    Public Function GrabarDatosXML33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal XML) As SqlClient.SqlDataReader
+    Public Function GrabarDatosXML33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal XML As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -715,42 +715,42 @@ Public Class clsMantCFDI33PPD
     Public Function TSGrabarFactura33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal TipoDeFactura As String,
                                    ByVal cSecuencia As Integer,
                                    ByVal cCantidad As Decimal,
-                                   ByVal cUnidad,
-                                   ByVal cNoIdentificacion,
-                                   ByVal cDescripcion,
+                                   ByVal cUnidad As Object,
+                                   ByVal cNoIdentificacion As Object,
+                                   ByVal cDescripcion As Object,
                                    ByVal cValorUnitario As Decimal,
                                    ByVal cImporte As Decimal,
-                                   ByVal cCuentaPredial,
+                                   ByVal cCuentaPredial As Object,
                                    ByVal SecuenciaIA As Integer,
-                                   ByVal IANumero,
-                                   ByVal IAFecha,
-                                   ByVal IAAduana,
+                                   ByVal IANumero As Object,
+                                   ByVal IAFecha As Object,
+                                   ByVal IAAduana As Object,
                                    ByVal IAValorUnitario As Decimal,
                                    ByVal IAImporte As Decimal,
-                                   ByVal IACuentaPredial,
+                                   ByVal IACuentaPredial As Object,
                                    ByVal IAIR_Importe As Decimal,
                                    ByVal IAIT_Importe As Decimal, ByVal SecuenciaP As Integer,
                                                 ByVal PCantidad As Decimal,
-                                                ByVal PUnidad,
-                                                ByVal PNoIdentificacion,
-                                                ByVal PDescripcion, ByVal PValorUnitario As Decimal,
+                                                ByVal PUnidad As Object,
+                                                ByVal PNoIdentificacion As Object,
+                                                ByVal PDescripcion As Object, ByVal PValorUnitario As Decimal,
                                                 ByVal PImporte As Decimal,
                                                 ByVal SecuenciaPIA As Integer,
                                    ByVal PIASecuenciaIA As Integer,
-                                   ByVal PIANumero,
-                                   ByVal PIAFecha,
-                                   ByVal PIAAduana,
+                                   ByVal PIANumero As Object,
+                                   ByVal PIAFecha As Object,
+                                   ByVal PIAAduana As Object,
                                    ByVal PIAValorUnitario As Decimal,
                                    ByVal PIAImporte As Decimal,
-                                   ByVal PIACuentaPredial,
+                                   ByVal PIACuentaPredial As Object,
                                    ByVal PIAIR_Importe As Decimal,
                                    ByVal PIAIT_Importe As Decimal, ByVal SecuenciaI As Integer,
                                                ByVal iSecuenciaRT As Integer,
                                                ByVal iTipoDeImpuesto As String,
-                                               ByVal iImpuesto,
+                                               ByVal iImpuesto As Object,
                                                ByVal iTasa As Decimal,
                                                ByVal iImporte As Decimal,
-                                               ByVal Adenda, ByVal XML) As DataSet
+                                               ByVal Adenda As Object, ByVal XML As Object) As DataSet
         Dim resultado As DataSet = Nothing
 
 
@@ -902,10 +902,10 @@ Public Class clsMantCFDI33PPD
     ''' <summary>
     ''' Rewrites the header fields of the payment voucher for one installment.
     ''' </summary>
-    Public Function RegrabarDatosComprobante33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Version, ByVal Serie, ByVal Folio,
-                                            ByVal Fecha, ByVal Sello, ByVal FormaDePago, ByVal NoCertificado, ByVal Certificado, ByVal CondicionesDePago,
-                                                ByVal Subtotal As Decimal, ByVal Descuento As Decimal, ByVal TipoCambio, ByVal Moneda, ByVal Total As Decimal, ByVal ImporteEnLetra,
-                                            ByVal TipoDeComprobante, ByVal MetodoDePago, ByVal LugarExpedicion, ByVal Confirmacion, ByVal TotalDeImpuestosRetenidos As Decimal, ByVal TotalDeImpuestosTrasladados As Decimal) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosComprobante33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Version As Object, ByVal Serie As Object, ByVal Folio As Object,
+                                            ByVal Fecha As Object, ByVal Sello As Object, ByVal FormaDePago As Object, ByVal NoCertificado As Object, ByVal Certificado As Object, ByVal CondicionesDePago As Object,
+                                                ByVal Subtotal As Decimal, ByVal Descuento As Decimal, ByVal TipoCambio As Object, ByVal Moneda As Object, ByVal Total As Decimal, ByVal ImporteEnLetra As Object,
+                                            ByVal TipoDeComprobante As Object, ByVal MetodoDePago As Object, ByVal LugarExpedicion As Object, ByVal Confirmacion As Object, ByVal TotalDeImpuestosRetenidos As Decimal, ByVal TotalDeImpuestosTrasladados As Decimal) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -946,7 +946,7 @@ Public Class clsMantCFDI33PPD
     ''' <summary>
     ''' Rewrites the issuer data of the payment voucher.
     ''' </summary>
-    Public Function RegrabarDatosEmisor33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Numero As Integer, ByVal rfc, ByVal nombre, ByVal RegimenFiscal) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosEmisor33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Numero As Integer, ByVal rfc As Object, ByVal nombre As Object, ByVal RegimenFiscal As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -971,7 +971,7 @@ Public Class clsMantCFDI33PPD
     ''' Rewrites the receiver data of the payment voucher.
     ''' </summary>
     Public Function RegrabarDatosReceptor33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Numero As Integer,
-                                               ByVal Rfc, ByVal Nombre, ByVal ResidenciaFiscal, ByVal NumRegIdTrib, ByVal UsoCFDI) As SqlClient.SqlDataReader
+                                               ByVal Rfc As Object, ByVal Nombre As Object, ByVal ResidenciaFiscal As Object, ByVal NumRegIdTrib As Object, ByVal UsoCFDI As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -1018,7 +1018,7 @@ Public Class clsMantCFDI33PPD
     ''' </summary>
     Public Function RegrabarDatosComplementoTFD33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Version As String, ByVal UUID As String,
                                                 ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String,
-                                                ByVal SelloCFD, ByVal NoCertificadoSAT, ByVal SelloSAT, ByVal CodigoQR, ByVal CadenaOriginal) As SqlClient.SqlDataReader
+                                                ByVal SelloCFD As Object, ByVal NoCertificadoSAT As Object, ByVal SelloSAT As Object, ByVal CodigoQR As Object, ByVal CadenaOriginal As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -1046,7 +1046,7 @@ Public Class clsMantCFDI33PPD
     ''' Rewrites the concept of one invoice, including the withheld (IR) and transferred (IT)
     ''' amounts.
     ''' </summary>
-    Public Function RegrabarDatosConceptos33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal cantidad As Decimal, ByVal unidad, ByVal noIdentificacion, ByVal descripcion, ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial, ByVal IR_Importe As Decimal, ByVal IT_Importe As Decimal) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosConceptos33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal cantidad As Decimal, ByVal unidad As Object, ByVal noIdentificacion As Object, ByVal descripcion As Object, ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial As Object, ByVal IR_Importe As Decimal, ByVal IT_Importe As Decimal) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -1074,7 +1074,7 @@ Public Class clsMantCFDI33PPD
     ''' <summary>
     ''' Rewrites the customs entry SecuenciaIA of one invoice: number, date and customs office.
     ''' </summary>
-    Public Function RegrabarDatosInformacionAduanera33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal SecuenciaIA As Integer, ByVal IANumero, ByVal IAFecha, ByVal IAAduana, ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial, ByVal IR_Importe As Decimal, ByVal IT_Importe As Decimal) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosInformacionAduanera33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal SecuenciaIA As Integer, ByVal IANumero As Object, ByVal IAFecha As Object, ByVal IAAduana As Object, ByVal valorUnitario As Decimal, ByVal Importe As Decimal, ByVal cuentaPredial As Object, ByVal IR_Importe As Decimal, ByVal IT_Importe As Decimal) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -1097,7 +1097,7 @@ Public Class clsMantCFDI33PPD
     ''' <summary>
     ''' Rewrites part SecuenciaP of one invoice.
     ''' </summary>
-    Public Function RegrabarDatosParte33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal SecuenciaP As Integer, ByVal PCantidad As Decimal, ByVal PUnidad, ByVal PNoIdentificacion, ByVal PDescripcion, ByVal PValorUnitario As Decimal, ByVal PImporte As Decimal) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosParte33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal SecuenciaP As Integer, ByVal PCantidad As Decimal, ByVal PUnidad As Object, ByVal PNoIdentificacion As Object, ByVal PDescripcion As Object, ByVal PValorUnitario As Decimal, ByVal PImporte As Decimal) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -1122,12 +1122,12 @@ Public Class clsMantCFDI33PPD
     ''' Rewrites customs entry SecuenciaIA of part SecuenciaP.
     ''' </summary>
     Public Function RegrabarDatosPInformacionAduanera33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal SecuenciaP As Integer, ByVal SecuenciaIA As Integer,
-                                                        ByVal IANumero,
-                                                        ByVal IAFecha,
-                                                        ByVal IAAduana,
+                                                        ByVal IANumero As Object,
+                                                        ByVal IAFecha As Object,
+                                                        ByVal IAAduana As Object,
                                                        ByVal valorUnitario As Decimal,
                                                         ByVal Importe As Decimal,
-                                                        ByVal cuentaPredial,
+                                                        ByVal cuentaPredial As Object,
                                                         ByVal IR_Importe As Decimal,
                                                         ByVal IT_Importe As Decimal) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
@@ -1151,7 +1151,7 @@ Public Class clsMantCFDI33PPD
     ''' <summary>
     ''' Rewrites tax row SecuenciaRT under concept Secuencia of one invoice.
     ''' </summary>
-    Public Function RegrabarDatosImpuestosRT33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Secuencia As Integer, ByVal SecuenciaRT As Integer, ByVal TipoDeImpuesto As String, ByVal impuesto, ByVal tasa As Decimal, ByVal importe As Decimal) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosImpuestosRT33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Secuencia As Integer, ByVal SecuenciaRT As Integer, ByVal TipoDeImpuesto As String, ByVal impuesto As Object, ByVal tasa As Decimal, ByVal importe As Decimal) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -1175,7 +1175,7 @@ Public Class clsMantCFDI33PPD
     ''' <summary>
     ''' Rewrites the addenda of one invoice; text past 4000 characters is cut.
     ''' </summary>
-    Public Function RegrabarDatosAdenda33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Adenda) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosAdenda33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Adenda As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
@@ -1194,7 +1194,7 @@ Public Class clsMantCFDI33PPD
     ''' <summary>
     ''' Rewrites the stored XML of one invoice; XML has to be a byte array for the Image parameter.
     ''' </summary>
-    Public Function RegrabarDatosXML33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal XML) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosXML33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal XML As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD

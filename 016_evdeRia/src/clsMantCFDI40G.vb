@@ -44,7 +44,7 @@ Public Class clsMantCFDI40G
     ''' Looks up a comprobante by Folio and Serie instead of the Almacen, Caja, Operacion key. Serie
     ''' has no As clause, so it is Object.
     ''' </summary>
-    Public Function ConsultaDatosComprobante40FS(BdD As String, Srvr As String, Folio As Long, Serie) As SqlClient.SqlDataReader
+    Public Function ConsultaDatosComprobante40FS(BdD As String, Srvr As String, Folio As Long, Serie As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -407,11 +407,11 @@ Public Class clsMantCFDI40G
     ''' Cantidad, ValorUnitario, Importe and Descuento are Decimal, so a caller passing Nothing
     ''' already delivers 0 here.
     ''' </summary>
-    Public Function GrabarDatosConcepto40G(BdD As String, Srvr As String, Serie, Folio, Secuencia As Integer,
-                                           ClaveProdServ, NoIdentificacion, Cantidad As Decimal,
-                                           ClaveUnidad, Unidad, Descripcion, ValorUnitario As Decimal,
+    Public Function GrabarDatosConcepto40G(BdD As String, Srvr As String, Serie As Object, Folio As Object, Secuencia As Integer,
+                                           ClaveProdServ As Object, NoIdentificacion As Object, Cantidad As Decimal,
+                                           ClaveUnidad As Object, Unidad As Object, Descripcion As Object, ValorUnitario As Decimal,
                                            Importe As Decimal, Descuento As Decimal,
-                                           CuentaPredial, ObjetoImp, RfcACuentaTerceros, NombreACuentaTerceros, RegimenFiscalACuentaTerceros, DomicilioFiscalACuentaTerceros) As SqlClient.SqlDataReader
+                                           CuentaPredial As Object, ObjetoImp As Object, RfcACuentaTerceros As Object, NombreACuentaTerceros As Object, RegimenFiscalACuentaTerceros As Object, DomicilioFiscalACuentaTerceros As Object) As SqlClient.SqlDataReader
 
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
@@ -459,7 +459,7 @@ Public Class clsMantCFDI40G
     ''' The function has no As clause, so it returns Object. The value is still the SqlDataReader
     ''' from ExecuteReader, and callers have to cast it.
     ''' </summary>
-    Public Function GrabarUUIDRelacionados40G(BdD As String, Srvr As String, Serie, Folio, Secuencia As Integer, TipoDeRelacion As String, UUID As String)
+    Public Function GrabarUUIDRelacionados40G(BdD As String, Srvr As String, Serie As Object, Folio As Object, Secuencia As Integer, TipoDeRelacion As String, UUID As String)
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -486,7 +486,7 @@ Public Class clsMantCFDI40G
     ''' </summary>
     Public Function GrabarDatosComplementoTFD40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32,
                                                  Version As String, UUID As String, FechaTimbrado As String, RfcProvCertif As String, Leyenda As String,
-                                                 SelloCFD, NoCertificadoSAT, SelloSAT, CodigoQR As Byte, CadenaOriginal) As SqlClient.SqlDataReader
+                                                 SelloCFD As Object, NoCertificadoSAT As Object, SelloSAT As Object, CodigoQR As Byte, CadenaOriginal As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -519,8 +519,8 @@ Public Class clsMantCFDI40G
         Return oCmd.ExecuteReader
     End Function
 
-    Public Function GrabarDatosDoctoRelacionado40PPD(BdD As String, Srvr As String, Cliente As Integer, NumeroDePago As Integer, Credito As Integer, NumeroDeAbono As Integer, IdDocumento, Serie, Folio,
-                                                              MonedaDR, TipoCambioDR As Decimal, MetodoDePagoDR,
+    Public Function GrabarDatosDoctoRelacionado40PPD(BdD As String, Srvr As String, Cliente As Integer, NumeroDePago As Integer, Credito As Integer, NumeroDeAbono As Integer, IdDocumento As Object, Serie As Object, Folio As Object,
+                                                              MonedaDR As Object, TipoCambioDR As Decimal, MetodoDePagoDR As Object,
                                                               ImpSaldAnt As Decimal, ImpPagado As Decimal, ImpSaldoInsoluto As Decimal) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
@@ -551,7 +551,7 @@ Public Class clsMantCFDI40G
         Return oCmd.ExecuteReader
     End Function
 
-    Public Function GrabarDatosInformacionAduanera40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer, IANumeroDePedimento) As SqlClient.SqlDataReader
+    Public Function GrabarDatosInformacionAduanera40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer, IANumeroDePedimento As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -574,7 +574,7 @@ Public Class clsMantCFDI40G
     ''' </summary>
     Public Function GrabarDatosParte40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer,
                                           PCantidad As Decimal,
-                                          PClaveProdServ, PUnidad, PNoIdentificacion, PDescripcion, PValorUnitario As Decimal, PImporte As Decimal) As SqlClient.SqlDataReader
+                                          PClaveProdServ As Object, PUnidad As Object, PNoIdentificacion As Object, PDescripcion As Object, PValorUnitario As Decimal, PImporte As Decimal) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
 
@@ -602,7 +602,7 @@ Public Class clsMantCFDI40G
 
 
 
-    Public Function GrabarDatosComplementoPago40PPD(BdD As String, Srvr As String, Cliente As Integer, FechaPago, FormaDePagoP, Moneda, TipoCambioP As Decimal, Monto As Decimal, NumOperacion, RfcEmisorCtaOrd, Institucion, CtaOrdenante, RfcEmisorCtaBen, CtaBeneficiario, TipoCadPago, CertPago, CadPago, SelloPago) As SqlClient.SqlDataReader
+    Public Function GrabarDatosComplementoPago40PPD(BdD As String, Srvr As String, Cliente As Integer, FechaPago As Object, FormaDePagoP As Object, Moneda As Object, TipoCambioP As Decimal, Monto As Decimal, NumOperacion As Object, RfcEmisorCtaOrd As Object, Institucion As Object, CtaOrdenante As Object, RfcEmisorCtaBen As Object, CtaBeneficiario As Object, TipoCadPago As Object, CertPago As Object, CadPago As Object, SelloPago As Object) As SqlClient.SqlDataReader
 
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
@@ -649,7 +649,7 @@ Public Class clsMantCFDI40G
     End Function
 
 
-    Public Function GrabarDatosIAPorParte40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer, PIANumeroDePedimento) As SqlClient.SqlDataReader
+    Public Function GrabarDatosIAPorParte40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer, PIANumeroDePedimento As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -670,8 +670,8 @@ Public Class clsMantCFDI40G
     ''' <summary>
     ''' Tax rows are keyed by Serie, Folio and Secuencia. TipoDeImpuesto is a single character.
     ''' </summary>
-    Public Function GrabarDatosImpuestosRT40G(BdD As String, Srvr As String, Serie, Folio, Secuencia As Integer, Base As Decimal,
-                                               TipoDeImpuesto As String, impuesto, TipoFactor, tasa As Decimal, importe As Decimal, ClaveImpuesto, Porcentaje As Integer) As SqlClient.SqlDataReader
+    Public Function GrabarDatosImpuestosRT40G(BdD As String, Srvr As String, Serie As Object, Folio As Object, Secuencia As Integer, Base As Decimal,
+                                               TipoDeImpuesto As String, impuesto As Object, TipoFactor As Object, tasa As Decimal, importe As Decimal, ClaveImpuesto As Object, Porcentaje As Integer) As SqlClient.SqlDataReader
 
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
@@ -704,7 +704,7 @@ Public Class clsMantCFDI40G
     ''' <summary>
     ''' The adenda travels as NVarChar(4000), so text past 4000 characters is cut off when sent.
     ''' </summary>
-    Public Function GrabarDatosAdenda40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, Adenda) As SqlClient.SqlDataReader
+    Public Function GrabarDatosAdenda40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, Adenda As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -722,7 +722,7 @@ Public Class clsMantCFDI40G
         AbrirConexion(oConn)
         Return oCmd.ExecuteReader
     End Function
-    Public Function GrabarDatosXML40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, XML) As SqlClient.SqlDataReader
+    Public Function GrabarDatosXML40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, XML As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -746,7 +746,7 @@ Public Class clsMantCFDI40G
     ''' Writes the PDF, the XML and the cancellation XML with their file names in one call, keyed by
     ''' Serie and Folio with Folio as NVarChar(50).
     ''' </summary>
-    Public Function GrabarPDFyXML40G(BdD As String, Srvr As String, Serie, Folio, NombrePDF As String, FacturaPDF As Byte(), NombreXML As String, FacturaXML As Byte(), NombreXMLC As String, XMLCancelacion As Byte()) As Boolean
+    Public Function GrabarPDFyXML40G(BdD As String, Srvr As String, Serie As Object, Folio As Object, NombrePDF As String, FacturaPDF As Byte(), NombreXML As String, FacturaXML As Byte(), NombreXMLC As String, XMLCancelacion As Byte()) As Boolean
         Dim bRes As Boolean = False
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
@@ -788,12 +788,12 @@ Public Class clsMantCFDI40G
     ''' PrepararConexion builds for BdD and Srvr.
     ''' </summary>
     Public Function TSGrabarFactura40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, TipoDeFactura As String,
-                           cSecuencia As Integer, cCantidad As Decimal, cUnidad, cNoIdentificacion, cDescripcion, cValorUnitario As Decimal, cImporte As Decimal, cCuentaPredial,
-                        SecuenciaIA As Integer, IANumero, IAFecha, IAAduana, IAValorUnitario As Decimal, IAImporte As Decimal, IACuentaPredial, IAIR_Importe As Decimal, IAIT_Importe As Decimal,
-                      SecuenciaP As Integer, PCantidad As Decimal, PUnidad, PNoIdentificacion, PDescripcion, PValorUnitario As Decimal, PImporte As Decimal,
-                      SecuenciaPIA As Integer, PIASecuenciaIA As Integer, PIANumero, PIAFecha, PIAAduana, PIAValorUnitario As Decimal, PIAImporte As Decimal, PIACuentaPredial, PIAIR_Importe As Decimal, PIAIT_Importe As Decimal,
-                      SecuenciaI As Integer, iSecuenciaRT As Integer, iTipoDeImpuesto As String, iImpuesto, iTasa As Decimal, iImporte As Decimal,
-                      Adenda, XML) As DataSet
+                           cSecuencia As Integer, cCantidad As Decimal, cUnidad As Object, cNoIdentificacion As Object, cDescripcion As Object, cValorUnitario As Decimal, cImporte As Decimal, cCuentaPredial As Object,
+                        SecuenciaIA As Integer, IANumero As Object, IAFecha As Object, IAAduana As Object, IAValorUnitario As Decimal, IAImporte As Decimal, IACuentaPredial As Object, IAIR_Importe As Decimal, IAIT_Importe As Decimal,
+                      SecuenciaP As Integer, PCantidad As Decimal, PUnidad As Object, PNoIdentificacion As Object, PDescripcion As Object, PValorUnitario As Decimal, PImporte As Decimal,
+                      SecuenciaPIA As Integer, PIASecuenciaIA As Integer, PIANumero As Object, PIAFecha As Object, PIAAduana As Object, PIAValorUnitario As Decimal, PIAImporte As Decimal, PIACuentaPredial As Object, PIAIR_Importe As Decimal, PIAIT_Importe As Decimal,
+                      SecuenciaI As Integer, iSecuenciaRT As Integer, iTipoDeImpuesto As String, iImpuesto As Object, iTasa As Decimal, iImporte As Decimal,
+                      Adenda As Object, XML As Object) As DataSet
 
         Dim oDS As DataSet = Nothing
         Dim oDR As SqlClient.SqlDataReader, oCmd As SqlClient.SqlCommand, oTrans As SqlClient.SqlTransaction
@@ -950,10 +950,10 @@ Public Class clsMantCFDI40G
     ''' Updates the header keyed by Serie and Folio. TipoCambio goes as text, NVarChar(10), while
     ''' Subtotal, Descuento and Total go as Float.
     ''' </summary>
-    Public Function RegrabarDatosComprobante40G(BdD As String, Srvr As String, Serie, Folio,
-                                              Version, Fecha, Sello, FormaDePago, NoCertificado, Certificado, CondicionesDePago,
-                                              Subtotal As Decimal, Descuento As Decimal, TipoCambio, Moneda, Total As Decimal,
-                                              ImporteEnLetra, TipoDeComprobante, Exportacion, MetodoDePago, LugarExpedicion, Confirmacion, Periodicidad, Meses, Año,
+    Public Function RegrabarDatosComprobante40G(BdD As String, Srvr As String, Serie As Object, Folio As Object,
+                                              Version As Object, Fecha As Object, Sello As Object, FormaDePago As Object, NoCertificado As Object, Certificado As Object, CondicionesDePago As Object,
+                                              Subtotal As Decimal, Descuento As Decimal, TipoCambio As Object, Moneda As Object, Total As Decimal,
+                                              ImporteEnLetra As Object, TipoDeComprobante As Object, Exportacion As Object, MetodoDePago As Object, LugarExpedicion As Object, Confirmacion As Object, Periodicidad As Object, Meses As Object, Año As Object,
                                               TotalDeImpuestosRetenidos As Decimal, TotalDeImpuestosTrasladados As Decimal) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
@@ -1001,7 +1001,7 @@ Public Class clsMantCFDI40G
     ''' <summary>
     ''' Only the issuer number is sent; it is an Integer passed through ValidaNulosCampoN.
     ''' </summary>
-    Public Function RegrabarDatosEmisor40G(BdD As String, Srvr As String, Serie, Folio, Numero As Integer) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosEmisor40G(BdD As String, Srvr As String, Serie As Object, Folio As Object, Numero As Integer) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -1017,7 +1017,7 @@ Public Class clsMantCFDI40G
         AbrirConexion(oConn)
         Return oCmd.ExecuteReader
     End Function
-    Public Function RegrabarDatosReceptor40G(BdD As String, Srvr As String, Serie, Folio, Numero As Integer, Rfc, Nombre, CodigoPostal, RegimenFiscal, UsoCFDI) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosReceptor40G(BdD As String, Srvr As String, Serie As Object, Folio As Object, Numero As Integer, Rfc As Object, Nombre As Object, CodigoPostal As Object, RegimenFiscal As Object, UsoCFDI As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -1069,8 +1069,8 @@ Public Class clsMantCFDI40G
     ''' Writes the same stamp fields as GrabarDatosComplementoTFD40, but keyed by Serie and Folio,
     ''' with CodigoQR untyped.
     ''' </summary>
-    Public Function RegrabarDatosComplementoTFD40G(BdD As String, Srvr As String, Serie, Folio, Version As String, UUID As String, FechaTimbrado As String, RfcProvCertif As String, Leyenda As String,
-                                                 SelloCFD, NoCertificadoSAT, SelloSAT, CodigoQR, CadenaOriginal) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosComplementoTFD40G(BdD As String, Srvr As String, Serie As Object, Folio As Object, Version As String, UUID As String, FechaTimbrado As String, RfcProvCertif As String, Leyenda As String,
+                                                 SelloCFD As Object, NoCertificadoSAT As Object, SelloSAT As Object, CodigoQR As Object, CadenaOriginal As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -1102,7 +1102,7 @@ Public Class clsMantCFDI40G
     ''' retained and transferred tax amounts, IR_importe and IT_importe, are sent with the concept.
     ''' </summary>
     Public Function RegrabarDatosConceptos40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32,
-                                    cantidad As Decimal, unidad, noIdentificacion, descripcion As Object, valorUnitario As Decimal, Importe As Decimal,
+                                    cantidad As Decimal, unidad As Object, noIdentificacion As Object, descripcion As Object, valorUnitario As Decimal, Importe As Decimal,
                                     cuentaPredial As Object,
                                     IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
@@ -1135,7 +1135,7 @@ Public Class clsMantCFDI40G
     ''' Keyed by the four-part key plus SecuenciaIA.
     ''' </summary>
     Public Function RegrabarDatosInformacionAduanera40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, SecuenciaIA As Int32,
-                                            IANumero, IAFecha, IAAduana As Object, valorUnitario As Decimal, Importe As Decimal, cuentaPredial As Object, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
+                                            IANumero As Object, IAFecha As Object, IAAduana As Object, valorUnitario As Decimal, Importe As Decimal, cuentaPredial As Object, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -1162,7 +1162,7 @@ Public Class clsMantCFDI40G
     ''' characters.
     ''' </summary>
     Public Function RegrabarDatosParte40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, SecuenciaP As Int32,
-                               PCantidad As Decimal, PUnidad, PNoIdentificacion, PDescripcion As Object, PValorUnitario As Decimal, PImporte As Decimal) As SqlClient.SqlDataReader
+                               PCantidad As Decimal, PUnidad As Object, PNoIdentificacion As Object, PDescripcion As Object, PValorUnitario As Decimal, PImporte As Decimal) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -1190,7 +1190,7 @@ Public Class clsMantCFDI40G
     ''' Customs data of a part is keyed by both SecuenciaP and SecuenciaIA.
     ''' </summary>
     Public Function RegrabarDatosPInformacionAduanera40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, SecuenciaP As Int32, SecuenciaIA As Int32,
-                                            IANumero, IAFecha, IAAduana As Object, valorUnitario As Decimal, Importe As Decimal, cuentaPredial As Object, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
+                                            IANumero As Object, IAFecha As Object, IAAduana As Object, valorUnitario As Decimal, Importe As Decimal, cuentaPredial As Object, IR_Importe As Decimal, IT_Importe As Decimal) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -1243,7 +1243,7 @@ Public Class clsMantCFDI40G
         AbrirConexion(oConn)
         Return oCmd.ExecuteReader
     End Function
-    Public Function RegrabarDatosAdenda40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, Adenda) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosAdenda40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, Adenda As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
@@ -1262,7 +1262,7 @@ Public Class clsMantCFDI40G
         AbrirConexion(oConn)
         Return oCmd.ExecuteReader
     End Function
-    Public Function RegrabarDatosXML40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, XML) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosXML40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, XML As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing

@@ -57,7 +57,7 @@ Public Class clsMantCFDI40PPD
     ''' Looks up the comprobante by folio and serie instead of by the Almacen, Caja, Operacion and
     ''' Consecutivo key used by the other lookups.
     ''' </summary>
-    Function ConsultaDatosComprobante40FS(BdD As String, Srvr As String, Folio As Long, Serie) As SqlDataReader
+    Function ConsultaDatosComprobante40FS(BdD As String, Srvr As String, Folio As Long, Serie As Object) As SqlDataReader
 
         Dim cnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -509,8 +509,8 @@ Public Class clsMantCFDI40PPD
     ''' Saves one concept of a PPD payment. Secuencia orders the concepts within one Credito and
     ''' NumeroDeAbono pair.
     ''' </summary>
-    Function GrabarDatosConcepto40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer, ClaveProdServ, Cantidad As Decimal, ClaveUnidad, Descripcion, _
-                                      ValorUnitario As Decimal, Importe As Decimal, ObjetoImp) As SqlDataReader
+    Function GrabarDatosConcepto40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer, ClaveProdServ As Object, Cantidad As Decimal, ClaveUnidad As Object, Descripcion As Object, _
+                                      ValorUnitario As Decimal, Importe As Decimal, ObjetoImp As Object) As SqlDataReader
 
         Dim CnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -575,7 +575,7 @@ Public Class clsMantCFDI40PPD
     ''' RegrabarDatosComplementoTFD40PPD stores the same fields under the PPD key.
     ''' </summary>
     Function GrabarDatosComplementoTFD40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, Version As String, UUID As String, FechaTimbrado As String, _
-                                          RfcProvCertif As String, Leyenda As String, SelloCFD, NoCertificadoSAT, SelloSAT, CodigoQR As Byte, CadenaOriginal) As SqlDataReader
+                                          RfcProvCertif As String, Leyenda As String, SelloCFD As Object, NoCertificadoSAT As Object, SelloSAT As Object, CodigoQR As Byte, CadenaOriginal As Object) As SqlDataReader
 
         Dim CnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -616,8 +616,8 @@ Public Class clsMantCFDI40PPD
     ''' Saves one related document of a payment. Cliente and NumeroDePago identify the payment, and
     ''' Credito and NumeroDeAbono identify the paid document.
     ''' </summary>
-    Function GrabarDatosDoctoRelacionado40PPD(BdD As String, Srvr As String, Cliente As Integer, NumeroDePago As Integer, Credito As Integer, NumeroDeAbono As Integer, IdDocumento, Serie, Folio, MonedaDR, _
-                                     EquivalenciaDR As Decimal, NumParcialidad As Integer, ImpSaldAnt As Decimal, ImpPagado As Decimal, ImpSaldoInsoluto As Decimal, ObjetoImp) As SqlDataReader
+    Function GrabarDatosDoctoRelacionado40PPD(BdD As String, Srvr As String, Cliente As Integer, NumeroDePago As Integer, Credito As Integer, NumeroDeAbono As Integer, IdDocumento As Object, Serie As Object, Folio As Object, MonedaDR As Object, _
+                                     EquivalenciaDR As Decimal, NumParcialidad As Integer, ImpSaldAnt As Decimal, ImpPagado As Decimal, ImpSaldoInsoluto As Decimal, ObjetoImp As Object) As SqlDataReader
 
         Dim CnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -659,7 +659,7 @@ Public Class clsMantCFDI40PPD
     ''' the same payment key.
     ''' </summary>
     Function GrabarDatosImpuestosDRRT40PPD(BdD As String, Srvr As String, Cliente As Integer, NumeroDePago As Integer, Secuencia As Integer, Base As Decimal, TipoDeImpuesto As String, _
-                                 impuesto, TipoFactor, tasa As Decimal, importe As Decimal, ClaveImpuesto, Porcentaje As Integer) As SqlDataReader
+                                 impuesto As Object, TipoFactor As Object, tasa As Decimal, importe As Decimal, ClaveImpuesto As Object, Porcentaje As Integer) As SqlDataReader
 
         Dim CnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -703,7 +703,7 @@ Public Class clsMantCFDI40PPD
     ''' <param name="Porcentaje">Porcentaje del impuesto en el concepto.</param>
     Function GrabarDatosImpuestosRPRT40PPD(BdD As String, Srvr As String, Cliente As Integer, NumeroDePago As Integer,
                                    Secuencia As Integer, TipoDeImpuesto As String,
-                                 impuesto, importe As Decimal, ClaveImpuesto, Porcentaje As Integer) As SqlDataReader
+                                 impuesto As Object, importe As Decimal, ClaveImpuesto As Object, Porcentaje As Integer) As SqlDataReader
 
         Dim CnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -738,7 +738,7 @@ Public Class clsMantCFDI40PPD
     ''' <param name="importe">importe del impuesto en el concepto</param>
     ''' <param name="Porcentaje">Porcentaje del impuesto en el concepto.</param>
     Function GrabarDatosImpuestosTPRT40PPD(BdD As String, Srvr As String, Cliente As Integer, NumeroDePago As Integer, Secuencia As Integer, Base As Decimal, TipoDeImpuesto As String,
-                                 impuesto, TipoFactor, tasa As Decimal, importe As Decimal, ClaveImpuesto, Porcentaje As Integer) As SqlDataReader
+                                 impuesto As Object, TipoFactor As Object, tasa As Decimal, importe As Decimal, ClaveImpuesto As Object, Porcentaje As Integer) As SqlDataReader
 
         Dim CnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -768,7 +768,7 @@ Public Class clsMantCFDI40PPD
 
 
 
-    Function GrabarDatosInformacionAduanera40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer, IANumeroDePedimento) As SqlDataReader
+    Function GrabarDatosInformacionAduanera40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer, IANumeroDePedimento As Object) As SqlDataReader
 
         Dim cnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -793,7 +793,7 @@ Public Class clsMantCFDI40PPD
     ''' <summary>
     ''' Saves one part of a PPD concept, keyed by Credito, NumeroDeAbono and Secuencia.
     ''' </summary>
-    Function GrabarDatosParte40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer, PCantidad As Decimal, PClaveProdServ, PUnidad, PNoIdentificacion, PDescripcion, _
+    Function GrabarDatosParte40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer, PCantidad As Decimal, PClaveProdServ As Object, PUnidad As Object, PNoIdentificacion As Object, PDescripcion As Object, _
                                       PValorUnitario As Decimal, PImporte As Decimal) As SqlDataReader
 
         Dim cnAcc As New SqlClient.SqlConnection
@@ -829,7 +829,7 @@ Public Class clsMantCFDI40PPD
     ''' Payment complement totals for one Credito and NumeroDeAbono pair. Every amount is a Decimal
     ''' and is sent as is, so a zero total is stored as 0, not NULL.
     ''' </summary>
-    Function GrabarDatosComplementoPagoTotales40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Version, TotalRetencionesIVA As Decimal, TotalRetencionesISR As Decimal,
+    Function GrabarDatosComplementoPagoTotales40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Version As Object, TotalRetencionesIVA As Decimal, TotalRetencionesISR As Decimal,
                                                     TotalRetencionesIEPS As Decimal, TotalTrasladosBaseIVA16 As Decimal, TotalTrasladosImpuestoIVA16 As Decimal,
                                                     TotalTrasladosBaseIVA8 As Decimal, TotalTrasladosImpuestoIVA8 As Decimal, TotalTrasladosBaseIVA0 As Decimal,
                                                     TotalTrasladosImpuestoIVA0 As Decimal, TotalTrasladosBaseIVAExento As Decimal,
@@ -872,9 +872,9 @@ Public Class clsMantCFDI40PPD
     ''' <param name="BdD">Base de datos donde se ejecuta la consulta.</param>
     ''' <param name="Srvr">Servidor donde se aloja la Base de datos.</param>
     ''' <param name="Cliente">Clave del cliente.</param>
-    Function GrabarDatosComplementoPago40PPD(BdD As String, Srvr As String, Cliente As Integer, FechaPago, FormaDePagoP, Moneda,
-                                             TipoCambioP As Decimal, Monto As Decimal, NumOperacion, RfcEmisorCtaOrd, Institucion,
-                                             CtaOrdenante, RfcEmisorCtaBen, CtaBeneficiario, TipoCadPago, CertPago, CadPago, SelloPago) As SqlDataReader
+    Function GrabarDatosComplementoPago40PPD(BdD As String, Srvr As String, Cliente As Integer, FechaPago As Object, FormaDePagoP As Object, Moneda As Object,
+                                             TipoCambioP As Decimal, Monto As Decimal, NumOperacion As Object, RfcEmisorCtaOrd As Object, Institucion As Object,
+                                             CtaOrdenante As Object, RfcEmisorCtaBen As Object, CtaBeneficiario As Object, TipoCadPago As Object, CertPago As Object, CadPago As Object, SelloPago As Object) As SqlDataReader
 
         ' The payment row is keyed by Cliente only. Fields for the ordering and receiving accounts
         ' are sent even when empty.
@@ -917,7 +917,7 @@ Public Class clsMantCFDI40PPD
 
     End Function
 
-    Function GrabarDatosIAPorParte40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer, PIANumeroDePedimento) As SqlDataReader
+    Function GrabarDatosIAPorParte40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer, PIANumeroDePedimento As Object) As SqlDataReader
 
         Dim cnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -941,7 +941,7 @@ Public Class clsMantCFDI40PPD
     ''' <summary>
     ''' Addenda text is cut at 4000 characters. RegrabarDatosAdenda40 keeps the same limit.
     ''' </summary>
-    Function GrabarDatosAdenda40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, Adenda) As SqlDataReader
+    Function GrabarDatosAdenda40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, Adenda As Object) As SqlDataReader
 
         Dim cnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -967,7 +967,7 @@ Public Class clsMantCFDI40PPD
     ''' Stores the comprobante XML as a blob. XML is untyped and goes in unchanged, so the caller
     ''' passes the bytes.
     ''' </summary>
-    Function GrabarDatosXML40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, XML) As SqlDataReader
+    Function GrabarDatosXML40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, XML As Object) As SqlDataReader
 
         Dim cnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -1037,14 +1037,14 @@ Public Class clsMantCFDI40PPD
     ''' Consecutivo.
     ''' </summary>
     Public Function TSGrabarFactura40(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal TipoDeFactura As String, _
-                                      ByVal cSecuencia As Integer, ByVal cCantidad As Decimal, ByVal cUnidad, ByVal cNoIdentificacion, ByVal cDescripcion, _
-                                      ByVal cValorUnitario As Decimal, ByVal cImporte As Decimal, ByVal cCuentaPredial, _
-                                      ByVal SecuenciaIA As Integer, ByVal IANumero, ByVal IAFecha, ByVal IAAduana, ByVal IAValorUnitario As Decimal, ByVal IAImporte As Decimal, ByVal IACuentaPredial, ByVal IAIR_Importe As Decimal, ByVal IAIT_Importe As Decimal, _
-                                       ByVal SecuenciaP As Integer, ByVal PCantidad As Decimal, ByVal PUnidad, ByVal PNoIdentificacion, ByVal PDescripcion, _
+                                      ByVal cSecuencia As Integer, ByVal cCantidad As Decimal, ByVal cUnidad As Object, ByVal cNoIdentificacion As Object, ByVal cDescripcion As Object, _
+                                      ByVal cValorUnitario As Decimal, ByVal cImporte As Decimal, ByVal cCuentaPredial As Object, _
+                                      ByVal SecuenciaIA As Integer, ByVal IANumero As Object, ByVal IAFecha As Object, ByVal IAAduana As Object, ByVal IAValorUnitario As Decimal, ByVal IAImporte As Decimal, ByVal IACuentaPredial As Object, ByVal IAIR_Importe As Decimal, ByVal IAIT_Importe As Decimal, _
+                                       ByVal SecuenciaP As Integer, ByVal PCantidad As Decimal, ByVal PUnidad As Object, ByVal PNoIdentificacion As Object, ByVal PDescripcion As Object, _
                                       ByVal PValorUnitario As Decimal, ByVal PImporte As Decimal, _
-                                      ByVal SecuenciaPIA As Integer, ByVal PIASecuenciaIA As Integer, ByVal PIANumero, ByVal PIAFecha, ByVal PIAAduana, ByVal PIAValorUnitario As Decimal, ByVal PIAImporte As Decimal, ByVal PIACuentaPredial, ByVal PIAIR_Importe As Decimal, ByVal PIAIT_Importe As Decimal, _
-                                      ByVal SecuenciaI As Integer, ByVal iSecuenciaRT As Integer, ByVal iTipoDeImpuesto As String, ByVal iImpuesto, ByVal iTasa As Decimal, ByVal iImporte As Decimal, _
-                                      ByVal Adenda, ByVal XML) As DataSet
+                                      ByVal SecuenciaPIA As Integer, ByVal PIASecuenciaIA As Integer, ByVal PIANumero As Object, ByVal PIAFecha As Object, ByVal PIAAduana As Object, ByVal PIAValorUnitario As Decimal, ByVal PIAImporte As Decimal, ByVal PIACuentaPredial As Object, ByVal PIAIR_Importe As Decimal, ByVal PIAIT_Importe As Decimal, _
+                                      ByVal SecuenciaI As Integer, ByVal iSecuenciaRT As Integer, ByVal iTipoDeImpuesto As String, ByVal iImpuesto As Object, ByVal iTasa As Decimal, ByVal iImporte As Decimal, _
+                                      ByVal Adenda As Object, ByVal XML As Object) As DataSet
 
         Dim dtsTrans As DataSet = Nothing
         ' This cnAcc is only read for its ConnectionString below, so PrepararConexion must fill
@@ -1213,8 +1213,8 @@ Public Class clsMantCFDI40PPD
     ''' <summary>
     ''' Rewrites the header of a PPD comprobante found by Credito and NumeroDeAbono.
     ''' </summary>
-    Function RegrabarDatosComprobante40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Version, Serie, Folio, Fecha, Sello, FormaDePago, _
-                      NoCertificado, Certificado, Subtotal As Decimal, Moneda, Total As Decimal, ImporteEnLetra, TipoDeComprobante, Exportacion, LugarExpedicion, Confirmacion) As SqlDataReader
+    Function RegrabarDatosComprobante40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Version As Object, Serie As Object, Folio As Object, Fecha As Object, Sello As Object, FormaDePago As Object, _
+                      NoCertificado As Object, Certificado As Object, Subtotal As Decimal, Moneda As Object, Total As Decimal, ImporteEnLetra As Object, TipoDeComprobante As Object, Exportacion As Object, LugarExpedicion As Object, Confirmacion As Object) As SqlDataReader
 
         Dim CnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -1258,7 +1258,7 @@ Public Class clsMantCFDI40PPD
     ''' Rewrites the issuer of a PPD comprobante. Numero is an Integer, so it always carries a
     ''' value.
     ''' </summary>
-    Function RegrabarDatosEmisor40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Numero As Integer, rfc, nombre, FacAtrAdquiriente, RegimenFiscal) As SqlDataReader
+    Function RegrabarDatosEmisor40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Numero As Integer, rfc As Object, nombre As Object, FacAtrAdquiriente As Object, RegimenFiscal As Object) As SqlDataReader
 
         Dim CnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -1288,7 +1288,7 @@ Public Class clsMantCFDI40PPD
     ''' <summary>
     ''' Rewrites the receiver of a PPD comprobante.
     ''' </summary>
-    Function RegrabarDatosReceptor40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Numero As Integer, Rfc, Nombre, ResidenciaFiscal, NumRegIdTrib, UsoCFDI) As SqlDataReader
+    Function RegrabarDatosReceptor40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Numero As Integer, Rfc As Object, Nombre As Object, ResidenciaFiscal As Object, NumRegIdTrib As Object, UsoCFDI As Object) As SqlDataReader
 
         Dim CnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -1348,7 +1348,7 @@ Public Class clsMantCFDI40PPD
     ''' field.
     ''' </summary>
     Function RegrabarDatosComplementoTFD40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Version As String, UUID As String, FechaTimbrado As String, _
-                                 RfcProvCertif As String, Leyenda As String, SelloCFD, NoCertificadoSAT, SelloSAT, CodigoQR, CadenaOriginal) As SqlDataReader
+                                 RfcProvCertif As String, Leyenda As String, SelloCFD As Object, NoCertificadoSAT As Object, SelloSAT As Object, CodigoQR As Object, CadenaOriginal As Object) As SqlDataReader
 
         Dim CnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -1385,7 +1385,7 @@ Public Class clsMantCFDI40PPD
     ''' Rewrites one concept keyed by Almacen, Caja, Operacion and Consecutivo.
     ''' </summary>
     Function RegrabarDatosConceptos40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, _
-                          Consecutivo As Integer, cantidad As Decimal, unidad, noIdentificacion, descripcion, valorUnitario As Decimal, Importe As Decimal, cuentaPredial, IR_Importe As Decimal, IT_Importe As Decimal) As SqlDataReader
+                          Consecutivo As Integer, cantidad As Decimal, unidad As Object, noIdentificacion As Object, descripcion As Object, valorUnitario As Decimal, Importe As Decimal, cuentaPredial As Object, IR_Importe As Decimal, IT_Importe As Decimal) As SqlDataReader
 
         Dim cnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -1420,8 +1420,8 @@ Public Class clsMantCFDI40PPD
     ''' <summary>
     ''' Rewrites one customs record of a concept, selected by SecuenciaIA.
     ''' </summary>
-    Function RegrabarDatosInformacionAduanera40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, SecuenciaIA As Integer, IANumero, IAFecha, IAAduana _
-                                         , valorUnitario As Decimal, Importe As Decimal, cuentaPredial, IR_Importe As Decimal, IT_Importe As Decimal) As SqlDataReader
+    Function RegrabarDatosInformacionAduanera40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, SecuenciaIA As Integer, IANumero As Object, IAFecha As Object, IAAduana As Object _
+                                         , valorUnitario As Decimal, Importe As Decimal, cuentaPredial As Object, IR_Importe As Decimal, IT_Importe As Decimal) As SqlDataReader
 
         Dim cnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -1451,7 +1451,7 @@ Public Class clsMantCFDI40PPD
     ''' <summary>
     ''' Rewrites one part of a concept, selected by SecuenciaP.
     ''' </summary>
-    Function RegrabarDatosParte40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, SecuenciaP As Integer, PCantidad As Decimal, PUnidad, PNoIdentificacion, PDescripcion, _
+    Function RegrabarDatosParte40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, SecuenciaP As Integer, PCantidad As Decimal, PUnidad As Object, PNoIdentificacion As Object, PDescripcion As Object, _
                                  PValorUnitario As Decimal, PImporte As Decimal) As SqlDataReader
 
         Dim cnAcc As New SqlClient.SqlConnection
@@ -1486,7 +1486,7 @@ Public Class clsMantCFDI40PPD
     ''' record.
     ''' </summary>
     Function RegrabarDatosPInformacionAduanera40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, SecuenciaP As Integer, SecuenciaIA As Integer, _
-                                         IANumero, IAFecha, IAAduana, valorUnitario As Decimal, Importe As Decimal, cuentaPredial, IR_Importe As Decimal, IT_Importe As Decimal) As SqlDataReader
+                                         IANumero As Object, IAFecha As Object, IAAduana As Object, valorUnitario As Decimal, Importe As Decimal, cuentaPredial As Object, IR_Importe As Decimal, IT_Importe As Decimal) As SqlDataReader
 
         Dim cnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -1518,7 +1518,7 @@ Public Class clsMantCFDI40PPD
     ''' Rewrites one tax entry. Secuencia selects the line and SecuenciaRT the entry within it.
     ''' </summary>
     Function RegrabarDatosImpuestosRT40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, Secuencia As Integer, SecuenciaRT As Integer,
-                                TipoDeImpuesto As String, impuesto, tasa As Decimal, importe As Decimal) As SqlDataReader
+                                TipoDeImpuesto As String, impuesto As Object, tasa As Decimal, importe As Decimal) As SqlDataReader
 
         Dim cnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -1551,7 +1551,7 @@ Public Class clsMantCFDI40PPD
     ''' <summary>
     ''' Rewrites the addenda of one comprobante. Text past 4000 characters is cut.
     ''' </summary>
-    Function RegrabarDatosAdenda40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, Adenda) As SqlDataReader
+    Function RegrabarDatosAdenda40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, Adenda As Object) As SqlDataReader
 
         Dim cnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
@@ -1576,7 +1576,7 @@ Public Class clsMantCFDI40PPD
     ''' <summary>
     ''' Rewrites the stored XML of one comprobante. XML goes in unchanged as a blob.
     ''' </summary>
-    Function RegrabarDatosXML40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, XML) As SqlDataReader
+    Function RegrabarDatosXML40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, XML As Object) As SqlDataReader
 
         Dim cnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand

@@ -42,7 +42,7 @@ Public Class clsMantCajas
     End Function
 
 
-    Public Function GrabarDatosCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ImprimirTicket As Boolean, Membrete, Leyenda, MembreteDeNotaDeCredito, LeyendaDeNotaDeCredito, MembreteDeValeDeCaja, LeyendaDeValeDeCaja, MembreteDeCotizacion, LeyendaDeCotizacion, ByVal SeleccionarImpresoraDeTickets As Boolean, ByVal NombreImpresoraDeTickets, ByVal RutaImpresoraDeTickets, ByVal SeleccionarImpresoraDeNotas As Boolean, ByVal NombreImpresoraDeNotas, ByVal RutaImpresoraDeNotas, SeleccionarImpresoraDeFacturas As Boolean, NombreImpresoraDeFacturas, RutaImpresoraDeFacturas, MostrarCodigoDeProducto As Boolean, ImpresionPPLB As Boolean, ByVal UsuarioAGrabar As String, ByVal FechaDeActualizacion As String, LetraDeFacturas As Object, ConsecutivoDeFacturas As Integer, UsarConsecutivoGeneral As Boolean) As SqlDataReader
+    Public Function GrabarDatosCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ImprimirTicket As Boolean, Membrete As Object, Leyenda As Object, MembreteDeNotaDeCredito As Object, LeyendaDeNotaDeCredito As Object, MembreteDeValeDeCaja As Object, LeyendaDeValeDeCaja As Object, MembreteDeCotizacion As Object, LeyendaDeCotizacion As Object, ByVal SeleccionarImpresoraDeTickets As Boolean, ByVal NombreImpresoraDeTickets As Object, ByVal RutaImpresoraDeTickets As Object, ByVal SeleccionarImpresoraDeNotas As Boolean, ByVal NombreImpresoraDeNotas As Object, ByVal RutaImpresoraDeNotas As Object, SeleccionarImpresoraDeFacturas As Boolean, NombreImpresoraDeFacturas As Object, RutaImpresoraDeFacturas As Object, MostrarCodigoDeProducto As Boolean, ImpresionPPLB As Boolean, ByVal UsuarioAGrabar As String, ByVal FechaDeActualizacion As String, LetraDeFacturas As Object, ConsecutivoDeFacturas As Integer, UsarConsecutivoGeneral As Boolean) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmmd As New SqlCommand
 
@@ -100,7 +100,7 @@ Public Class clsMantCajas
     End Function
 
 
-    Public Function RegrabarDatosCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ImprimirTicket As Integer, Membrete, Leyenda, MembreteDeNotaDeCredito, LeyendaDeNotaDeCredito, MembreteDeValeDeCaja, LeyendaDeValeDeCaja, MembreteDeCotizacion, LeyendaDeCotizacion, ByVal SeleccionarImpresoraDeTickets As Boolean, ByVal NombreImpresoraDeTickets, ByVal RutaImpresoraDeTickets, ByVal SeleccionarImpresoraDeNotas As Boolean, ByVal NombreImpresoraDeNotas, ByVal RutaImpresoraDeNotas, SeleccionarImpresoraDeFacturas As Boolean, NombreImpresoraDeFacturas, RutaImpresoraDeFacturas, MostrarCodigoDeProducto As Boolean, ImpresionPPLB As Boolean, ByVal UsuarioAGrabar As String, ByVal FechaDeActualizacion As String, LetraDeFacturas As Object, ConsecutivoDeFacturas As Integer, UsarConsecutivoGeneral As Boolean) As SqlDataReader
+    Public Function RegrabarDatosCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ImprimirTicket As Integer, Membrete As Object, Leyenda As Object, MembreteDeNotaDeCredito As Object, LeyendaDeNotaDeCredito As Object, MembreteDeValeDeCaja As Object, LeyendaDeValeDeCaja As Object, MembreteDeCotizacion As Object, LeyendaDeCotizacion As Object, ByVal SeleccionarImpresoraDeTickets As Boolean, ByVal NombreImpresoraDeTickets As Object, ByVal RutaImpresoraDeTickets As Object, ByVal SeleccionarImpresoraDeNotas As Boolean, ByVal NombreImpresoraDeNotas As Object, ByVal RutaImpresoraDeNotas As Object, SeleccionarImpresoraDeFacturas As Boolean, NombreImpresoraDeFacturas As Object, RutaImpresoraDeFacturas As Object, MostrarCodigoDeProducto As Boolean, ImpresionPPLB As Boolean, ByVal UsuarioAGrabar As String, ByVal FechaDeActualizacion As String, LetraDeFacturas As Object, ConsecutivoDeFacturas As Integer, UsarConsecutivoGeneral As Boolean) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmmd As New SqlCommand
 
@@ -156,7 +156,7 @@ Public Class clsMantCajas
     ''' date and time arguments have no declared type and go to the command unchanged. If one of
     ''' them is Nothing, that parameter is not sent.
     ''' </summary>
-    Public Function AbrirCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal FechaDeOperacion, ByVal HoraDeOperacion, ByVal EfectivoAlIniciarElDia As Decimal, ByVal HoraDeIncremento1, ByVal ImporteDeIncremento1 As Decimal, ByVal HoraDeIncremento2, ByVal ImporteDeIncremento2 As Decimal, ByVal HoraDeIncremento3, ByVal ImporteDeIncremento3 As Decimal, ByVal HoraDeIncremento4, ByVal ImporteDeIncremento4 As Decimal, ByVal HoraDeIncremento5, ByVal ImporteDeIncremento5 As Decimal, ByVal HoraDeIncremento6, ByVal ImporteDeIncremento6 As Decimal, ByVal CajaCerrada As Boolean, ByVal FechaDeCierre, ByVal HoraDeCierre) As SqlDataReader
+    Public Function AbrirCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal FechaDeOperacion As Object, ByVal HoraDeOperacion As Object, ByVal EfectivoAlIniciarElDia As Decimal, ByVal HoraDeIncremento1 As Object, ByVal ImporteDeIncremento1 As Decimal, ByVal HoraDeIncremento2 As Object, ByVal ImporteDeIncremento2 As Decimal, ByVal HoraDeIncremento3 As Object, ByVal ImporteDeIncremento3 As Decimal, ByVal HoraDeIncremento4 As Object, ByVal ImporteDeIncremento4 As Decimal, ByVal HoraDeIncremento5 As Object, ByVal ImporteDeIncremento5 As Decimal, ByVal HoraDeIncremento6 As Object, ByVal ImporteDeIncremento6 As Decimal, ByVal CajaCerrada As Boolean, ByVal FechaDeCierre As Object, ByVal HoraDeCierre As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmmd As New SqlCommand
 
@@ -207,7 +207,7 @@ Public Class clsMantCajas
     ''' Closes the register for FechaDeOperacion. FechaDeCierre and HoraDeCierre are separate
     ''' parameters, so the closing date sent may differ from the operating day.
     ''' </summary>
-    Public Function CerrarCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal FechaDeOperacion, ByVal FechaDeCierre, ByVal HoraDeCierre) As SqlDataReader
+    Public Function CerrarCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal FechaDeOperacion As Object, ByVal FechaDeCierre As Object, ByVal HoraDeCierre As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmmd As New SqlCommand
 
@@ -237,7 +237,7 @@ Public Class clsMantCajas
     ''' Only the Almacen, Caja and FechaDeOperacion key is sent; no other data about the day goes
     ''' with it.
     ''' </summary>
-    Public Function ReabrirCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal FechaDeOperacion) As SqlDataReader
+    Public Function ReabrirCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal FechaDeOperacion As Object) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmmd As New SqlCommand
 
@@ -264,7 +264,7 @@ Public Class clsMantCajas
     ''' Takes the same starting cash and six increment pairs as AbrirCaja, without the closing
     ''' fields. Keep the two parameter lists in step, because both send the same names and types.
     ''' </summary>
-    Public Function ModificarFondoDeCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal FechaDeOperacion, ByVal HoraDeOperacion, ByVal EfectivoAlIniciarElDia As Decimal, ByVal HoraDeIncremento1, ByVal ImporteDeIncremento1 As Decimal, ByVal HoraDeIncremento2, ByVal ImporteDeIncremento2 As Decimal, ByVal HoraDeIncremento3, ByVal ImporteDeIncremento3 As Decimal, ByVal HoraDeIncremento4, ByVal ImporteDeIncremento4 As Decimal, ByVal HoraDeIncremento5, ByVal ImporteDeIncremento5 As Decimal, ByVal HoraDeIncremento6, ByVal ImporteDeIncremento6 As Decimal) As SqlDataReader
+    Public Function ModificarFondoDeCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal FechaDeOperacion As Object, ByVal HoraDeOperacion As Object, ByVal EfectivoAlIniciarElDia As Decimal, ByVal HoraDeIncremento1 As Object, ByVal ImporteDeIncremento1 As Decimal, ByVal HoraDeIncremento2 As Object, ByVal ImporteDeIncremento2 As Decimal, ByVal HoraDeIncremento3 As Object, ByVal ImporteDeIncremento3 As Decimal, ByVal HoraDeIncremento4 As Object, ByVal ImporteDeIncremento4 As Decimal, ByVal HoraDeIncremento5 As Object, ByVal ImporteDeIncremento5 As Decimal, ByVal HoraDeIncremento6 As Object, ByVal ImporteDeIncremento6 As Decimal) As SqlDataReader
         Dim cnn As New SqlConnection
         Dim cmmd As New SqlCommand
 

@@ -130,7 +130,7 @@ Public Class clsMantClientes
     ''' </summary>
     Public Function ClientesSeleccionPorNombre(ByVal BdD As String, _
                                                ByVal Srvr As String, _
-                                               ByVal Nombre) As SqlDataReader
+                                               ByVal Nombre As Object) As SqlDataReader
 
         Dim Cn As New SqlClient.SqlConnection
         Dim Cmd As New SqlClient.SqlCommand
@@ -159,7 +159,7 @@ Public Class clsMantClientes
                                              ByVal Nombre As String, _
                                              ByVal Telefono As String, _
                                              ByVal Movil As String, _
-                                             ByVal email1) As SqlDataReader
+                                             ByVal email1 As Object) As SqlDataReader
 
         Dim Cn As New SqlClient.SqlConnection
         Dim Cmd As New SqlClient.SqlCommand
@@ -182,41 +182,41 @@ Public Class clsMantClientes
 
     Public Function GrabarCliente(ByVal BdD As String, _
                                 ByVal Srvr As String, _
-                                ByVal RFC, _
+                                ByVal RFC As Object, _
                                 ByVal Nombre As String, _
-                                ByVal RegimenDeCapital, _
-                                ByVal GrupoOEmpresa, _
+                                ByVal RegimenDeCapital As Object, _
+                                ByVal GrupoOEmpresa As Object, _
                                 ByVal Calle As String, _
-                                ByVal NoExterior, _
-                                ByVal NoInterior, _
+                                ByVal NoExterior As Object, _
+                                ByVal NoInterior As Object, _
                                 ByVal Colonia As String, _
-                                ByVal Localidad, _
-                                ByVal Referencia, _
+                                ByVal Localidad As Object, _
+                                ByVal Referencia As Object, _
                                 ByVal Municipio As String, _
                                 ByVal Estado As String, _
                                 ByVal Pais As String, _
-                                ByVal CodigoPostal, _
+                                ByVal CodigoPostal As Object, _
                                 ByVal Telefono As String, _
                                 ByVal Movil As String, _
-                                ByVal email1, _
-                                ByVal email2, _
+                                ByVal email1 As Object, _
+                                ByVal email2 As Object, _
                                 ByVal LimiteDeCredito As Decimal, _
-                                ByVal ListaDePreciosAsignada, _
+                                ByVal ListaDePreciosAsignada As Object, _
                                 ByVal Activo As Boolean, _
                                 ByVal PuntosAcumulados As Decimal, _
                                 ByVal Host As Boolean, _
                                 ByVal ClienteInvitado As Boolean, _
-                                ByVal ClienteHost, _
+                                ByVal ClienteHost As Object, _
                                 ByVal EnviarPDF As Boolean, _
                                 ByVal EnviarXML As Boolean, _
                                 ByVal FacturarModoPrueba As Integer, _
-                                ByVal NumRegIdTrib, _
-                                ByVal RfcEmisorCtaOrd, _
-                                ByVal NomBancoOrdExt, _
-                                ByVal ClaveRegimenFiscal, _
-                                ByVal RegimenFiscal, _
+                                ByVal NumRegIdTrib As Object, _
+                                ByVal RfcEmisorCtaOrd As Object, _
+                                ByVal NomBancoOrdExt As Object, _
+                                ByVal ClaveRegimenFiscal As Object, _
+                                ByVal RegimenFiscal As Object, _
                                 ByVal UsuarioARegrabar As String, _
-                                ByVal FechaDeActualizacion) As SqlDataReader
+                                ByVal FechaDeActualizacion As Object) As SqlDataReader
 
         Dim Cn As New SqlClient.SqlConnection
         Dim Cmd As New SqlClient.SqlCommand
@@ -279,40 +279,40 @@ Public Class clsMantClientes
     Public Function RegrabarDatosCliente(ByVal BdD As String, _
                                 ByVal Srvr As String, _
                                 ByVal Cliente As Integer, _
-                                ByVal RFC, _
+                                ByVal RFC As Object, _
                                 ByVal Nombre As String, _
-                                ByVal GrupoOEmpresa, _
+                                ByVal GrupoOEmpresa As Object, _
                                 ByVal Calle As String, _
-                                ByVal NoExterior, _
-                                ByVal NoInterior, _
+                                ByVal NoExterior As Object, _
+                                ByVal NoInterior As Object, _
                                 ByVal Colonia As String, _
-                                ByVal Localidad, _
-                                ByVal Referencia, _
+                                ByVal Localidad As Object, _
+                                ByVal Referencia As Object, _
                                 ByVal Municipio As String, _
                                 ByVal Estado As String, _
                                 ByVal Pais As String, _
-                                ByVal CodigoPostal, _
+                                ByVal CodigoPostal As Object, _
                                 ByVal Telefono As String, _
                                 ByVal Movil As String, _
-                                ByVal email1, _
-                                ByVal email2, _
+                                ByVal email1 As Object, _
+                                ByVal email2 As Object, _
                                 ByVal LimiteDeCredito As Decimal, _
-                                ByVal ListaDePreciosAsignada, _
+                                ByVal ListaDePreciosAsignada As Object, _
                                 ByVal Activo As Boolean, _
                                 ByVal PuntosAcumulados As Decimal, _
                                 ByVal Host As Boolean, _
                                 ByVal ClienteInvitado As Boolean, _
-                                ByVal ClienteHost, _
+                                ByVal ClienteHost As Object, _
                                 ByVal EnviarPDF As Boolean, _
                                 ByVal EnviarXML As Boolean, _
                                 ByVal FacturarModoPrueba As Integer, _
-                                ByVal NumRegIdTrib, _
-                                ByVal RfcEmisorCtaOrd, _
-                                ByVal NomBancoOrdExt, _
-                                ByVal ClaveRegimenFiscal, _
-                                ByVal RegimenFiscal, _
+                                ByVal NumRegIdTrib As Object, _
+                                ByVal RfcEmisorCtaOrd As Object, _
+                                ByVal NomBancoOrdExt As Object, _
+                                ByVal ClaveRegimenFiscal As Object, _
+                                ByVal RegimenFiscal As Object, _
                                 ByVal UsuarioARegrabar As String, _
-                                ByVal FechaDeActualizacion) As SqlDataReader
+                                ByVal FechaDeActualizacion As Object) As SqlDataReader
 
         Dim Cn As New SqlClient.SqlConnection
         Dim Cmd As New SqlClient.SqlCommand
@@ -372,8 +372,8 @@ Public Class clsMantClientes
     Public Function RegrabarFotografia(ByVal BdD As String, _
                                        ByVal Srvr As String, _
                                        ByVal Cliente As Integer, _
-                                       ByVal Fotografia, _
-                                       ByVal ExtensionDeLaFoto) As SqlDataReader
+                                       ByVal Fotografia As Object, _
+                                       ByVal ExtensionDeLaFoto As Object) As SqlDataReader
 
         BaseDeDatos = BdD
         Server = Srvr
@@ -401,7 +401,7 @@ Public Class clsMantClientes
     Public Function RegrabarBitacora(ByVal BdD As String, _
                                  ByVal Srvr As String, _
                                  ByVal Cliente As Integer, _
-                                 ByVal Bitacora) As SqlDataReader
+                                 ByVal Bitacora As Object) As SqlDataReader
 
         BaseDeDatos = BdD
         Server = Srvr
@@ -625,7 +625,7 @@ Public Class clsMantClientes
                                            ByVal Srvr As String, _
                                            ByVal Cliente As Integer, _
                                            ByVal Banco As String, _
-                                           ByVal RFC, _
+                                           ByVal RFC As Object, _
                                            ByVal Cuenta As String) As SqlDataReader
 
         Dim Cn As New SqlClient.SqlConnection

@@ -32,7 +32,7 @@ Public Class clsMantColores
         Return oComConsultaDatosColores.ExecuteReader
     End Function
     Public Function GrabarDatosColor(ByVal BdD As String, ByVal Srvr As String, _
-                                  ByVal Descripcion As String, ByVal ColorAbreviado, _
+                                  ByVal Descripcion As String, ByVal ColorAbreviado As Object, _
                                   ByVal UsuarioAGrabar As String, ByVal FechaDeActualizacion As String) As SqlDataReader
 
         Dim oGrabarDatosColor As New SqlConnection
@@ -64,7 +64,7 @@ Public Class clsMantColores
                                         ByVal Srvr As String, _
                                   ByVal Color As Integer, _
                                   ByVal Descripcion As String, _
-                                  ByVal ColorAbreviado, _
+                                  ByVal ColorAbreviado As Object, _
                                   ByVal UsuarioAGrabar As String, _
                                   ByVal FechaDeActualizacion As String) As SqlDataReader
 

@@ -256,7 +256,7 @@ Public Class clsMantCotizaciones
                                     ByVal Almacen As Integer, ByVal Operacion As Long, _
                                     ByVal Secuencia As Integer, _
                                     ByVal Producto As String, ByVal ClaveProdServ As String, ByVal Descripcion As String, ByVal Cantidad As Decimal, _
-                                    ByVal Unidad, ByVal ClaveUnidad As String, ByVal TipoDeMoneda As String, ByVal PrecioUnitario As Decimal, _
+                                    ByVal Unidad As Object, ByVal ClaveUnidad As String, ByVal TipoDeMoneda As String, ByVal PrecioUnitario As Decimal, _
                                         ByVal ImpRet As Decimal, _
                                         ByVal ImpTra As Decimal, _
                                     ByVal PrecioUnitarioMI As Decimal, ByVal ImpuestosRetenidos As Decimal, ByVal ImpuestosTrasladados As Decimal, _
@@ -264,7 +264,7 @@ Public Class clsMantCotizaciones
                                     ByVal ImporteDeCotizacionConImpuestos As Decimal, _
                                     ByVal PorcentajeDeDescuento As Decimal, _
                                     ByVal ListaDePrecios As Integer, _
-                                    ByVal ValorSignificativo As Boolean, ByVal NumeroDeSerie, ByVal ValorEnPuntos As Decimal) As SqlDataReader
+                                    ByVal ValorSignificativo As Boolean, ByVal NumeroDeSerie As Object, ByVal ValorEnPuntos As Decimal) As SqlDataReader
         Dim oCons As New SqlConnection
         Dim oRs As New SqlCommand
         oCons = Nothing
@@ -396,8 +396,8 @@ Public Class clsMantCotizaciones
     Public Function RegrabarClienteDeCotizacion(ByVal BdD As String, ByVal Srvr As String, _
                                             ByVal Almacen As Integer, _
                                             ByVal Operacion As Long, _
-                                            ByVal Cliente, _
-                                            ByVal SubCliente) As SqlDataReader
+                                            ByVal Cliente As Object, _
+                                            ByVal SubCliente As Object) As SqlDataReader
 
         Dim oCons As New SqlConnection
         Dim oRs As New SqlCommand

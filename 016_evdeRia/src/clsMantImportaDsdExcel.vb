@@ -42,7 +42,7 @@ Public Class clsMantImportaDsdExcel
     ''' The update runs when ExecuteReader executes. The return value is an Object holding the
     ''' reader, and the untyped arguments are passed to the parameters as given.
     ''' </summary>
-    Public Function ActualizarImportacionPorMarcaYProveedor(ByVal BDD As String, ByVal SRV As String, ByVal Marca As Integer, ByVal Proveedor As Integer, ByVal Producto, ByVal Nombre, ByVal PrecioDeLista, ByVal Descuento1, ByVal Descuento2, ByVal Descuento3, ByVal Descuento4, ByVal Descuento5, ByVal PrecioDeCosto, ByVal Incrementar As Boolean, ByVal Disminuir As Boolean, ByVal RangoLD, ByVal RangoND, ByVal RangoLH, ByVal RangoNH)
+    Public Function ActualizarImportacionPorMarcaYProveedor(ByVal BDD As String, ByVal SRV As String, ByVal Marca As Integer, ByVal Proveedor As Integer, ByVal Producto As Object, ByVal Nombre As Object, ByVal PrecioDeLista As Object, ByVal Descuento1 As Object, ByVal Descuento2 As Object, ByVal Descuento3 As Object, ByVal Descuento4 As Object, ByVal Descuento5 As Object, ByVal PrecioDeCosto As Object, ByVal Incrementar As Boolean, ByVal Disminuir As Boolean, ByVal RangoLD As Object, ByVal RangoND As Object, ByVal RangoLH As Object, ByVal RangoNH As Object)
         Dim cnn As SqlClient.SqlConnection = New SqlClient.SqlConnection
         Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand
         cnn = Nothing : cmd = Nothing

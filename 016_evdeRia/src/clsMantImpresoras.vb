@@ -17,7 +17,7 @@ Public Class clsMantImpresoras
     End Function
 
 
-    Public Function RegrabarImpresorasAsignadas(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Secuencia As Integer, ByVal TipoDeImpresion, ByVal SeleccionarImpresora As Boolean, ByVal NombreImpresora, ByVal RutaImpresora) As SqlClient.SqlDataReader
+    Public Function RegrabarImpresorasAsignadas(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Secuencia As Integer, ByVal TipoDeImpresion As Object, ByVal SeleccionarImpresora As Boolean, ByVal NombreImpresora As Object, ByVal RutaImpresora As Object) As SqlClient.SqlDataReader
         Dim cnn As New SqlClient.SqlConnection
         Dim Cmm As New SqlClient.SqlCommand
         cnn = Nothing : Cmm = Nothing

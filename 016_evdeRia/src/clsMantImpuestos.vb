@@ -37,7 +37,7 @@ Public Class clsMantImpuestos
     ''' Inserts a tax definition. Unlike RegrabarDatosImpuesto it sends no Llave, so the key is not
     ''' chosen here.
     ''' </summary>
-    Public Function GrabarDatosImpuesto(ByVal BdD As String, ByVal Srvr As String, ByVal TipoDeImpuesto As String, ByVal Impuesto As String, ByVal Descripcion As String, ByVal Porcentaje As Decimal, ByVal Usuario, ByVal FechaDeActualizacion) As SqlClient.SqlDataReader
+    Public Function GrabarDatosImpuesto(ByVal BdD As String, ByVal Srvr As String, ByVal TipoDeImpuesto As String, ByVal Impuesto As String, ByVal Descripcion As String, ByVal Porcentaje As Decimal, ByVal Usuario As Object, ByVal FechaDeActualizacion As Object) As SqlClient.SqlDataReader
         Dim cnn As SqlClient.SqlConnection = New SqlClient.SqlConnection
         Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand
         Dim Empresa As Integer = 0
@@ -66,7 +66,7 @@ Public Class clsMantImpuestos
     ''' Sends the same fields, types and sizes as GrabarDatosImpuesto, plus Llave; keep both
     ''' parameter lists in step.
     ''' </summary>
-    Public Function RegrabarDatosImpuesto(ByVal BdD As String, ByVal Srvr As String, ByVal Llave As Integer, ByVal TipoDeImpuesto As String, ByVal Impuesto As String, ByVal Descripcion As String, ByVal Porcentaje As Decimal, ByVal Usuario, ByVal FechaDeActualizacion) As SqlClient.SqlDataReader
+    Public Function RegrabarDatosImpuesto(ByVal BdD As String, ByVal Srvr As String, ByVal Llave As Integer, ByVal TipoDeImpuesto As String, ByVal Impuesto As String, ByVal Descripcion As String, ByVal Porcentaje As Decimal, ByVal Usuario As Object, ByVal FechaDeActualizacion As Object) As SqlClient.SqlDataReader
         Dim cnn As SqlClient.SqlConnection = New SqlClient.SqlConnection
         Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand
         Dim Empresa As Integer = 0

@@ -63,7 +63,7 @@ Public Class clsMantKardex
     ''' Nothing, its parameter has no value, and SQL Server reports it as not supplied unless the
     ''' procedure gives a default. Pass DBNull.Value to send NULL.
     ''' </summary>
-    Public Function RegrabarDatosKardex(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Producto As String, ByVal Consecutivo As Integer, ByVal Secuencia As Integer, ByVal TipoDeRegistro, ByVal Fecha, ByVal Hora, ByVal Detalle As String, ByVal EntradasCantidad As Decimal, ByVal EntradasVU As Decimal, ByVal EntradasVT As Decimal, ByVal SalidasCantidad As Decimal, ByVal SalidasVU As Decimal, ByVal SalidasVT As Decimal, ByVal ExistenciasCantidad As Decimal, ByVal ExistenciasVU As Decimal, ByVal ExistenciasVT As Decimal, ByVal Ajuste As Decimal, ByVal Proveedor, ByVal Cliente, ByVal FacturaC, ByVal LetraFoNC, ByVal FacturaV, ByVal LetraFoNV, ByVal AlmacenV, ByVal CajaV, ByVal OperacionV) As SqlDataReader
+    Public Function RegrabarDatosKardex(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Producto As String, ByVal Consecutivo As Integer, ByVal Secuencia As Integer, ByVal TipoDeRegistro As Object, ByVal Fecha As Object, ByVal Hora As Object, ByVal Detalle As String, ByVal EntradasCantidad As Decimal, ByVal EntradasVU As Decimal, ByVal EntradasVT As Decimal, ByVal SalidasCantidad As Decimal, ByVal SalidasVU As Decimal, ByVal SalidasVT As Decimal, ByVal ExistenciasCantidad As Decimal, ByVal ExistenciasVU As Decimal, ByVal ExistenciasVT As Decimal, ByVal Ajuste As Decimal, ByVal Proveedor As Object, ByVal Cliente As Object, ByVal FacturaC As Object, ByVal LetraFoNC As Object, ByVal FacturaV As Object, ByVal LetraFoNV As Object, ByVal AlmacenV As Object, ByVal CajaV As Object, ByVal OperacionV As Object) As SqlDataReader
         Dim _Conexion As New SqlConnection
         Dim _Comando As New SqlCommand
         _Conexion = Nothing
@@ -138,7 +138,7 @@ Public Class clsMantKardex
     ''' ExistenciasCantidad and ExistenciasVU. A caller passing arguments by position must shift
     ''' every later value when switching between the two methods.
     ''' </summary>
-    Public Function GrabarDatosKardex(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Producto As String, ByVal Consecutivo As Integer, ByVal Secuencia As Integer, ByVal TipoDeRegistro, ByVal Fecha, ByVal Hora, ByVal Detalle As String, ByVal EntradasCantidad As Decimal, ByVal EntradasVU As Decimal, ByVal EntradasVT As Decimal, ByVal SalidasCantidad As Decimal, ByVal SalidasVU As Decimal, ByVal SalidasVT As Decimal, ByVal ExistenciasCantidad As Decimal, ByVal ExistenciasE As Decimal, ByVal ExistenciasVU As Decimal, ByVal ExistenciasVT As Decimal, ByVal Ajuste As Decimal, ByVal Proveedor, ByVal Cliente, ByVal FacturaC, ByVal LetraFoNC, ByVal FacturaV, ByVal LetraFoNV, ByVal AlmacenV, ByVal CajaV, ByVal OperacionV) As SqlDataReader
+    Public Function GrabarDatosKardex(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Producto As String, ByVal Consecutivo As Integer, ByVal Secuencia As Integer, ByVal TipoDeRegistro As Object, ByVal Fecha As Object, ByVal Hora As Object, ByVal Detalle As String, ByVal EntradasCantidad As Decimal, ByVal EntradasVU As Decimal, ByVal EntradasVT As Decimal, ByVal SalidasCantidad As Decimal, ByVal SalidasVU As Decimal, ByVal SalidasVT As Decimal, ByVal ExistenciasCantidad As Decimal, ByVal ExistenciasE As Decimal, ByVal ExistenciasVU As Decimal, ByVal ExistenciasVT As Decimal, ByVal Ajuste As Decimal, ByVal Proveedor As Object, ByVal Cliente As Object, ByVal FacturaC As Object, ByVal LetraFoNC As Object, ByVal FacturaV As Object, ByVal LetraFoNV As Object, ByVal AlmacenV As Object, ByVal CajaV As Object, ByVal OperacionV As Object) As SqlDataReader
         Dim _Conexion As New SqlConnection
         Dim _Comando As New SqlCommand
         _Conexion = Nothing
@@ -185,7 +185,7 @@ Public Class clsMantKardex
     ''' Records one movement. Only the seven references at the end pass through oProcGenerales
     ''' before being sent; every other argument goes exactly as given.
     ''' </summary>
-    Public Function GrabarMovimientoDeKardex(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Producto As String, ByVal TipoDeRegistro, ByVal FechaDeMovimiento, ByVal HoraDeMovimiento, ByVal Detalle As String, ByVal Cantidad As Decimal, ByVal ValorUnitario As Decimal, ByVal ValorTotal As Decimal, ByVal TipoDeMovimiento As String, ByVal Proveedor As Object, ByVal Cliente As Object, ByVal Factura As Object, ByVal LetraFoN As Object, ByVal AlmacenV As Object, ByVal CajaV As Object, ByVal OperacionV As Object) As SqlDataReader
+    Public Function GrabarMovimientoDeKardex(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Producto As String, ByVal TipoDeRegistro As Object, ByVal FechaDeMovimiento As Object, ByVal HoraDeMovimiento As Object, ByVal Detalle As String, ByVal Cantidad As Decimal, ByVal ValorUnitario As Decimal, ByVal ValorTotal As Decimal, ByVal TipoDeMovimiento As String, ByVal Proveedor As Object, ByVal Cliente As Object, ByVal Factura As Object, ByVal LetraFoN As Object, ByVal AlmacenV As Object, ByVal CajaV As Object, ByVal OperacionV As Object) As SqlDataReader
         Dim _Conexion As New SqlConnection
         Dim _Comando As New SqlCommand
         _Conexion = Nothing
@@ -222,7 +222,7 @@ Public Class clsMantKardex
     ''' Same as GrabarMovimientoDeKardex, but without the supplier, customer, invoice and sale
     ''' references.
     ''' </summary>
-    Public Function GrabarMovimientoDeKardexPorInventario(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Producto As String, ByVal TipoDeRegistro, ByVal Fecha, ByVal Hora, ByVal Detalle As String, ByVal Cantidad As Decimal, ByVal ValorUnitario As Decimal, ByVal ValorTotal As Decimal, ByVal TipoDeMovimiento As String) As SqlDataReader
+    Public Function GrabarMovimientoDeKardexPorInventario(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Producto As String, ByVal TipoDeRegistro As Object, ByVal Fecha As Object, ByVal Hora As Object, ByVal Detalle As String, ByVal Cantidad As Decimal, ByVal ValorUnitario As Decimal, ByVal ValorTotal As Decimal, ByVal TipoDeMovimiento As String) As SqlDataReader
         Dim _Conexion As New SqlConnection
         Dim _Comando As New SqlCommand
         _Conexion = Nothing
@@ -253,7 +253,7 @@ Public Class clsMantKardex
     ''' Sends only Almacen, Caja, Operacion and the two type codes. No product, quantity or amount
     ''' is passed from here.
     ''' </summary>
-    Public Function GrabarMovimientosAKardexProductosPorVenta(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal TipoDeRegistro, ByVal TipoDeMovimiento As String) As SqlDataReader
+    Public Function GrabarMovimientosAKardexProductosPorVenta(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal TipoDeRegistro As Object, ByVal TipoDeMovimiento As String) As SqlDataReader
         Dim _Conexion As New SqlConnection
         Dim _Comando As New SqlCommand
         _Conexion = Nothing

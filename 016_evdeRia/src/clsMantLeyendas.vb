@@ -26,7 +26,7 @@ Public Class clsMantLeyendas
     ''' <summary>
     ''' Creates a legend. No Leyenda number is sent.
     ''' </summary>
-    Public Function GrabarLeyenda(ByVal BdD As String, ByVal Srvr As String, ByVal Descripcion, ByVal UsuarioAGrabar, ByVal FechaDeActualizacion) As SqlDataReader
+    Public Function GrabarLeyenda(ByVal BdD As String, ByVal Srvr As String, ByVal Descripcion As Object, ByVal UsuarioAGrabar As Object, ByVal FechaDeActualizacion As Object) As SqlDataReader
         Dim _Conexion As New SqlConnection
         Dim _Comando As New SqlCommand
         Dim _numeroDeRegistros As Integer = 0
@@ -50,7 +50,7 @@ Public Class clsMantLeyendas
     ''' <summary>
     ''' Takes the same fields as GrabarLeyenda, plus the Leyenda number of the entry to rewrite.
     ''' </summary>
-    Public Function RegrabarLeyenda(ByVal BdD As String, ByVal Srvr As String, ByVal Leyenda As Integer, ByVal Descripcion, ByVal UsuarioAGrabar, ByVal FechaDeActualizacion) As SqlDataReader
+    Public Function RegrabarLeyenda(ByVal BdD As String, ByVal Srvr As String, ByVal Leyenda As Integer, ByVal Descripcion As Object, ByVal UsuarioAGrabar As Object, ByVal FechaDeActualizacion As Object) As SqlDataReader
         Dim _Conexion As New SqlConnection
         Dim _Comando As New SqlCommand
         Dim _numeroDeRegistros As Integer = 0
@@ -70,7 +70,7 @@ Public Class clsMantLeyendas
         Return _Comando.ExecuteReader
 
     End Function
-    Public Function ActualizarDatosLeyenda(ByVal BdD As String, ByVal Srvr As String, ByVal Leyenda As Integer, ByVal Renglon As Integer, ByVal Descripcion) As SqlDataReader
+    Public Function ActualizarDatosLeyenda(ByVal BdD As String, ByVal Srvr As String, ByVal Leyenda As Integer, ByVal Renglon As Integer, ByVal Descripcion As Object) As SqlDataReader
         Dim _Conexion As New SqlConnection
         Dim _Comando As New SqlCommand
         Dim _numeroDeRegistros As Integer = 0

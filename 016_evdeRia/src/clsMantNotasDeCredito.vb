@@ -10,7 +10,7 @@ Public Class clsMantNotasDeCredito
     ''' Producto is untyped, so any value compiles. If it is Nothing, the parameter is sent without
     ''' a value and the procedure uses its default or fails. DBNull.Value is what sends SQL NULL.
     ''' </summary>
-    Public Function ConsultarProductosPorCliente(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Integer, ByVal Producto) As SqlDataReader
+    Public Function ConsultarProductosPorCliente(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Integer, ByVal Producto As Object) As SqlDataReader
         Dim cn As New SqlConnection
         Dim cmd As New SqlCommand
         cn = Nothing
@@ -43,7 +43,7 @@ Public Class clsMantNotasDeCredito
     ''' Same parameters and rules as ConsultarProductosPorCliente, but calls
     ''' sp_ProductosPorClienteSinCancelados.
     ''' </summary>
-    Public Function ConsultarProductosPorClienteSinCancelados(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Integer, ByVal Producto) As SqlDataReader
+    Public Function ConsultarProductosPorClienteSinCancelados(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Integer, ByVal Producto As Object) As SqlDataReader
         Dim cn As New SqlConnection
         Dim cmd As New SqlCommand
         cn = Nothing
@@ -68,7 +68,7 @@ Public Class clsMantNotasDeCredito
     ''' <summary>
     ''' Filters by Empresa instead of Cliente. Producto follows the same NChar(50) rules.
     ''' </summary>
-    Public Function ConsultarProductosPorEmpresaSinCancelados(ByVal BdD As String, ByVal Srvr As String, ByVal Empresa As Integer, ByVal Producto) As SqlDataReader
+    Public Function ConsultarProductosPorEmpresaSinCancelados(ByVal BdD As String, ByVal Srvr As String, ByVal Empresa As Integer, ByVal Producto As Object) As SqlDataReader
         Dim cn As New SqlConnection
         Dim cmd As New SqlCommand
         cn = Nothing
@@ -93,7 +93,7 @@ Public Class clsMantNotasDeCredito
     ''' <summary>
     ''' Takes no customer. Producto and the two 10-character dates are the only filters.
     ''' </summary>
-    Public Function ConsultarProductosSinClienteSCPorRangoDeFecha(ByVal BdD As String, ByVal Srvr As String, ByVal Producto, ByVal FechaDesde, ByVal FechaHasta) As SqlDataReader
+    Public Function ConsultarProductosSinClienteSCPorRangoDeFecha(ByVal BdD As String, ByVal Srvr As String, ByVal Producto As Object, ByVal FechaDesde As Object, ByVal FechaHasta As Object) As SqlDataReader
         Dim cn As New SqlConnection
         Dim cmd As New SqlCommand
         cn = Nothing
@@ -122,7 +122,7 @@ Public Class clsMantNotasDeCredito
     ''' Saves the credit note header. The same NotaDeCredito number is later passed to
     ''' GrabarComplementoNotaDeCredito and GrabarDetalleNotaDeCredito.
     ''' </summary>
-    Public Function GrabarDatosNotaDeCredito(ByVal BdD As String, ByVal Srvr As String, ByVal NotaDeCredito As Integer, ByVal Descripcion As String, ByVal AlmacenOrigen, ByVal CajaOrigen, ByVal OperacionOrigen, ByVal Cliente As Integer, ByVal Fecha, ByVal Hora, ByVal Total As Decimal, ByVal NotaPorSobrante As Integer) As SqlDataReader
+    Public Function GrabarDatosNotaDeCredito(ByVal BdD As String, ByVal Srvr As String, ByVal NotaDeCredito As Integer, ByVal Descripcion As String, ByVal AlmacenOrigen As Object, ByVal CajaOrigen As Object, ByVal OperacionOrigen As Object, ByVal Cliente As Integer, ByVal Fecha As Object, ByVal Hora As Object, ByVal Total As Decimal, ByVal NotaPorSobrante As Integer) As SqlDataReader
         Dim cn As New SqlConnection
         Dim cmd As New SqlCommand
         cn = Nothing
@@ -160,7 +160,7 @@ Public Class clsMantNotasDeCredito
     ''' under the same NotaDeCredito. Most arguments are untyped and go out as NVarChar with the
     ''' sizes below, and longer text is cut to that size.
     ''' </summary>
-    Public Function GrabarComplementoNotaDeCredito(ByVal BdD As String, ByVal Srvr As String, ByVal NotaDeCredito As Integer, ByVal Version, ByVal Serie, ByVal Folio, ByVal Sello, ByVal FormaDePago, ByVal noCertificado, ByVal Certificado, ByVal CondicionesDePago, ByVal SubTotal As Decimal, ByVal Descuento As Decimal, ByVal MotivoDescuento, ByVal TipoCambio As Decimal, ByVal Moneda, ByVal Total As Decimal, ByVal ImporteEnLetra, ByVal TipoDeComprobante, ByVal Exportacion, ByVal MetodoDePago, ByVal LugarExpedicion, ByVal Periodicidad, ByVal Meses, ByVal Año, ByVal Emisor As Integer, ByVal Receptor As Integer, ByVal CVersion, ByVal CUUID, ByVal CFechaTimbrado, ByVal CSelloCFD, ByVal CNoCertificadoSAT, ByVal CSelloSAT, ByVal CCodigoQR, ByVal CCadenaOriginal, ByVal CLeyenda, ByVal CRfcProvCertif, ByVal TipoDeRelacion) As SqlDataReader
+    Public Function GrabarComplementoNotaDeCredito(ByVal BdD As String, ByVal Srvr As String, ByVal NotaDeCredito As Integer, ByVal Version As Object, ByVal Serie As Object, ByVal Folio As Object, ByVal Sello As Object, ByVal FormaDePago As Object, ByVal noCertificado As Object, ByVal Certificado As Object, ByVal CondicionesDePago As Object, ByVal SubTotal As Decimal, ByVal Descuento As Decimal, ByVal MotivoDescuento As Object, ByVal TipoCambio As Decimal, ByVal Moneda As Object, ByVal Total As Decimal, ByVal ImporteEnLetra As Object, ByVal TipoDeComprobante As Object, ByVal Exportacion As Object, ByVal MetodoDePago As Object, ByVal LugarExpedicion As Object, ByVal Periodicidad As Object, ByVal Meses As Object, ByVal Año As Object, ByVal Emisor As Integer, ByVal Receptor As Integer, ByVal CVersion As Object, ByVal CUUID As Object, ByVal CFechaTimbrado As Object, ByVal CSelloCFD As Object, ByVal CNoCertificadoSAT As Object, ByVal CSelloSAT As Object, ByVal CCodigoQR As Object, ByVal CCadenaOriginal As Object, ByVal CLeyenda As Object, ByVal CRfcProvCertif As Object, ByVal TipoDeRelacion As Object) As SqlDataReader
         Dim cn As New SqlConnection
         Dim cmd As New SqlCommand
         cn = Nothing
@@ -228,7 +228,7 @@ Public Class clsMantNotasDeCredito
     ''' Saves one line of a credit note. NotaDeCredito plus Consecutivo tell the lines apart, and
     ''' Almacen, Caja, Operacion and Secuencia point at the sale line being returned.
     ''' </summary>
-    Public Function GrabarDetalleNotaDeCredito(ByVal BdD As String, ByVal Srvr As String, ByVal NotaDeCredito As Integer, ByVal Consecutivo As Integer, ByVal Almacen, ByVal Caja, ByVal Operacion, ByVal Secuencia, ByVal Cantidad As Decimal, ByVal Unidad, ByVal Producto, ByVal Descripcion As String, ByVal PrecioUnitario As Decimal, ByVal ImporteDeVenta As Decimal, ByVal FormaDePago, ByVal ClaveProdServ, ByVal ClaveUnidad, ByVal Descuento As Decimal, ByVal ObjetoImp, ByVal UUID, ByVal Porcentaje As Decimal) As SqlDataReader
+    Public Function GrabarDetalleNotaDeCredito(ByVal BdD As String, ByVal Srvr As String, ByVal NotaDeCredito As Integer, ByVal Consecutivo As Integer, ByVal Almacen As Object, ByVal Caja As Object, ByVal Operacion As Object, ByVal Secuencia As Object, ByVal Cantidad As Decimal, ByVal Unidad As Object, ByVal Producto As Object, ByVal Descripcion As String, ByVal PrecioUnitario As Decimal, ByVal ImporteDeVenta As Decimal, ByVal FormaDePago As Object, ByVal ClaveProdServ As Object, ByVal ClaveUnidad As Object, ByVal Descuento As Decimal, ByVal ObjetoImp As Object, ByVal UUID As Object, ByVal Porcentaje As Decimal) As SqlDataReader
         Dim cn As New SqlConnection
         Dim cmd As New SqlCommand
         cn = Nothing
@@ -412,7 +412,7 @@ Public Class clsMantNotasDeCredito
     ''' Cliente and Empresa are untyped but go out as Int. A value that cannot convert to an integer
     ''' fails when ExecuteReader runs, not when the parameter is added.
     ''' </summary>
-    Public Function DatosNotasDeCreditoPorNumero(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente, ByVal Empresa) As SqlDataReader
+    Public Function DatosNotasDeCreditoPorNumero(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Object, ByVal Empresa As Object) As SqlDataReader
         Dim cn As New SqlConnection
         Dim cmd As New SqlCommand
         cn = Nothing
@@ -436,7 +436,7 @@ Public Class clsMantNotasDeCredito
         Return cmd.ExecuteReader
     End Function
 
-    Public Function DatosNotasDeCreditoPorDescripcion(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente, ByVal Empresa) As SqlDataReader
+    Public Function DatosNotasDeCreditoPorDescripcion(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Object, ByVal Empresa As Object) As SqlDataReader
         Dim cn As New SqlConnection
         Dim cmd As New SqlCommand
         cn = Nothing
@@ -459,7 +459,7 @@ Public Class clsMantNotasDeCredito
         'Listo para crear el reader y regresarlo
         Return cmd.ExecuteReader
     End Function
-    Public Function DatosNDCNormalesNoAplicadas(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente, ByVal Empresa) As SqlDataReader
+    Public Function DatosNDCNormalesNoAplicadas(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Object, ByVal Empresa As Object) As SqlDataReader
         Dim cn As New SqlConnection
         Dim cmd As New SqlCommand
         cn = Nothing
@@ -482,7 +482,7 @@ Public Class clsMantNotasDeCredito
         'Listo para crear el reader y regresarlo
         Return cmd.ExecuteReader
     End Function
-    Public Function DatosNDCPorSobranteNoAplicadas(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente, ByVal Empresa) As SqlDataReader
+    Public Function DatosNDCPorSobranteNoAplicadas(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Object, ByVal Empresa As Object) As SqlDataReader
         Dim cn As New SqlConnection
         Dim cmd As New SqlCommand
         cn = Nothing

@@ -27,7 +27,7 @@ Public Class ucEstadoDeCuenta
     Private pBaseDeDatos As String = ""
     Private pFecDsd As String = ""
     Private pFecHst As String = ""
-    Private oEDC As New evdeRia.clsBrineNo
+    Private oEDC As New evdeRia.clsEstadoDeCuenta
 
 
     ''' <summary>Servidor donde se obtiene la información</summary>

@@ -1,0 +1,19 @@
+''' <summary>
+''' Ejecuta el texto SQL que arma quien llama (consultas o borrados) y regresa el lector abierto.
+''' </summary>
+Public Class clsAccesarBdD
+    Public Function ConsultaGenericaDeInformacion(ByVal BdD As String, ByVal Srvr As String, ByVal Instruccion As String) As SqlClient.SqlDataReader
+        Dim cnn As New SqlClient.SqlConnection
+        Dim cmd As New SqlClient.SqlCommand
+
+        cnn = Nothing
+        BaseDeDatos = BdD
+        Server = Srvr
+        PrepararConexion(cnn)
+        cmd.Connection = cnn
+        cmd.CommandType = CommandType.Text
+        cmd.CommandText = Instruccion
+        AbrirConexion(cnn)
+        Return cmd.ExecuteReader
+    End Function
+End Class

@@ -1,0 +1,81 @@
+''' <summary>
+''' Ventana principal del sistema. Su menú tiene una entrada por cada control de las partes que se
+''' compilan: la entrada crea el control, le pasa los valores de la configuración, lo inicia, lo
+''' acomoda en la ventana y lo quita cuando el control avisa que se cierra.
+''' </summary>
+Public Class frmPrincipal
+    Inherits Form
+
+    Private ReadOnly mnuPrincipal As New MenuStrip
+    Private ucActivo As Control = Nothing
+
+    <STAThread>
+    Public Shared Sub Main()
+        Application.EnableVisualStyles()
+        Application.Run(New frmPrincipal)
+    End Sub
+
+    Public Sub New()
+        Text = "Punto de venta y facturación"
+        Size = New Size(1100, 760)
+        StartPosition = FormStartPosition.CenterScreen
+        MainMenuStrip = mnuPrincipal
+        Controls.Add(mnuPrincipal)
+
+        ' Una entrada por cada control de las partes que se compilan: grupo, título, control, inicio, cierre.
+    End Sub
+
+    ''' <summary>
+    ''' Agrega al grupo del menú una entrada que abre el control de tipo Tipo, lo inicia con
+    ''' MetodoDeInicio y lo cierra cuando se dispara EventoDeCierre.
+    ''' </summary>
+    Private Sub Agregar(Grupo As String, Titulo As String, Tipo As Type, MetodoDeInicio As String, EventoDeCierre As String)
+        Dim mnuGrupo As ToolStripMenuItem = mnuPrincipal.Items.OfType(Of ToolStripMenuItem)().FirstOrDefault(Function(m) m.Text = Grupo)
+        If mnuGrupo Is Nothing Then
+            mnuGrupo = New ToolStripMenuItem(Grupo)
+            mnuPrincipal.Items.Add(mnuGrupo)
+        End If
+        mnuGrupo.DropDownItems.Add(Titulo, Nothing, Sub() Abrir(Tipo, MetodoDeInicio, EventoDeCierre))
+    End Sub
+
+    ''' <summary>
+    ''' Crea el control, le asigna servidor, base de datos, usuario, almacén y caja (los que tenga),
+    ''' lo acomoda en la ventana y llama a su método de inicio.
+    ''' </summary>
+    Public Function Abrir(Tipo As Type, MetodoDeInicio As String, EventoDeCierre As String) As Control
+        CerrarElControl()
+        Dim uc As Control = CType(Activator.CreateInstance(Tipo), Control)
+        For Each Propiedad As String In {"Servidor", "BaseDeDatos", "NombreDeUsuario", "Almacen", "Caja"}
+            Dim pi As PropertyInfo = Tipo.GetProperty(Propiedad)
+            If pi IsNot Nothing AndAlso pi.CanWrite Then
+                pi.SetValue(uc, Convert.ChangeType(ConfigurationManager.AppSettings(Propiedad), pi.PropertyType), Nothing)
+            End If
+        Next
+
+        ' El evento de cierre llama a CerrarElControl, sea cual sea su firma.
+        Dim ev As EventInfo = Tipo.GetEvent(EventoDeCierre)
+        If ev IsNot Nothing Then
+            Dim Parametros = ev.EventHandlerType.GetMethod("Invoke").GetParameters().Select(Function(p) Expression.Parameter(p.ParameterType)).ToArray()
+            Dim Cuerpo = Expression.Call(Expression.Constant(Me), GetType(frmPrincipal).GetMethod("CerrarElControl"))
+            ev.AddEventHandler(uc, Expression.Lambda(ev.EventHandlerType, Cuerpo, Parametros).Compile())
+        End If
+
+        uc.Dock = DockStyle.Fill
+        Controls.Add(uc)
+        uc.BringToFront()
+        ucActivo = uc
+        Tipo.GetMethod(MetodoDeInicio, Type.EmptyTypes).Invoke(uc, Nothing)
+        Return uc
+    End Function
+
+    ''' <summary>
+    ''' Quita de la ventana el control abierto.
+    ''' </summary>
+    Public Sub CerrarElControl()
+        If ucActivo IsNot Nothing Then
+            Controls.Remove(ucActivo)
+            ucActivo.Dispose()
+            ucActivo = Nothing
+        End If
+    End Sub
+End Class

@@ -1,0 +1,11 @@
+#!/usr/bin/env bash
+# Starts the program: builds it, starts MariaDB and the SQL Server stand-in (stubs/SqlServer), and opens
+# the main window (under Xvfb when there is no display).
+set -euo pipefail
+cd "$(dirname "$0")"
+stubs/SqlServer/start.sh
+dotnet build 063_Principal/src/Principal.vbproj -nologo -v q
+export MONO_IOMAP=all
+programa=063_Principal/src/bin/Debug/Principal.exe
+if [ -n "${DISPLAY:-}" ]; then exec mono "$programa"; fi
+exec xvfb-run -a -s "-screen 0 1280x1024x24" mono "$programa"

@@ -1,0 +1,9 @@
+#!/usr/bin/env bash
+# Builds the solution, starts MariaDB and the SQL Server stand-in (stubs/SqlServer), and runs the tests
+# under Xvfb. Needs mono-complete, xvfb, mariadb-server and the .NET SDK (see .ci/run).
+set -euo pipefail
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+stubs/SqlServer/start.sh
+dotnet build PuntoDeVenta.sln -nologo -v q
+xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test tests/Pruebas/Pruebas.vbproj --no-build -nologo "$@"
