@@ -5,7 +5,7 @@ set -euo pipefail
 cd "$(dirname "$0")"
 stubs/SqlServer/start.sh
 dotnet build 063_Principal/src/Principal.vbproj -nologo -v q
-export MONO_IOMAP=all
+export MONO_IOMAP=all LANG=es_MX.UTF-8
 programa=063_Principal/src/bin/Debug/Principal.exe
 if [ -n "${DISPLAY:-}" ]; then exec mono "$programa"; fi
 exec xvfb-run -a -s "-screen 0 1280x1024x24" mono "$programa"

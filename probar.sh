@@ -3,7 +3,7 @@
 # under Xvfb. Needs mono-complete, xvfb, mariadb-server and the .NET SDK (see .ci/run).
 set -euo pipefail
 cd "$(dirname "$0")"
-export MONO_IOMAP=all
+export MONO_IOMAP=all LANG=es_MX.UTF-8
 stubs/SqlServer/start.sh
 dotnet build PuntoDeVenta.sln -nologo -v q
 xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test tests/Pruebas/Pruebas.vbproj --no-build -nologo "$@"

@@ -4,7 +4,7 @@
 # e.g.  sql/create.sh --no-defaults -S /tmp/avi-sql/mysqld.sock -uroot
 set -euo pipefail
 dir=$(cd "$(dirname "$0")" && pwd)
-for db in AVI5 SAT Addendas; do
+for db in AVI5 SAT Addendas EMCL; do
     src=$dir
     [ "$db" = AVI5 ] || src=$dir/$db
     mariadb "$@" -e "DROP DATABASE IF EXISTS \`$db\`;

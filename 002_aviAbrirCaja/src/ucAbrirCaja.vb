@@ -167,7 +167,7 @@ Public Class ucAbrirCaja
       ' The register opens with all six top-up slots empty, each as a DBNull hour with a 0D
       ' amount. The date and time come from the server clock read just above.
       rsTabla = Me.oCajas.AbrirCaja(pBaseDeDatos, pServidor, pAlmacen, pCaja, Format(dtmFechaHora, "yyyy-MM-dd"),
-                                    Format(dtmFechaHora, "hh:mm:ss"),
+                                    Format(dtmFechaHora, "HH:mm:ss"),
                                     CDec(Me.txtEfectivoAlIniciarElDia.Text),
                                     DBNull.Value, 0D, DBNull.Value, 0D, DBNull.Value, 0D,
                                     DBNull.Value, 0D, DBNull.Value, 0D, DBNull.Value, 0D,
@@ -175,7 +175,7 @@ Public Class ucAbrirCaja
       If rsTabla.HasRows Then
         rsTabla.Read()
         If rsTabla.Item("Resultado") = "OK" Then
-          Me.txtHoraDeApertura.Text = Format(dtmFechaHora, "hh:mm:ss")
+          Me.txtHoraDeApertura.Text = Format(dtmFechaHora, "HH:mm:ss")
           MsgBox("Caja abierta", MsgBoxStyle.Information, "CAJA ABIERTA")
           Me.btnSalir_Click()
         End If
@@ -320,7 +320,8 @@ Public Class ucAbrirCaja
 
   Private Sub txtIncrementos_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtIncremento1.KeyPress, txtIncremento2.KeyPress, txtIncremento3.KeyPress, txtIncremento4.KeyPress, txtIncremento5.KeyPress, txtIncremento6.KeyPress
     Dim KeyAscii As Short = Asc(UCase(e.KeyChar))
-    Me.oProcGenerales.SoloNumeros(KeyAscii, True)
+    KeyAscii = Me.oProcGenerales.SoloNumeros(KeyAscii, True)
+    If KeyAscii = 0 Then e.Handled = True
   End Sub
 
   Private Sub txtIncremento1_LostFocus(ByVal sender As Object,
@@ -332,22 +333,22 @@ Public Class ucAbrirCaja
         ' clears the hour, so btnModificar_Click sends DBNull for that slot. The amount is
         ' reformatted with a currency sign, e.g. "250" becomes "$250.00", and CDbl reads that text
         ' back in the next line.
-        Me.txtHoraIncremento1.Text = IIf(CDbl(Me.txtIncremento1.Text) > 0, Format(Now, "hh:mm:ss"), "")
+        Me.txtHoraIncremento1.Text = IIf(CDbl(Me.txtIncremento1.Text) > 0, Format(Now, "HH:mm:ss"), "")
       Case "txtIncremento2"
         Me.txtIncremento2.Text = Format(CDec(Me.txtIncremento2.Text), "$###,###,###,##0.00")
-        Me.txtHoraIncremento2.Text = IIf(CDbl(Me.txtIncremento2.Text) > 0, Format(Now, "hh:mm:ss"), "")
+        Me.txtHoraIncremento2.Text = IIf(CDbl(Me.txtIncremento2.Text) > 0, Format(Now, "HH:mm:ss"), "")
       Case "txtIncremento3"
         Me.txtIncremento3.Text = Format(CDec(Me.txtIncremento3.Text), "$###,###,###,##0.00")
-        Me.txtHoraIncremento3.Text = IIf(CDbl(Me.txtIncremento3.Text) > 0, Format(Now, "hh:mm:ss"), "")
+        Me.txtHoraIncremento3.Text = IIf(CDbl(Me.txtIncremento3.Text) > 0, Format(Now, "HH:mm:ss"), "")
       Case "txtIncremento4"
         Me.txtIncremento4.Text = Format(CDec(Me.txtIncremento4.Text), "$###,###,###,##0.00")
-        Me.txtHoraIncremento4.Text = IIf(CDbl(Me.txtIncremento4.Text) > 0, Format(Now, "hh:mm:ss"), "")
+        Me.txtHoraIncremento4.Text = IIf(CDbl(Me.txtIncremento4.Text) > 0, Format(Now, "HH:mm:ss"), "")
       Case "txtIncremento5"
         Me.txtIncremento5.Text = Format(CDec(Me.txtIncremento5.Text), "$###,###,###,##0.00")
-        Me.txtHoraIncremento5.Text = IIf(CDbl(Me.txtIncremento5.Text) > 0, Format(Now, "hh:mm:ss"), "")
+        Me.txtHoraIncremento5.Text = IIf(CDbl(Me.txtIncremento5.Text) > 0, Format(Now, "HH:mm:ss"), "")
       Case "txtIncremento6"
         Me.txtIncremento6.Text = Format(CDec(Me.txtIncremento6.Text), "$###,###,###,##0.00")
-        Me.txtHoraIncremento6.Text = IIf(CDbl(Me.txtIncremento6.Text) > 0, Format(Now, "hh:mm:ss"), "")
+        Me.txtHoraIncremento6.Text = IIf(CDbl(Me.txtIncremento6.Text) > 0, Format(Now, "HH:mm:ss"), "")
     End Select
     ' The increment boxes do not re-sum while typing, so the total only changes here, when one of
     ' them loses focus. A new top-up therefore counts towards the "<= 0" check on the buttons only

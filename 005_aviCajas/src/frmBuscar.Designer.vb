@@ -54,5 +54,5 @@ Partial Class frmBuscar
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents UcBuscar1 As clsBuscar.ucBuscar
+    Public WithEvents UcBuscar1 As clsBuscar.ucBuscar
 End Class

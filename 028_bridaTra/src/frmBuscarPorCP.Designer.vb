@@ -231,7 +231,7 @@ Partial Class frmBuscarPorCP
     Friend WithEvents btnBuscar As System.Windows.Forms.Button
     Friend WithEvents dgvColonias As System.Windows.Forms.DataGridView
     Friend WithEvents btnAceptar As System.Windows.Forms.Button
-    Friend WithEvents txtSalir As System.Windows.Forms.TextBox
+    Public WithEvents txtSalir As System.Windows.Forms.TextBox
     Friend WithEvents mtbCP As System.Windows.Forms.MaskedTextBox
     Friend WithEvents Secuencia As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents Producto As System.Windows.Forms.DataGridViewTextBoxColumn

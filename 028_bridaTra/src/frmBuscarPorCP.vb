@@ -133,10 +133,10 @@ Public Class frmBuscarPorCP
         Me.Hide()
     End Sub
     Private Sub ValidaBuscaYMueveInformacion()
-        ' The masked text must be numeric and above 9999, so a five-digit code whose first digit
-        ' is 0 is rejected.
+        ' The masked text must be numeric and above 999: the lowest postal code is 01000, and the
+        ' search pads the number back to five digits.
         If IsNumeric(mtbCP.Text) = True Then
-            If mtbCP.Text > 9999 Then
+            If mtbCP.Text > 999 Then
                 MoverLaInformacionAlGrid(oConsColonias.BuscarColoniasPorCP("EMCL", _Servidor, mtbCP.Text))
                 Me.dgvColonias.Focus()
             Else
@@ -156,12 +156,12 @@ Public Class frmBuscarPorCP
         RegistroSeleccionado = e.RowIndex
     End Sub
     Private Sub frmBuscaPorCP_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Searches at load only when the caller set CodigoPostal above 9999; CodigoPostal must be
+        ' Searches at load only when the caller set CodigoPostal above 999; CodigoPostal must be
         ' set before the form loads.
         If _CodigoPostal.ToString.Trim > "" Then
             'Tenemos CP para buscar
             If IsNumeric(_CodigoPostal) = True Then
-                If _CodigoPostal > 9999 Then
+                If _CodigoPostal > 999 Then
                     mtbCP.Text = _CodigoPostal
                     btnBuscar_Click(sender, e)
                 Else

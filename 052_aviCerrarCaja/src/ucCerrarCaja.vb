@@ -99,7 +99,7 @@ Public Class ucCerrarCaja
 
                     ' The close is recorded for the picked operating day, stamped with the date
                     ' and time read above.
-                    rs = oCajas.CerrarCaja(pBaseDeDatos, pServidor, pAlmacen, pCaja, (Format(dtpFechaDeOperacion.Value, "yyyy-MM-dd")), (Format(fechaHoraActual, "yyyy-MM-dd")), (Format(fechaHoraActual, "hh:mm:ss")))
+                    rs = oCajas.CerrarCaja(pBaseDeDatos, pServidor, pAlmacen, pCaja, (Format(dtpFechaDeOperacion.Value, "yyyy-MM-dd")), (Format(fechaHoraActual, "yyyy-MM-dd")), (Format(fechaHoraActual, "HH:mm:ss")))
 
                     If rs.HasRows Then
                         rs.Read()
@@ -108,7 +108,7 @@ Public Class ucCerrarCaja
                         If rs("Resultado") = "OK" Then
 
                             txtFechaDeCierre.Text = Format(fechaHoraActual, "yyyy-MM-dd")
-                            txtHoraDeCierre.Text = Format(fechaHoraActual, "hh:mm:ss")
+                            txtHoraDeCierre.Text = Format(fechaHoraActual, "HH:mm:ss")
 
                             MsgBox("Caja cerrada", MsgBoxStyle.Information, "CAJA CERRADA")
                             ' Disabled so this panel cannot close the same day twice.

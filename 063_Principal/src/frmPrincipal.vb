@@ -21,8 +21,12 @@ Public Class frmPrincipal
         StartPosition = FormStartPosition.CenterScreen
         MainMenuStrip = mnuPrincipal
         Controls.Add(mnuPrincipal)
+        AddHandler Application.Idle, AddressOf HabilitarTrasUnDialogo
 
         ' Una entrada por cada control de las partes que se compilan: grupo, título, control, inicio, cierre.
+        Agregar("Catálogos", "Tallas", GetType(aviTallas.ucTallas), "InicializarControl", "CerrarElControl")
+        Agregar("Caja", "Abrir caja", GetType(aviAbrirCaja.ucAbrirCaja), "ControlesInicioOperacion", "btnSalirClick")
+        Agregar("Caja", "Cerrar caja", GetType(aviCerrarCaja.ucCerrarCaja), "ControlesInicioOperacion", "btnSalirClick")
     End Sub
 
     ''' <summary>
@@ -77,5 +81,24 @@ Public Class frmPrincipal
             ucActivo.Dispose()
             ucActivo = Nothing
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Mono deja deshabilitadas las ventanas que un diálogo modal deshabilitó si el diálogo se oculta
+    ''' (Hide) en lugar de cerrarse, y el programa oculta así sus diálogos; .NET las vuelve a
+    ''' habilitar. Cuando ya no hay un diálogo modal visible, se habilitan de nuevo.
+    ''' </summary>
+    Private Sub HabilitarTrasUnDialogo(sender As Object, e As EventArgs)
+        Dim Formas = Application.OpenForms.Cast(Of Form)().ToList()
+        If Not Formas.Any(Function(f) f.Visible AndAlso f.Modal) Then
+            For Each f In Formas.Where(Function(x) Not x.Enabled)
+                f.Enabled = True
+            Next
+        End If
+    End Sub
+
+    Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
+        RemoveHandler Application.Idle, AddressOf HabilitarTrasUnDialogo
+        MyBase.OnFormClosed(e)
     End Sub
 End Class

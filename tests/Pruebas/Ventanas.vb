@@ -39,8 +39,18 @@ Public Module Ventanas
 
     ''' <summary>Pulsa el botón llamado Nombre y deja que la ventana procese lo pendiente.</summary>
     Public Sub Pulsar(Raiz As Control, Nombre As String)
+        Inactivo()
         Ctl(Of Button)(Raiz, Nombre).PerformClick()
+        Inactivo()
+    End Sub
+
+    ''' <summary>
+    ''' Lo que hace el ciclo de mensajes de la ventana principal entre dos acciones de una persona:
+    ''' procesa lo pendiente y avisa que está inactivo (Application.Idle).
+    ''' </summary>
+    Public Sub Inactivo()
         Application.DoEvents()
+        GetType(Application).GetMethod("RaiseIdle", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, {EventArgs.Empty})
     End Sub
 
     ''' <summary>Escribe Texto en el control llamado Nombre.</summary>
@@ -48,6 +58,24 @@ Public Module Ventanas
         Ctl(Of Control)(Raiz, Nombre).Text = Texto
         Application.DoEvents()
     End Sub
+
+    ''' <summary>
+    ''' El primer valor que devuelve Consulta en la base de datos del programa (Nothing si no hay),
+    ''' con los Valores como parámetros @p0, @p1, ...
+    ''' </summary>
+    Public Function ValorDe(Consulta As String, ParamArray Valores() As Object) As Object
+        Dim Ajustes = Configuration.ConfigurationManager.AppSettings
+        Using cnn As New SqlConnection("Data Source=" & Ajustes("Servidor") & ";Initial Catalog=" & Ajustes("BaseDeDatos") &
+                                       ";User ID=" & Ajustes("UsuarioSQL") & ";Password=" & Ajustes("PasswordSQL"))
+            Dim cmd As New SqlCommand(Consulta, cnn)
+            For i = 0 To Valores.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i, Valores(i))
+            Next
+            cnn.Open()
+            Dim Valor = cmd.ExecuteScalar()
+            Return If(IsDBNull(Valor), Nothing, Valor)
+        End Using
+    End Function
 
     ''' <summary>Cuando se abra una ventana de tipo T (un diálogo), se le aplica Accion una vez.</summary>
     Public Sub CuandoSeAbra(Of T As Form)(Accion As Action(Of T))

@@ -1,0 +1,8 @@
+-- States by country (catalogue database EMCL: estados, municipios, colonias, localidades); read by
+-- spObtenerColoniasPorCodigoPostal for 028_bridaTra.frmBuscarPorCP.
+CREATE TABLE Estados (
+    Pais   VARCHAR(2)   NOT NULL,
+    Estado VARCHAR(2)   NOT NULL,
+    Nombre VARCHAR(100) NOT NULL,
+    PRIMARY KEY (Pais, Estado)
+);

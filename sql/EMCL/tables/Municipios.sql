@@ -1,0 +1,7 @@
+-- Municipalities by state (EMCL); read by spObtenerColoniasPorCodigoPostal (028_bridaTra.frmBuscarPorCP).
+CREATE TABLE Municipios (
+    Estado    VARCHAR(2)   NOT NULL,
+    Municipio VARCHAR(3)   NOT NULL,
+    Nombre    VARCHAR(150) NOT NULL,
+    PRIMARY KEY (Estado, Municipio)
+);
