@@ -14,6 +14,9 @@ Public Class clsAccesarBdD
         cmd.CommandType = CommandType.Text
         cmd.CommandText = Instruccion
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Dim rs As SqlClient.SqlDataReader = cmd.ExecuteReader(CommandBehavior.CloseConnection)
+        ' Una instrucción que no regresa registros (un borrado) suelta su conexión de inmediato.
+        If rs.FieldCount = 0 Then rs.Close()
+        Return rs
     End Function
 End Class

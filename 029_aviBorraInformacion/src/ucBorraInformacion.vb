@@ -217,6 +217,8 @@ Public Class ucBorraInformacion
     Private Sub MoverDatosListasDePreciosBase(rsVentas As SqlDataReader)
         Me.Cursor = Cursors.WaitCursor
         Me.dgvVentas.Visible = False
+        ' Without the new-record row, RowCount - 1 below is the row just added, also on the first search.
+        Me.dgvVentas.AllowUserToAddRows = False
         If rsVentas.HasRows Then
             Do While rsVentas.Read
                 Me.dgvVentas.Rows.Add(New String() {rsVentas.Item("Almacen"),

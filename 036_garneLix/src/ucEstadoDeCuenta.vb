@@ -158,6 +158,7 @@ Public Class ucEstadoDeCuenta
                 End If
             Next
             oRow = Nothing
+            dgvDetalle.Rows.Clear()
             ' A new row is added only when the grid is empty or its last row already has a date.
             ' Otherwise the last row is filled again.
             For Each oRow In oDts.Tables("Detalle").Rows
@@ -238,6 +239,52 @@ Public Class ucEstadoDeCuenta
     Private Sub ProcesoProveedor()
 
     End Sub
+
+    ''' <summary>
+    ''' Imprime el estado de cuenta que se muestra (los cuatro saldos y el detalle) desde una vista previa.
+    ''' </summary>
+    Private Sub btnImprimir_Click(sender As Object, e As EventArgs) Handles btnImprimir.Click
+        Dim Lineas As New List(Of String)
+        Dim Siguiente As Integer = 0
+        Dim Documento As New Printing.PrintDocument With {.DocumentName = "Estado de cuenta del cliente " & pCliente}
+        Lineas.Add("ESTADO DE CUENTA DEL CLIENTE " & pCliente & "  DEL " & pFecDsd & " AL " & pFecHst)
+        Lineas.Add("")
+        Lineas.Add(LineaDeSaldo(Label13.Text, txtCargosAnt, txtAbonosAnt, txtSaldoAnt))
+        Lineas.Add("")
+        Lineas.Add(String.Format("{0,-11}{1,-9}{2,4}{3,4} {4,-15}{5,-20}{6,14}{7,14}{8,14}", "Fecha", "Hora", "A.", "C.", "Operacion", "Descripcion", "Cargos", "Abonos", "Saldo"))
+        For Each Renglon As DataGridViewRow In dgvDetalle.Rows
+            Lineas.Add(String.Format("{0,-11}{1,-9}{2,4}{3,4} {4,-15}{5,-20}{6,14:N2}{7,14:N2}{8,14:N2}", Renglon.Cells(ec_Fecha).Value, Renglon.Cells(ec_Hora).Value,
+                                     Renglon.Cells(ec_Almacen).Value, Renglon.Cells(ec_Caja).Value, Renglon.Cells(ec_Operacion).Value,
+                                     Renglon.Cells(ec_Concepto).Value, Renglon.Cells(ec_Cargos).Value, Renglon.Cells(ec_Abonos).Value, Renglon.Cells(ec_Saldo).Value))
+        Next
+        Lineas.Add("")
+        Lineas.Add(LineaDeSaldo(Label14.Text, txtCargosAct, txtAbonosAct, txtSaldoAct))
+        Lineas.Add(LineaDeSaldo(Label15.Text, txtCargosPos, txtAbonosPos, txtSaldoPos))
+        Lineas.Add(LineaDeSaldo(Label16.Text, txtCargosGlo, txtAbonosGlo, txtSaldoGlo))
+
+        ' Cada página escribe las líneas que le caben y deja las demás para la siguiente.
+        AddHandler Documento.BeginPrint, Sub() Siguiente = 0
+        AddHandler Documento.PrintPage,
+            Sub(s As Object, ev As Printing.PrintPageEventArgs)
+                Using Letra As New Font(FontFamily.GenericMonospace, 8)
+                    Dim Y As Single = ev.MarginBounds.Top
+                    While Siguiente < Lineas.Count AndAlso Y + Letra.GetHeight(ev.Graphics) <= ev.MarginBounds.Bottom
+                        ev.Graphics.DrawString(Lineas(Siguiente), Letra, Brushes.Black, ev.MarginBounds.Left, Y)
+                        Y += Letra.GetHeight(ev.Graphics)
+                        Siguiente += 1
+                    End While
+                End Using
+                ev.HasMorePages = Siguiente < Lineas.Count
+            End Sub
+
+        Using Vista As New PrintPreviewDialog With {.Document = Documento, .Width = 800, .Height = 700}
+            Vista.ShowDialog(Me)
+        End Using
+    End Sub
+
+    Private Function LineaDeSaldo(Titulo As String, Cargos As TextBox, Abonos As TextBox, Saldo As TextBox) As String
+        Return String.Format("{0,-34}Cargos {1,16}   Abonos {2,16}   Saldo {3,16}", Titulo, Cargos.Text, Abonos.Text, Saldo.Text)
+    End Function
 
 
     ''' <summary>

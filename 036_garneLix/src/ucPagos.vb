@@ -167,17 +167,18 @@ Public Class ucPagos
         ' SecActual starts at 0, so the first load selects documents whose Consecutivo is 0.
         dwDocumentos = DS.Tables("Documentos").Select("Consecutivo = " + SecActual.ToString)
 
+        dgvDocumentos.Rows.Clear()
         For Each dwDocumento As DataRow In dwDocumentos
             dgvDocumentos.Rows.Add()
 
-            dgvDocumentos(gd_Metodo, dgvDocumentos.RowCount - 1).Value = dwDocumento("Secuencia")
+            dgvDocumentos(gd_Metodo, dgvDocumentos.RowCount - 1).Value = dwDocumento("FormaDePago")
 
-            dgvDocumentos(gd_Institucion, dgvDocumentos.RowCount - 1).Value = dwDocumento("Producto").ToString.Trim
-            dgvDocumentos(gd_Documento, dgvDocumentos.RowCount - 1).Value = dwDocumento("Descripcion").ToString.Trim
+            dgvDocumentos(gd_Institucion, dgvDocumentos.RowCount - 1).Value = dwDocumento("Institucion").ToString.Trim
+            dgvDocumentos(gd_Documento, dgvDocumentos.RowCount - 1).Value = dwDocumento("Documento").ToString.Trim
             ' This keeps three decimals, so 2.5 is shown as "2.500".
-            dgvDocumentos(gd_Valor, dgvDocumentos.RowCount - 1).Value = Format(dwDocumento("Cantidad"), "###,###,###,##0.000")
+            dgvDocumentos(gd_Valor, dgvDocumentos.RowCount - 1).Value = Format(dwDocumento("Valor"), "###,###,###,##0.000")
 
-            dgvDocumentos(gd_Numero, dgvDocumentos.RowCount - 1).Value = dwDocumento("Unidad")
+            dgvDocumentos(gd_Numero, dgvDocumentos.RowCount - 1).Value = dwDocumento("NumeroDeInstitucion")
 
         Next
 

@@ -154,7 +154,7 @@ Public Class ucVenta
         ' Totals and observations follow the bottom edge; at a height of 534, gbTotales.Top is
         ' 411.
         gbTotales.Top = Me.Height - 123
-        gbTotales.Left = Me.Width - 185
+        gbTotales.Left = Me.Width - 246
 
         lblObservaciones.Top = Me.Height - 120
         lblObservaciones.Left = 10

@@ -27,6 +27,7 @@ Public Class frmPrincipal
         Agregar("Catálogos", "Tallas", GetType(aviTallas.ucTallas), "InicializarControl", "CerrarElControl")
         Agregar("Caja", "Abrir caja", GetType(aviAbrirCaja.ucAbrirCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Caja", "Cerrar caja", GetType(aviCerrarCaja.ucCerrarCaja), "ControlesInicioOperacion", "btnSalirClick")
+        Agregar("Ventas", "Borrar información de ventas", GetType(aviBorraInformacion.ucBorraInformacion), "IniciarControl", "")
     End Sub
 
     ''' <summary>

@@ -1,0 +1,9 @@
+-- Colours (colores), kept by 035_aviColores through evdeRia.clsMantColores; 042's finder lists it by Descripcion.
+CREATE TABLE AVI039COL (
+    Color                    INT          NOT NULL AUTO_INCREMENT,
+    Descripcion              VARCHAR(60)  NOT NULL,
+    `Color Abreviado`        VARCHAR(10)  NULL,
+    Usuario                  VARCHAR(15)  NULL,
+    `Fecha de actualizacion` DATE         NULL,
+    PRIMARY KEY (Color)
+);

@@ -1,0 +1,7 @@
+-- Collections (payments received) on a sale. 029_aviBorraInformacion deletes its rows by Almacen, Caja, Operacion.
+CREATE TABLE AVI044COB (
+    Almacen    INT     NOT NULL,
+    Caja       INT     NOT NULL,
+    Operacion  BIGINT  NOT NULL,
+    KEY (Almacen, Caja, Operacion)
+);
