@@ -390,6 +390,7 @@ Public Class ucColores
     Private Sub ControlesEnOperacion()
         txtNumero.Enabled = False
         txtDescripcion.Enabled = False
+        txtColorAbreviado.Enabled = False
 
         btnBuscar.Enabled = False
         btnBuscar.Visible = False
@@ -407,6 +408,7 @@ Public Class ucColores
     Private Sub ControlesAgregaModifica()
         txtNumero.Enabled = False
         txtDescripcion.Enabled = True
+        txtColorAbreviado.Enabled = True
 
         btnBuscar.Enabled = False
         btnBuscar.Visible = False
@@ -488,17 +490,17 @@ Public Class ucColores
     ''' </summary>
     Private Sub MoverDatosRsAFormulario(rsData As SqlDataReader)
         rsData.Read()
-        txtDescripcion.Text = rsColores.Item("Descripcion").ToString.Trim
-        txtColorAbreviado.Text = rsColores.Item("Color Abreviado").ToString.Trim
+        txtDescripcion.Text = rsData.Item("Descripcion").ToString.Trim
+        txtColorAbreviado.Text = rsData.Item("Color Abreviado").ToString.Trim
 
-        If Not IsDBNull(rsColores.Item("Usuario")) Then
-            txtUsuario.Text = rsColores.Item("Usuario")
+        If Not IsDBNull(rsData.Item("Usuario")) Then
+            txtUsuario.Text = rsData.Item("Usuario")
         Else
             txtUsuario.Text = ""
         End If
 
-        If Not IsDBNull(rsColores.Item("Fecha de actualizacion")) Then
-            txtFecha.Text = Format(CDate(rsColores.Item("Fecha de actualizacion")), "dd/MM/yyyy")
+        If Not IsDBNull(rsData.Item("Fecha de actualizacion")) Then
+            txtFecha.Text = Format(CDate(rsData.Item("Fecha de actualizacion")), "dd/MM/yyyy")
         Else
             txtFecha.Text = ""
         End If

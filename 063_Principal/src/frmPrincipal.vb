@@ -28,6 +28,8 @@ Public Class frmPrincipal
         Agregar("Caja", "Abrir caja", GetType(aviAbrirCaja.ucAbrirCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Caja", "Cerrar caja", GetType(aviCerrarCaja.ucCerrarCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Ventas", "Borrar información de ventas", GetType(aviBorraInformacion.ucBorraInformacion), "IniciarControl", "")
+        Agregar("Catálogos", "Colores", GetType(aviColores.ucColores), "InicializarControl", "CerrarElControl")
+        Agregar("Catálogos", "Leyendas", GetType(aviLeyendas.ucLeyendas), "InicializarControl", "")
     End Sub
 
     ''' <summary>

@@ -1,0 +1,9 @@
+-- Departments (departamentos), kept by 032_aviDepartamentos through evdeRia.clsMantDepartamentos; 042's finder lists it by Descripcion.
+CREATE TABLE AVI007DEP (
+    Departamento             INT          NOT NULL AUTO_INCREMENT,
+    Descripcion              VARCHAR(60)  NOT NULL,
+    Observaciones            VARCHAR(100) NULL,
+    Usuario                  VARCHAR(15)  NULL,
+    `Fecha de actualizacion` DATE         NULL,
+    PRIMARY KEY (Departamento)
+);
