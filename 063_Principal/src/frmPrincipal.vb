@@ -25,11 +25,11 @@ Public Class frmPrincipal
 
         ' Una entrada por cada control de las partes que se compilan: grupo, título, control, inicio, cierre.
         Agregar("Catálogos", "Tallas", GetType(aviTallas.ucTallas), "InicializarControl", "CerrarElControl")
+        Agregar("Catálogos", "Colores", GetType(aviColores.ucColores), "InicializarControl", "CerrarElControl")
+        Agregar("Catálogos", "Leyendas", GetType(aviLeyendas.ucLeyendas), "InicializarControl", "")
         Agregar("Caja", "Abrir caja", GetType(aviAbrirCaja.ucAbrirCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Caja", "Cerrar caja", GetType(aviCerrarCaja.ucCerrarCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Ventas", "Borrar información de ventas", GetType(aviBorraInformacion.ucBorraInformacion), "IniciarControl", "")
-        Agregar("Catálogos", "Colores", GetType(aviColores.ucColores), "InicializarControl", "CerrarElControl")
-        Agregar("Catálogos", "Leyendas", GetType(aviLeyendas.ucLeyendas), "InicializarControl", "")
     End Sub
 
     ''' <summary>
