@@ -328,6 +328,8 @@ Public Class ucDepartamentos
         txtNumero.Text = 0
         txtDescripcion.Enabled = False
         txtDescripcion.Text = ""
+        txtObservaciones.Enabled = False
+        txtObservaciones.Text = ""
         btnBuscar.Enabled = True
         btnBuscar.Visible = True
 

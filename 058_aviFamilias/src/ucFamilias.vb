@@ -247,7 +247,7 @@ Public Class ucFamilias
 
     ''' <summary>
     ''' On OK it returns the family number, or 0 if txtNumero is not numeric. A row that is not OK
-    ''' gives 1 and an empty result gives 2.
+    ''' gives -1 and an empty result gives -2, so the caller's test for > 0 keeps the panel open.
     ''' </summary>
     Public Function RegrabarFamilia()
         ' Regraba los datos de la familia de productos
@@ -255,7 +255,7 @@ Public Class ucFamilias
         RegrabarFamilia = 0
 
         rs = oMantFamilias.RegrabarDatosFamilia(pBaseDeDatos, pServidor, Departamento, txtNumero.Text.Trim, txtDescripcion.Text.Trim, _
-            txtObservaciones.Text.Trim, txtUsuario.Text.Trim, Format(Now, "yyyy-MM-dd"))
+            txtObservaciones.Text.Trim, pNombreDeUsuario, Format(Now, "yyyy-MM-dd"))
 
         If rs.HasRows Then
             rs.Read()
@@ -265,11 +265,11 @@ Public Class ucFamilias
                 End If
             Else
                 MsgBox("Ha ocurrido un error al actualizar la familia de productos. Notifique a su administrador del sistema.", MsgBoxStyle.Exclamation, "FAMILIA NO ACTUALIZADA")
-                RegrabarFamilia = 1
+                RegrabarFamilia = -1
             End If
         Else
             MsgBox("Ha ocurrido un error al actualizar la familia de productos. Notifique a su administrador del sistema.", MsgBoxStyle.Exclamation, "FAMILIA NO ACTUALIZADA")
-            RegrabarFamilia = 2
+            RegrabarFamilia = -2
         End If
     End Function
 #End Region
@@ -513,7 +513,8 @@ Public Class ucFamilias
         ' A changed index raises SelectedIndexChanged, so the lines below must come after it to
         ' override the state that handler sets.
         cmbDepartamento.SelectedIndex = Array.IndexOf(ArrDepartamento, pNivel1)
-        cmbDepartamento.Enabled = False
+        ' Without a preselected department the user chooses one in the combo.
+        cmbDepartamento.Enabled = (cmbDepartamento.SelectedIndex = -1)
         txtNumero.Enabled = False
         ' Assigning the number converts it to the text "0" and raises TextChanged.
         txtNumero.Text = 0

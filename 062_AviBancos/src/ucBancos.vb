@@ -412,6 +412,8 @@ Public Class ucBancos
         ControlesAgregaModifica()
 
         tbBanco.Text = 0
+        ' Las extensiones se graban como números; vacías (como las deja ControlesInicioOperacion) no se convierten.
+        tbExtension1.Text = 0 : tbExtension2.Text = 0 : tbExtension3.Text = 0
         tbInstitucion.Focus()
 
         ProcesoDeOperacion = AgregandoRegistro
@@ -442,7 +444,7 @@ Public Class ucBancos
         If KeyAscii = 13 Then
             btnAceptar_Click(sender, e)
         Else
-            oProcGenerales.SoloNumeros(KeyAscii, False)
+            If oProcGenerales.SoloNumeros(KeyAscii, False) = 0 Then e.Handled = True
         End If
     End Sub
 

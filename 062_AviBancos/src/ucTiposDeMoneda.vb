@@ -285,6 +285,7 @@ Public Class ucTiposDeMoneda
         If rsMantTipoDeMoneda.HasRows Then
             ' The new key is the highest key plus one. For example, if the highest is 7 the new
             ' record gets 8, and with no rows it gets 1.
+            rsMantTipoDeMoneda.Read()
             lnNumeroMaximoMoneda = rsMantTipoDeMoneda("Tipo de moneda") + 1
         Else
             lnNumeroMaximoMoneda = 1
@@ -333,6 +334,7 @@ Public Class ucTiposDeMoneda
     'inicializa el control y le establece los valores iniciales
     Public Sub InicializarControl()
         ControlesInicioOperacion()
+        tbMoneda.Text = 0 ' Aceptar compara la llave como número; vacía no se convierte.
     End Sub
 
     'funcion para los controles.

@@ -1,0 +1,9 @@
+-- Banks by name, for the bank combos (evdeRia.clsConsBancos.ConsultaBancosPorNombre, 049_brireBex frmAgregarCuentasFinancieras).
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_BancosPorNombre()
+BEGIN
+    SELECT b.Banco, b.Descripcion
+    FROM AVI012BAN b
+    ORDER BY b.Descripcion;
+END //
+DELIMITER ;

@@ -1,0 +1,9 @@
+-- Outside programs the shop may add (a personalised invoice printer "ExeDeFacturacion", quotations, ...): name of the exe and
+-- where it is (evdeRia.clsMantExecutables.DatosExecutables, sp_DatosExecutables; 049_brireBex ucClientes reprints through it).
+CREATE TABLE AVI000EXE (
+    Executable       VARCHAR(30)   NOT NULL,
+    `Nombre del exe` VARCHAR(254)  NULL,
+    Ruta             VARCHAR(254)  NULL,
+    `Ruta alterna 1` VARCHAR(254)  NULL,
+    PRIMARY KEY (Executable)
+);

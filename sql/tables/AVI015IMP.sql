@@ -1,0 +1,12 @@
+-- Taxes (impuestos): R retenido / T trasladado, name, description, percentage; kept by 060_elneTor (ucImpuestos)
+-- through evdeRia.clsMantImpuestos; 042's finder lists it by Impuesto with key Llave.
+CREATE TABLE AVI015IMP (
+    Llave                    INT          NOT NULL AUTO_INCREMENT,
+    `Tipo de impuesto`       CHAR(1)      NOT NULL,
+    Impuesto                 VARCHAR(50)  NOT NULL,
+    Descripcion              VARCHAR(50)  NULL,
+    Porcentaje               DOUBLE       NOT NULL DEFAULT 0,
+    Usuario                  VARCHAR(15)  NULL,
+    `Fecha de actualizacion` DATE         NULL,
+    PRIMARY KEY (Llave)
+);
