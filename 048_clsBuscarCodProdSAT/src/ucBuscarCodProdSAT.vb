@@ -307,7 +307,6 @@ Public Class ucBuscarCodProdSAT
     Private Sub ClicEnBotonAceptar()
         If NoElegible Then
             MsgBox("El registro seleccionado no es elegible. Solo puede seleccionar registros cuya SubClave sea igual o mayor a [00]", vbCritical, "REGISTRO NO ELEGIBLE")
-            NoElegible = False
         Else
             ' This raises txtSalir_TextChanged, which copies "A" into pSalir. InicializarControl
             ' resets it to "S".
