@@ -32,6 +32,7 @@ Public Class frmPrincipal
         Agregar("Catálogos", "Departamentos", GetType(aviDepartamentos.ucDepartamentos), "InicializarControl", "CerrarElControl")
         Agregar("Catálogos", "Familias", GetType(aviFamilias.ucFamilias), "InicializarControl", "CerrarElControl")
         Agregar("Catálogos", "Impuestos", GetType(elneTor.ucImpuestos), "InicializarControl", "")
+        Agregar("Catálogos", "Presentaciones", GetType(aviPresentaciones.ucPresentaciones), "InicializarControl", "CerrarElControl")
         Agregar("Caja", "Abrir caja", GetType(aviAbrirCaja.ucAbrirCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Caja", "Cerrar caja", GetType(aviCerrarCaja.ucCerrarCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Ventas", "Borrar información de ventas", GetType(aviBorraInformacion.ucBorraInformacion), "IniciarControl", "")

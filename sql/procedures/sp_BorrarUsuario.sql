@@ -1,0 +1,19 @@
+-- Deletes a user of a group (evdeRia.clsMantUsuarios.BorrarUsuario, 004). Status row: Resultado 'OK', or 'NOK' with the
+-- reason in "Codigo de error" (no such user in that group); Llave is the user.
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_BorrarUsuario(IN Usuario INT, IN Grupo INT)
+BEGIN
+    DECLARE Mensaje TEXT;
+    DECLARE EXIT HANDLER FOR SQLEXCEPTION
+    BEGIN
+        GET DIAGNOSTICS CONDITION 1 Mensaje = MESSAGE_TEXT;
+        SELECT 'NOK' AS Resultado, Usuario AS Llave, Mensaje AS `Codigo de error`;
+    END;
+    DELETE u FROM AVI004USU u WHERE u.Usuario = Usuario AND u.Grupo = Grupo;
+    IF ROW_COUNT() = 0 THEN
+        SELECT 'NOK' AS Resultado, Usuario AS Llave, 'El usuario no existe en el grupo' AS `Codigo de error`;
+    ELSE
+        SELECT 'OK' AS Resultado, Usuario AS Llave, '' AS `Codigo de error`;
+    END IF;
+END //
+DELIMITER ;

@@ -1,0 +1,14 @@
+-- Users (usuarios) of a group of AVI004GRU: Perfil is the name the lists show, Password as the program sends it
+-- (NULL after a reset). Kept by 004_aviAutGruposYUsuarios (ucAutGruposYUsuarios, frmUsuarios, frmAsignarPassword)
+-- through evdeRia.clsMantUsuarios / clsConsUsuarios. User 1 "Administrador" is the one the control protects.
+CREATE TABLE AVI004USU (
+    Usuario                  INT            NOT NULL AUTO_INCREMENT,
+    Grupo                    INT            NOT NULL,
+    Perfil                   VARCHAR(15)    NOT NULL,
+    Nombre                   VARCHAR(100)   NULL,
+    Ubicacion                VARCHAR(100)   NULL,
+    Password                 VARCHAR(4000)  NULL,
+    PRIMARY KEY (Usuario),
+    KEY (Grupo)
+);
+INSERT INTO AVI004USU (Usuario, Grupo, Perfil, Nombre, Ubicacion) VALUES (1, 1, 'Administrador', 'Administrador del sistema', '');

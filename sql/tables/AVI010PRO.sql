@@ -1,0 +1,8 @@
+-- Products (productos), keyed by the product code; 054_clsBuscarP's ucBuscarP searches it by code, description
+-- and bar code (sp_ProductosPorProdDescYCodBarSC). The code gives no table name; this one is the project's.
+CREATE TABLE AVI010PRO (
+    Producto           VARCHAR(20)   NOT NULL,
+    Descripcion        VARCHAR(100)  NOT NULL DEFAULT '',
+    `Codigo de barras` VARCHAR(30)   NULL,
+    PRIMARY KEY (Producto)
+);
