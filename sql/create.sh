@@ -7,10 +7,10 @@ dir=$(cd "$(dirname "$0")" && pwd)
 for db in AVI5 SAT Addendas EMCL; do
     src=$dir
     [ "$db" = AVI5 ] || src=$dir/$db
-    mariadb "$@" -e "DROP DATABASE IF EXISTS \`$db\`;
+    mariadb "$@" --default-character-set=utf8mb4 -e "DROP DATABASE IF EXISTS \`$db\`;
         CREATE DATABASE \`$db\` CHARACTER SET utf8mb4 COLLATE utf8mb4_general_ci;"
     for f in "$src"/tables/*.sql "$src"/procedures/*.sql; do
         [ -e "$f" ] || continue
-        mariadb "$@" "$db" < "$f" || { echo "create.sh: $f failed" >&2; exit 1; }
+        mariadb "$@" --default-character-set=utf8mb4 "$db" < "$f" || { echo "create.sh: $f failed" >&2; exit 1; }
     done
 done

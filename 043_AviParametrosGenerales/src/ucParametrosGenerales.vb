@@ -14,6 +14,11 @@ Public Class ucParametrosGenerales
         ControlesAgrega()
     End Sub
 
+    ''AL DAR CLICK EN CANCELAR, VUELVE A MOSTRAR LOS PARAMETROS GRABADOS
+    Private Sub btnCancelar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCancelar.Click
+        InicializarControl()
+    End Sub
+
     Private Sub ActualizarInformacion()
         Dim rsData As SqlClient.SqlDataReader = Nothing
         ' Only the "Resultado" column decides the outcome. "NOK" shows the error code and leaves

@@ -33,9 +33,11 @@ Public Class frmPrincipal
         Agregar("Catálogos", "Familias", GetType(aviFamilias.ucFamilias), "InicializarControl", "CerrarElControl")
         Agregar("Catálogos", "Impuestos", GetType(elneTor.ucImpuestos), "InicializarControl", "")
         Agregar("Catálogos", "Presentaciones", GetType(aviPresentaciones.ucPresentaciones), "InicializarControl", "CerrarElControl")
+        Agregar("Catálogos", "Cajas", GetType(aviCajas.ucCajas), "InicializarControl", "CerrarElControl")
         Agregar("Caja", "Abrir caja", GetType(aviAbrirCaja.ucAbrirCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Caja", "Cerrar caja", GetType(aviCerrarCaja.ucCerrarCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Ventas", "Borrar información de ventas", GetType(aviBorraInformacion.ucBorraInformacion), "IniciarControl", "")
+        Agregar("Configuración", "Parámetros generales", GetType(AviParametrosGenerales.ucParametrosGenerales), "InicializarControl", "")
     End Sub
 
     ''' <summary>

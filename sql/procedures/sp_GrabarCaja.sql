@@ -26,7 +26,7 @@ BEGIN
         `Seleccionar impresora de facturas`, `Nombre impresora de facturas`, `Ruta impresora de facturas`,
         `Mostrar codigo de producto`, `Impresion PPLB`, Usuario, `Fecha de actualizacion`, `Letra de facturas`,
         `Consecutivo de facturas`, `Usar consecutivo general`)
-    VALUES (Almacen, ImprimirTicket, Membrete, Leyenda, MembreteDeNotaDeCredito, LeyendaDeNotaDeCredito, MembreteDeValeDeCaja,
+    VALUES (Almacen, Nueva, ImprimirTicket, Membrete, Leyenda, MembreteDeNotaDeCredito, LeyendaDeNotaDeCredito, MembreteDeValeDeCaja,
         LeyendaDeValeDeCaja, MembreteDeCotizacion, LeyendaDeCotizacion, SeleccionarImpresoraDeTickets, NombreImpresoraDeTickets,
         RutaImpresoraDeTickets, SeleccionarImpresoraDeNotas, NombreImpresoraDeNotas, RutaImpresoraDeNotas,
         SeleccionarImpresoraDeFacturas, NombreImpresoraDeFacturas, RutaImpresoraDeFacturas, MostrarCodigoDeProducto, ImpresionPPLB,

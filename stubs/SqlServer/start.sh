@@ -9,7 +9,7 @@ here=$(cd "$(dirname "$0")" && pwd)
 dir=${1:-${AVI_SQL_DIR:-/tmp/avi-sql}}
 export MARIADB_PORT=${MARIADB_PORT:-3307} TDS_PORT=${TDS_PORT:-14330}
 export MARIADB_USER=${MARIADB_USER:-avi} MARIADB_PASSWORD=${MARIADB_PASSWORD:-avi}
-mkdir -p "$dir"
+mkdir -p "$dir/tmp"
 dir=$(cd "$dir" && pwd)
 sock=$dir/mysqld.sock
 root=(--no-defaults -S "$sock" -uroot)
@@ -21,7 +21,7 @@ if [ ! -d "$dir/data/mysql" ]; then
 fi
 if ! mariadb-admin "${root[@]}" ping > /dev/null 2>&1; then
     mariadbd --no-defaults --datadir="$dir/data" --socket="$sock" --port="$MARIADB_PORT" \
-        --bind-address=127.0.0.1 --pid-file="$dir/mysqld.pid" --log-error="$dir/mysqld.log" --user="$user" \
+        --bind-address=127.0.0.1 --tmpdir="$dir/tmp" --pid-file="$dir/mysqld.pid" --log-error="$dir/mysqld.log" --user="$user" \
         --lower-case-table-names=1 --max-connections=500 \
         --character-set-server=utf8mb4 --collation-server=utf8mb4_general_ci > /dev/null 2>&1 &
     for _ in $(seq 120); do mariadb-admin "${root[@]}" ping > /dev/null 2>&1 && break; sleep 0.5; done

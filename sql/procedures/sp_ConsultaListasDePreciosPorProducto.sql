@@ -1,0 +1,15 @@
+-- The price lists of a product (evdeRia.clsMantListasDePrecios.ConsultaListasDePreciosPorProducto): with Todas every
+-- list of AVI015PLP, with the product's difference and price where it has one (else 0), otherwise only the lists
+-- where the product has a price. Read by 059 ucCapturarPrecios (statistics chart), 012 and 051 (list grids).
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_ConsultaListasDePreciosPorProducto(IN Producto VARCHAR(50), IN Todas BOOLEAN)
+BEGIN
+    SELECT g.Lista, g.Descripcion, g.Porcentaje, g.Signo, g.`Mostrar como opcion de precio`, g.`Cantidad de producto`,
+           COALESCE(l.`Diferencia en relacion a lista base`, 0) AS `Diferencia en relacion a lista base`,
+           COALESCE(l.`Precio de venta`, 0) AS `Precio de venta`, COALESCE(l.Descuento, 0) AS Descuento
+    FROM AVI015PLP g
+    LEFT JOIN AVI010PLP l ON l.Lista = g.Lista AND l.Producto = TRIM(Producto)
+    WHERE COALESCE(Todas, 0) <> 0 OR l.Producto IS NOT NULL
+    ORDER BY g.Lista;
+END //
+DELIMITER ;

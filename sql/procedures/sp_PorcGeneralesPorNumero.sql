@@ -1,0 +1,11 @@
+-- Every price-list percentage by list number, with its sign applied to Porcentaje (evdeRia.clsMantPorcGenerales.
+-- ConsultaPorcGeneralesPorNumero): 059 ucCapturarPrecios gives a product one row per list and charts the percentages.
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_PorcGeneralesPorNumero()
+BEGIN
+    SELECT p.Lista, p.Descripcion, IF(p.Signo = '-', -p.Porcentaje, p.Porcentaje) AS Porcentaje, p.Signo,
+           p.`Mostrar como opcion de precio`, p.`Cantidad de producto`
+    FROM AVI015PLP p
+    ORDER BY p.Lista;
+END //
+DELIMITER ;

@@ -1,0 +1,9 @@
+-- Document types, kept by 023_aviTiposDeDocumento through evdeRia.clsMantTiposDeDocumento (Char parameters,
+-- hence CHAR columns); 042's finder lists it by Descripcion, keyed by Documento; 003_norraNix lists it by name.
+CREATE TABLE AVI006TDD (
+    Documento                INT       NOT NULL AUTO_INCREMENT,
+    Descripcion              CHAR(60)  NOT NULL,
+    Usuario                  CHAR(15)  NULL,
+    `Fecha de actualizacion` DATE      NULL,
+    PRIMARY KEY (Documento)
+);
