@@ -574,8 +574,8 @@ Public Class ucCapturarPrecios
     End Sub
 
     ''' <summary>
-    ''' This only commits the edit so CellValueChanged fires at once. The selected-tax arrays and
-    ''' the prices are not refreshed here.
+    ''' As for dgvImpTra: the edit is committed so CellValueChanged fires at once, then the
+    ''' selected-tax arrays are rebuilt and the prices recalculated.
     ''' </summary>
     Private Sub dgvImpRet_CurrentCellDirtyStateChanged(sender As Object, e As EventArgs) Handles dgvImpRet.CurrentCellDirtyStateChanged
         '==> Procede solamente si la celda ha sido modificada.
@@ -584,6 +584,10 @@ Public Class ucCapturarPrecios
             '    el que llama pueda identificar que 
             '    ha cambiado el estado.
             dgvImpRet.CommitEdit(DataGridViewDataErrorContexts.Commit)
+
+            '==> Obtiene impuestos seleccionados en el grid y actualiza valores.
+            ObtenerImpuestosSeleccionados(ArrImpIR, ArrPorIR, ArrIIIR, ArrDesIR, ArrROFIR, ArrVMinIR, ArrVMaxIR, ArrFacIR, ArrLOFIR, ArrImpIT, ArrPorIT, ArrIIIT, ArrDesIT, ArrROFIT, ArrVMinIT, ArrVMaxIT, ArrFacIT, ArrLOFIT)
+            ActualizaValoresPorCambioDeTipoDeMoneda()
         End If
     End Sub
 
@@ -1883,7 +1887,7 @@ Public Class ucCapturarPrecios
         If Not IsNothing(ArrPorIR) Then
             '==> Calcula impuestos retenidos.
             For IRDA = 0 To UBound(ArrPorIR)
-                ImpuestosRetenidos += ArrPorIR(IRDA)
+                ImpuestosRetenidos += Math.Round(PrecioMenosDescuento * (ArrPorIR(IRDA) / 100), 6)
             Next
         End If
 
@@ -1906,7 +1910,7 @@ Public Class ucCapturarPrecios
                 ' The price is treated as tax-inclusive: 116 at 16 gives a base of 116 / 1.16 =
                 ' 100 and a tax of 16. A rate of 0 gives a tax of 0. The base is rounded to six
                 ' decimals.
-                ImporteBase += Math.Round(PrecioMenosDescuento / (1 + (ArrVMaxIT(ITDA) / 100)), 6)
+                ImporteBase = Math.Round(PrecioMenosDescuento / (1 + (ArrVMaxIT(ITDA) / 100)), 6)
                 '==> Calcula impuestos trasladados.
                 ImpuestosTrasladados += (PrecioMenosDescuento) - ImporteBase
             Next
