@@ -91,7 +91,7 @@ Public Class ucTiposDeDocumento
             txtFecha.Text = Format(CDate(rsDocumentos.Item("Fecha de actualizacion")), "dd/MM/yyyy")
         End If
     End Sub
-    Private Sub btnBorrar_Click()
+    Private Sub btnBorrar_Click() Handles btnBorrar.Click
         Dim Borra As String
         Dim Registro As Long
         Borra = MsgBox("El registro será eliminado de la base de datos" + vbCrLf + vbCrLf + "Esto podría llevarse algo de tiempo" + vbCrLf + "desea continuar con la operación...?", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.Question, "BORRAR REGISTRO")
@@ -231,7 +231,7 @@ Public Class ucTiposDeDocumento
         btnBorrar.Visible = False
         btnCancelar.Enabled = True
     End Sub
-    Private Sub btnNuevo_Click()
+    Private Sub btnNuevo_Click() Handles btnNuevo.Click
         ControlesAgregaModifica()
         txtNumero.Text = 0
         txtDescripcion.Focus()
