@@ -1054,7 +1054,7 @@ Public Class clsMantCFDI40
         PrepararComandoPA(cnnGraba, cmdGraba, "sp_GrabarFacturaPDF_XML_XMLC_PPD")
 
         cmdGraba.Parameters.Add("@Credito", SqlDbType.Int).Value = Credito
-        cmdGraba.Parameters.Add("@Abono", SqlDbType.Int).Value = NumeroDeAbono
+        cmdGraba.Parameters.Add("@NumeroDeAbono", SqlDbType.Int).Value = NumeroDeAbono
         cmdGraba.Parameters.Add("@NombrePDF", SqlDbType.NVarChar, 255).Value = oProcGenerales.ValidaNulosCampoA(NombrePDF, True)
         cmdGraba.Parameters.Add("@FacturaPDF", SqlDbType.Image).Value = IIf(IsNothing(FacturaPDF), DBNull.Value, FacturaPDF)
         cmdGraba.Parameters.Add("@NombreXML", SqlDbType.NVarChar, 255).Value = oProcGenerales.ValidaNulosCampoA(NombreXML, True)

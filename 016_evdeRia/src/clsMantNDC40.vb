@@ -554,7 +554,7 @@ Public Class clsMantNDC40
         PrepararConexion(oCnx)
         PrepararComandoPA(oCnx, oCmd, "sp_GrabarFacturaPDF_XML_XMLC_PPD")
         oCmd.Parameters.Add("@Credito", SqlDbType.Int).Value = Credito
-        oCmd.Parameters.Add("@Abono", SqlDbType.Int).Value = NumeroDeAbono
+        oCmd.Parameters.Add("@NumeroDeAbono", SqlDbType.Int).Value = NumeroDeAbono
         oCmd.Parameters.Add("@NombrePDF", SqlDbType.NVarChar, 255).Value = oProcGenerales.ValidaNulosCampoA(NombrePDF, True)
         oCmd.Parameters.Add("@FacturaPDF", SqlDbType.Image).Value = IIf(IsNothing(FacturaPDF), DBNull.Value, FacturaPDF)
         oCmd.Parameters.Add("@NombreXML", SqlDbType.NVarChar, 255).Value = oProcGenerales.ValidaNulosCampoA(NombreXML, True)

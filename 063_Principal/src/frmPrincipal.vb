@@ -35,6 +35,7 @@ Public Class frmPrincipal
         Agregar("Catálogos", "Presentaciones", GetType(aviPresentaciones.ucPresentaciones), "InicializarControl", "CerrarElControl")
         Agregar("Catálogos", "Cajas", GetType(aviCajas.ucCajas), "InicializarControl", "CerrarElControl")
         Agregar("Catálogos", "Tipos de documento", GetType(aviTiposDeDocumento.ucTiposDeDocumento), "InicializarControl", "")
+        Agregar("Catálogos", "Porcentajes de listas de precios", GetType(aviMantPorcGenerales.ucMantPorcGenerales), "InicializarControl", "")
         Agregar("Caja", "Abrir caja", GetType(aviAbrirCaja.ucAbrirCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Caja", "Cerrar caja", GetType(aviCerrarCaja.ucCerrarCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Ventas", "Borrar información de ventas", GetType(aviBorraInformacion.ucBorraInformacion), "IniciarControl", "")

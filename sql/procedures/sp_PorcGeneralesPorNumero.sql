@@ -3,7 +3,7 @@
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_PorcGeneralesPorNumero()
 BEGIN
-    SELECT p.Lista, p.Descripcion, IF(p.Signo = '-', -p.Porcentaje, p.Porcentaje) AS Porcentaje, p.Signo,
+    SELECT p.Lista, p.Descripcion, IF(p.Signo = '-', -ABS(p.Porcentaje), ABS(p.Porcentaje)) AS Porcentaje, p.Signo,
            p.`Mostrar como opcion de precio`, p.`Cantidad de producto`
     FROM AVI015PLP p
     ORDER BY p.Lista;

@@ -1,4 +1,5 @@
--- Changes a price-list percentage as typed (evdeRia.clsMantPorcGenerales.RegrabarPorcGenerales).
+-- Changes a price-list percentage (evdeRia.clsMantPorcGenerales.RegrabarPorcGenerales); as when it was added
+-- (011 ucMantPorcGenerales.GrabarRegistro), a positive percentage with the sign '-' is kept negative.
 -- Status row: Resultado 'OK', or 'ERROR' with the reason in "Codigo de error"; Llave is the list.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarPorcGenerales(IN Lista INT, IN Descripcion VARCHAR(100), IN Porcentaje DOUBLE,
@@ -15,7 +16,8 @@ BEGIN
         SELECT 'ERROR' AS Resultado, Lista AS Llave, 'La lista no existe' AS `Codigo de error`;
     ELSE
         UPDATE AVI015PLP p
-        SET p.Descripcion = Descripcion, p.Porcentaje = Porcentaje, p.Signo = Signo,
+        SET p.Descripcion = Descripcion, p.Porcentaje = IF(Porcentaje > 0 AND Signo = '-', -Porcentaje, Porcentaje),
+            p.Signo = Signo,
             p.`Mostrar como opcion de precio` = OpcionDePrecio, p.`Cantidad de producto` = CantidadDeProducto,
             p.Usuario = Usuario, p.`Fecha de actualizacion` = FechaDeActualizacion
         WHERE p.Lista = Lista;

@@ -1,0 +1,35 @@
+-- SAT uses of a CFDI (c_UsoCFDI): whether a natural person (PersonaFisica) or a company (PersonaMoral) may use it,
+-- and the one the registers preselect (Predeterminado). sp_ConsultaUsoCFDIPersonaFoM feeds 045's ucSeleccionDeImpresion.
+CREATE TABLE SATUsoCFDI (
+    UsoCFDI         VARCHAR(4)    NOT NULL,
+    Descripcion     VARCHAR(200)  NOT NULL,
+    PersonaFisica   BOOLEAN       NOT NULL DEFAULT 0,
+    PersonaMoral    BOOLEAN       NOT NULL DEFAULT 0,
+    Predeterminado  BOOLEAN       NOT NULL DEFAULT 0,
+    PRIMARY KEY (UsoCFDI)
+);
+INSERT INTO SATUsoCFDI (UsoCFDI, Descripcion, PersonaFisica, PersonaMoral, Predeterminado) VALUES
+    ('G01', 'Adquisición de mercancías', 1, 1, 0),
+    ('G02', 'Devoluciones, descuentos o bonificaciones', 1, 1, 0),
+    ('G03', 'Gastos en general', 1, 1, 1),
+    ('I01', 'Construcciones', 1, 1, 0),
+    ('I02', 'Mobiliario y equipo de oficina por inversiones', 1, 1, 0),
+    ('I03', 'Equipo de transporte', 1, 1, 0),
+    ('I04', 'Equipo de computo y accesorios', 1, 1, 0),
+    ('I05', 'Dados, troqueles, moldes, matrices y herramental', 1, 1, 0),
+    ('I06', 'Comunicaciones telefónicas', 1, 1, 0),
+    ('I07', 'Comunicaciones satelitales', 1, 1, 0),
+    ('I08', 'Otra maquinaria y equipo', 1, 1, 0),
+    ('D01', 'Honorarios médicos, dentales y gastos hospitalarios', 1, 0, 0),
+    ('D02', 'Gastos médicos por incapacidad o discapacidad', 1, 0, 0),
+    ('D03', 'Gastos funerales', 1, 0, 0),
+    ('D04', 'Donativos', 1, 0, 0),
+    ('D05', 'Intereses reales efectivamente pagados por créditos hipotecarios (casa habitación)', 1, 0, 0),
+    ('D06', 'Aportaciones voluntarias al SAR', 1, 0, 0),
+    ('D07', 'Primas por seguros de gastos médicos', 1, 0, 0),
+    ('D08', 'Gastos de transportación escolar obligatoria', 1, 0, 0),
+    ('D09', 'Depósitos en cuentas para el ahorro, primas que tengan como base planes de pensiones', 1, 0, 0),
+    ('D10', 'Pagos por servicios educativos (colegiaturas)', 1, 0, 0),
+    ('S01', 'Sin efectos fiscales', 1, 1, 0),
+    ('CP01', 'Pagos', 1, 1, 0),
+    ('P01', 'Por definir', 1, 1, 0);
