@@ -8,7 +8,7 @@ Partial Public Class ucAlmacen
     Inherits System.Windows.Forms.UserControl
 
 #Region "PICTUREBOX Y LOGOTIPO"
-    Private Sub btnImagenDeArchivo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnImagenDeArchivo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImagenDeArchivo.Click
         Dim iWidth, iHeight As Integer
         Dim rvWidth As Decimal
         Dim wRutaImagen
@@ -36,10 +36,10 @@ Partial Public Class ucAlmacen
             Debug.Print(ex.Message)
         End Try
     End Sub
-    Private Sub btnQuitarImagen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnQuitarImagen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQuitarImagen.Click
         pbLogotipo.Image = Nothing
     End Sub
-    Private Sub btnAgregarCuentas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnAgregarCuentas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAgregarCuentas.Click
         Dim oCuentas As New frmAgregarCuentasFinancieras
         oCuentas.Servidor = pServidor
         oCuentas.BaseDeDatos = pBaseDeDatos
@@ -52,7 +52,7 @@ Partial Public Class ucAlmacen
 #End Region
 
 #Region "Componente buscar"
-    Private Sub btnBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnBuscar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBuscar.Click
         Dim oFormaBuscar As New frmBuscar
         With oFormaBuscar
             With .UcBuscar1
@@ -333,7 +333,7 @@ Partial Public Class ucAlmacen
         binarioCer = Nothing
         btnCargarArchivoCer.Enabled = True
     End Sub
-    Private Sub btnCargarArchivoPFX_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnCargarArchivoPFX_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCargarArchivoPFX.Click
         Dim wRutaArchivo As String = ""
         Dim wNombrePFX As String = ""
         Dim wNumeroCertificado As String = ""
@@ -392,7 +392,7 @@ Partial Public Class ucAlmacen
         btnCargarArchivoPFX.Enabled = False
         Kill(txtRutaUtilerias.Text.Trim & txtNombreArchivoPFX.Text.Trim)
     End Sub
-    Private Sub btnQuitarArchivoPFX_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnQuitarArchivoPFX_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQuitarArchivoPFX.Click
         txtArchivoPFX.Text = ""
         txtNombreArchivoPFX.Text = ""
         binarioPFX = Nothing
@@ -422,12 +422,12 @@ Partial Public Class ucAlmacen
             txtRutaUtilerias.Text = ""
         End Try
     End Sub
-    Private Sub btnQuitarNumeroCer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnQuitarNumeroCer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQuitarNumeroCer.Click
         txtNumeroDeCertificado.Text = ""
         btnBuscarNumeroDeCertificado.Enabled = True
     End Sub
 
-    Private Sub chkCotizacionHT_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkCotizacionHT_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkCotizacionHT.CheckStateChanged
         ' The ticket width controls are hidden and disabled in "H" mode and shown in "T" mode.
         If chkCotizacionHT.Checked Then
             chkCotizacionHT.Text = "H"
@@ -444,7 +444,7 @@ Partial Public Class ucAlmacen
             chkAnchoTicket.Enabled = True
         End If
     End Sub
-    Private Sub chkAnchoTicket_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub chkAnchoTicket_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles chkAnchoTicket.CheckStateChanged
         ' The caption shows 58 when checked and 80 when unchecked.
         If chkAnchoTicket.Checked Then
             chkAnchoTicket.Text = "58"
@@ -458,7 +458,7 @@ Partial Public Class ucAlmacen
     ''' certificate number, CER or PFX only warn, and the method continues. A missing tool or xslt
     ''' file stops at the first one found.
     ''' </summary>
-    Private Sub btnValidaEmitirFacturas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnValidaEmitirFacturas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnValidaEmitirFacturas.Click
         'CREACION DE LAS RUTAS DE CARPETAS
         'UTILERIAS
         Try
@@ -538,7 +538,7 @@ Partial Public Class ucAlmacen
             Exit Sub
         End If
     End Sub
-    Private Sub btnBuscarRutaPDF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnBuscarRutaPDF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBuscarRutaPDF.Click
         Try
             With fbd
                 .Reset()

@@ -6,7 +6,7 @@ Partial Public Class ucAlmacen
     Inherits System.Windows.Forms.UserControl
 
 
-    Private Sub btnBuscarRutaXML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnBuscarRutaXML_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBuscarRutaXML.Click
         Try
             With fbd
                 ' Reset clears settings left over from the other folder button, since both buttons
@@ -32,7 +32,7 @@ Partial Public Class ucAlmacen
 
     End Sub
 
-    Private Sub btnBuscarRutaLOGS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnBuscarRutaLOGS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnBuscarRutaLOGS.Click
         Try
             With fbd
                 .Reset()
@@ -53,7 +53,7 @@ Partial Public Class ucAlmacen
 
     End Sub
 
-    Private Sub txtClienteGenerico_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub txtClienteGenerico_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtClienteGenerico.KeyPress
         Dim ch As Short = Asc(UCase(e.KeyChar))
         ' 13 is Enter, which triggers the lookup; all other keys are filtered.
         If ch = 13 Then
@@ -90,7 +90,7 @@ Partial Public Class ucAlmacen
         Return Resultado
     End Function
 
-    Private Sub txtClienteGenerico_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtClienteGenerico_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtClienteGenerico.TextChanged
         ' Empty, non-numeric, zero or negative numbers clear the name and tax ID. A positive
         ' number keeps them until Enter runs the lookup.
         If IsNumeric(txtClienteGenerico.Text) Then
@@ -107,13 +107,13 @@ Partial Public Class ucAlmacen
         End If
     End Sub
 
-    Private Sub btnBuscarCteGenerico_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnBuscarCteGenerico_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBuscarCteGenerico.Click
 
     End Sub
 
-    Private Sub btnBuscarRegimen_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub btnBuscarRegimen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnBuscarRegimen.Click
 
-        Dim frmBuscarGral As New norraNix.frmBuscar
+        Dim frmBuscarGral As New frmBuscar
         With frmBuscarGral
             .UcBuscar1.PersonaFisicaOMoral = PersonaFisicaOMoral
 

@@ -78,6 +78,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
+        oComm.ExecuteNonQuery()
         ' @RETURN_VALUE is never added anywhere in this class, so PrepararComandoPA must add it.
         ' Reading a missing parameter by name throws IndexOutOfRangeException. The Integer read
         ' here is widened to the Long that the method returns.
@@ -105,6 +106,7 @@ Public Class clsMantAlmacenes
         PrepararConexion(oConn)
         PrepararComandoPA(oConn, oComm, "sp_ConsecutivoAlmacen")
 
+        AbrirConexion(oConn)
         oDataReader = oComm.ExecuteReader()
 
         Return oDataReader

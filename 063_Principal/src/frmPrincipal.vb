@@ -40,6 +40,7 @@ Public Class frmPrincipal
         Agregar("Caja", "Cerrar caja", GetType(aviCerrarCaja.ucCerrarCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Ventas", "Borrar información de ventas", GetType(aviBorraInformacion.ucBorraInformacion), "IniciarControl", "")
         Agregar("Configuración", "Parámetros generales", GetType(AviParametrosGenerales.ucParametrosGenerales), "InicializarControl", "")
+        Agregar("Configuración", "Almacenes", GetType(norraNix.ucAlmacen), "InicializarControl", "CerrarElControl")
     End Sub
 
     ''' <summary>

@@ -1,0 +1,178 @@
+''' <summary>
+''' Catálogo de almacenes (003_norraNix), desde el menú Configuración: búsqueda y cambio de los datos de
+''' las pestañas, alta, baja, las reglas de captura, las cuentas bancarias y el archivo .pfx del SAT.
+''' </summary>
+Public Class norraNix
+
+    ''' <summary>Un almacén nuevo con ese nombre; regresa su número.</summary>
+    Private Shared Function NuevoAlmacen(Nombre As String) As Integer
+        Dim Almacen = CInt(ValorDe("SELECT COALESCE(MAX(Almacen), 100) + 1 FROM AVI002ALM"))
+        ValorDe("INSERT INTO AVI002ALM (Almacen, Nombre) VALUES (@p0, @p1)", Almacen, Nombre)
+        Return Almacen
+    End Function
+
+    ''' <summary>Abre el catálogo y trae el almacén por su número, como quien lo teclea y da Aceptar.</summary>
+    Private Shared Function AbrirAlmacen(Almacen As Integer) As Control
+        Dim uc = AbrirDesdeElMenu("Configuración", "Almacenes")
+        Escribir(uc, "txtAlmacen", CStr(Almacen))
+        Pulsar(uc, "btnAceptar")
+        Return uc
+    End Function
+
+    ''' <summary>En el diálogo de búsqueda que se abra, busca Texto y elige el primer renglón.</summary>
+    Private Shared Sub ElegirEnBuscar(Texto As String)
+        CuandoSeAbra(Of aviCajas.frmBuscar)(
+            Sub(f)
+                Escribir(f, "txtCadena", Texto)
+                Pulsar(f, "btnBuscar")
+                Ctl(Of ListBox)(f, "ListBox1").SelectedIndex = 0
+                Pulsar(f, "btnAceptar")
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BuscaModificaYVuelveALeerElAlmacen()
+        Dim Nombre = "ALMACEN " & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Dim Almacen = NuevoAlmacen(Nombre)
+        ValorDe("INSERT INTO AVI005CDM ([Tipo de movimiento], [Concepto de movimiento], Descripcion) VALUES (2, @p0, @p1)", Almacen, "VENTA " & Nombre)
+        ValorDe("INSERT INTO AVI023CLI (Cliente, Nombre, RFC) VALUES (@p0, @p1, 'XAXX010101000')", Almacen, "PUBLICO " & Nombre)
+
+        Dim uc = AbrirDesdeElMenu("Configuración", "Almacenes")
+        ElegirEnBuscar(Nombre)
+        Pulsar(uc, "btnBuscar")
+        Assert.Equal(CStr(Almacen), Ctl(Of TextBox)(uc, "txtAlmacen").Text)
+        Assert.Equal(Nombre, Ctl(Of TextBox)(uc, "txtNombre").Text)
+
+        Pulsar(uc, "btnModificar")
+        Escribir(uc, "txtCalle", "AV. JUAREZ 10")
+        Escribir(uc, "txtSerieFacturas", "A")
+        Escribir(uc, "txtConsecutivoFacturas", "15")
+        Ctl(Of CheckBox)(uc, "chkManejarSistemaDePuntos").Checked = True
+        Dim cbo = Ctl(Of ComboBox)(uc, "cboCdMSalidaVentas")
+        cbo.SelectedIndex = cbo.Items.IndexOf("VENTA " & Nombre)
+        Ctl(Of TabControl)(uc, "TabAlmacen").SelectedTab = Ctl(Of TabPage)(uc, "TabSAT")
+        ElegirEnBuscar("General de Ley")
+        Pulsar(uc, "btnBuscarRegimen")
+        ' El cliente genérico: su número y Enter traen su nombre.
+        Dim txtCliente = Ctl(Of TextBox)(uc, "txtClienteGenerico")
+        txtCliente.Text = CStr(Almacen)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(txtCliente, {New KeyPressEventArgs(ChrW(13))})
+        Assert.Equal("PUBLICO " & Nombre, Ctl(Of TextBox)(uc, "txtNombreCteGenerico").Text)
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal("El registro [" & Almacen & "] se actualizo correctamente.", Mensajes.Last())
+        Assert.True(uc.IsDisposed)
+        Assert.Equal("AV. JUAREZ 10", ValorDe("SELECT Calle FROM AVI002ALM WHERE Almacen = @p0", Almacen))
+        Assert.Equal(601, ValorDe("SELECT ClaveRegimenFiscal FROM AVI002ALM WHERE Almacen = @p0", Almacen))
+        Assert.Equal(Almacen, ValorDe("SELECT [Concepto de movimiento para salida por venta] FROM AVI002ALM WHERE Almacen = @p0", Almacen))
+
+        uc = AbrirAlmacen(Almacen)
+        Assert.Equal({"AV. JUAREZ 10", "A", "15", "601", "General de Ley Personas Morales"},
+                     {"txtCalle", "txtSerieFacturas", "txtConsecutivoFacturas", "txtRegimenFiscal", "txtRegimen"}.Select(Function(n) Ctl(Of TextBox)(uc, n).Text))
+        Assert.True(Ctl(Of CheckBox)(uc, "chkManejarSistemaDePuntos").Checked)
+        Assert.Equal("VENTA " & Nombre, Ctl(Of ComboBox)(uc, "cboCdMSalidaVentas").Text)
+        Assert.Equal("PUBLICO " & Nombre, Ctl(Of TextBox)(uc, "txtNombreCteGenerico").Text)
+    End Sub
+
+    <Fact>
+    Public Sub DaDeAltaYBorraUnAlmacen()
+        Dim Siguiente = CInt(ValorDe("SELECT COALESCE(MAX(Almacen), 0) + 1 FROM AVI002ALM"))
+        Dim uc = AbrirDesdeElMenu("Configuración", "Almacenes")
+        Pulsar(uc, "btnNuevo")
+        Assert.Equal(CStr(Siguiente), Ctl(Of TextBox)(uc, "txtAlmacen").Text)
+        Escribir(uc, "txtNombre", "ALMACEN NUEVO")
+        Escribir(uc, "txtRFC", "AAA010101AAA")
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal("El registro se grabo con el numero " & Siguiente, Mensajes.Last())
+        Assert.Equal("AAA010101AAA", ValorDe("SELECT RFC FROM AVI002ALM WHERE Almacen = @p0", Siguiente))
+
+        uc = AbrirAlmacen(Siguiente)
+        Pulsar(uc, "btnBorrar")
+        Assert.Equal("El registro ha sido borrado", Mensajes.Last())
+        Assert.Null(ValorDe("SELECT Nombre FROM AVI002ALM WHERE Almacen = @p0", Siguiente))
+    End Sub
+
+    <Fact>
+    Public Sub RechazaElNombreVacioYLaContraseñaMalVerificada()
+        Dim uc = AbrirAlmacen(NuevoAlmacen("ALMACEN VALIDADO"))
+        Pulsar(uc, "btnModificar")
+        Escribir(uc, "txtNombre", "")
+        Pulsar(uc, "btnAceptar")
+        Escribir(uc, "txtNombre", "ALMACEN VALIDADO")
+        Escribir(uc, "txtContraseña", "1234")
+        Escribir(uc, "txtVerificaContraseña", "4321")
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal({"Debe especificar el nombre del almacén", "La contraseña y su verificación no coinciden"}, Mensajes)
+        Assert.False(uc.IsDisposed)
+    End Sub
+
+    <Fact>
+    Public Sub AgregaYBorraUnaCuentaBancaria()
+        Dim Almacen = NuevoAlmacen("ALMACEN CON CUENTA")
+        Dim Banco = "BANCO " & Almacen
+        ValorDe("INSERT INTO AVI012BAN (Descripcion) VALUES (@p0)", Banco)
+
+        Dim uc = AbrirAlmacen(Almacen)
+        Pulsar(uc, "btnModificar")
+        Ctl(Of TabControl)(uc, "TabAlmacen").SelectedTab = Ctl(Of TabPage)(uc, "TabConfiguracion")
+        CuandoSeAbra(Of Global.norraNix.frmAgregarCuentasFinancieras)(
+            Sub(f)
+                Dim cbo = Ctl(Of ComboBox)(f, "cboInstitucion")
+                cbo.SelectedIndex = cbo.Items.IndexOf(Banco)
+                Escribir(f, "txtCuenta", "012320001234567890")
+                Pulsar(f, "btnAceptar")
+            End Sub)
+        Pulsar(uc, "btnAgregarCuentas")
+        Dim dgv = Ctl(Of DataGridView)(uc, "dgvCuentasBancarias")
+        Assert.Equal({Banco, "012320001234567890"}, {dgv.Item(2, 0).Value, dgv.Item(4, 0).Value})
+
+        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+            Invoke(dgv, {New DataGridViewCellEventArgs(dgv.Columns("dgvBorrar").Index, 0)})
+        Inactivo()
+        Assert.Equal(0, dgv.Rows.Count)
+        Assert.Equal(CLng(0), ValorDe("SELECT COUNT(*) FROM AVI002CFI WHERE Almacen = @p0", Almacen))
+    End Sub
+
+    ''' <summary>
+    ''' En el diálogo de abrir archivo que muestre el programa (el de Mono), escribe Ruta como nombre de archivo y pulsa Abrir.
+    ''' </summary>
+    Private Shared Sub ElegirArchivo(Ruta As String)
+        Dim Reloj As New Timer With {.Interval = 100}
+        AddHandler Reloj.Tick,
+            Sub()
+                Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "DialogForm")
+                If f Is Nothing Then Exit Sub
+                Reloj.Stop()
+                f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = Ruta
+                CType(f.AcceptButton, Button).PerformClick()
+            End Sub
+        Reloj.Start()
+    End Sub
+
+    <Fact>
+    Public Sub CargaYGuardaElArchivoPFX()
+        Dim Almacen = NuevoAlmacen("ALMACEN CON PFX")
+        Dim Carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "utilerias" & Almacen)
+        Dim Archivo = IO.Path.Combine(IO.Path.GetTempPath(), "csd" & Almacen & ".pfx")
+        Dim Contenido = Guid.NewGuid().ToByteArray()
+        IO.File.WriteAllBytes(Archivo, Contenido)
+
+        Dim uc = AbrirAlmacen(Almacen)
+        Pulsar(uc, "btnModificar")
+        ' Como la deja el selector de carpetas del programa: con "\" al final.
+        Escribir(uc, "txtRutaUtilerias", Carpeta & "\")
+        Ctl(Of TabControl)(uc, "TabAlmacen").SelectedTab = Ctl(Of TabPage)(uc, "TabSAT")
+        ElegirArchivo(Archivo)
+        Pulsar(uc, "btnCargarArchivoPFX")
+        Assert.Equal(IO.Path.GetFileName(Archivo), Ctl(Of TextBox)(uc, "txtNombreArchivoPFX").Text)
+        Assert.False(Ctl(Of Button)(uc, "btnCargarArchivoPFX").Enabled)
+        Assert.Empty(IO.Directory.GetFiles(Carpeta))
+        Pulsar(uc, "btnAceptar")
+
+        Dim Guardado = CType(ValorDe("SELECT ArchivoPFX FROM AVI002ALM WHERE Almacen = @p0", Almacen), Byte())
+        Assert.Equal(Contenido, Guardado.Take(Contenido.Length))
+        uc = AbrirAlmacen(Almacen)
+        Assert.Equal(IO.Path.GetFileName(Archivo), Ctl(Of TextBox)(uc, "txtNombreArchivoPFX").Text)
+        Assert.False(Ctl(Of Button)(uc, "btnCargarArchivoPFX").Enabled)
+        IO.Directory.Delete(Carpeta) : IO.File.Delete(Archivo)
+    End Sub
+End Class
