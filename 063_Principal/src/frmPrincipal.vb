@@ -8,6 +8,7 @@ Public Class frmPrincipal
 
     Private ReadOnly mnuPrincipal As New MenuStrip
     Private ucActivo As Control = Nothing
+    Private Shared ReadOnly CeldaSucia As FieldInfo = GetType(DataGridView).GetField("isCurrentCellDirty", BindingFlags.NonPublic Or BindingFlags.Instance)
 
     <STAThread>
     Public Shared Sub Main()
@@ -22,6 +23,7 @@ Public Class frmPrincipal
         MainMenuStrip = mnuPrincipal
         Controls.Add(mnuPrincipal)
         AddHandler Application.Idle, AddressOf HabilitarTrasUnDialogo
+        AddHandler Application.Idle, AddressOf EngancharRejillas
 
         ' Una entrada por cada control de las partes que se compilan: grupo, título, control, inicio, cierre.
         Agregar("Catálogos", "Tallas", GetType(aviTallas.ucTallas), "InicializarControl", "CerrarElControl")
@@ -111,8 +113,46 @@ Public Class frmPrincipal
         End If
     End Sub
 
+    ''' <summary>
+    ''' El DataGridView de Mono no avisa que se marcó una casilla: no lanza CurrentCellDirtyStateChanged,
+    ''' IsCurrentCellDirty siempre es False y NotifyCurrentCellDirty solo repinta la celda. Los controles
+    ''' confirman ahí la edición (CommitEdit) para reaccionar al clic en CellValueChanged, como en .NET.
+    ''' Cada rejilla de las ventanas abiertas, también las de los diálogos, avisa en su CellContentClick.
+    ''' </summary>
+    Private Sub EngancharRejillas(sender As Object, e As EventArgs)
+        For Each dgv In Application.OpenForms.Cast(Of Form)().SelectMany(AddressOf Rejillas)
+            RemoveHandler dgv.CellContentClick, AddressOf AvisarCasilla
+            AddHandler dgv.CellContentClick, AddressOf AvisarCasilla
+        Next
+    End Sub
+
+    Private Shared Function Rejillas(c As Control) As IEnumerable(Of DataGridView)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(h) If(TypeOf h Is DataGridView, {CType(h, DataGridView)}, Rejillas(h)))
+    End Function
+
+    ''' <summary>
+    ''' Lo que .NET hace cuando el ratón o la barra espaciadora cambian la casilla: la celda queda sucia
+    ''' y se lanza CurrentCellDirtyStateChanged (en .NET no existe ese campo de Mono y aquí no se hace
+    ''' nada). Ya confirmada, la celda sale de la edición, porque Mono la confirmaría otra vez en el
+    ''' siguiente clic y CellValueChanged llegaría dos veces. Si CellBeginEdit canceló la edición, Mono
+    ''' cambia la casilla de todos modos; se deshace.
+    ''' </summary>
+    Private Shared Sub AvisarCasilla(sender As Object, e As DataGridViewCellEventArgs)
+        Dim dgv = CType(sender, DataGridView)
+        Dim Casilla = TryCast(dgv.CurrentCell, DataGridViewCheckBoxCell)
+        If CeldaSucia Is Nothing OrElse Casilla Is Nothing OrElse dgv.CurrentCellAddress <> New Point(e.ColumnIndex, e.RowIndex) Then Return
+        If Not Casilla.IsInEditMode Then Casilla.EditingCellValueChanged = False : dgv.InvalidateCell(Casilla) : Return
+        If Casilla.EditingCellValueChanged AndAlso Not dgv.IsCurrentCellDirty Then
+            CeldaSucia.SetValue(dgv, True)
+            GetType(DataGridView).GetMethod("OnCurrentCellDirtyStateChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dgv, {EventArgs.Empty})
+            CeldaSucia.SetValue(dgv, False)
+        End If
+        If Not Casilla.EditingCellValueChanged AndAlso Not Casilla.OwningRow.IsNewRow Then dgv.CancelEdit()
+    End Sub
+
     Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
         RemoveHandler Application.Idle, AddressOf HabilitarTrasUnDialogo
+        RemoveHandler Application.Idle, AddressOf EngancharRejillas
         MyBase.OnFormClosed(e)
     End Sub
 End Class

@@ -53,6 +53,22 @@ Public Module Ventanas
         GetType(Application).GetMethod("RaiseIdle", BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, {EventArgs.Empty})
     End Sub
 
+    ''' <summary>
+    ''' Marca o desmarca la casilla de la celda (Columna, Fila) de la rejilla llamada Nombre como un clic:
+    ''' la rejilla recibe los mensajes del botón izquierdo del ratón (abajo y arriba) en el centro de la
+    ''' celda, y sus eventos llegan en el mismo orden que con un clic de verdad.
+    ''' </summary>
+    Public Sub MarcarCasilla(Raiz As Control, Nombre As String, Columna As Integer, Fila As Integer)
+        Dim dgv = Ctl(Of DataGridView)(Raiz, Nombre)
+        Inactivo()
+        Dim Celda = dgv.GetCellDisplayRectangle(Columna, Fila, False)
+        Dim Punto = New IntPtr((Celda.Y + Celda.Height \ 2) << 16 Or (Celda.X + Celda.Width \ 2))
+        Dim WndProc = GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance)
+        WndProc.Invoke(dgv, {Message.Create(dgv.Handle, &H201, New IntPtr(1), Punto)})   ' WM_LBUTTONDOWN
+        WndProc.Invoke(dgv, {Message.Create(dgv.Handle, &H202, IntPtr.Zero, Punto)})     ' WM_LBUTTONUP
+        Inactivo()
+    End Sub
+
     ''' <summary>Escribe Texto en el control llamado Nombre.</summary>
     Public Sub Escribir(Raiz As Control, Nombre As String, Texto As String)
         Ctl(Of Control)(Raiz, Nombre).Text = Texto
