@@ -62,6 +62,7 @@ Public Class ucAutGruposYUsuarios
             .ShowDialog(Me)
 
         End With
+        LlenarListasDeGrupos()
 
     End Sub
 

@@ -43,6 +43,7 @@ Public Class frmPrincipal
         Agregar("Ventas", "Borrar información de ventas", GetType(aviBorraInformacion.ucBorraInformacion), "IniciarControl", "")
         Agregar("Configuración", "Parámetros generales", GetType(AviParametrosGenerales.ucParametrosGenerales), "InicializarControl", "")
         Agregar("Configuración", "Almacenes", GetType(norraNix.ucAlmacen), "InicializarControl", "CerrarElControl")
+        Agregar("Configuración", "Grupos y usuarios", GetType(aviAutGruposYUsuarios.ucAutGruposYUsuarios), "InicializarControl", "btnSalirClick")
     End Sub
 
     ''' <summary>

@@ -1,5 +1,6 @@
 -- One sale: a row per line, each carrying the header, customer and seller (evdeRia.clsMantOpCaja.DatosVenta,
--- shown by 036_garneLix ucVenta). No row when the sale does not exist.
+-- shown by 036_garneLix ucVenta; table Venta of evdeRia.clsFacturacion.DSDatosParaFacturar, whose first row gives 020_clsFactura
+-- the invoice already made and the CFDI header data). No row when the sale does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosVenta(IN Almacen INT, IN Caja INT, IN Operacion BIGINT)
 BEGIN
@@ -11,7 +12,9 @@ BEGIN
            d.Secuencia, d.Producto, d.Descripcion, d.Cantidad, d.Unidad,
            d.`Precio unitario`, d.`Precio unitario con impuestos`, d.`Importe de venta`, d.`Importe de venta con impuestos`,
            d.`Importe de descuento`, d.`Numero de serie`, d.`Impuestos retenidos`, d.`Impuestos trasladados`,
-           d.`Importe de aportacion excenta`, d.`Valor significativo`, d.`Lista de precios`, d.`Puntos por venta`
+           d.`Importe de aportacion excenta`, d.`Valor significativo`, d.`Lista de precios`, d.`Puntos por venta`,
+           v.`Numero de Factura`, v.`Letra de factura`, v.`Fecha de factura`, v.`Version de factura`, v.`Condiciones de pago`,
+           v.Exportacion, v.Periodicidad, v.Meses, v.`Año`
     FROM AVI028V01 v
     JOIN AVI028V02 d ON d.Almacen = v.Almacen AND d.Caja = v.Caja AND d.Operacion = v.Operacion
     LEFT JOIN AVI023CLI c ON c.Cliente = v.Cliente

@@ -122,5 +122,7 @@ CREATE TABLE AVI002ALM (
     RegimenFiscal                VARCHAR(1000) NULL,
     ClaveRegimenFiscal           INT           NULL,
     ClienteGenerico              INT           NULL,
+    -- 020_clsFactura: whether the invoices of this store carry the customer's addenda (mdlArmarYRegistrarLaFactura40).
+    `Sat Capturar Adendas`        BOOLEAN       NOT NULL DEFAULT 0,
     PRIMARY KEY (Almacen)
 );

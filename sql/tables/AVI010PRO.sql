@@ -4,5 +4,9 @@ CREATE TABLE AVI010PRO (
     Producto           VARCHAR(20)   NOT NULL,
     Descripcion        VARCHAR(100)  NOT NULL DEFAULT '',
     `Codigo de barras` VARCHAR(30)   NULL,
+    -- 020_clsFactura: SAT c_ClaveProdServ and c_ClaveUnidad of the product, and the SAT c_Moneda of its price (sp_DatosVentaDetalle).
+    ClaveProdServ      VARCHAR(8)    NULL,
+    ClaveUnidad        VARCHAR(3)    NULL,
+    Moneda             CHAR(3)       NOT NULL DEFAULT 'MXN',
     PRIMARY KEY (Producto)
 );

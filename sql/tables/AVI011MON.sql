@@ -27,5 +27,7 @@ CREATE TABLE AVI011MON (
     `Valor significativo`    BOOLEAN NOT NULL DEFAULT 0,
     Usuario                  VARCHAR(15) NULL,
     `Fecha de actualizacion` DATE NULL,
+    -- 020_clsFactura: SAT c_Moneda of the currency (sp_DatosMonedaExtranjeraDePago).
+    Clave                    CHAR(3)      NULL,
     PRIMARY KEY (`Tipo de moneda`)
 );

@@ -8,5 +8,8 @@ CREATE TABLE AVI015IMP (
     Porcentaje               DOUBLE       NOT NULL DEFAULT 0,
     Usuario                  VARCHAR(15)  NULL,
     `Fecha de actualizacion` DATE         NULL,
+    -- 020_clsFactura: SAT c_Impuesto (001 ISR, 002 IVA, 003 IEPS) and c_TipoFactor of the tax, as its invoices carry them.
+    ClaveImpuesto            CHAR(3)      NULL,
+    TipoFactor               VARCHAR(6)   NOT NULL DEFAULT 'Tasa',
     PRIMARY KEY (Llave)
 );

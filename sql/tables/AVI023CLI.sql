@@ -40,5 +40,7 @@ CREATE TABLE AVI023CLI (
     ExtensionDeLaFoto            VARCHAR(4)    NULL,
     Usuario                      VARCHAR(15)   NULL,
     `Fecha de actualizacion`     DATE          NULL,
+    -- 020_clsFactura: the customer's SAT c_UsoCFDI, written as Receptor UsoCFDI of its invoices.
+    UsoCFDI                      VARCHAR(4)    NULL,
     PRIMARY KEY (Cliente)
 );

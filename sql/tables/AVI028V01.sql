@@ -15,5 +15,18 @@ CREATE TABLE AVI028V01 (
     `Total de impuestos retenidos`   DECIMAL(18,2)  NOT NULL DEFAULT 0,
     `Total de impuestos trasladados` DECIMAL(18,2)  NOT NULL DEFAULT 0,
     `Global de aportacion excenta`   DECIMAL(18,2)  NOT NULL DEFAULT 0,
+    -- 020_clsFactura: the invoice of the sale (folio above, series, date, CFDI version; sp_RegrabarVentaFacturada) and the CFDI 4.0
+    -- header data it takes from the sale (SAT c_Exportacion; Periodicidad, Meses, Año of a global invoice).
+    `Letra de factura`               VARCHAR(25)    NULL,
+    `Fecha de factura`               VARCHAR(10)    NULL,
+    `Version de factura`             VARCHAR(3)     NULL,
+    `Condiciones de pago`            VARCHAR(100)   NULL,
+    Exportacion                      CHAR(2)        NOT NULL DEFAULT '01',
+    Periodicidad                     CHAR(2)        NULL,
+    Meses                            CHAR(2)        NULL,
+    `Año`                            CHAR(4)        NULL,
+    -- 025_aviCancTickets cancels and restores a sale (sp_CancelarDescancelarVenta, Movimiento 1/0); 061's closing report
+    -- lists the cancelled ones apart (sp_CDCTicketsCancelados) and leaves them out of its totals.
+    `Venta cancelada`                BOOLEAN        NOT NULL DEFAULT 0,
     PRIMARY KEY (Almacen, Caja, Operacion)
 );

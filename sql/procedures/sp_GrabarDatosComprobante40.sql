@@ -1,0 +1,23 @@
+-- Starts the record of a stamped CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.GrabarDatosComprobante40, 020_clsFactura): what an earlier
+-- record of the same comprobante held goes, and its header row is made; the sp_Regrabar...40 and sp_Grabar...40 calls fill it.
+-- Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error".
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_GrabarDatosComprobante40(IN Almacen INT,
+    IN Caja INT,
+    IN Operacion BIGINT,
+    IN Consecutivo INT)
+BEGIN
+    DECLARE Mensaje TEXT;
+    DECLARE EXIT HANDLER FOR SQLEXCEPTION
+    BEGIN
+        GET DIAGNOSTICS CONDITION 1 Mensaje = MESSAGE_TEXT;
+        SELECT 'ERROR' AS Resultado, Mensaje AS `Codigo de error`;
+    END;
+    DELETE c FROM Concepto40 c WHERE c.Almacen = Almacen AND c.Caja = Caja AND c.Operacion = Operacion AND c.Consecutivo = Consecutivo;
+    DELETE c FROM ImpuestoRT40 c WHERE c.Almacen = Almacen AND c.Caja = Caja AND c.Operacion = Operacion AND c.Consecutivo = Consecutivo;
+    DELETE c FROM UUIDRelacionado40 c WHERE c.Almacen = Almacen AND c.Caja = Caja AND c.Operacion = Operacion AND c.Consecutivo = Consecutivo;
+    DELETE c FROM Comprobante40 c WHERE c.Almacen = Almacen AND c.Caja = Caja AND c.Operacion = Operacion AND c.Consecutivo = Consecutivo;
+    INSERT INTO Comprobante40 (Almacen, Caja, Operacion, Consecutivo) VALUES (Almacen, Caja, Operacion, Consecutivo);
+    SELECT 'OK' AS Resultado, '' AS `Codigo de error`;
+END //
+DELIMITER ;

@@ -1,0 +1,31 @@
+-- One concept of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.GrabarDatosConcepto40, 020_clsFactura). Status row as sp_GrabarDatosComprobante40.
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_GrabarDatosConcepto40(IN Almacen INT,
+    IN Caja INT,
+    IN Operacion BIGINT,
+    IN Consecutivo INT,
+    IN Secuencia INT,
+    IN ClaveProdServ VARCHAR(8),
+    IN NoIdentificacion VARCHAR(256),
+    IN Cantidad DOUBLE,
+    IN ClaveUnidad VARCHAR(5),
+    IN Unidad VARCHAR(50),
+    IN Descripcion VARCHAR(1000),
+    IN ValorUnitario DOUBLE,
+    IN Importe DOUBLE,
+    IN Descuento DOUBLE,
+    IN ObjetoImp VARCHAR(2))
+BEGIN
+    DECLARE Mensaje TEXT;
+    DECLARE EXIT HANDLER FOR SQLEXCEPTION
+    BEGIN
+        GET DIAGNOSTICS CONDITION 1 Mensaje = MESSAGE_TEXT;
+        SELECT 'ERROR' AS Resultado, Mensaje AS `Codigo de error`;
+    END;
+    REPLACE INTO Concepto40 (Almacen, Caja, Operacion, Consecutivo, Secuencia, ClaveProdServ, NoIdentificacion, Cantidad, ClaveUnidad,
+        Unidad, Descripcion, ValorUnitario, Importe, Descuento, ObjetoImp)
+    VALUES (Almacen, Caja, Operacion, Consecutivo, Secuencia, ClaveProdServ, NoIdentificacion, Cantidad, ClaveUnidad,
+        Unidad, Descripcion, ValorUnitario, Importe, Descuento, ObjetoImp);
+    SELECT 'OK' AS Resultado, '' AS `Codigo de error`;
+END //
+DELIMITER ;
