@@ -1,12 +1,13 @@
 #!/usr/bin/env bash
 # Starts the program: builds it, starts MariaDB and the SQL Server stand-in (stubs/SqlServer), the PDF
-# printer (stubs/Impresora) and the mail server (stubs/Correo), and opens the main window (under Xvfb
-# when there is no display).
+# printer (stubs/Impresora), the mail server (stubs/Correo) and the PAC stand-in (stubs/PAC), and opens
+# the main window (under Xvfb when there is no display).
 set -euo pipefail
 cd "$(dirname "$0")"
 stubs/SqlServer/start.sh
 stubs/Impresora/start.sh
 stubs/Correo/start.sh
+stubs/PAC/start.sh
 dotnet build 063_Principal/src/Principal.vbproj -nologo -v q
 export MONO_IOMAP=all LANG=es_MX.UTF-8
 programa=063_Principal/src/bin/Debug/Principal.exe

@@ -1,12 +1,13 @@
 #!/usr/bin/env bash
 # Builds the solution, starts MariaDB and the SQL Server stand-in (stubs/SqlServer), the PDF printer
-# (stubs/Impresora) and the mail server (stubs/Correo), and runs the tests under Xvfb. Needs the Debian
-# packages that .ci/run installs and the .NET SDK.
+# (stubs/Impresora), the mail server (stubs/Correo) and the PAC stand-in (stubs/PAC), and runs the tests
+# under Xvfb. Needs the Debian packages that .ci/run installs and the .NET SDK.
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all LANG=es_MX.UTF-8
 stubs/SqlServer/start.sh
 stubs/Impresora/start.sh
 stubs/Correo/start.sh
+stubs/PAC/start.sh
 dotnet build PuntoDeVenta.sln -nologo -v q
 xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test tests/Pruebas/Pruebas.vbproj --no-build -nologo "$@"

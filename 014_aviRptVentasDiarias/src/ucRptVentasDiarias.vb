@@ -293,6 +293,7 @@ Public Class ucRptVentasDiarias
             ' ArrAlmacenes is filled alongside the combo items, so the selected index maps to the
             ' store code.
             txtAlmacen.Text = ArrAlmacenes(cmbAlmacenes.SelectedIndex)
+            txtCaja.Text = ""
 
             Reader = oConsCajas.ConsultaCajasPorAlmacenYCaja(pBaseDeDatos, pServidor, txtAlmacen.Text)
             If Reader.HasRows Then
@@ -312,5 +313,33 @@ Public Class ucRptVentasDiarias
             txtCaja.Text = ArrCajas(cmbCajas.SelectedIndex)
             ValidaHabilitarBotonGenerar()
         End If
+    End Sub
+
+    Private Sub BtnBorrarCaja_Click(sender As Object, e As EventArgs) Handles BtnBorrarCaja.Click
+        ' Sin caja el reporte toma todas las cajas del almacen.
+        cmbCajas.SelectedIndex = -1
+        txtCaja.Text = ""
+    End Sub
+
+    Private Sub btnBuscarCliente_Click(sender As Object, e As EventArgs) Handles btnBuscarCliente.Click
+        Dim oBuscar As New frmBuscar
+
+        With oBuscar
+            .UcBuscar1.BaseDeDatos = pBaseDeDatos
+            .UcBuscar1.Servidor = pServidor
+            .UcBuscar1.TablaOVista = "AVI023CLI"
+            .UcBuscar1.CampoLlave = "Cliente"
+            .UcBuscar1.CampoDescripcion = "Nombre"
+            .UcBuscar1.CampoFotografia = "Fotografia"
+            .UcBuscar1.NombreDeUsuario = pNombreDeUsuario
+            .Visible = False
+            .ShowDialog(Me)
+
+            If .UcBuscar1.NumeroDeRegistro > 0 Then
+                txtCliente.Text = .UcBuscar1.NumeroDeRegistro
+                txtNombreDelCliente.Text = .UcBuscar1.DescripcionDeRegistro
+            End If
+        End With
+        oBuscar.Dispose()
     End Sub
 End Class

@@ -684,13 +684,13 @@ Public Class clsGenerarCancelacion40
         Try
             ' File.Move throws if the target already exists or the source is missing. The error is
             ' ignored, and GrabarPDFyXML below reads whatever is at the RAF_XML path.
-            File.Move(RAU & "RCancelacion" & Folio & Serie.Trim & ".xml", RAF_XML & "RCancelacion" & Folio & Serie.Trim & ".xml")
+            File.Move(RAU & "RCancelacionG" & Folio & Serie.Trim & ".xml", RAF_XML & "RCancelacionG" & Folio & Serie.Trim & ".xml")
         Catch ex As Exception
         End Try
 
         ' Only the cancellation response is stored. The PDF and invoice XML slots get empty names
         ' and no bytes.
-        GrabarPDFyXML(Almacen, Caja, Operacion, Consecutivo, "", "", "", "", "RCancelacion" & Folio & Serie.Trim & ".xml", (RAF_XML & "RCancelacion" & Folio & Serie.Trim & ".xml"), MsgError)
+        GrabarPDFyXML(Almacen, Caja, Operacion, Consecutivo, "", "", "", "", "RCancelacionG" & Folio & Serie.Trim & ".xml", (RAF_XML & "RCancelacionG" & Folio & Serie.Trim & ".xml"), MsgError)
 
         ' Deletes the key, the certificate text and the request file from RAU.
         BorrarArchivosGenerados(NombreKey, NombreCer, Folio, Serie)
@@ -1987,7 +1987,7 @@ Public Class clsGenerarCancelacion40
                 CodError = estatus
                 MsgError = "La cancelacion ha fallado"
                 Try
-                    File.Delete(RAU & "RCancelacion" & Folio.ToString() & Serie.Trim() & ".xml")
+                    File.Delete(RAU & "RCancelacionG" & Folio.ToString() & Serie.Trim() & ".xml")
                 Catch ex As Exception
                 End Try
                 'Cancelacion fallida

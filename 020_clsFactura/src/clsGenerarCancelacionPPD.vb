@@ -213,7 +213,7 @@ Public Class clsGenerarCancelacionPPD
         If VersionDeDemostracion = True Then
         Else 'Hacer llamadas al proceso de timrado
 
-            Dim Tfd As New clsFactura.TimbradoFEProduccion.wsTimbrado
+            Dim Tfd As New Global.clsFactura.TimbradoFEProduccion.wsTimbrado
             ' The request file content is sent as a string, with the credentials obtained at the
             ' start.
             oResultadoTimbre = Tfd.cancelarComprobante(QuitarSaltosAUnArchivo(RAU & "Cancelacion" & Folio & Serie.Trim & ".xml"), UsuarioFinkok, Password)

@@ -11,7 +11,6 @@ Imports System.Security.Cryptography
 Imports G3SOpenSSLKey
 Imports System.Xml
 Imports System.Net.ServicePointManager
-Imports System.Net.SecurityProtocolType
 Imports System.IO
 Imports System.Web.Services.Protocols
 Imports ThoughtWorks.QRCode

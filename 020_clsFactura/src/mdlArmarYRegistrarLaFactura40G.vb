@@ -15,25 +15,25 @@ Module mdlArmarYRegistrarLaFactura40G
                                                 ByVal Meses As String,
                                                 ByVal Año As String,
                                                 ByRef Decimales As Integer,
-                                                ByRef Comprobante As clsFactura.mdlCFDI4_0.Comprobante4_0,
-                                                ByRef InformacionGlobal As clsFactura.mdlCFDI4_0.Comprobante4_0.InformacionGlobal4_0,
-                                                ByRef Relacionados As clsFactura.mdlCFDI4_0.Comprobante4_0.Relacionados4_0,
-                                                ByRef Relacionado As clsFactura.mdlCFDI4_0.Comprobante4_0.Relacionados4_0.Relacionado4_0,
-                                                ByRef Emisor As clsFactura.mdlCFDI4_0.Comprobante4_0.Emisor4_0,
-                                                ByRef Receptor As clsFactura.mdlCFDI4_0.Comprobante4_0.Receptor4_0,
-                                                ByRef Concepto As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0,
-                                                ByRef ConImpT As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Traslados4_0.Traslado4_0,
-                                                ByRef ConImpR As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Retenciones4_0.Retencion4_0,
-                                                ByRef ConIA As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.InformacionAduanera4_0,
-                                                ByRef ConCP As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.CuentaPredial4_0,
-                                                ByRef ConCC As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.ComplementoConcepto4_0,
-                                                ByRef ConPT As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Parte4_0,
-                                                ByRef ConPTIA As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Parte4_0.InformacionAduanera4_0,
-                                                ByRef Impuestos As clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0,
-                                                ByRef ImpR As clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0.Retenciones4_0.Retencion4_0,
-                                                ByRef ImpT As clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0.Traslados4_0.Traslado4_0,
-                                                ByRef Complemento As clsFactura.mdlCFDI4_0.TimbreFiscalDigital4_0,
-                                                ByRef Addenda As clsFactura.mdlCFDI4_0.Comprobante4_0.Addenda4_0,
+                                                ByRef Comprobante As Global.clsFactura.mdlCFDI4_0.Comprobante4_0,
+                                                ByRef InformacionGlobal As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.InformacionGlobal4_0,
+                                                ByRef Relacionados As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Relacionados4_0,
+                                                ByRef Relacionado As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Relacionados4_0.Relacionado4_0,
+                                                ByRef Emisor As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Emisor4_0,
+                                                ByRef Receptor As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Receptor4_0,
+                                                ByRef Concepto As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0,
+                                                ByRef ConImpT As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Traslados4_0.Traslado4_0,
+                                                ByRef ConImpR As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Retenciones4_0.Retencion4_0,
+                                                ByRef ConIA As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.InformacionAduanera4_0,
+                                                ByRef ConCP As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.CuentaPredial4_0,
+                                                ByRef ConCC As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.ComplementoConcepto4_0,
+                                                ByRef ConPT As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Parte4_0,
+                                                ByRef ConPTIA As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Parte4_0.InformacionAduanera4_0,
+                                                ByRef Impuestos As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0,
+                                                ByRef ImpR As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0.Retenciones4_0.Retencion4_0,
+                                                ByRef ImpT As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0.Traslados4_0.Traslado4_0,
+                                                ByRef Complemento As Global.clsFactura.mdlCFDI4_0.TimbreFiscalDigital4_0,
+                                                ByRef Addenda As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Addenda4_0,
                                                 ByRef CodError As String,
                                                 ByRef MsgError As String) As Integer
         Dim iError As Integer = 0
@@ -89,7 +89,7 @@ Module mdlArmarYRegistrarLaFactura40G
     Private Function CargaInformacionDelComprobante(ByVal BDD As String,
                                                     ByVal SRV As String,
                                                     ByVal dsInformacion As DataSet,
-                                                    ByRef Comprobante As clsFactura.mdlCFDI4_0.Comprobante4_0,
+                                                    ByRef Comprobante As Global.clsFactura.mdlCFDI4_0.Comprobante4_0,
                                                     ByVal TipoDeComprobante As String,
                                                     ByRef Decimales As Integer,
                                                     ByRef CodError As String,
@@ -192,7 +192,7 @@ Module mdlArmarYRegistrarLaFactura40G
     End Function
 
     Private Sub CargaInformacionGlobal(ByVal dsInformacion As DataSet,
-                                       ByRef InformacionGlobal As clsFactura.mdlCFDI4_0.Comprobante4_0.InformacionGlobal4_0,
+                                       ByRef InformacionGlobal As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.InformacionGlobal4_0,
                                        ByVal Periodicidad As String,
                                        ByVal Meses As String,
                                        ByVal Año As String)
@@ -206,8 +206,8 @@ Module mdlArmarYRegistrarLaFactura40G
     ''' added per row. Without the table or its rows, Relacionados and Relacionado stay untouched.
     ''' </summary>
     Private Sub CargaInformacionDeRelaciones(ByVal dsInformacion As DataSet,
-                                             ByRef Relacionados As clsFactura.mdlCFDI4_0.Comprobante4_0.Relacionados4_0,
-                                             ByRef Relacionado As clsFactura.mdlCFDI4_0.Comprobante4_0.Relacionados4_0.Relacionado4_0)
+                                             ByRef Relacionados As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Relacionados4_0,
+                                             ByRef Relacionado As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Relacionados4_0.Relacionado4_0)
 
         Dim Fila As DataRow
         Dim Ind As Integer
@@ -231,7 +231,7 @@ Module mdlArmarYRegistrarLaFactura40G
     ''' With no store row, the issuer stays as passed in.
     ''' </summary>
     Private Sub CargaInformaciondelEmisor(ByVal dsInformacion As DataSet,
-                                          ByRef Emisor As clsFactura.mdlCFDI4_0.Comprobante4_0.Emisor4_0)
+                                          ByRef Emisor As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Emisor4_0)
         If dsInformacion.Tables("Almacen").Rows.Count > 0 Then
             Emisor.Numero = dsInformacion.Tables("Almacen").Rows(0).Item("Almacen")
             Emisor.Rfc = dsInformacion.Tables("Almacen").Rows(0).Item("RFC").ToString.Trim
@@ -241,8 +241,8 @@ Module mdlArmarYRegistrarLaFactura40G
     End Sub
 
     Private Sub CargaInformacionDelReceptor(ByVal dsInformacion As DataSet,
-                                            ByVal Comprobante As clsFactura.mdlCFDI4_0.Comprobante4_0,
-                                            ByRef Receptor As clsFactura.mdlCFDI4_0.Comprobante4_0.Receptor4_0)
+                                            ByVal Comprobante As Global.clsFactura.mdlCFDI4_0.Comprobante4_0,
+                                            ByRef Receptor As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Receptor4_0)
         ' Reads row 0 of Cliente, so that table needs a row. The customer number is kept, but the
         ' fiscal data below are the generic public-general values.
         Receptor.Numero = dsInformacion.Tables("Cliente").Rows(0).Item("Cliente").ToString.Trim
@@ -261,14 +261,14 @@ Module mdlArmarYRegistrarLaFactura40G
     Private Sub CargaInformacionDeConceptos(ByVal BDD As String,
                                             ByVal SRV As String,
                                             ByVal dsInformacion As DataSet,
-                                            ByRef Concepto As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0,
-                                            ByRef ConImpT As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Traslados4_0.Traslado4_0,
-                                            ByRef ConImpR As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Retenciones4_0.Retencion4_0,
-                                            ByRef ConIA As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.InformacionAduanera4_0,
-                                            ByRef ConCP As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.CuentaPredial4_0,
-                                            ByRef ConCC As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.ComplementoConcepto4_0,
-                                            ByRef ConPT As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Parte4_0,
-                                            ByRef ConPTIA As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Parte4_0.InformacionAduanera4_0,
+                                            ByRef Concepto As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0,
+                                            ByRef ConImpT As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Traslados4_0.Traslado4_0,
+                                            ByRef ConImpR As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Retenciones4_0.Retencion4_0,
+                                            ByRef ConIA As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.InformacionAduanera4_0,
+                                            ByRef ConCP As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.CuentaPredial4_0,
+                                            ByRef ConCC As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.ComplementoConcepto4_0,
+                                            ByRef ConPT As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Parte4_0,
+                                            ByRef ConPTIA As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Parte4_0.InformacionAduanera4_0,
                                             ByVal Decimales As Integer)
         Dim iConceptos As Integer = 0
         Dim iImp As Integer = 0
@@ -416,11 +416,11 @@ Module mdlArmarYRegistrarLaFactura40G
     ''' </summary>
     Private Sub CargaInformacionDeImpuestos(ByVal BDD As String,
                                             ByVal SRV As String,
-                                            ByVal ConImpT As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Traslados4_0.Traslado4_0,
-                                            ByVal ConImpR As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Retenciones4_0.Retencion4_0,
-                                            ByRef Impuestos As clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0,
-                                            ByRef ImpR As clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0.Retenciones4_0.Retencion4_0,
-                                            ByRef ImpT As clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0.Traslados4_0.Traslado4_0,
+                                            ByVal ConImpT As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Traslados4_0.Traslado4_0,
+                                            ByVal ConImpR As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Retenciones4_0.Retencion4_0,
+                                            ByRef Impuestos As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0,
+                                            ByRef ImpR As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0.Retenciones4_0.Retencion4_0,
+                                            ByRef ImpT As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0.Traslados4_0.Traslado4_0,
                                             ByVal Decimales As Integer)
 
         Dim iImp As Integer = 0
@@ -487,11 +487,11 @@ Module mdlArmarYRegistrarLaFactura40G
 
     End Sub
 
-    Private Sub ModificaInformacionDelComprobante(ByRef Comprobante As clsFactura.mdlCFDI4_0.Comprobante4_0,
-                                                  ByRef Concepto As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0,
-                                                  ByRef Impuestos As clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0,
-                                                  ByRef ConImpT As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Traslados4_0.Traslado4_0,
-                                                  ByRef ConImpR As clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Retenciones4_0.Retencion4_0,
+    Private Sub ModificaInformacionDelComprobante(ByRef Comprobante As Global.clsFactura.mdlCFDI4_0.Comprobante4_0,
+                                                  ByRef Concepto As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0,
+                                                  ByRef Impuestos As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Impuestos4_0,
+                                                  ByRef ConImpT As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Traslados4_0.Traslado4_0,
+                                                  ByRef ConImpR As Global.clsFactura.mdlCFDI4_0.Comprobante4_0.Conceptos4_0.Concepto4_0.Impuestos4_0.Retenciones4_0.Retencion4_0,
                                                   ByVal Decimales As Integer)
         Dim SubTotal As Decimal = 0.0
         Dim Descuento As Decimal = 0.0
@@ -538,7 +538,7 @@ Module mdlArmarYRegistrarLaFactura40G
     ''' <summary>
     ''' Only the version is set here. The stamp fields stay empty in this module.
     ''' </summary>
-    Private Sub CargaInformacionDeComplemento(ByRef Complemento As clsFactura.mdlCFDI4_0.TimbreFiscalDigital4_0)
+    Private Sub CargaInformacionDeComplemento(ByRef Complemento As Global.clsFactura.mdlCFDI4_0.TimbreFiscalDigital4_0)
         Complemento.Version = mdlCFDI4_0.cV40_Version
 
         Complemento.UUID = ""

@@ -72,6 +72,9 @@ Module mdlCFDI3_3
         Dim MetodoPago As String
         Dim LugarExpedicion As String
         Dim Confirmacion As String
+        Structure Addenda3_3
+            Dim Addenda() As String
+        End Structure
         Structure Complementos3_3
             Dim Version As String
             Dim UUID As String

@@ -250,6 +250,9 @@ Module mdlCFDI4_0
         Dim MetodoPago As String
         Dim LugarExpedicion As String
         Dim Confirmacion As String
+        Structure Addenda4_0
+            Dim Addenda() As String
+        End Structure
         Structure Conceptos4_0
             Structure Concepto4_0
                 Dim Secuencia() As Integer

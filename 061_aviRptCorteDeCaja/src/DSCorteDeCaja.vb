@@ -11,8 +11,8 @@ Friend Class DSCorteDeCaja
     ''' <param name="Almacen">Almacen que generß  la informaci¾n del Reporte</param>
     ''' <param name="Fecha">Fecha de generaci¾n del Reporte en Formato Caracter</param>
     ''' <returns>DataSet</returns>
-    Public Function DSCorte(ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Fecha As String, Optional ByVal Cajero = Nothing,
-                            Optional ByVal HoraDesde = Nothing, Optional ByVal HoraHasta = Nothing) As DataSet
+    Public Function DSCorte(ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Fecha As String, Optional ByVal Cajero As Object = Nothing,
+                            Optional ByVal HoraDesde As Object = Nothing, Optional ByVal HoraHasta As Object = Nothing) As DataSet
         ' Fill names each table ("Encabezado", "FDC" and so on), and callers find each result by
         ' that name. Renaming one changes the returned DataSet.
         Dim DS As New DataSet

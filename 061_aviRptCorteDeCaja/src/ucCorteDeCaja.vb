@@ -74,8 +74,8 @@ Public Class ucCorteDeCaja
         Dim Ruta As String = ""
         Dim Cajero = Nothing
 
-        Dim HoraDesde As Object = "00:00:00"
-        Dim HoraHasta As Object = "23:59:59"
+        Dim HoraDesde As Object = CDate("00:00:00")
+        Dim HoraHasta As Object = CDate("23:59:59")
 
         Rdr = oMantAlmacenes.ConsultaDatosAlmacen(pBaseDeDatos, pServidor, pAlmacen)
         If Rdr.HasRows() Then

@@ -41,6 +41,8 @@ Public Class frmPrincipal
         Agregar("Caja", "Abrir caja", GetType(aviAbrirCaja.ucAbrirCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Caja", "Cerrar caja", GetType(aviCerrarCaja.ucCerrarCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Ventas", "Borrar información de ventas", GetType(aviBorraInformacion.ucBorraInformacion), "IniciarControl", "")
+        Agregar("Reportes", "Ventas diarias", GetType(aviRptVentasDiarias.ucRptVentasDiarias), "InicializarControl", "")
+        Agregar("Reportes", "Corte de caja", GetType(aviRptCorteDeCaja.ucCorteDeCaja), "InicializarControl", "")
         Agregar("Configuración", "Parámetros generales", GetType(AviParametrosGenerales.ucParametrosGenerales), "InicializarControl", "")
         Agregar("Configuración", "Almacenes", GetType(norraNix.ucAlmacen), "InicializarControl", "CerrarElControl")
         Agregar("Configuración", "Grupos y usuarios", GetType(aviAutGruposYUsuarios.ucAutGruposYUsuarios), "InicializarControl", "btnSalirClick")

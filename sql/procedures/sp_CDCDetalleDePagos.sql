@@ -2,7 +2,7 @@
 -- a row per sale of the register on the day (AVI028V01, Fecha 'yyyy-MM-dd') between HoraDesde and HoraHasta, cancelled ones
 -- left out, with how its payment at the register (AVI025PAG, Consecutivo 0) was made: cash handed and change given (the cash
 -- kept is their difference), documents, vouchers, foreign currency, credit notes (internal documents), and what was left on
--- credit. evdeRia's reader also sends TpoDeRegistro; nothing in the tree says what it selects, so it selects nothing.
+-- credit. evdeRia's reader also sends TpoDeRegistro; nothing in the tree says what it selects, so it is taken and not used.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_CDCDetalleDePagos(IN Almacen INT, IN Caja INT, IN Fecha VARCHAR(10),
                                                  IN HoraDesde VARCHAR(8), IN HoraHasta VARCHAR(8), IN TpoDeRegistro INT)

@@ -1,15 +1,15 @@
 -- What a customer owes on its sales, as "Total Cobrado": their totals less what their payments paid (as sp_EDCSaldoGlobal
--- counts them). evdeRia.clsMantClientes.DSInformacionGeneralCliente; 049_brireBex ucConsultaInformacion subtracts it from the credit limit.
+-- counts them); 0 for a customer without sales. evdeRia.clsMantClientes.DSInformacionGeneralCliente; 049_brireBex
+-- ucConsultaInformacion subtracts it from the credit limit.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_SaldoEnCreditoPorCliente(IN Cliente INT)
 BEGIN
-    SELECT v.Cliente,
+    SELECT Cliente AS Cliente,
            COALESCE(SUM(v.`Global de importe de venta` + v.`Total de impuestos retenidos` + v.`Total de impuestos trasladados`
                         + v.`Global de aportacion excenta`
                         - COALESCE((SELECT SUM(p.`Total pagado`) FROM AVI025PAG p
                                     WHERE p.Almacen = v.Almacen AND p.Caja = v.Caja AND p.Operacion = v.Operacion), 0)), 0) AS `Total Cobrado`
     FROM AVI028V01 v
-    WHERE v.Cliente = Cliente
-    GROUP BY v.Cliente;
+    WHERE v.Cliente = Cliente;
 END //
 DELIMITER ;

@@ -1,4 +1,4 @@
-' Plain stand-in for the report renderer's engine, written from its callers (014, 025, 026, 033, 056, 061): a ReportDocument keeps the template name and the data it is handed; no template is read and nothing is rendered.
+' Plain stand-in for the report renderer's engine, written from its callers (014, 025, 026, 033, 056, 061): a ReportDocument keeps the template name and the data it is handed; no template is read; ExportToDisk writes the data it holds to a plain PDF (EscritorPDF.vb).
 Imports System.Collections.ObjectModel
 Imports CrystalDecisions.ReportSource
 Imports CrystalDecisions.Shared
@@ -33,6 +33,14 @@ Namespace CrystalDecisions.CrystalReports.Engine
 
         Public Sub SetDataSource(ByVal dataSet As Object)
             _Datos = dataSet
+        End Sub
+
+        ''' <summary>
+        ''' Writes the report to fileName. With no template to lay it out, the PDF lists the report's name
+        ''' and every table it was handed, a line per row.
+        ''' </summary>
+        Public Sub ExportToDisk(ByVal formatType As ExportFormatType, ByVal fileName As String)
+            EscritorPDF.Escribir(fileName, IO.Path.GetFileName(If(Nombre, "")), Tablas())
         End Sub
 
         Public ReadOnly Property Subreports As Subreports

@@ -1,0 +1,7 @@
+-- A product's photo and its extension (evdeRia.clsMantProductos.ObtenerFotografia: 012's product screen, 022's sales).
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_ObtenerFotografia(IN Producto VARCHAR(50))
+BEGIN
+    SELECT p.Fotografia, p.`Extension de la foto` FROM AVI010PRO p WHERE p.Producto = TRIM(Producto);
+END //
+DELIMITER ;

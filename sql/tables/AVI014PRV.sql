@@ -1,0 +1,9 @@
+-- Suppliers (proveedores); 012's product screen offers them (sp_ProveedoresPorNombre). No screen of the tree keeps
+-- them yet, so rows are added directly.
+CREATE TABLE AVI014PRV (
+    Proveedor                INT           NOT NULL AUTO_INCREMENT,
+    Nombre                   VARCHAR(100)  NOT NULL,
+    Usuario                  VARCHAR(15)   NULL,
+    `Fecha de actualizacion` DATE          NULL,
+    PRIMARY KEY (Proveedor)
+);
