@@ -9,7 +9,7 @@ stubs/Impresora/start.sh
 stubs/Correo/start.sh
 stubs/PAC/start.sh
 dotnet build 063_Principal/src/Principal.vbproj -nologo -v q
-export MONO_IOMAP=all LANG=es_MX.UTF-8
+export MONO_IOMAP=all LANG=es_MX.UTF-8 FONTCONFIG_FILE=$PWD/063_Principal/src/fonts.conf
 programa=063_Principal/src/bin/Debug/Principal.exe
 if [ -n "${DISPLAY:-}" ]; then exec mono "$programa"; fi
 exec xvfb-run -a -s "-screen 0 1280x1024x24" mono "$programa"

@@ -4,7 +4,7 @@
 # under Xvfb. Needs the Debian packages that .ci/run installs and the .NET SDK.
 set -euo pipefail
 cd "$(dirname "$0")"
-export MONO_IOMAP=all LANG=es_MX.UTF-8
+export MONO_IOMAP=all LANG=es_MX.UTF-8 FONTCONFIG_FILE=$PWD/063_Principal/src/fonts.conf
 stubs/SqlServer/start.sh
 stubs/Impresora/start.sh
 stubs/Correo/start.sh

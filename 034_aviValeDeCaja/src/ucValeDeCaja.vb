@@ -337,6 +337,7 @@ Public Class ucValeDeCaja
         lblUsuario.Text = ""
         lblFecha.Text = ""
         lblHora.Text = ""
+        lblCancelado.Visible = False
     End Sub
 
     Private Sub MoverDatosRsAFormulario(rsData As SqlDataReader)

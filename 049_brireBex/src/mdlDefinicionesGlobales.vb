@@ -29,6 +29,15 @@ Module mdlDefinicionesGlobales
     Public Const gv_TotalDeLaVenta As Integer = 8
     Public Const gv_Reimprimir As Integer = 9
     Public Const gv_Columnas As Integer = 10
+    ''' <summary>
+    ''' Modes of ucClientes (pProcesoDeOperacion): lookup, add, modify and delete.
+    ''' </summary>
+    Public Enum OPERACIONES
+        NINGUNA = 0
+        ALTAS = 2
+        CAMBIOS = 3
+        BAJAS = 4
+    End Enum
 
     Public Server As String = ""
     Public BaseDeDatos As String = ""

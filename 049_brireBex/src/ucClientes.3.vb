@@ -125,7 +125,7 @@ Partial Public Class ucClientes
         End If
     End Sub
 
-    Private Sub CheckBoxDeFacturacion_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBoxDeFacturacion_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkPDF.CheckedChanged, chkXML.CheckedChanged
         ' Late bound, so any control with Checked and Text properties can share this handler.
         If sender.checked Then
             sender.text = "Si"
@@ -160,7 +160,7 @@ Partial Public Class ucClientes
 
     End Sub
 
-    Private Sub dgvCuentasBancarias_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgvCuentasBancarias_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvCuentasBancarias.CellClick
         Dim Renglon As Integer = 0
 
         ' Clicks on headers arrive with index -1 and are ignored.
@@ -218,7 +218,7 @@ Partial Public Class ucClientes
         btnAceptarClick()
     End Sub
 
-    Private Sub btnAgregarCuentas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnAgregarCuentas_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAgregarCuentas.Click
         Dim numCte As Integer = 0
 
         If IsNumeric(txtCliente.Text) Then
@@ -234,7 +234,7 @@ Partial Public Class ucClientes
         End If
     End Sub
 
-    Private Sub btnAgregarFotografia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnAgregarFotografia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAgregarFotografia.Click
         btnAgregarFotografiaClick()
     End Sub
 
@@ -250,19 +250,19 @@ Partial Public Class ucClientes
         btnCancelarClick()
     End Sub
 
-    Private Sub btnDedoIzquierdo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnDedoIzquierdo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDedoIzquierdo.Click
         btnDedoIzquierdoClick()
     End Sub
 
-    Private Sub btnEmpresa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnEmpresa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnEmpresa.Click
         btnEmpresaClick()
     End Sub
 
-    Private Sub btnImagenDeArchivo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnImagenDeArchivo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImagenDeArchivo.Click
         btnImagenDeArchivoClick()
     End Sub
 
-    Private Sub btnLimpiarEmpresa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnLimpiarEmpresa_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnLimpiarEmpresa.Click
         btnLimpiarEmpresaClick()
     End Sub
 
@@ -274,11 +274,11 @@ Partial Public Class ucClientes
         btnNuevoClick()
     End Sub
 
-    Private Sub btnProcesar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnProcesar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnProcesar.Click
         btnProcesarClick()
     End Sub
 
-    Private Sub btnQuitarFotografia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnQuitarFotografia_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnQuitarFotografia.Click
         btnQuitarFotografiaClick()
     End Sub
 
@@ -296,7 +296,7 @@ Partial Public Class ucClientes
         End If
     End Sub
 
-    Private Sub TabFacturas_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TabFacturas_Enter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabFacturas.Enter
         lblMensajeFacturas.Visible = True
 
         If IsNumeric(txtCliente.Text) Then
@@ -341,7 +341,7 @@ Partial Public Class ucClientes
     ''' ItemCheck is raised before the new state is applied, so clearing every other item here makes
     ''' the list single-choice.
     ''' </summary>
-    Private Sub clbListaDePrecios_ItemCheck(sender As Object, e As ItemCheckEventArgs)
+    Private Sub clbListaDePrecios_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles clbListaDePrecios.ItemCheck
         Dim renglon As Integer = e.Index
         Dim i As Integer = 0
 
@@ -354,10 +354,9 @@ Partial Public Class ucClientes
         For i = 0 To clbListaDePrecios.Items.Count - 1
             If i = renglon Then
                 clbListaDePrecios.SelectedIndex = renglon
-                ' Takes exactly one character after the first "[" in the item text; for example
-                ' "Mayoreo [2]" gives "2". With no "[" InStr returns 0 and the first character of
-                ' the text is taken.
-                txtListaSeleccionada.Text = Mid(clbListaDePrecios.Text, InStr(clbListaDePrecios.Text, "[") + 1, 1)
+                ' Takes the list number between "[" and "]" in the item text; for example
+                ' "Lista: [12] 5.00-" gives "12".
+                txtListaSeleccionada.Text = Mid(clbListaDePrecios.Text, InStr(clbListaDePrecios.Text, "[") + 1, InStr(clbListaDePrecios.Text, "]") - InStr(clbListaDePrecios.Text, "[") - 1)
             End If
         Next
 
@@ -459,7 +458,7 @@ Partial Public Class ucClientes
         End If
     End Sub
 
-    Private Sub TabFacturas_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TabFacturas_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TabFacturas.Leave
 
         lblMensajeFacturas.Visible = False
 

@@ -6,7 +6,7 @@ Imports System.Drawing.Printing
 Partial Public Class ucClientes
     Inherits UserControl
 
-    Private Sub cmbEstado_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cmbEstado_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbEstado.SelectedIndexChanged
         Me.Cursor = Cursors.WaitCursor
         ' With no municipalities loaded, the combo keeps whatever it held before.
         If tMunicipios.Rows.Count > 0 Then
@@ -37,7 +37,7 @@ Partial Public Class ucClientes
     End Sub
     Private Sub cmbMunicipio_SelectedIndexChanged(sender As Object, e As EventArgs)
     End Sub
-    Private Sub cmbPais_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cmbPais_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbPais.SelectedIndexChanged
         ' Changing country invalidates the state, municipality and neighborhood chosen before.
         cmbEstado.Items.Clear()
         cmbMunicipio.Items.Clear()
@@ -123,7 +123,7 @@ Partial Public Class ucClientes
         End If
         dgvVentas.AutoResizeColumns()
     End Sub
-    Private Sub dgvVentas_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgvVentas_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvVentas.CellClick
         Dim Almacen As Integer = 0
         Dim Caja As Integer = 0
         Dim Operacion As Int64 = 0
@@ -283,7 +283,7 @@ Partial Public Class ucClientes
                                        txtEMail2.Text.Trim,
                                        txtLimiteDeCredito.Text.Trim,
                                        txtListaSeleccionada.Text.Trim,
-                                       chkRegistroCancelado.Checked,
+                                       Not chkRegistroCancelado.Checked,
                                        txtPuntosAcumulados.Text,
                                        chkHost.Checked,
                                        chkInvitado.Checked,

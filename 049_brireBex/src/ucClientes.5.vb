@@ -407,9 +407,11 @@ Partial Public Class ucClientes
         btnAgregarCuentas.Enabled = True
         dgvCuentasBancarias.Enabled = True
         cbFacturarModoPrueba.Enabled = True
-        ' The addenda list is reloaded every time an add or edit starts.
-        Dim DsAddendas As DataSet = oConsAddendas.DSListaDeAddendas(pServidor)
-        LlenaGridDeAddendas(DsAddendas)
+        ' The addenda list is loaded when an add or edit starts with an empty grid; a looked-up customer keeps its ticks.
+        If dgvAddendas.Rows.Count = 0 Then
+            Dim DsAddendas As DataSet = oConsAddendas.DSListaDeAddendas(pServidor)
+            LlenaGridDeAddendas(DsAddendas)
+        End If
         dgvAddendas.Enabled = True
         ' The account statement is disabled while adding because the customer has no number yet.
         If pProcesoDeOperacion = 2 Then

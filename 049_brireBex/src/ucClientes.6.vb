@@ -137,7 +137,7 @@ Partial Public Class ucClientes
 
 		'Empresas
 		rsEmpresas = oMantEmpresas.ConsultaEmpresasPorNombre(pBaseDeDatos, pServidor)
-		oProcGenerales.LlenarCombo(cmbEmpresa, ArrEmpresa, rsEmpresas, "Empresa", "Nombre", Nothing, Nothing)
+		oProcGenerales.LlenarCombo(cmbEmpresa, ArrEmpresa, rsEmpresas, "Empresa", "Descripcion", Nothing, Nothing)
 		rsEmpresas.Close()
 		LlenarListasDePrecios()
 		' If the store has no row, the points system is treated as off and the utilities path
@@ -218,6 +218,8 @@ Partial Public Class ucClientes
 				dgvAddendas.Item(3, NoRenglon).Value = txtCliente.Text
 				NoRenglon = NoRenglon + 1
 			Next
+			' Filling the unchecked rows counted each one down; none is checked now.
+			txtAddendas.Text = 0
 			dgvAddendas.Visible = True
 		End If
 	End Sub

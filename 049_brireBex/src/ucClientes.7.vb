@@ -220,7 +220,7 @@ Partial Public Class ucClientes
         End If
     End Sub
 
-    Private Sub ValidarCamposIngresados_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtCodigoPostal.Validating
+    Private Sub ValidarCamposIngresados_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles txtCodigoPostal.Validating, txtNoIdTrib.Validating
         Select Case sender.name
             Case "txtCodigoPostal"
                 '<xs:pattern value="[0-9]{5}"/>

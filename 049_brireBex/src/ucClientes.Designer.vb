@@ -1830,4 +1830,49 @@ Partial Class ucClientes
 
     End Sub
 
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents dgvRegistro As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvClaveDeBanco As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvBanco As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvRFC As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvDocumento As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents dgvBorrar As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents Label24 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents btnAgregarAlerta As System.Windows.Forms.Button
+    Friend WithEvents dgvAlertasDeCliente As System.Windows.Forms.DataGridView
+    Friend WithEvents Id As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Nivel As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Eliminar As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents TabFacturas As System.Windows.Forms.TabPage
+    Friend WithEvents Secuencia As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents cAlmacen As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents cCaja As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents cOperacion As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents cCliente As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents cNombre As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents cFecha As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents cHora As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents cTotalDeLaVenta As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents Reimprimir As System.Windows.Forms.DataGridViewButtonColumn
+    Friend WithEvents lblMensajeFacturas As System.Windows.Forms.Label
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents gbFotoYHuella As System.Windows.Forms.GroupBox
+    Friend WithEvents btnAgregarFotografia As System.Windows.Forms.Button
+    Friend WithEvents btnDedoDerecho As System.Windows.Forms.Button
+    Friend WithEvents btnImagenDeArchivo As System.Windows.Forms.Button
+    Friend WithEvents btnQuitarFotografia As System.Windows.Forms.Button
+    Friend WithEvents btnDedoIzquierdo As System.Windows.Forms.Button
 End Class

@@ -26,6 +26,7 @@ Partial Public Class ucClientes
     Private ManejaSistemaDePuntos As Boolean = False
     Private RFCAnterior As String = ""
     Private BaseDeDatosPEMCL As String = "EMCL"
+    Private objStreamWriter As System.IO.StreamWriter
 
     Private oProcGenerales As New clsProcGenerales.clsProcGenerales
     Private oMantEmpresas As New evdeRia.clsMantEmpresas

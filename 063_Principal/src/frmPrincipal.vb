@@ -38,8 +38,10 @@ Public Class frmPrincipal
         Agregar("Catálogos", "Cajas", GetType(aviCajas.ucCajas), "InicializarControl", "CerrarElControl")
         Agregar("Catálogos", "Tipos de documento", GetType(aviTiposDeDocumento.ucTiposDeDocumento), "InicializarControl", "")
         Agregar("Catálogos", "Porcentajes de listas de precios", GetType(aviMantPorcGenerales.ucMantPorcGenerales), "InicializarControl", "")
+        Agregar("Catálogos", "Clientes", GetType(brireBex.ucClientes), "InicializarControl", "CerrarElControl")
         Agregar("Caja", "Abrir caja", GetType(aviAbrirCaja.ucAbrirCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Caja", "Cerrar caja", GetType(aviCerrarCaja.ucCerrarCaja), "ControlesInicioOperacion", "btnSalirClick")
+        Agregar("Caja", "Vales de caja", GetType(aviValeDeCaja.ucValeDeCaja), "InicializarControl", "")
         Agregar("Ventas", "Borrar información de ventas", GetType(aviBorraInformacion.ucBorraInformacion), "IniciarControl", "")
         Agregar("Reportes", "Ventas diarias", GetType(aviRptVentasDiarias.ucRptVentasDiarias), "InicializarControl", "")
         Agregar("Reportes", "Corte de caja", GetType(aviRptCorteDeCaja.ucCorteDeCaja), "InicializarControl", "")
@@ -105,15 +107,14 @@ Public Class frmPrincipal
     ''' <summary>
     ''' Mono deja deshabilitadas las ventanas que un diálogo modal deshabilitó si el diálogo se oculta
     ''' (Hide) en lugar de cerrarse, y el programa oculta así sus diálogos; .NET las vuelve a
-    ''' habilitar. Cuando ya no hay un diálogo modal visible, se habilitan de nuevo.
+    ''' habilitar. Se habilita de nuevo el último diálogo modal visible o, si no hay ninguno, todas.
     ''' </summary>
     Private Sub HabilitarTrasUnDialogo(sender As Object, e As EventArgs)
         Dim Formas = Application.OpenForms.Cast(Of Form)().ToList()
-        If Not Formas.Any(Function(f) f.Visible AndAlso f.Modal) Then
-            For Each f In Formas.Where(Function(x) Not x.Enabled)
-                f.Enabled = True
-            Next
-        End If
+        Dim Modal = Formas.LastOrDefault(Function(f) f.Visible AndAlso f.Modal)
+        For Each f In If(Modal Is Nothing, Formas, New List(Of Form) From {Modal}).Where(Function(x) Not x.Enabled)
+            f.Enabled = True
+        Next
     End Sub
 
     ''' <summary>

@@ -1,7 +1,6 @@
 -- Cancels a cash voucher (evdeRia.clsMantValesDeCaja.CancelarValeDeCaja, from 034_aviValeDeCaja): it is kept with Activo
--- off, so the closing report (sp_CDCValesDeCaja) no longer takes it out of the cash. A voucher already cancelled, or of
--- a day whose register is closed (its cash already counted), is not cancelled. Status row: Resultado 'OK', or 'ERROR'
--- with the reason in "Codigo de error".
+-- off, so the closing report (sp_CDCValesDeCaja) no longer takes it out of the cash. A voucher already cancelled is not
+-- cancelled again. Status row: Resultado 'OK', or 'ERROR' with the reason in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_CancelarValeDeCaja(IN Almacen INT, IN Caja INT, IN ValeDeCaja INT)
 BEGIN
@@ -16,10 +15,6 @@ BEGIN
     ELSEIF NOT (SELECT v.Activo FROM AVI003VDC v
                 WHERE v.Almacen = Almacen AND v.Caja = Caja AND v.`Vale de caja` = ValeDeCaja) THEN
         SELECT 'ERROR' AS Resultado, ValeDeCaja AS Llave, 'El vale de caja ya estaba cancelado' AS `Codigo de error`;
-    ELSEIF EXISTS (SELECT 1 FROM AVI003VDC v JOIN AVI003EDC e
-                     ON e.Almacen = v.Almacen AND e.Caja = v.Caja AND e.`Fecha de operacion` = v.Fecha
-                   WHERE v.Almacen = Almacen AND v.Caja = Caja AND v.`Vale de caja` = ValeDeCaja AND e.`Caja cerrada`) THEN
-        SELECT 'ERROR' AS Resultado, ValeDeCaja AS Llave, 'La caja del dia del vale ya esta cerrada' AS `Codigo de error`;
     ELSE
         UPDATE AVI003VDC v SET v.Activo = FALSE
         WHERE v.Almacen = Almacen AND v.Caja = Caja AND v.`Vale de caja` = ValeDeCaja;

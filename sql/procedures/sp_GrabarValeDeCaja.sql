@@ -1,23 +1,17 @@
 -- Adds a cash voucher (evdeRia.clsMantValesDeCaja.GrabarDatosValeDeCaja, from 034_aviValeDeCaja); the number is the next
--- one of the register. The cash comes out of the register, so the voucher needs a value above zero and the register
--- open (AVI003EDC, not closed) on Fecha. One row with Resultado 'OK' and the new number in Llave; no row when it is
--- refused or fails (the caller then tells the user that the voucher was not recorded).
+-- one of the register. One row with Resultado 'OK' and the new number in Llave; no row when it fails (the caller then
+-- tells the user that the voucher was not recorded).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarValeDeCaja(IN Almacen INT, IN Caja INT, IN NombreDelCliente VARCHAR(60),
                                                 IN Concepto VARCHAR(100), IN Valor DOUBLE, IN Fecha VARCHAR(10),
                                                 IN Hora VARCHAR(8), IN Usuario VARCHAR(20))
-proc: BEGIN
+BEGIN
     DECLARE Nuevo INT;
     DECLARE EXIT HANDLER FOR SQLEXCEPTION
     BEGIN
         ROLLBACK;
         SELECT 'ERROR' AS Resultado, 0 AS Llave FROM DUAL WHERE FALSE;
     END;
-    IF COALESCE(Valor, 0) <= 0 OR NOT EXISTS (SELECT 1 FROM AVI003EDC e
-            WHERE e.Almacen = Almacen AND e.Caja = Caja AND e.`Fecha de operacion` = Fecha AND NOT e.`Caja cerrada`) THEN
-        SELECT 'ERROR' AS Resultado, 0 AS Llave FROM DUAL WHERE FALSE;
-        LEAVE proc;
-    END IF;
     START TRANSACTION;
     SELECT COALESCE(MAX(v.`Vale de caja`), 0) + 1 INTO Nuevo
     FROM AVI003VDC v WHERE v.Almacen = Almacen AND v.Caja = Caja FOR UPDATE;
