@@ -139,14 +139,15 @@ Public Class Clientes
 
     <Fact>
     Public Sub ConF1EnElCodigoPostalLlenaEstadoMunicipioYColonia()
-        ValorDe("INSERT IGNORE INTO EMCL.Estados VALUES ('MX', '14', 'Jalisco')")
-        ValorDe("INSERT IGNORE INTO EMCL.Municipios VALUES ('14', '120', 'Zapopan')")
-        ValorDe("DELETE FROM EMCL.Colonias WHERE CodigoPostal = '45049'")
-        ValorDe("INSERT INTO EMCL.Colonias (Pais, Estado, Municipio, Nombre, CodigoPostal) VALUES ('MX', '14', '120', 'Arcos de Zapopan', '45049'), ('MX', '14', '120', 'Jardines Vallarta', '45049')")
+        ' Un código de la Ciudad de México, que empieza con 0.
+        ValorDe("INSERT IGNORE INTO EMCL.Estados VALUES ('MX', '09', 'Ciudad de México')")
+        ValorDe("INSERT IGNORE INTO EMCL.Municipios VALUES ('09', '015', 'Cuauhtémoc')")
+        ValorDe("DELETE FROM EMCL.Colonias WHERE CodigoPostal = '06600'")
+        ValorDe("INSERT INTO EMCL.Colonias (Pais, Estado, Municipio, Nombre, CodigoPostal) VALUES ('MX', '09', '015', 'Juarez', '06600'), ('MX', '09', '015', 'Juarez Zona Rosa', '06600')")
 
         Dim uc = AbrirDesdeElMenu("Catálogos", "Clientes")
         Pulsar(uc, "btnNuevo")
-        Escribir(uc, "txtCodigoPostal", "45049")
+        Escribir(uc, "txtCodigoPostal", "06600")
         CuandoSeAbra(Of bridaTra.frmBuscarPorCP)(
             Sub(f)
                 Dim dgv = Ctl(Of DataGridView)(f, "dgvColonias")
@@ -155,7 +156,7 @@ Public Class Clientes
             End Sub)
         Tecla(Ctl(Of TextBox)(uc, "txtCodigoPostal"), Keys.F1)
 
-        Assert.Equal({"Mexico", "Jalisco", "Zapopan", "Jardines Vallarta"},
+        Assert.Equal({"Mexico", "Ciudad de México", "Cuauhtémoc", "Juarez Zona Rosa"},
                      {"cmbPais", "cmbEstado", "cmbMunicipio", "txtColonia"}.Select(Function(n) Ctl(Of Control)(uc, n).Text))
     End Sub
 
