@@ -354,6 +354,7 @@ Public Class clsMantNumDeSerie
         oCmd.Parameters.Add("@Estado", SqlDbType.NVarChar, 1).Value = Estado
         oCmd.Parameters.Add("@Estatus", SqlDbType.Bit).Value = Estatus
         AbrirConexion(oConn)
+        oCmd.ExecuteNonQuery()
         CerrarConexion(oConn)
 
         ' lRetval is not reassigned in this method, so the result is always 0.

@@ -8,6 +8,7 @@ Public Class ucRptExistencias
     Dim oConsMarcas As New clsConsMarcas
     Private Prefijo As String = ""
     Private Ruta As String = ""
+    Private Marca As Integer = 0
 
     Private Sub btnSeleccionado_Click(sender As Object, e As EventArgs) Handles btnA.Click, btnB.Click, btnC.Click, _
         btnD.Click, btnE.Click, btnF.Click, btnG.Click, btnH.Click, btnI.Click, btnJ.Click, btnK.Click, _
@@ -93,6 +94,7 @@ Public Class ucRptExistencias
             If Not IO.File.Exists(Path.Combine(Ruta.Trim, Prefijo.Trim & nombreDelReporte.Trim)) Then
                 If Not IO.File.Exists(Path.Combine(Ruta.Trim, nombreDelReporte.Trim)) Then
                     MsgBox("No se encuentra el archivo necesario para generar el reporte alfabetico.")
+                    Cursor = Cursors.Default
                     Exit Sub
                 Else
                     nombreDelReporte = Path.Combine(Ruta.Trim, nombreDelReporte.Trim)
@@ -108,7 +110,7 @@ Public Class ucRptExistencias
             Dim dsListado As New DataSet
             Dim oClient As New clsRptExistencias
 
-            dsListado = oClient.DSExistencias(tbLetraSeleccionada.Text, Almacen, Producto, Orden)
+            dsListado = oClient.DSExistencias(letraSeleccionada, Almacen, Producto, Orden, Marca)
 
             Dim report As New CrystalDecisions.CrystalReports.Engine.ReportDocument()
             report.Load(nombreDelReporte)

@@ -41,7 +41,8 @@ Public Class ucRptDeCompras
     Private Sub btnGenerar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnGenerar.Click
         Dim dtrAlm As SqlDataReader
 
-        Dim mRutaReportes As Object = Nothing
+        ' Sin renglon del almacen no hay ruta: se busca la plantilla y se avisa que no esta, en vez de fallar en .Trim.
+        Dim mRutaReportes As Object = ""
         Dim vResultadoProceso As Integer = 0
         Dim vMensaje As String = ""
         Dim mNombreRpt As String = ""

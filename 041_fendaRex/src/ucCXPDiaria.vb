@@ -199,6 +199,8 @@ Public Class ucCXPDiaria
                 ColFechaActual = Array.IndexOf(ArrColumnas, Fecha)
                 ' The grid is rebuilt on every load because the set of date columns depends on the
                 ' returned data.
+                ' Mono's grid fails removing the current row when the rows above it are hidden (name filter).
+                dgvMatrizCXP.CurrentCell = Nothing
                 For I = dgvMatrizCXP.Rows.Count - 1 To 0 Step -1
                     dgvMatrizCXP.Rows.RemoveAt(I)
                 Next

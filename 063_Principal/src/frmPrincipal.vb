@@ -43,8 +43,12 @@ Public Class frmPrincipal
         Agregar("Caja", "Cerrar caja", GetType(aviCerrarCaja.ucCerrarCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Caja", "Vales de caja", GetType(aviValeDeCaja.ucValeDeCaja), "InicializarControl", "")
         Agregar("Ventas", "Borrar información de ventas", GetType(aviBorraInformacion.ucBorraInformacion), "IniciarControl", "")
+        Agregar("Ventas", "Cancelar tickets", GetType(aviCancTickets.ucCancTickets), "InicializarControl", "")
+        Agregar("Cuentas por pagar", "Pagos a proveedores", GetType(fendaRex.ucCXPDiaria), "", "CerrarElControl")
         Agregar("Reportes", "Ventas diarias", GetType(aviRptVentasDiarias.ucRptVentasDiarias), "InicializarControl", "")
         Agregar("Reportes", "Corte de caja", GetType(aviRptCorteDeCaja.ucCorteDeCaja), "InicializarControl", "")
+        Agregar("Reportes", "Compras", GetType(aviRptDeCompras.ucRptDeCompras), "InicializarControl", "")
+        Agregar("Reportes", "Existencias", GetType(belvaTra.ucRptExistencias), "InicializarControl", "")
         Agregar("Configuración", "Parámetros generales", GetType(AviParametrosGenerales.ucParametrosGenerales), "InicializarControl", "")
         Agregar("Configuración", "Almacenes", GetType(norraNix.ucAlmacen), "InicializarControl", "CerrarElControl")
         Agregar("Configuración", "Grupos y usuarios", GetType(aviAutGruposYUsuarios.ucAutGruposYUsuarios), "InicializarControl", "btnSalirClick")
@@ -64,13 +68,13 @@ Public Class frmPrincipal
     End Sub
 
     ''' <summary>
-    ''' Crea el control, le asigna servidor, base de datos, usuario, almacén y caja (los que tenga),
-    ''' lo acomoda en la ventana y llama a su método de inicio.
+    ''' Crea el control, le asigna servidor, base de datos, usuario, almacén, caja y ancho del ticket (los
+    ''' que tenga), lo acomoda en la ventana y llama a su método de inicio (si tiene).
     ''' </summary>
     Public Function Abrir(Tipo As Type, MetodoDeInicio As String, EventoDeCierre As String) As Control
         CerrarElControl()
         Dim uc As Control = CType(Activator.CreateInstance(Tipo), Control)
-        For Each Propiedad As String In {"Servidor", "BaseDeDatos", "NombreDeUsuario", "Almacen", "Caja"}
+        For Each Propiedad As String In {"Servidor", "BaseDeDatos", "NombreDeUsuario", "Almacen", "Caja", "Ticket58", "Ticket80"}
             Dim pi As PropertyInfo = Tipo.GetProperty(Propiedad)
             If pi IsNot Nothing AndAlso pi.CanWrite Then
                 pi.SetValue(uc, Convert.ChangeType(ConfigurationManager.AppSettings(Propiedad), pi.PropertyType), Nothing)
@@ -89,7 +93,7 @@ Public Class frmPrincipal
         Controls.Add(uc)
         uc.BringToFront()
         ucActivo = uc
-        Tipo.GetMethod(MetodoDeInicio, Type.EmptyTypes).Invoke(uc, Nothing)
+        If MetodoDeInicio <> "" Then Tipo.GetMethod(MetodoDeInicio, Type.EmptyTypes).Invoke(uc, Nothing)
         Return uc
     End Function
 

@@ -7,3 +7,5 @@ CREATE TABLE AVI014PRV (
     `Fecha de actualizacion` DATE          NULL,
     PRIMARY KEY (Proveedor)
 );
+-- 041's payment matrix reads the supplier's kind of person (sp_DatosProveedor), told by the length of the RFC.
+ALTER TABLE AVI014PRV ADD COLUMN IF NOT EXISTS RFC VARCHAR(15) NULL;

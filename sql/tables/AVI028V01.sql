@@ -28,5 +28,8 @@ CREATE TABLE AVI028V01 (
     -- 025_aviCancTickets cancels and restores a sale (sp_CancelarDescancelarVenta, Movimiento 1/0); 061's closing report
     -- lists the cancelled ones apart (sp_CDCTicketsCancelados) and leaves them out of its totals.
     `Venta cancelada`                BOOLEAN        NOT NULL DEFAULT 0,
+    -- Who cancelled or restored the sale last, and when (sp_CancelarDescancelarVenta).
+    Usuario                          VARCHAR(15)    NULL,
+    `Fecha de actualizacion`         DATE           NULL,
     PRIMARY KEY (Almacen, Caja, Operacion)
 );

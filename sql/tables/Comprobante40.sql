@@ -57,5 +57,12 @@ CREATE TABLE Comprobante40 (
     Complemento_selloSAT        TEXT           NULL,
     Complemento_CodigoQR        LONGBLOB       NULL,
     Complemento_CadenaOriginal  TEXT           NULL,
+    -- 006_aviCancelarFactura: the cancellation at the SAT (sp_CancelarFacturaGlobalEmitida: acuse date, c_MotivoCancelacion key,
+    -- kind of cancellation from the acuse, reason text), listed by sp_ConsultaFacturasGlobalesPorAñoMes.
+    Cancelada                   BOOLEAN        NOT NULL DEFAULT 0,
+    FechaDeAcuse                VARCHAR(50)    NULL,
+    ClaveDeCancelacion          VARCHAR(2)     NULL,
+    TipoDeCancelacion           VARCHAR(100)   NULL,
+    MotivoDeCancelacion         VARCHAR(150)   NULL,
     PRIMARY KEY (Almacen, Caja, Operacion, Consecutivo)
 );

@@ -1,0 +1,7 @@
+-- SAT export keys (evdeRia.clsConsCatSAT.DSConsultaExportacion, table "Exportacion"; 019 ucCapturaDePago's cboExportacion).
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_ConsultaDatosExportacion()
+BEGIN
+    SELECT e.Exportacion, e.Descripcion FROM SATExportacion e ORDER BY e.Exportacion;
+END //
+DELIMITER ;

@@ -1,0 +1,7 @@
+-- SAT periodicities (evdeRia.clsConsCatSAT.DSConsultaPeriodicidad, table "Periodicidad"; 019 ucCapturaDePago's cboPeriodicidad).
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_ConsultaDatosPeriodicidad()
+BEGIN
+    SELECT p.Periodicidad, p.Descripcion FROM SATPeriodicidad p ORDER BY p.Periodicidad;
+END //
+DELIMITER ;

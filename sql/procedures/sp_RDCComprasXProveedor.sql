@@ -1,0 +1,15 @@
+-- Purchases report of one supplier (033_aviRptDeCompras: DSCompras.DSComprasXP, table "Reporte"): the columns of
+-- sp_RDCComprasXFecha, for the supplier's bills dated from FechaDesde to FechaHasta (yyyy-MM-dd).
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_RDCComprasXProveedor(IN Proveedor INT, IN FechaDesde VARCHAR(10), IN FechaHasta VARCHAR(10))
+BEGIN
+    SELECT c.Proveedor, p.Nombre, c.Cuenta, c.Almacen, c.Fecha, c.`Orden de compra`, c.Nota, c.`Letra de factura`, c.Factura,
+           c.`Fecha de factura`, c.`Sub total`, c.`Importe de descuento`, c.`Impuestos trasladados`, c.`Impuestos retenidos`,
+           c.`Importe excento`, c.`Total a pagar`, c.Anticipo
+    FROM AVI045CXP c
+    LEFT JOIN AVI014PRV p ON p.Proveedor = c.Proveedor
+    WHERE c.Proveedor = Proveedor
+      AND REPLACE(c.Fecha, '/', '-') BETWEEN REPLACE(FechaDesde, '/', '-') AND REPLACE(FechaHasta, '/', '-')
+    ORDER BY c.Fecha, c.Cuenta;
+END //
+DELIMITER ;

@@ -1,0 +1,8 @@
+-- Types of payment chain (SAT c_TipoCadenaPago) for banked documents (019 ucCapturaDePago, sp_TipoCadenaPagoPorNombre).
+-- The code gives no table name.
+CREATE TABLE AVI014TCP (
+    TipoCadena   CHAR(2)      NOT NULL,
+    Descripcion  VARCHAR(60)  NOT NULL,
+    PRIMARY KEY (TipoCadena)
+);
+INSERT INTO AVI014TCP (TipoCadena, Descripcion) VALUES ('01', 'SPEI');

@@ -1,0 +1,25 @@
+-- Supplier bills (cuentas por pagar): one row per purchase account of a supplier, a note or an invoice with its totals;
+-- dates are text yyyy-MM-dd. 033_aviRptDeCompras lists them (sp_RDCComprasXFecha, sp_RDCComprasXProveedor); 008 is to keep them
+-- (sp_ActualizarCuentasPorPagar, sp_ObtenerInformacionCXPDatosGenerales, not written yet) under these column names.
+-- Its payment plan is AVI045CDP. The code gives no table name; this one is the project's.
+CREATE TABLE AVI045CXP (
+    Proveedor                 INT            NOT NULL,
+    Cuenta                    INT            NOT NULL,
+    Almacen                   INT            NULL,
+    Fecha                     VARCHAR(10)    NULL,
+    `Orden de compra`         INT            NULL,
+    Nota                      INT            NULL,
+    `Letra de factura`        VARCHAR(10)    NULL,
+    Factura                   INT            NULL,
+    `Fecha de factura`        VARCHAR(10)    NULL,
+    `Sub total`               DECIMAL(18,2)  NOT NULL DEFAULT 0,
+    `Importe de descuento`    DECIMAL(18,2)  NOT NULL DEFAULT 0,
+    `Impuestos trasladados`   DECIMAL(18,2)  NOT NULL DEFAULT 0,
+    `Impuestos retenidos`     DECIMAL(18,2)  NOT NULL DEFAULT 0,
+    `Importe excento`         DECIMAL(18,2)  NOT NULL DEFAULT 0,
+    `Total a pagar`           DECIMAL(18,2)  NOT NULL DEFAULT 0,
+    Anticipo                  DECIMAL(18,2)  NOT NULL DEFAULT 0,
+    Usuario                   VARCHAR(15)    NULL,
+    `Fecha de actualizacion`  DATE           NULL,
+    PRIMARY KEY (Proveedor, Cuenta)
+);
