@@ -312,7 +312,7 @@ Public Class ucAddaRenmeno
                 pDetImpRet,
                 pDetImpTra,
                 tbTotal.Text,
-                Moneda,
+                arrTDM(cbTipoDeMoneda.SelectedIndex),
                 Factura,
                 Moneda,
                 Proveedor,
@@ -437,7 +437,7 @@ Public Class ucAddaRenmeno
             DS = oAddendaRenmeno.DSRegistrarAddenda03(pBaseDeDatos, pServidor, Folio, Serie, Descuentos.tipo, Descuentos.descripcion, Descuentos.importe)
         End If
 
-        If Not IsNothing(Retencion) Then
+        If Not IsNothing(Retencion.tipo) Then
             For r As Integer = 0 To UBound(Retencion.tipo)
                 ' cR starts at 0 and grows with r, so here it equals r. It is both the index and
                 ' the sequence.
@@ -446,7 +446,7 @@ Public Class ucAddaRenmeno
             Next
         End If
 
-        If Not IsNothing(Traslado) Then
+        If Not IsNothing(Traslado.tipo) Then
             For r As Integer = 0 To UBound(Traslado.tipo)
                 ' Transfers continue the numbering: with 2 retentions, transfers get sequences 2,
                 ' 3 and so on.

@@ -88,6 +88,221 @@ Partial Public Class ucCapturaDePago
     Private _creditNoteReport As clsImprimirNotaDeCredito.clsImprimirNotaDeCredito = New clsImprimirNotaDeCredito.clsImprimirNotaDeCredito
 #End Region
 
+#Region "Propiedades"
+    ' Entradas: el anfitrión (clsCapturaDePago) las da antes de InicializarElFormulario; TotalAPagar y
+    ' TotalEnPuntos después, porque LimpiarCampos deja sus cajas en cero.
+    WriteOnly Property Servidor() As String
+        Set(ByVal Part As String)
+            pServidor = Part
+        End Set
+    End Property
+    WriteOnly Property BaseDeDatos() As String
+        Set(ByVal Part As String)
+            pBaseDeDatos = Part
+        End Set
+    End Property
+    WriteOnly Property TipoDeDocumento() As String
+        Set(ByVal Part As String)
+            pTipoDeDocumento = Part
+        End Set
+    End Property
+    WriteOnly Property Empresa() As Integer
+        Set(ByVal Part As Integer)
+            pEmpresa = Part
+        End Set
+    End Property
+    WriteOnly Property Cliente() As Integer
+        Set(ByVal Part As Integer)
+            pCliente = Part
+        End Set
+    End Property
+    WriteOnly Property Almacen() As Integer
+        Set(ByVal Part As Integer)
+            pAlmacen = Part
+        End Set
+    End Property
+    WriteOnly Property Caja() As Integer
+        Set(ByVal Part As Integer)
+            pCaja = Part
+        End Set
+    End Property
+    WriteOnly Property Operacion() As Long
+        Set(ByVal Part As Long)
+            pOperacion = Part
+        End Set
+    End Property
+    WriteOnly Property Secuencia() As Integer
+        Set(ByVal Part As Integer)
+            pSecuencia = Part
+        End Set
+    End Property
+    WriteOnly Property NombreDeUsuario() As String
+        Set(ByVal Part As String)
+            pNombreDeUsuario = Part
+        End Set
+    End Property
+    WriteOnly Property ManejaSistemaDePuntos() As Boolean
+        Set(ByVal Part As Boolean)
+            pManejaSistemaDePuntos = Part
+        End Set
+    End Property
+    WriteOnly Property ImprimirTicket() As String
+        Set(ByVal Part As String)
+            pImprimirTicket = Part
+        End Set
+    End Property
+    Property TotalAPagar() As Decimal
+        Get
+            TotalAPagar = pTotalAPagar
+        End Get
+        Set(ByVal Part As Decimal)
+            pTotalAPagar = Part
+            txtTotalAPagar.Text = Format(Part, "###,###,###,##0.00")
+        End Set
+    End Property
+    Property TotalEnPuntos() As Decimal
+        Get
+            TotalEnPuntos = pTotalEnPuntos
+        End Get
+        Set(ByVal Part As Decimal)
+            pTotalEnPuntos = Part
+            txtTotalEnPuntos.Text = Format(Part, MascaraPuntos)
+        End Set
+    End Property
+
+    ' Salidas: btnRegistrar_Click las llena antes de lanzar SalirDePagos.
+    ReadOnly Property CodigoDeFin() As String
+        Get
+            CodigoDeFin = pCodigoDeFin
+        End Get
+    End Property
+    ReadOnly Property FechaDePago() As String
+        Get
+            FechaDePago = pFechaDePago
+        End Get
+    End Property
+    ReadOnly Property HoraDePago() As String
+        Get
+            HoraDePago = pHoraDePago
+        End Get
+    End Property
+    ReadOnly Property MetodoDePago() As Object
+        Get
+            MetodoDePago = pMetodoDePago
+        End Get
+    End Property
+    ReadOnly Property ImporteMN() As Decimal
+        Get
+            ImporteMN = pImporteMN
+        End Get
+    End Property
+    ReadOnly Property ImporteEnVales() As Decimal
+        Get
+            ImporteEnVales = pImporteEnVales
+        End Get
+    End Property
+    ReadOnly Property ValorAceptado() As Decimal
+        Get
+            ValorAceptado = pValorAceptado
+        End Get
+    End Property
+    ReadOnly Property ComisionPorVales() As Decimal
+        Get
+            ComisionPorVales = pComisionPorVales
+        End Get
+    End Property
+    ReadOnly Property TotalME() As Decimal
+        Get
+            TotalME = pTotalME
+        End Get
+    End Property
+    ReadOnly Property MonedaExtranjera() As Object(,)
+        Get
+            MonedaExtranjera = pMonedaExtranjera
+        End Get
+    End Property
+    ReadOnly Property AcumuladoDeNDC() As Decimal
+        Get
+            AcumuladoDeNDC = pAcumuladoDeNDC
+        End Get
+    End Property
+    ReadOnly Property SumaDeNDC() As Decimal
+        Get
+            SumaDeNDC = pSumaDeNDC
+        End Get
+    End Property
+    ReadOnly Property SumaDeDocumentos() As Decimal
+        Get
+            SumaDeDocumentos = pSumaDeDocumentos
+        End Get
+    End Property
+    ReadOnly Property Documentos() As Object(,)
+        Get
+            Documentos = pDocumentos
+        End Get
+    End Property
+    ReadOnly Property PagoInicial() As Decimal
+        Get
+            PagoInicial = pPagoInicial
+        End Get
+    End Property
+    ReadOnly Property CantidadDeAbonos() As Integer
+        Get
+            CantidadDeAbonos = pNumeroDePagos
+        End Get
+    End Property
+    ReadOnly Property SaldoACredito() As Decimal
+        Get
+            SaldoACredito = pSaldoACredito
+        End Get
+    End Property
+    ReadOnly Property PeriodoDeTiempo() As Integer
+        Get
+            PeriodoDeTiempo = pPeriodoDeTiempo
+        End Get
+    End Property
+    ReadOnly Property APartirDe() As Object
+        Get
+            APartirDe = pAPartirDe
+        End Get
+    End Property
+    ReadOnly Property Observaciones() As String
+        Get
+            Observaciones = pObservaciones
+        End Get
+    End Property
+    ReadOnly Property Pagos() As Object(,)
+        Get
+            Pagos = pPagos
+        End Get
+    End Property
+    ReadOnly Property PuntosAcumulados() As Decimal
+        Get
+            PuntosAcumulados = pPuntosAcumulados
+        End Get
+    End Property
+    ReadOnly Property PuntosRequeridos() As Decimal
+        Get
+            PuntosRequeridos = pPuntosRequeridos
+        End Get
+    End Property
+    ReadOnly Property SaldoEnPuntos() As Decimal
+        Get
+            SaldoEnPuntos = pSaldoEnPuntos
+        End Get
+    End Property
+    ReadOnly Property TotalDelPago() As Decimal
+        Get
+            TotalDelPago = pTotalDelPago
+        End Get
+    End Property
+    ReadOnly Property Cambio() As Decimal
+        Get
+            Cambio = pCambio
+        End Get
+    End Property
+#End Region
+
     ''' <summary>
     ''' InitializeComponent builds the designer controls, so it must run before anything uses them.
     ''' </summary>

@@ -2,7 +2,7 @@ Partial Public Class ucCapturaDePago
     Inherits System.Windows.Forms.UserControl
 
 #Region "FUNCION PARA REGISTRAR EL PAGO"
-    Private Sub btnRegistrar_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub btnRegistrar_Click(sender As System.Object, e As System.EventArgs) Handles btnRegistrar.Click
         Dim drClientes As SqlClient.SqlDataReader = Nothing
         Dim drNotaDeCred As SqlClient.SqlDataReader = Nothing
         Dim Renglon As Integer = 0
@@ -79,7 +79,7 @@ Partial Public Class ucCapturaDePago
         ' is ERROR.
         If CodigoDeFin <> "ERROR" Then
             pFechaDePago = Format(dtpFechaDePago.Value, "yyyy-MM-dd")
-            pHoraDePago = Format(dtpHoraDePago.Value, "hh:mm:ss")
+            pHoraDePago = Format(dtpHoraDePago.Value, "HH:mm:ss")
             pExportacion = ArrExportacionC(cboExportacion.SelectedIndex)
             pPeriodicidad = ""
             pMeses = ""
@@ -178,13 +178,13 @@ Partial Public Class ucCapturaDePago
 #End Region
 
 #Region "EVENTOS GOTFOCUS DEL USER CONTROL O FORMULARIO"
-    Private Sub GotFocusCombosDocumentos_GotFocus(sender As System.Object, e As System.EventArgs) Handles cboInstReceptora.GotFocus
+    Private Sub GotFocusCombosDocumentos_GotFocus(sender As System.Object, e As System.EventArgs) Handles cboInstReceptora.GotFocus, cboInstEmisora.GotFocus
         Select Case sender.name
             Case Is = "cboInstEmisora" : lblEmisor.Visible = True
             Case Is = "cboInstReceptora" : lblReceptor.Visible = True
         End Select
     End Sub
-    Private Sub GotFocusEnCampos(sender As Object, e As System.EventArgs) Handles nudNumeroDePagos.GotFocus, txtNumeroDeDocumento.GotFocus
+    Private Sub GotFocusEnCampos(sender As Object, e As System.EventArgs) Handles nudNumeroDePagos.GotFocus, txtNumeroDeDocumento.GotFocus, txtImporteMN.GotFocus, txtImporteEnVales.GotFocus, txtImporteME.GotFocus
         oProcGenerales.PintaFondoDelObjeto(sender, Color.Yellow)
         ' This is a late-bound call. A control without SelectAll throws here, the error is
         ' ignored, and only the colour change remains.
@@ -201,13 +201,13 @@ Partial Public Class ucCapturaDePago
 #End Region
 
 #Region "EVENTOS LOSTFOCUS DEL USER CONTROL O FORMULARIO"
-    Private Sub LostFocusCombosDocumentos_LostFocus(sender As System.Object, e As System.EventArgs) Handles cboInstReceptora.LostFocus
+    Private Sub LostFocusCombosDocumentos_LostFocus(sender As System.Object, e As System.EventArgs) Handles cboInstReceptora.LostFocus, cboInstEmisora.LostFocus
         Select Case sender.name
             Case Is = "cboInstEmisora" : lblEmisor.Visible = False
             Case Is = "cboInstReceptora" : lblReceptor.Visible = False
         End Select
     End Sub
-    Private Sub LostFocusEnCampos(sender As Object, e As System.EventArgs) Handles nudNumeroDePagos.LostFocus, txtNumeroDeDocumento.LostFocus
+    Private Sub LostFocusEnCampos(sender As Object, e As System.EventArgs) Handles nudNumeroDePagos.LostFocus, txtNumeroDeDocumento.LostFocus, txtImporteMN.LostFocus, txtImporteEnVales.LostFocus, txtImporteME.LostFocus
         If TypeOf sender Is TextBox Then
             Select Case sender.name
                 Case Is = "txtImporteMN", "txtImporteEnVales", "txtImporteME"
@@ -222,19 +222,19 @@ Partial Public Class ucCapturaDePago
 #End Region
 
 #Region "EVENTOS TEXTCHANGED O VALUECHANGED DEL USER CONTROL O FORMULARIO"
-    Private Sub txtImporteMN_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtSumaME.TextChanged
+    Private Sub txtImporteMN_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtSumaME.TextChanged, txtImporteMN.TextChanged, txtValorAceptado.TextChanged
         If Not Cargando Then
             oProcGenerales.ValidaQueElTextoNoQuedeVacio(sender)
             SumaTodo()
         End If
     End Sub
-    Private Sub txtImporteEnVales_TextChanged(sender As Object, e As System.EventArgs)
+    Private Sub txtImporteEnVales_TextChanged(sender As Object, e As System.EventArgs) Handles txtImporteEnVales.TextChanged
         If Not Cargando Then
             oProcGenerales.ValidaQueElTextoNoQuedeVacio(txtImporteEnVales)
             CalcularComisionPorVales()
         End If
     End Sub
-    Private Sub txtPorcentajePorVales_TextChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub txtPorcentajePorVales_TextChanged(sender As System.Object, e As System.EventArgs) Handles txtPorcentajePorVales.TextChanged
         If Not Cargando Then
             oProcGenerales.ValidaQueElTextoNoQuedeVacio(txtPorcentajePorVales)
             CalcularComisionPorVales()
@@ -243,7 +243,7 @@ Partial Public Class ucCapturaDePago
             SaveSetting("AVI5", "OLEDB", "PpPcVal", txtPorcentajePorVales.Text)
         End If
     End Sub
-    Private Sub cboTiposDeMoneda_TextChanged(sender As Object, e As System.EventArgs)
+    Private Sub cboTiposDeMoneda_TextChanged(sender As Object, e As System.EventArgs) Handles cboTiposDeMoneda.TextChanged
         CargarMonedaExtranjera()
         ' Any non-empty trimmed text compares greater than "", which enables the amount field.
         If cboTiposDeMoneda.Text.Trim > "" Then
@@ -254,7 +254,7 @@ Partial Public Class ucCapturaDePago
             txtImporteME.Enabled = False
         End If
     End Sub
-    Private Sub txtImporteME_TextChanged(sender As Object, e As System.EventArgs)
+    Private Sub txtImporteME_TextChanged(sender As Object, e As System.EventArgs) Handles txtImporteME.TextChanged
         If Not Cargando Then
             Dim nImporteME As Decimal = 0D
             ' An exchange rate that is not numeric defaults to 1, so the amount is taken at face
@@ -273,12 +273,12 @@ Partial Public Class ucCapturaDePago
             End If
         End If
     End Sub
-    Private Sub cboFormaDePago_TextChanged(sender As Object, e As System.EventArgs) Handles cboInstReceptora.TextChanged
+    Private Sub cboFormaDePago_TextChanged(sender As Object, e As System.EventArgs) Handles cboInstReceptora.TextChanged, cboFormaDePago.TextChanged, cboInstEmisora.TextChanged
         If Not Cargando Then
             Select Case sender.name
                 Case Is = "cboFormaDePago"
                     btnLimpiarFormaDePago.Enabled = True
-                Case Is = "cboInstitucion"
+                Case Is = "cboInstitucion", "cboInstEmisora"
                     Dim drDatosDeBanco As SqlClient.SqlDataReader = Nothing
                     If Len(cboInstEmisora.Text.Trim) > 0 Then
                         btnLimpiarInstEmisora.Enabled = True
@@ -321,7 +321,7 @@ Partial Public Class ucCapturaDePago
             End Select
         End If
     End Sub
-    Private Sub txtSumaDeDocumentos_TextChanged(sender As Object, e As System.EventArgs)
+    Private Sub txtSumaDeDocumentos_TextChanged(sender As Object, e As System.EventArgs) Handles txtSumaDocME.TextChanged
         If Not Cargando Then
             ' GenerarNDC is True only when the documents exceed the total to pay without exceeding
             ' the accumulated credit notes. For example, with a total of 1,000 and documents of
@@ -339,7 +339,7 @@ Partial Public Class ucCapturaDePago
             SumaTodo()
         End If
     End Sub
-    Private Sub txtTotalDelPago_TextChanged(sender As Object, e As System.EventArgs)
+    Private Sub txtTotalDelPago_TextChanged(sender As Object, e As System.EventArgs) Handles txtTotalDelPago.TextChanged
         If Not Cargando Then
             If ValidarSiHabilitaBotonRegistrar() Then
                 btnRegistrar.Enabled = True
@@ -364,7 +364,7 @@ Partial Public Class ucCapturaDePago
         End If
         Return nBanderaRegistrar
     End Function
-    Private Sub txtCambio_TextChanged(sender As Object, e As System.EventArgs)
+    Private Sub txtCambio_TextChanged(sender As Object, e As System.EventArgs) Handles txtCambio.TextChanged
         If Not Cargando Then
             oProcGenerales.ValidaQueElTextoNoQuedeVacio(txtCambio)
             ' The text is compared numerically. Red marks a negative change, meaning the payment
@@ -415,7 +415,7 @@ Partial Public Class ucCapturaDePago
     End Sub
 #End Region
 
-    Private Sub dgvDocumentos_CellClick(sender As Object, e As DataGridViewCellEventArgs)
+    Private Sub dgvDocumentos_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvDocumentos.CellClick
         If e.ColumnIndex >= 0 Then
             If dgvDocumentos.Columns(e.ColumnIndex).Name = "dgvBorrar" Then
                 ' The row is painted before the confirmation so the user sees which document will
@@ -441,5 +441,90 @@ Partial Public Class ucCapturaDePago
         End If
     End Sub
 
+    ''' <summary>
+    ''' Adds the document being captured (form of payment, banks, accounts, value and currency, and the
+    ''' CEP data when one was read) as one row of dgvDocumentos in the gd_ column order, and adds it up.
+    ''' </summary>
+    Private Sub btnIr_Click(sender As Object, e As EventArgs) Handles btnIr.Click
+        Dim Renglon(gd_Columnas - 1) As Object
+        Dim Valor As Decimal = 0D
+        Dim TipoDeCambio As Decimal = 1D
+
+        If IsNumeric(txtValorDeDocumento.Text) Then Valor = txtValorDeDocumento.Text
+        If cboFormaDePago.SelectedIndex < 0 Or Valor <= 0 Then
+            MsgBox("Seleccione la forma de pago y escriba el valor del documento", MsgBoxStyle.Exclamation, "DOCUMENTO INCOMPLETO")
+            Exit Sub
+        End If
+        If txtTipoDeMonedaD.Text.Trim <> "MXN" And IsNumeric(txtValorDeCompraD.Text) Then TipoDeCambio = txtValorDeCompraD.Text
+        If SPEI Then
+            Renglon(gd_FecOper) = FechaOperacion
+            Renglon(gd_HorOper) = HoraOperacion
+            Renglon(gd_CveSPEI) = ClaveSPEI
+            Renglon(gd_CertPago) = CertPago
+            Renglon(gd_CadPago) = CadPago
+            Renglon(gd_SelloPago) = SelloPago
+            Renglon(gd_ENombre) = ENombre
+            Renglon(gd_ERFC) = _payerTaxId
+            Renglon(gd_ETpoDeCta) = ETipoCuenta
+            Renglon(gd_RNombre) = RNombre
+            Renglon(gd_RRFC) = _receiverTaxId
+            Renglon(gd_RTpoDeCta) = RTipoCuenta
+            Renglon(gd_RConcepto) = RConcepto
+            Renglon(gd_RIVA) = RIVA
+        End If
+        If cboTipoCadenaPago.SelectedIndex >= 0 Then Renglon(gd_TipoCadenaPago) = ArrTCP(cboTipoCadenaPago.SelectedIndex)
+        Renglon(gd_Documento) = txtNumeroDeDocumento.Text.Trim
+        Renglon(gd_CveFormaPago) = ArrFormaDePago(cboFormaDePago.SelectedIndex)
+        Renglon(gd_FormaPago) = cboFormaDePago.Text
+        If cboInstEmisora.SelectedIndex >= 0 Then Renglon(gd_ENumInst) = ArrBancos(cboInstEmisora.SelectedIndex)
+        Renglon(gd_ENomInst) = cboInstEmisora.Text
+        Renglon(gd_ECuenta) = cboCuentaEmisora.Text.Trim
+        If cboInstReceptora.SelectedIndex >= 0 Then Renglon(gd_RNumInst) = ArrBancos(cboInstReceptora.SelectedIndex)
+        Renglon(gd_RNomInst) = cboInstReceptora.Text
+        Renglon(gd_RCuenta) = cboCuentaReceptora.Text.Trim
+        Renglon(gd_RValor) = Valor
+        Renglon(gd_Moneda) = txtTipoDeMonedaD.Text.Trim
+        Renglon(gd_TipoDeCambio) = TipoDeCambio
+        Renglon(gd_ValorEnMN) = Valor * TipoDeCambio
+        Renglon(gd_ReqValLoc) = IIf(IntroduciendoNDC, 1, 0)
+        dgvDocumentos.Rows.Add(Renglon)
+
+        txtNumeroDeDocumento.Text = ""
+        txtValorDeDocumento.Text = "0.00"
+        SPEI = False
+        SumarizarValoresDelGridDeDocumentos()
+    End Sub
+
+    ''' <summary>
+    ''' Adds the foreign-currency amount being captured as one row of dgvFormaDePagoME (gdm_ order) and adds
+    ''' the grid up.
+    ''' </summary>
+    Private Sub btnIrME_Click(sender As Object, e As EventArgs) Handles btnIrME.Click
+        Dim Renglon(gdm_Elementos - 1) As Object
+
+        If cboTiposDeMoneda.SelectedIndex < 0 OrElse Not IsNumeric(txtImporteME.Text) OrElse CDec(txtImporteME.Text) <= 0 Then
+            MsgBox("Seleccione la moneda y escriba el importe", MsgBoxStyle.Exclamation, "MONEDA EXTRANJERA INCOMPLETA")
+            Exit Sub
+        End If
+        Renglon(gdm_Moneda) = txtTipoDeMoneda.Text
+        Renglon(gdm_NombreDeMoneda) = cboTiposDeMoneda.Text
+        Renglon(gdm_Importe) = CDec(txtImporteME.Text)
+        Renglon(gdm_TipoDeCambio) = CDec(txtValorDeCambio.Text)
+        Renglon(gdm_ValorMXN) = IIf(IsNumeric(txtTotalME.Text), txtTotalME.Text, 0)
+        dgvFormaDePagoME.Rows.Add(Renglon)
+
+        txtImporteME.Text = "0.00"
+        SumarizarValoresDelGridDeMonedaExtranjera()
+    End Sub
+
+    Private Sub btnLimpiarFormaDePago_Click(sender As Object, e As EventArgs) Handles btnLimpiarFormaDePago.Click
+        cboFormaDePago.SelectedIndex = -1
+    End Sub
+    Private Sub btnLimpiarInstEmisora_Click(sender As Object, e As EventArgs) Handles btnLimpiarInstEmisora.Click
+        cboInstEmisora.SelectedIndex = -1
+    End Sub
+    Private Sub btnLimpiarInstReceptora_Click(sender As Object, e As EventArgs) Handles btnLimpiarInstReceptora.Click
+        cboInstReceptora.SelectedIndex = -1
+    End Sub
 
 End Class

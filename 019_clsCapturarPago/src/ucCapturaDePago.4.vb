@@ -48,7 +48,7 @@ Partial Public Class ucCapturaDePago
         End If
     End Sub
 
-    Private Sub cboInstitucion_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboInstitucion_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboInstEmisora.SelectedIndexChanged
         Dim Rs As SqlClient.SqlDataReader = Nothing
 
         If cboInstEmisora.SelectedIndex >= 0 Then
@@ -83,7 +83,7 @@ Partial Public Class ucCapturaDePago
     End Sub
 
 
-    Private Sub cboTiposDeMoneda_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboTiposDeMoneda_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboTiposDeMoneda.SelectedIndexChanged
         txtTipoDeMoneda.Text = ""
 
         If cboTiposDeMoneda.SelectedIndex >= 0 Then
@@ -92,7 +92,7 @@ Partial Public Class ucCapturaDePago
     End Sub
 
 
-    Private Sub cboTiposDeMonedaD_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboTiposDeMonedaD_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboTiposDeMonedaD.SelectedIndexChanged
         txtTipoDeMonedaD.Text = ""
 
         If cboTiposDeMonedaD.SelectedIndex >= 0 Then
@@ -386,6 +386,10 @@ Partial Public Class ucCapturaDePago
     End Sub
 
     Public Sub InicializarElFormulario()
+        ' Runs first, while the seven tabs of the designer are all there: it addresses the
+        ' third-party tab as Item(6), and HabilitarCreditoLocal later counts on the credit tab
+        ' being Item(4).
+        VerificaHabilitarTabACuentaDeTerceros()
         ' The combos and their arrays must be filled before LimpiarCampos, which selects indexes
         ' and looks up "MXN" in ArrTDM.
         LlenarCombos()

@@ -168,7 +168,7 @@ Partial Public Class ucCapturaDePago
         End With
     End Sub
 
-    Private Sub cboFormaDePago_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboFormaDePago_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboFormaDePago.SelectedIndexChanged
         If cboFormaDePago.SelectedIndex >= 0 Then
             ' A value of 1 marks a banked payment method. A non-banked method also turns off the
             ' second group of controls (payment chain). With no selection (index -1) the previous
@@ -419,7 +419,7 @@ Partial Public Class ucCapturaDePago
         ofrmMensaje.Dispose()
     End Sub
 
-    Private Sub pbSPEI_Click(sender As Object, e As EventArgs)   'Al parecer este no tiene uso
+    Private Sub pbSPEI_Click(sender As Object, e As EventArgs) Handles pbSPEI.Click   'Al parecer este no tiene uso
 
         Dim ofrmMensaje As New frmMensaje
 
@@ -429,7 +429,7 @@ Partial Public Class ucCapturaDePago
         ofrmMensaje.Dispose()
     End Sub
 
-    Private Sub pbLeerCEP_Click(sender As Object, e As EventArgs)
+    Private Sub pbLeerCEP_Click(sender As Object, e As EventArgs) Handles pbLeerCEP.Click
         Dim ofrmMensaje As New frmMensaje
         ofrmMensaje.ShowDialog(Me)
         ofrmMensaje.Dispose()
@@ -440,7 +440,7 @@ Partial Public Class ucCapturaDePago
         cboTipoCadenaPago.SelectedIndex = -1
     End Sub
 
-    Private Sub pbOperacion_Click(sender As Object, e As EventArgs)
+    Private Sub pbOperacion_Click(sender As Object, e As EventArgs) Handles pbOperacion.Click
         Dim ofrmMensaje As New frmMensaje
 
         ofrmMensaje.txtMensaje.Text = "Expresar el número de cheque, número de autorización, número de referencia, CLAVE DE RASTREO en caso de ser SPEI, línea de captura o algún número de referencia análogo que identifique la operación que ampara el pago efectuado."
@@ -448,7 +448,7 @@ Partial Public Class ucCapturaDePago
         ofrmMensaje.Dispose()
     End Sub
 
-    Private Sub pbNumeroDeCuenta_Click(sender As Object, e As EventArgs)
+    Private Sub pbNumeroDeCuenta_Click(sender As Object, e As EventArgs) Handles pbNumeroDeCuenta.Click
         Dim ofrmMensaje As New frmMensaje
 
         ofrmMensaje.txtMensaje.Text = "Número de la cuenta con la que se realiza el pago." & vbCrLf & vbCrLf &
@@ -458,7 +458,7 @@ Partial Public Class ucCapturaDePago
         ofrmMensaje.Dispose()
     End Sub
 
-    Private Sub pbNumeroDeCuentaR_Click(sender As Object, e As EventArgs)
+    Private Sub pbNumeroDeCuentaR_Click(sender As Object, e As EventArgs) Handles pbNumeroDeCuentaR.Click
         Dim ofrmMensaje As New frmMensaje
 
         ofrmMensaje.txtMensaje.Text = "El número de cuenta receptor darlo de alta En Almacen > Configurar > Pestaña Configuración." & vbCrLf &
@@ -467,7 +467,7 @@ Partial Public Class ucCapturaDePago
         ofrmMensaje.Dispose()
     End Sub
 
-    Private Sub pbNotasDeCredito_Click(sender As Object, e As EventArgs)
+    Private Sub pbNotasDeCredito_Click(sender As Object, e As EventArgs) Handles pbNotasDeCredito.Click
         Dim ofrmMensaje As New frmMensaje
 
         ofrmMensaje.txtMensaje.Text = "Botón para buscar las notas de credito del cliente. Proceso detenido hasta validar con el SAT la forma de proceso."
@@ -475,7 +475,7 @@ Partial Public Class ucCapturaDePago
         ofrmMensaje.Dispose()
     End Sub
 
-    Private Sub pbInstitucionFinanciera_Click(sender As Object, e As EventArgs)
+    Private Sub pbInstitucionFinanciera_Click(sender As Object, e As EventArgs) Handles pbInstitucionFinanciera.Click
         Dim ofrmMensaje As New frmMensaje
 
         ofrmMensaje.txtMensaje.Text = "Seleccione la institucion financiera que emite el pago (Emisor) y la institucion financiera que recibe el pago (Receptor). En este caso, el Emisor es nuestro cliente, y el Receptor es nuestra empresa o negocio."
@@ -483,7 +483,7 @@ Partial Public Class ucCapturaDePago
         ofrmMensaje.Dispose()
     End Sub
 
-    Private Sub cboCuentaEmisora_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub cboCuentaEmisora_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles cboCuentaEmisora.Validating
         If Bancarizado Then
             If cboCuentaEmisora.Text.Trim > "" Then
                 ' The account is checked against the payer pattern of the currently selected
@@ -498,7 +498,7 @@ Partial Public Class ucCapturaDePago
 
     End Sub
 
-    Private Sub cboCuentaReceptora_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs)
+    Private Sub cboCuentaReceptora_Validating(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles cboCuentaReceptora.Validating
         If Bancarizado Then
             If cboCuentaReceptora.Text.Trim > "" Then
                 ' This is the same rule as for the payer, using the receiver pattern of the
@@ -523,11 +523,11 @@ Partial Public Class ucCapturaDePago
         Return Valido
     End Function
 
-    Private Sub cboCuentaEmisora_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboCuentaEmisora_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboCuentaEmisora.SelectedIndexChanged
 
     End Sub
 
-    Private Sub cboPeriodicidad_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub cboPeriodicidad_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboPeriodicidad.SelectedIndexChanged
         Dim DsMeses As DataSet = Nothing
         Dim cPeriodicidad As String = ""
 

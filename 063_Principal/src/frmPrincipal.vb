@@ -8,6 +8,8 @@ Public Class frmPrincipal
 
     Private ReadOnly mnuPrincipal As New MenuStrip
     Private ucActivo As Control = Nothing
+    Private ReadOnly FormasEnganchadas As New HashSet(Of Form)
+    Private Shared ReadOnly EsMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
     Private Shared ReadOnly CeldaSucia As FieldInfo = GetType(DataGridView).GetField("isCurrentCellDirty", BindingFlags.NonPublic Or BindingFlags.Instance)
 
     <STAThread>
@@ -23,7 +25,7 @@ Public Class frmPrincipal
         MainMenuStrip = mnuPrincipal
         Controls.Add(mnuPrincipal)
         AddHandler Application.Idle, AddressOf HabilitarTrasUnDialogo
-        AddHandler Application.Idle, AddressOf EngancharRejillas
+        AddHandler Application.Idle, AddressOf EngancharControles
 
         ' Una entrada por cada control de las partes que se compilan: grupo, título, control, inicio, cierre.
         Agregar("Catálogos", "Tallas", GetType(aviTallas.ucTallas), "InicializarControl", "CerrarElControl")
@@ -122,21 +124,40 @@ Public Class frmPrincipal
     End Sub
 
     ''' <summary>
-    ''' El DataGridView de Mono no avisa que se marcó una casilla: no lanza CurrentCellDirtyStateChanged,
-    ''' IsCurrentCellDirty siempre es False y NotifyCurrentCellDirty solo repinta la celda. Los controles
-    ''' confirman ahí la edición (CommitEdit) para reaccionar al clic en CellValueChanged, como en .NET.
-    ''' Cada rejilla de las ventanas abiertas, también las de los diálogos, avisa en su CellContentClick.
+    ''' Dos avisos que Mono no da y los controles esperan, como en .NET: el DataGridView no avisa que se
+    ''' marcó una casilla (no lanza CurrentCellDirtyStateChanged, IsCurrentCellDirty siempre es False y
+    ''' NotifyCurrentCellDirty solo repinta la celda; los controles confirman ahí la edición para reaccionar
+    ''' en CellValueChanged), y el ComboBox de lista fija (DropDownList) no lanza TextChanged al cambiar la
+    ''' selección. Cada rejilla y cada ComboBox de las ventanas que se abren, también de los diálogos, avisa.
     ''' </summary>
-    Private Sub EngancharRejillas(sender As Object, e As EventArgs)
-        For Each dgv In Application.OpenForms.Cast(Of Form)().SelectMany(AddressOf Rejillas)
-            RemoveHandler dgv.CellContentClick, AddressOf AvisarCasilla
-            AddHandler dgv.CellContentClick, AddressOf AvisarCasilla
+    Private Sub EngancharControles(sender As Object, e As EventArgs)
+        For Each f In Application.OpenForms.Cast(Of Form)().Where(Function(x) FormasEnganchadas.Add(x)).ToList()
+            Enganchar(f, Nothing)
         Next
     End Sub
 
-    Private Shared Function Rejillas(c As Control) As IEnumerable(Of DataGridView)
-        Return c.Controls.Cast(Of Control)().SelectMany(Function(h) If(TypeOf h Is DataGridView, {CType(h, DataGridView)}, Rejillas(h)))
-    End Function
+    Private Sub Enganchar(sender As Object, e As ControlEventArgs)
+        Dim c As Control = If(e Is Nothing, CType(sender, Control), e.Control)
+        If TypeOf c Is DataGridView Then
+            RemoveHandler CType(c, DataGridView).CellContentClick, AddressOf AvisarCasilla
+            AddHandler CType(c, DataGridView).CellContentClick, AddressOf AvisarCasilla
+        ElseIf EsMono AndAlso c.GetType() Is GetType(ComboBox) Then
+            RemoveHandler CType(c, ComboBox).SelectedIndexChanged, AddressOf AvisarCambioDeTexto
+            AddHandler CType(c, ComboBox).SelectedIndexChanged, AddressOf AvisarCambioDeTexto
+        End If
+        ' Los controles que se agreguen después también avisan.
+        RemoveHandler c.ControlAdded, AddressOf Enganchar
+        AddHandler c.ControlAdded, AddressOf Enganchar
+        For Each h As Control In c.Controls
+            Enganchar(h, Nothing)
+        Next
+    End Sub
+
+    Private Shared Sub AvisarCambioDeTexto(sender As Object, e As EventArgs)
+        If CType(sender, ComboBox).DropDownStyle = ComboBoxStyle.DropDownList Then
+            GetType(Control).GetMethod("OnTextChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(sender, {EventArgs.Empty})
+        End If
+    End Sub
 
     ''' <summary>
     ''' Lo que .NET hace cuando el ratón o la barra espaciadora cambian la casilla: la celda queda sucia
@@ -160,7 +181,7 @@ Public Class frmPrincipal
 
     Protected Overrides Sub OnFormClosed(e As FormClosedEventArgs)
         RemoveHandler Application.Idle, AddressOf HabilitarTrasUnDialogo
-        RemoveHandler Application.Idle, AddressOf EngancharRejillas
+        RemoveHandler Application.Idle, AddressOf EngancharControles
         MyBase.OnFormClosed(e)
     End Sub
 End Class

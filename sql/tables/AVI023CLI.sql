@@ -42,5 +42,7 @@ CREATE TABLE AVI023CLI (
     `Fecha de actualizacion`     DATE          NULL,
     -- 020_clsFactura: the customer's SAT c_UsoCFDI, written as Receptor UsoCFDI of its invoices.
     UsoCFDI                      VARCHAR(4)    NULL,
+    -- 007_brariLia (sp_DatosCliente): 'M' for a company's 12-character RFC, 'F' for a person's 13, else ''.
+    PersonaFisicaOMoral          VARCHAR(1)    AS (CASE CHAR_LENGTH(TRIM(COALESCE(RFC, ''))) WHEN 12 THEN 'M' WHEN 13 THEN 'F' ELSE '' END) VIRTUAL,
     PRIMARY KEY (Cliente)
 );

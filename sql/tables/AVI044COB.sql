@@ -3,5 +3,17 @@ CREATE TABLE AVI044COB (
     Almacen    INT     NOT NULL,
     Caja       INT     NOT NULL,
     Operacion  BIGINT  NOT NULL,
-    KEY (Almacen, Caja, Operacion)
+    -- 007_brariLia: the instalments (abonos) of a credit of AVI043CXC, each due on its Fecha de cobro for its Importe del cobro,
+    -- and what was paid on it, when, and on which invoice (sp_ConsultaPagosXCredito); their payments make the credit's Total cobrado.
+    Credito               INT           NOT NULL DEFAULT 0,
+    NumeroDeAbono         INT           NOT NULL DEFAULT 0,
+    `Fecha de cobro`      VARCHAR(10)   NULL,
+    `Importe del cobro`   DECIMAL(18,2) NOT NULL DEFAULT 0,
+    `Fecha de abono`      VARCHAR(10)   NULL,
+    `Hora de abono`       VARCHAR(8)    NULL,
+    `Importe de abono`    DECIMAL(18,2) NOT NULL DEFAULT 0,
+    `Letra de factura`    VARCHAR(25)   NULL,
+    Factura               INT           NULL,
+    KEY (Almacen, Caja, Operacion),
+    KEY (Credito, NumeroDeAbono)
 );

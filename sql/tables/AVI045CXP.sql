@@ -23,3 +23,9 @@ CREATE TABLE AVI045CXP (
     `Fecha de actualizacion`  DATE           NULL,
     PRIMARY KEY (Proveedor, Cuenta)
 );
+-- 008_jalsaRa ucCapturaDeProductos: the payment plan of the account (sp_ActualizarCuentasPorPagar keeps it,
+-- sp_ObtenerInformacionCXPDatosGenerales hands it back). An account opened by sp_CrearRegistroCuentasPorPagar has
+-- no Fecha until its capture is saved.
+ALTER TABLE AVI045CXP ADD COLUMN IF NOT EXISTS `Cantidad de pagos` INT NOT NULL DEFAULT 1;
+ALTER TABLE AVI045CXP ADD COLUMN IF NOT EXISTS `Periodo de tiempo` INT NULL;
+ALTER TABLE AVI045CXP ADD COLUMN IF NOT EXISTS `A partir de` VARCHAR(10) NULL;

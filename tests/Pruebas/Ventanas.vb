@@ -28,7 +28,7 @@ Public Module Ventanas
         Dim Menu As MenuStrip = Principal.MainMenuStrip
         Dim mnuGrupo = Menu.Items.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = Grupo)
         mnuGrupo.DropDownItems.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = Titulo).PerformClick()
-        Application.DoEvents()
+        Inactivo()
         Return Principal.Controls.OfType(Of UserControl)().First()
     End Function
 
