@@ -225,7 +225,7 @@ Public Class ucCuentasPorCobrar
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub dgvCreditosPagados_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgvCreditosPagados_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvCreditosPagados.CellClick
         ' Only clicks on a data column are handled.
         If Not e.ColumnIndex < 0 Then
             If dgvCreditosPagados.Columns(e.ColumnIndex).Name = "CPCancelar" Then

@@ -41,7 +41,7 @@ Public Class clsObtenerResultado
         pImage.SizeMode = PictureBoxSizeMode.CenterImage
 
         'Imagen optimizada
-        Dim imagen As New Bitmap(Application.StartupPath & "\temp.jpg")
+        Dim imagen As New Bitmap(IO.Path.Combine(Application.StartupPath, "temp.jpg"))
 
         ' Copying into a new bitmap lets the file-backed one be disposed, which releases the GDI+
         ' lock on temp.jpg so the next call can overwrite it.

@@ -23,7 +23,7 @@ Partial Class frmAgregarListaDePrecios
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmAgregarListaDePrecios))
-        Me.UcMantPorcGenerales1 = New garleraMantPorcGenerales.ucMantPorcGenerales()
+        Me.UcMantPorcGenerales1 = New aviMantPorcGenerales.ucMantPorcGenerales()
         Me.SuspendLayout()
         '
         'UcMantPorcGenerales1
@@ -55,5 +55,5 @@ Partial Class frmAgregarListaDePrecios
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents UcMantPorcGenerales1 As garleraMantPorcGenerales.ucMantPorcGenerales
+    Friend WithEvents UcMantPorcGenerales1 As aviMantPorcGenerales.ucMantPorcGenerales
 End Class

@@ -101,9 +101,8 @@ Partial Public Class ucMantProductos33
                 .AlternatingRowsDefaultCellStyle.BackColor = Color.Turquoise
             End With
             With Me.dgvSeriesRegistradas
-                .RowCount = oDrP.RecordsAffected
-
                 Do While oDrP.Read
+                    .Rows.Add()
                     .Item(0, i).Value = oDrP.Item("Registro")
                     .Item(1, i).Value = IIf(IsDBNull(oDrP.Item("Serie").ToString), "", oDrP.Item("Serie"))
                     .Item(2, i).Value = IIf(oDrP.Item("Vendido"), "Si", "No")

@@ -288,6 +288,7 @@ Partial Public Class ucMantProductos33
         txtNumeroDeSerie.Text = ""
 
         HabilitaCapturaDeKit(False)
+        dgvProductosKit.Rows.Clear()
 
         txtProductoKit.Text = ""
         txtCantidadKit.Text = "0.000"

@@ -224,8 +224,8 @@ Format(dsProductos.Tables("Productos").Rows(0).Item("Precio unitario"), "$###,##
         If dsProductos.Tables("Series").Rows.Count > 0 Then
             CantNdS = dsProductos.Tables("Series").Rows.Count
             B = 0
+            DefinirGridSeriesRegistradas(CantNdS)
             For Each row As DataRow In dsProductos.Tables("Series").Rows
-                DefinirGridSeriesRegistradas(CantNdS)
                 ReDim ArrNumDeSerie(6, CantNdS)
                 With dgvSeriesRegistradas
                     ' B + 1 is the one-based row number shown in the first column. Each flag is
@@ -241,13 +241,14 @@ Format(dsProductos.Tables("Productos").Rows(0).Item("Precio unitario"), "$###,##
         ' This overrides the value set from "Kit armado" earlier. The box ends up checked only
         ' when the "Kit" table has rows. This runs even when "Productos" is empty.
         chkKitArmado.CheckState = CheckState.Unchecked
+        dgvProductosKit.Rows.Clear()
         If dsProductos.Tables("Kit").Rows.Count > 0 Then
             chkKitArmado.CheckState = CheckState.Checked
             CantPdK = dsProductos.Tables("Kit").Rows.Count
             B = 0
             Dim RsDatosP As SqlDataReader = Nothing
+            DefinirGridProductosDeKit(CantPdK)
             For Each row As DataRow In dsProductos.Tables("Kit").Rows
-                DefinirGridProductosDeKit(CantPdK)
                 With dgvProductosKit
                     ' RowCount is set to the full kit size so that cells 0 to 2 can be addressed
                     ' for every B below CantPdK.

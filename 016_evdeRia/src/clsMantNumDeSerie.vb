@@ -44,6 +44,7 @@ Public Class clsMantNumDeSerie
         oCmd.Parameters.Add("@Cancelado", SqlDbType.Bit).Value = Cancelado
 
         AbrirConexion(oConn)
+        oCmd.ExecuteNonQuery()
 
         ' This method never adds @RETURN_VALUE, so PrepararComandoPA must leave it on the command
         ' or this lookup throws. Under Option Strict Off the Object value converts to Integer
@@ -84,6 +85,7 @@ Public Class clsMantNumDeSerie
         oCmd.Parameters.Add("@Cancelado", SqlDbType.Bit).Value = Cancelado
 
         AbrirConexion(oConn)
+        oCmd.ExecuteNonQuery()
 
         lRetval = oCmd.Parameters("@RETURN_VALUE").Value
 
@@ -292,6 +294,7 @@ Public Class clsMantNumDeSerie
         oCmd.Parameters.Add("@Registro", SqlDbType.Int).Value = Registro
 
         AbrirConexion(oConn)
+        oCmd.ExecuteNonQuery()
 
         lRetval = oCmd.Parameters("@RETURN_VALUE").Value
 
@@ -322,6 +325,7 @@ Public Class clsMantNumDeSerie
         ' has to match its parameter.
         oCmd.Parameters.Add("@LetraFoN", SqlDbType.NVarChar, 2).Value = LetraFoN
         AbrirConexion(oConn)
+        oCmd.ExecuteNonQuery()
 
         lRetval = oCmd.Parameters("@RETURN_VALUE").Value
 

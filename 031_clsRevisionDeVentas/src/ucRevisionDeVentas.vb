@@ -248,6 +248,14 @@ Public Class ucRevisionDeVentas
     End Sub
 
     ''' <summary>
+    ''' The X beside the till combo clears it, so the search covers every till again (Caja 0).
+    ''' </summary>
+    Private Sub btnBorrarCaja_Click(sender As Object, e As EventArgs) Handles btnBorrarCaja.Click
+        cboCaja.Text = ""
+        Caja = 0
+    End Sub
+
+    ''' <summary>
     ''' From here on, text changes in the combos update pAlmacen and Caja.
     ''' </summary>
     Private Sub ucFacturaGlobal_Load(sender As Object, e As EventArgs) Handles MyBase.Load

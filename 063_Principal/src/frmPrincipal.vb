@@ -41,11 +41,14 @@ Public Class frmPrincipal
         Agregar("Catálogos", "Tipos de documento", GetType(aviTiposDeDocumento.ucTiposDeDocumento), "InicializarControl", "")
         Agregar("Catálogos", "Porcentajes de listas de precios", GetType(aviMantPorcGenerales.ucMantPorcGenerales), "InicializarControl", "")
         Agregar("Catálogos", "Clientes", GetType(brireBex.ucClientes), "InicializarControl", "CerrarElControl")
+        Agregar("Catálogos", "Productos", GetType(quabeLio.ucMantProductos33), "InicializarControl", "")
         Agregar("Caja", "Abrir caja", GetType(aviAbrirCaja.ucAbrirCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Caja", "Cerrar caja", GetType(aviCerrarCaja.ucCerrarCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Caja", "Vales de caja", GetType(aviValeDeCaja.ucValeDeCaja), "InicializarControl", "")
         Agregar("Ventas", "Borrar información de ventas", GetType(aviBorraInformacion.ucBorraInformacion), "IniciarControl", "")
         Agregar("Ventas", "Cancelar tickets", GetType(aviCancTickets.ucCancTickets), "InicializarControl", "")
+        Agregar("Ventas", "Revisión de ventas", GetType(clsRevisionDeVentas.ucRevisionDeVentas), "InicializarControl", "")
+        Agregar("Cuentas por cobrar", "Cuentas por cobrar", GetType(brariLia.ucCuentasPorCobrar), "InicializarControl", "")
         Agregar("Cuentas por pagar", "Pagos a proveedores", GetType(fendaRex.ucCXPDiaria), "", "CerrarElControl")
         Agregar("Reportes", "Ventas diarias", GetType(aviRptVentasDiarias.ucRptVentasDiarias), "InicializarControl", "")
         Agregar("Reportes", "Corte de caja", GetType(aviRptCorteDeCaja.ucCorteDeCaja), "InicializarControl", "")
@@ -141,6 +144,7 @@ Public Class frmPrincipal
         If TypeOf c Is DataGridView Then
             RemoveHandler CType(c, DataGridView).CellContentClick, AddressOf AvisarCasilla
             AddHandler CType(c, DataGridView).CellContentClick, AddressOf AvisarCasilla
+            SinAvisosAlAgregar(CType(c, DataGridView))
         ElseIf EsMono AndAlso c.GetType() Is GetType(ComboBox) Then
             RemoveHandler CType(c, ComboBox).SelectedIndexChanged, AddressOf AvisarCambioDeTexto
             AddHandler CType(c, ComboBox).SelectedIndexChanged, AddressOf AvisarCambioDeTexto
@@ -158,6 +162,36 @@ Public Class frmPrincipal
             GetType(Control).GetMethod("OnTextChanged", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(sender, {EventArgs.Empty})
         End If
     End Sub
+
+    Private Shared ReadOnly CambioDeValor As Object = GetType(DataGridView).GetField("CellValueChangedEvent", BindingFlags.NonPublic Or BindingFlags.Static)?.GetValue(Nothing)
+    Private Shared ReadOnly Eventos As PropertyInfo = GetType(System.ComponentModel.Component).GetProperty("Events", BindingFlags.NonPublic Or BindingFlags.Instance)
+    Private Shared ReadOnly Envolturas As New System.Runtime.CompilerServices.ConditionalWeakTable(Of DataGridView, System.Runtime.CompilerServices.StrongBox(Of [Delegate]))
+
+    ''' <summary>
+    ''' Rows.Add y Rows.Insert con los valores del renglón: Mono agrega el renglón y luego le pone los valores, y lanza
+    ''' CellValueChanged por cada celda; .NET los pone antes de agregarlo y no avisa. Los manejadores de CellValueChanged
+    ''' de la rejilla quedan envueltos para no recibir esos avisos.
+    ''' </summary>
+    Private Shared Sub SinAvisosAlAgregar(dgv As DataGridView)
+        If CambioDeValor Is Nothing Then Return
+        Dim Lista = CType(Eventos.GetValue(dgv), System.ComponentModel.EventHandlerList)
+        Dim Actual = Lista(CambioDeValor)
+        Dim Puesta = Envolturas.GetOrCreateValue(dgv)
+        If Actual Is Nothing OrElse Actual Is Puesta.Value Then Return
+        Dim Manejadores = CType(Actual, DataGridViewCellEventHandler)
+        Dim Envoltura As DataGridViewCellEventHandler = Sub(s, e)
+                                                             If Not AlAgregarRenglon() Then Manejadores(s, e)
+                                                         End Sub
+        Lista.RemoveHandler(CambioDeValor, Actual)
+        Lista.AddHandler(CambioDeValor, Envoltura)
+        Puesta.Value = Envoltura
+    End Sub
+
+    Private Shared Function AlAgregarRenglon() As Boolean
+        Dim Metodos = New StackTrace().GetFrames().Select(Function(f) f.GetMethod()).ToList()
+        Return Metodos.Any(Function(m) m.DeclaringType Is GetType(DataGridViewRow) AndAlso m.Name = "SetValues") AndAlso
+               Metodos.Any(Function(m) m.DeclaringType Is GetType(DataGridViewRowCollection) AndAlso (m.Name = "Add" OrElse m.Name = "Insert"))
+    End Function
 
     ''' <summary>
     ''' Lo que .NET hace cuando el ratón o la barra espaciadora cambian la casilla: la celda queda sucia

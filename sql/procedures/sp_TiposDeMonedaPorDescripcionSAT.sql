@@ -4,7 +4,7 @@
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_TiposDeMonedaPorDescripcionSAT()
 BEGIN
-    SELECT m.`Tipo de moneda`, m.Clave AS Moneda, m.Descripcion, m.`Valor de cambio compra`, m.`Valor de cambio`,
+    SELECT m.`Tipo de moneda`, COALESCE(m.Clave, '') AS Moneda, m.Descripcion, m.`Valor de cambio compra`, m.`Valor de cambio`,
            m.`Valor de cambio compra` AS ValorDeCompra, m.`Valor de cambio` AS ValorDeVenta,
            COALESCE(s.Decimales, 2) AS Decimales, COALESCE(s.PorcentajeVariacion, 0) AS PorcentajeVariacion
     FROM AVI011MON m

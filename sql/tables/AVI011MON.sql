@@ -31,3 +31,5 @@ CREATE TABLE AVI011MON (
     Clave                    CHAR(3)      NULL,
     PRIMARY KEY (`Tipo de moneda`)
 );
+-- The national currency, which sales, prices and invoices use from the start.
+INSERT INTO AVI011MON (`Tipo de moneda`, Descripcion, `Valor de cambio compra`, `Valor de cambio`, Clave) VALUES (1, 'PESO', 1, 1, 'MXN');

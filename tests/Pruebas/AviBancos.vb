@@ -58,7 +58,6 @@ Public Class PruebasAviBancos
     <Fact>
     Public Sub MonedaAltaBusquedaCambioYBaja()
         ' Con monedas ya grabadas, la nueva lleva el número que sigue al mayor.
-        ValorDe("INSERT IGNORE INTO AVI011MON ([Tipo de moneda], Descripcion) VALUES (1, 'PESO')")
         Dim Siguiente = CInt(ValorDe("Select MAX([Tipo de moneda]) + 1 from AVI011MON"))
         Dim Descripcion = "MONEDA " & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
 

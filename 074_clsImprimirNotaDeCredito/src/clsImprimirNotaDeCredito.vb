@@ -1,0 +1,132 @@
+' Impresión de la nota de crédito (057 ucNotaDeCredito.ImprimirNotaDeCredito; 019 ucCapturaDePago crea una): la clase que
+' las partes llaman y ninguna carpeta trae.
+''' <summary>
+''' Imprime una nota de crédito en hoja, en la impresora predeterminada: el membrete y la leyenda que el almacén tiene para
+''' las notas de crédito (AVI002ALM, evdeRia.clsDatosTicket) y la nota con sus renglones
+''' (evdeRia.clsMantNotasDeCredito.DatosNotaDeCredito).
+''' </summary>
+Public Class clsImprimirNotaDeCredito
+
+    Private Const Columnas As Integer = 80
+
+    ''' <summary>
+    ''' Un ArchivoDeSalida no vacío manda la impresión a ese archivo en lugar de la impresora; Reimpresion distinto de 0 marca
+    ''' la nota como reimpresión. Devuelve 0 cuando la nota se imprimió, 1 cuando la nota no existe y 2 cuando la impresión
+    ''' falló.
+    ''' </summary>
+    Public Function ImprimirNotaDeCredito(ByVal Servidor As String, ByVal BaseDeDatos As String, ByVal Almacen As Integer,
+                                          ByVal NotaDeCredito As Integer, ByVal ArchivoDeSalida As String, ByVal Reimpresion As Integer) As Integer
+        Dim Renglones As New List(Of String)
+        Dim Membrete As Integer = 0
+        Dim Leyenda As Integer = 0
+        Dim oDatosTicket As New evdeRia.clsDatosTicket
+
+        Dim rsNota As SqlClient.SqlDataReader = New evdeRia.clsMantNotasDeCredito().DatosNotaDeCredito(BaseDeDatos, Servidor, NotaDeCredito)
+        If Not rsNota.Read() Then
+            rsNota.Close()
+            Return 1
+        End If
+
+        Dim rsAlmacen As SqlClient.SqlDataReader = New evdeRia.clsMantAlmacenes().ConsultaDatosAlmacen(BaseDeDatos, Servidor, Almacen)
+        If rsAlmacen.Read() Then
+            If Not IsDBNull(rsAlmacen("Membrete de nota de credito")) Then Membrete = rsAlmacen("Membrete de nota de credito")
+            If Not IsDBNull(rsAlmacen("Leyenda de nota de credito")) Then Leyenda = rsAlmacen("Leyenda de nota de credito")
+        End If
+        rsAlmacen.Close()
+
+        If Membrete > 0 Then AgregarRenglones(Renglones, oDatosTicket.DatosTicketEncabezado(BaseDeDatos, Servidor, 0, Membrete))
+        Renglones.Add("")
+        Renglones.Add(Centrado("NOTA DE CREDITO No. " & Format(NotaDeCredito, "0000000")))
+        If Reimpresion <> 0 Then Renglones.Add(Centrado("*** REIMPRESION ***"))
+        If rsNota("Nota cancelada") Then Renglones.Add(Centrado("*** CANCELADA ***"))
+        Renglones.Add("")
+        Renglones.Add("Fecha: " & rsNota("Fecha").ToString & "   Hora: " & rsNota("Hora").ToString)
+        Renglones.Add(Cortado("Cliente: " & rsNota("Cliente").ToString & " " & rsNota("Nombre").ToString.Trim))
+        Renglones.Add(Cortado("Concepto: " & rsNota("Descripcion").ToString.Trim))
+        Dim Valor As Decimal = rsNota("Valor")
+
+        ' Cantidad, unidad, descripción (en tantos renglones como pida) e importe de cada renglón de la nota.
+        Const AnchoDescripcion As Integer = Columnas - 29
+        Renglones.Add(New String("-"c, Columnas))
+        Renglones.Add("Cantidad Unidad " & "Descripcion".PadRight(AnchoDescripcion) & "Importe".PadLeft(13))
+        Renglones.Add(New String("-"c, Columnas))
+        If Not IsDBNull(rsNota("Consecutivo")) Then
+            Do
+                Dim Descripcion As String = rsNota("Descripcion del producto").ToString.Trim
+                Renglones.Add(Format(rsNota("Cantidad"), "#,##0.###").PadLeft(8) & " " & Ajustado(rsNota("Unidad").ToString.Trim, 6) & " " &
+                              Ajustado(Descripcion, AnchoDescripcion) & Format(rsNota("Importe"), "#,##0.00").PadLeft(13))
+                For i As Integer = AnchoDescripcion To Descripcion.Length - 1 Step AnchoDescripcion
+                    Renglones.Add(Space(16) & Ajustado(Descripcion.Substring(i), AnchoDescripcion).TrimEnd())
+                Next
+            Loop While rsNota.Read()
+        End If
+        rsNota.Close()
+        Renglones.Add(New String("-"c, Columnas))
+        Renglones.Add(("TOTAL:" & Format(Valor, "#,##0.00").PadLeft(15)).PadLeft(Columnas))
+
+        If Leyenda > 0 Then
+            Renglones.Add("")
+            AgregarRenglones(Renglones, oDatosTicket.DatosTicketLeyenda(BaseDeDatos, Servidor, 0, Leyenda))
+        End If
+
+        Try
+            MandarAImprimir("Nota de credito " & NotaDeCredito, Renglones, ArchivoDeSalida)
+        Catch ex As Exception
+            Return 2
+        End Try
+        Return 0
+    End Function
+
+    ' Los renglones del membrete o de la leyenda, centrados.
+    Private Sub AgregarRenglones(Renglones As List(Of String), rs As SqlClient.SqlDataReader)
+        While rs.Read()
+            Renglones.Add(Centrado(rs("Descripcion").ToString.Trim))
+        End While
+        rs.Close()
+    End Sub
+
+    Private Function Cortado(Texto As String) As String
+        Return Ajustado(Texto, Columnas).TrimEnd()
+    End Function
+
+    ' El texto cortado o rellenado a Ancho caracteres.
+    Private Function Ajustado(Texto As String, Ancho As Integer) As String
+        Return If(Texto.Length > Ancho, Texto.Substring(0, Ancho), Texto.PadRight(Ancho))
+    End Function
+
+    Private Function Centrado(Texto As String) As String
+        Texto = Cortado(Texto)
+        Return Texto.PadLeft((Columnas + Texto.Length) \ 2)
+    End Function
+
+    ' Manda los renglones a la impresora predeterminada, en hojas del papel de la impresora con la letra de ancho fijo llevada
+    ' a la escala en que caben Columnas caracteres (Mono da a la letra anchos de punto entero). Mono dibuja en puntos lo que
+    ' recibe en centésimas de pulgada (achica la página): las posiciones van en puntos, y cada renglón en un punto.
+    Private Sub MandarAImprimir(Nombre As String, Renglones As List(Of String), ArchivoDeSalida As String)
+        Dim Siguiente As Integer = 0
+        Using Letra As New Font(FontFamily.GenericMonospace, 10)
+            Dim Documento As New Printing.PrintDocument With {.DocumentName = Nombre}
+            If ArchivoDeSalida <> "" Then
+                Documento.PrinterSettings.PrintToFile = True
+                Documento.PrinterSettings.PrintFileName = ArchivoDeSalida
+            End If
+            Documento.DefaultPageSettings.Margins = New Printing.Margins(50, 50, 50, 50)
+            AddHandler Documento.PrintPage,
+                Sub(s As Object, ev As Printing.PrintPageEventArgs)
+                    ev.Graphics.PageUnit = GraphicsUnit.Point
+                    Dim Escala As Single = ev.MarginBounds.Width * 0.72F /
+                        ev.Graphics.MeasureString(New String("0"c, Columnas), Letra, 100000, StringFormat.GenericTypographic).Width
+                    Dim Alto As Single = ev.Graphics.MeasureString("Áj", Letra).Height
+                    ev.Graphics.ScaleTransform(Escala, Escala)
+                    Dim y As Single = ev.MarginBounds.Top * 0.72F / Escala
+                    While Siguiente < Renglones.Count AndAlso y + Alto <= ev.MarginBounds.Bottom * 0.72F / Escala
+                        ev.Graphics.DrawString(Renglones(Siguiente), Letra, Brushes.Black, ev.MarginBounds.Left * 0.72F / Escala, y, StringFormat.GenericTypographic)
+                        y += Alto
+                        Siguiente += 1
+                    End While
+                    ev.HasMorePages = Siguiente < Renglones.Count
+                End Sub
+            Documento.Print()
+        End Using
+    End Sub
+End Class

@@ -1,0 +1,19 @@
+-- One credit note: a row per line (AVI027NDD), each carrying the header (AVI027NDC) and the customer's name, or the header
+-- alone when the note has no lines (evdeRia.clsMantNotasDeCredito.DatosNotaDeCredito: 057_aviNotaDeCredito shows Descripcion,
+-- Cliente and Valor, 074_clsImprimirNotaDeCredito prints it; table NdC of evdeRia.clsFacturacion.DSDatosParaNotaDeCredito40,
+-- whose first row gives Fecha, Hora, Total and Cliente). No row when the note does not exist.
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_DatosNotaDeCredito(IN NotaDeCredito INT)
+BEGIN
+    SELECT n.`Nota de credito`, n.Descripcion, n.Cliente, c.Nombre, n.Fecha, n.Hora, n.Valor, n.Valor AS Total,
+           n.`Almacen origen`, n.`Caja origen`, n.`Operacion origen`, n.`Nota por sobrante`, n.`Nota cancelada`,
+           d.Consecutivo, d.Almacen, d.Caja, d.Operacion, d.Secuencia, d.Cantidad, d.Unidad, d.NoIdentificacion,
+           d.Descripcion AS `Descripcion del producto`, d.Importe, d.Descuento, d.FormaDePago, d.ClaveProdServ, d.ClaveUnidad,
+           d.ObjetoImp, d.UUID
+    FROM AVI027NDC n
+    LEFT JOIN AVI027NDD d ON d.`Nota de credito` = n.`Nota de credito`
+    LEFT JOIN AVI023CLI c ON c.Cliente = n.Cliente
+    WHERE n.`Nota de credito` = NotaDeCredito
+    ORDER BY d.Consecutivo;
+END //
+DELIMITER ;

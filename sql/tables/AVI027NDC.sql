@@ -1,0 +1,17 @@
+-- Credit notes (notas de credito): the header that evdeRia.clsMantNotasDeCredito.GrabarDatosNotaDeCredito saves (057_aviNotaDeCredito),
+-- the sale it comes from when there is one, and whether it was cancelled; 057 finds it through 042's finder by Descripcion.
+-- Its lines are in AVI027NDD; 074_clsImprimirNotaDeCredito prints both (sp_DatosNotaDeCredito).
+CREATE TABLE AVI027NDC (
+    `Nota de credito`    INT            NOT NULL AUTO_INCREMENT,
+    Descripcion          VARCHAR(100)   NOT NULL DEFAULT '',
+    `Almacen origen`     INT            NULL,
+    `Caja origen`        INT            NULL,
+    `Operacion origen`   BIGINT         NULL,
+    Cliente              INT            NOT NULL DEFAULT 0,
+    Fecha                VARCHAR(10)    NULL,
+    Hora                 VARCHAR(8)     NULL,
+    Valor                DECIMAL(18,2)  NOT NULL DEFAULT 0,
+    `Nota por sobrante`  INT            NOT NULL DEFAULT 0,
+    `Nota cancelada`     BOOLEAN        NOT NULL DEFAULT 0,
+    PRIMARY KEY (`Nota de credito`)
+);

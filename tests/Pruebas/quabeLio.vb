@@ -1,0 +1,237 @@
+''' <summary>
+''' Catálogo de productos (012_quabeLio) desde el menú: alta de un código, captura y grabación, consulta,
+''' cambio y baja; búsqueda con el diálogo de productos, precios por lista, kit y fotografía.
+''' </summary>
+Public Class MantProductos
+
+    Private Shared Function CodigoNuevo() As String
+        Return "P" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper()
+    End Function
+
+    ''' <summary>Escribe el código y lo da de alta (el mensaje "no registrado" se contesta Sí).</summary>
+    Private Shared Function DarDeAlta(Codigo As String) As Control
+        Dim uc = AbrirDesdeElMenu("Catálogos", "Productos")
+        Escribir(uc, "txtProducto", Codigo)
+        Pulsar(uc, "btnAceptar")
+        Return uc
+    End Function
+
+    Private Shared Sub Capturar(uc As Control, Nombre As String)
+        Escribir(uc, "txtNombre", Nombre)
+        Escribir(uc, "txtCveProductoSAT", "43211507")
+        Ctl(Of ComboBox)(uc, "cmbMedida").SelectedItem = "Pieza"
+        Ctl(Of ComboBox)(uc, "cmbTipoDeMoneda").SelectedItem = "PESO"
+    End Sub
+
+    ''' <summary>
+    ''' Hace Accion dentro de un diálogo contestando con Aceptar los mensajes que salgan (el vigilante de Ventanas
+    ''' no los atiende mientras atiende el diálogo); devuelve sus textos.
+    ''' </summary>
+    Private Shared Function Contestando(Accion As Action) As List(Of String)
+        Dim Textos As New List(Of String)
+        Dim Vigia As New Timer With {.Interval = 100}
+        AddHandler Vigia.Tick, Sub()
+                                   Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible)
+                                   If f Is Nothing Then Exit Sub
+                                   Textos.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                   f.DialogResult = DialogResult.OK
+                               End Sub
+        Vigia.Start()
+        Accion()
+        Vigia.Dispose()
+        Return Textos
+    End Function
+
+    <Fact>
+    Public Sub AltaConsultaCambioYBaja()
+        Dim Codigo = CodigoNuevo()
+        Dim Departamento = CInt(ValorDe("INSERT INTO AVI007DEP (Descripcion) VALUES (@p0); SELECT LAST_INSERT_ID()", "Depto " & Codigo))
+        ValorDe("INSERT INTO AVI008FAM (Departamento, Descripcion) VALUES (@p0, @p1)", Departamento, "Familia " & Codigo)
+        Dim uc = DarDeAlta(Codigo)
+        Assert.Equal("El producto no se tiene registrado, desea darlo de alta...?", Mensajes.Last())
+        Capturar(uc, "Producto de prueba")
+        Ctl(Of ComboBox)(uc, "cmbDepartamento").SelectedItem = "Depto " & Codigo
+        Ctl(Of ComboBox)(uc, "cmbFamilia").SelectedItem = "Familia " & Codigo
+        Escribir(uc, "txtPrecioDeLista", "120")
+        Escribir(uc, "txtExistencia", "5")
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal("El registro ha sido grabado", Mensajes.Last())
+        Assert.Equal("H87", ValorDe("Select ClaveUnidad from AVI010PRO where Producto = @p0", Codigo))
+        Assert.Equal(5.0, ValorDe("Select Existencia from AVI010EXI where Almacen = 1 and Producto = @p0", Codigo))
+
+        Escribir(uc, "txtProducto", Codigo)
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal("Producto de prueba", Ctl(Of TextBox)(uc, "txtNombre").Text)
+        Assert.Equal("Pieza", Ctl(Of ComboBox)(uc, "cmbMedida").Text)
+        Assert.Equal("Familia " & Codigo, Ctl(Of ComboBox)(uc, "cmbFamilia").Text)
+        Assert.Equal("$120.00", Ctl(Of TextBox)(uc, "txtPrecioDeLista").Text)
+        Assert.Equal("5", Ctl(Of TextBox)(uc, "txtExistencia").Text)
+
+        Pulsar(uc, "btnModificar")
+        Escribir(uc, "txtNombre", "Producto cambiado")
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal("Producto cambiado", ValorDe("Select Descripcion from AVI010PRO where Producto = @p0", Codigo))
+
+        Escribir(uc, "txtProducto", Codigo)
+        Pulsar(uc, "btnAceptar")
+        Pulsar(uc, "btnBorrar")
+        Assert.Equal("El registro ha sido borrado", Mensajes.Last())
+        Assert.Null(ValorDe("Select Descripcion from AVI010PRO where Producto = @p0", Codigo))
+    End Sub
+
+    <Fact>
+    Public Sub NoGrabaSinNombreNiAceptaUnCodigoQueYaExiste()
+        Dim Codigo = CodigoNuevo()
+        Dim uc = DarDeAlta(Codigo)
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal("Debe especificar el nombre del producto", Mensajes.Last())
+
+        Pulsar(uc, "btnCancelar")
+        Pulsar(uc, "btnNuevo")
+        Escribir(uc, "txtProducto", Codigo)
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal("El registro no puede ser dado de alta porque ya existe", Mensajes.Last())
+        Assert.Equal("", Ctl(Of TextBox)(uc, "txtProducto").Text)
+    End Sub
+
+    <Fact>
+    Public Sub BuscaUnProductoConElDialogoYLoMuestra()
+        Dim Codigo = CodigoNuevo()
+        ValorDe("INSERT INTO AVI010PRO (Producto, Descripcion) VALUES (@p0, @p1)", Codigo, "Buscado " & Codigo)
+
+        Dim uc = AbrirDesdeElMenu("Catálogos", "Productos")
+        CuandoSeAbra(Of Global.quabeLio.frmBuscarProducto)(
+            Sub(f)
+                Escribir(f, "txtCadena", Codigo)
+                Pulsar(f, "btnBuscar")
+                Pulsar(f, "btnAceptar")
+            End Sub)
+        Pulsar(uc, "btnBuscar")
+        Assert.Equal(Codigo, Ctl(Of TextBox)(uc, "txtProducto").Text)
+        Assert.Equal("Buscado " & Codigo, Ctl(Of TextBox)(uc, "txtNombre").Text)
+        Assert.True(Ctl(Of Button)(uc, "btnModificar").Enabled)
+    End Sub
+    <Fact>
+    Public Sub GrabaLosPreciosCapturadosPorLista()
+        ValorDe("INSERT IGNORE INTO AVI015PLP (Lista, Descripcion, Porcentaje, Signo) VALUES (0, 'Base', 0, '+')")
+        Dim Codigo = CodigoNuevo()
+        Dim uc = DarDeAlta(Codigo)
+        Capturar(uc, "Producto con precio")
+        Dim fg = Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(uc, "fgListasDePrecios")
+        fg.CurrentCell = CType(fg, DataGridView).Rows(0).Cells(1)
+        fg.BeginEdit(True)
+        fg.EditingControl.Text = "116"
+        fg.EndEdit()
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal(116.0, ValorDe("SELECT [Precio de venta] FROM AVI010PLP WHERE Producto = @p0 AND Lista = 0", Codigo))
+    End Sub
+
+    <Fact>
+    Public Sub AgregaUnaListaDePreciosYLaBorraDesdeElProducto()
+        ValorDe("INSERT IGNORE INTO AVI015PLP (Lista, Descripcion, Porcentaje, Signo) VALUES (0, 'Base', 0, '+')")
+        Dim Codigo = CodigoNuevo(), Descripcion = "Lista " & Codigo
+        Dim uc = DarDeAlta(Codigo)
+        Capturar(uc, "Producto con listas")
+        Pulsar(uc, "btnAceptar")
+        Escribir(uc, "txtProducto", Codigo)
+        Pulsar(uc, "btnAceptar")
+        Pulsar(uc, "btnModificar")
+
+        Dim Textos As List(Of String) = Nothing
+        CuandoSeAbra(Of Global.quabeLio.frmAgregarListaDePrecios)(
+            Sub(f)
+                Pulsar(f, "btnNuevo")
+                Escribir(f, "txtDescripcion", Descripcion)
+                Escribir(f, "txtPorcentaje", "5")
+                Escribir(f, "cmbSigno", "-")
+                Textos = Contestando(Sub() Pulsar(f, "btnAceptar"))
+                f.Close()
+            End Sub)
+        Ctl(Of TabControl)(uc, "tabProductos").SelectedTab = Ctl(Of TabPage)(uc, "pagPrecio")
+        Pulsar(uc, "btnAgregarLista")
+        Assert.Matches("^Se ha creado la lista \[\d+\] correctamente\.$", Textos.Single())
+        Dim Lista = CStr(CInt(Textos.Single().Split("["c, "]"c)(1)))
+        Dim dgv = Ctl(Of DataGridView)(uc, "dgvLdP")
+        Dim Fila = dgv.Rows.Cast(Of DataGridViewRow)().Single(Function(r) CStr(r.Cells(0).Value) = Lista).Index
+
+        GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dgv, {New DataGridViewCellEventArgs(5, Fila)})
+        Inactivo()
+        Assert.Equal("¿Desea borrar la lista de precios " & Lista & "?", Mensajes.Last())
+        Assert.Null(ValorDe("SELECT Descripcion FROM AVI015PLP WHERE Lista = @p0", Lista))
+        Assert.DoesNotContain(Lista, dgv.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(0).Value)))
+    End Sub
+    <Fact>
+    Public Sub ArmaUnKitConDosProductosYLoVuelveAMostrar()
+        Dim Codigo = CodigoNuevo(), Piezas = {CodigoNuevo(), CodigoNuevo()}
+        For Each Pieza In Piezas
+            ValorDe("INSERT INTO AVI010PRO (Producto, Descripcion) VALUES (@p0, @p1)", Pieza, "Pieza " & Pieza)
+        Next
+        Dim uc = DarDeAlta(Codigo)
+        Capturar(uc, "Kit de prueba")
+        Ctl(Of TabControl)(uc, "tabProductos").SelectedTab = Ctl(Of TabPage)(uc, "pagKit")
+        Ctl(Of CheckBox)(uc, "chkKitArmado").Checked = True
+        For Each Pieza In Piezas
+            CuandoSeAbra(Of Global.quabeLio.frmBuscarProducto)(
+                Sub(f)
+                    Escribir(f, "txtCadena", Pieza)
+                    Pulsar(f, "btnBuscar")
+                    Pulsar(f, "btnAceptar")
+                End Sub)
+            Pulsar(uc, "btnBuscarKit")
+            Escribir(uc, "txtCantidadKit", "2")
+            Pulsar(uc, "btnOkKit")
+        Next
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal(2L, ValorDe("SELECT COUNT(*) FROM AVI010KIT WHERE Almacen = 1 AND Producto = @p0", Codigo))
+
+        Escribir(uc, "txtProducto", Codigo)
+        Pulsar(uc, "btnAceptar")
+        Dim Renglones = Ctl(Of DataGridView)(uc, "dgvProductosKit").Rows.Cast(Of DataGridViewRow)()
+        Assert.Equal(Piezas.OrderBy(Function(p) p).Select(Function(p) p & "|Pieza " & p & "|2.000").ToArray(), Renglones.Select(Function(r) r.Cells(0).Value & "|" & r.Cells(1).Value & "|" & r.Cells(2).Value).ToArray())
+        Assert.True(Ctl(Of CheckBox)(uc, "chkKitArmado").Checked)
+    End Sub
+    <Fact>
+    Public Sub MuestraLaFotografiaLaConservaAlCambiarYLaQuita()
+        Dim Codigo = CodigoNuevo(), Foto As Byte()
+        Using Imagen As New Bitmap(30, 20), Bytes As New IO.MemoryStream
+            Imagen.Save(Bytes, Imaging.ImageFormat.Png)
+            Foto = Bytes.ToArray()
+        End Using
+        ValorDe("INSERT INTO AVI010PRO (Producto, Descripcion, Fotografia) VALUES (@p0, 'Con foto', @p1)", Codigo, Foto)
+
+        Dim uc = AbrirDesdeElMenu("Catálogos", "Productos")
+        For Each Quitar In {False, True}
+            Escribir(uc, "txtProducto", Codigo)
+            Pulsar(uc, "btnAceptar")
+            Ctl(Of CheckBox)(uc, "chbMostrarFotografia").Checked = True
+            Assert.Equal(New Size(30, 20), Ctl(Of PictureBox)(uc, "pbFotografia").Image.Size)
+            Pulsar(uc, "btnModificar")
+            Capturar(uc, "Con foto")
+            If Quitar Then Pulsar(uc, "btnQuitarImagen")
+            Pulsar(uc, "btnAceptar")
+        Next
+        Assert.Null(ValorDe("SELECT Fotografia FROM AVI010PRO WHERE Producto = @p0", Codigo))
+    End Sub
+    <Fact>
+    Public Sub MuestraLosNumerosDeSerieDelProducto()
+        Dim Codigo = CodigoNuevo()
+        ValorDe("INSERT INTO AVI010PRO (Producto, Descripcion) VALUES (@p0, 'Con series')", Codigo)
+        ValorDe("INSERT INTO AVI010SER (Producto, Serie, Vendido) VALUES (@p0, 'SN-1', 1), (@p0, 'SN-2', 0)", Codigo)
+
+        Dim uc = AbrirDesdeElMenu("Catálogos", "Productos")
+        Escribir(uc, "txtProducto", Codigo)
+        Pulsar(uc, "btnAceptar")
+        Dim Series = Ctl(Of DataGridView)(uc, "dgvSeriesRegistradas").Rows.Cast(Of DataGridViewRow)()
+        Assert.Equal({"1|SN-1|Si", "2|SN-2|No"}, Series.Select(Function(r) r.Cells(0).Value & "|" & r.Cells(1).Value & "|" & r.Cells(2).Value).ToArray())
+    End Sub
+    <Fact>
+    Public Sub LaClaveSatEscritaMuestraSuDescripcion()
+        Dim uc = DarDeAlta(CodigoNuevo())
+        uc.FindForm().Activate()
+        Ctl(Of TextBox)(uc, "txtCveProductoSAT").Focus()
+        Escribir(uc, "txtCveProductoSAT", "43211507")
+        Ctl(Of TextBox)(uc, "txtNombre").Focus()
+        Inactivo()
+        Assert.Equal("Computadores de escritorio", Ctl(Of TextBox)(uc, "txtDescProductoSAT").Text)
+    End Sub
+End Class
