@@ -3,6 +3,9 @@ Imports System.IO
 Public Class frmDatosXML
 
     Dim oPGTimbres As New clsProcGenerales.clsTimbres
+    Private pServidor As String = ""
+    Private pBaseDeDatos As String = ""
+    Private pAlmacen As Integer = 0
     Dim dsInformacion As DataSet
     Dim oFacturar As New evdeRia.clsFacturacion
     Dim oProcGenerales As New clsProcGenerales.clsProcGenerales

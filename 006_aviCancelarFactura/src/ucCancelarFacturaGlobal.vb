@@ -41,6 +41,12 @@ Public Class ucCancelarFacturaGlobal
     Const ele_ClaveDeCancelacion = 5
     Const ele_FolioSustitucion = 6
     Const ele_Columnas = 6
+    Private pAlmacen As Integer = 0
+    Private pServidor As String = ""
+    Private pBaseDeDatos As String = ""
+    Private pNombreDeUsuario As String = ""
+    Private pPermitirSeleccionarAlmacen As Boolean = False
+    Private pClienteGenerico As Integer = 0
     Public WriteOnly Property Almacen As Integer
         Set(ByVal value As Integer)
             pAlmacen = value
@@ -287,7 +293,7 @@ Public Class ucCancelarFacturaGlobal
 
         If IsNumeric(txtCliente.Text) Then Cliente = txtCliente.Text
 
-        Dim EvtosCancelacion As New frmMotivo With {.Cliente = Cliente}
+        Dim EvtosCancelacion As New frmMotivo With {.Cliente = Cliente, .Servidor = pServidor, .BaseDeDatos = pBaseDeDatos}
         EvtosCancelacion.VentaOAbono = "V"
         EvtosCancelacion.InicializarControl()
         EvtosCancelacion.ShowDialog()

@@ -124,7 +124,7 @@ Partial Public Class ucCapturaDeProductos
         CargandoGrid = True
 
         ' The row array has 19 slots (0 to 18). Slots 7 to 9 start at zero, and the three flags
-        ' are stored as 1 or 0 from the checkboxes.
+        ' are stored as True or False from the checkboxes, as the grid's readers compare them.
         vRenglon(0) = vRegistro
         vRenglon(1) = tbCNoIdentificacion.Text.Trim
         vRenglon(2) = tbCDescripcion.Text.Trim
@@ -137,11 +137,11 @@ Partial Public Class ucCapturaDeProductos
         vRenglon(9) = 0
         vRenglon(gp_Total) = tbCTotal.Text
         vRenglon(gp_ClaveSAT) = "" 'NO APLICA AUN PARA ESTE PROCESO
-        vRenglon(gp_Omitir) = IIf(chbOmitir.Checked, 1, 0)
+        vRenglon(gp_Omitir) = chbOmitir.Checked
         vRenglon(gp_Buscar) = ""
         vRenglon(gp_Existencia) = 0
-        vRenglon(gp_EmasP) = IIf(chbEmasP.Checked, 1, 0)
-        vRenglon(16) = IIf(chbEen0EmasP.Checked, 1, 0)
+        vRenglon(gp_EmasP) = chbEmasP.Checked
+        vRenglon(16) = chbEen0EmasP.Checked
         vRenglon(gp_Procesado) = 0
 
         ' The row is added before the capture controls are cleared, since every value is read from

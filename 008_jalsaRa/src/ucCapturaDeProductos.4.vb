@@ -400,6 +400,156 @@ Partial Public Class ucCapturaDeProductos
 
     End Sub
 
+    Private Function ValidaInformacion() As Boolean
+        If Almacen = 0 Then
+            MsgBox("Debe seleccionar el almacen donde se recibe la mercancia.", MsgBoxStyle.Exclamation, "ALMACEN")
+            Return False
+        End If
+        If dgvProductos.Rows.Count = 0 Then
+            MsgBox("Debe registrar al menos un producto.", MsgBoxStyle.Exclamation, "PRODUCTOS")
+            Return False
+        End If
+        Return btnValidarProductosClick()
+    End Function
+
+    ''' <summary>
+    ''' Los productos que afectan existencias (EmasP o Een0EmasP) deben estar homologados con un
+    ''' producto local (columna Buscar); los que no lo están se marcan en naranja.
+    ''' </summary>
+    Private Function btnValidarProductosClick() As Boolean
+        Dim SinHomologar As Integer = 0
+
+        For Each vRow As DataGridViewRow In dgvProductos.Rows
+            If CBool(vRow.Cells(gp_EmasP).Value) Or CBool(vRow.Cells(gp_Een0EmasP).Value) Then
+                If Convert.ToString(vRow.Cells(gp_Buscar).Value).Trim = "" Then
+                    vRow.DefaultCellStyle.BackColor = Color.Orange
+                    SinHomologar += 1
+                End If
+            End If
+        Next
+        If SinHomologar > 0 Then
+            MsgBox("Existen " & SinHomologar & " productos que afectan existencias sin un producto local.", MsgBoxStyle.Exclamation, "VALIDAR PRODUCTOS")
+            Return False
+        End If
+        Return True
+    End Function
+
+    Private Function ActualizaInformacionGeneral() As Boolean
+        Dim Periodo As Integer = 0
+        Dim Anticipo As Decimal = 0
+
+        If cmbPeriodoDeTiempo.SelectedIndex >= 0 Then Periodo = ArrPDT(cmbPeriodoDeTiempo.SelectedIndex)
+        If IsNumeric(tbAnticipo.Text) Then Anticipo = tbAnticipo.Text
+
+        ' Una nota guarda su número; una factura, su serie y folio.
+        Return RegistroCorrecto(oMantCXP.ActualizarCXP(pBaseDeDatos, pServidor, pProveedor, pCuenta, Almacen, Format(Now, MascaraFechaAMD),
+                                                       tbOrdenDeCompra.Text, IIf(rbNota.Checked, tbNota.Text, Nothing),
+                                                       IIf(rbFactura.Checked, tbFactura.Text, Nothing), IIf(rbFactura.Checked, tbSerie.Text.Trim, Nothing),
+                                                       Format(dtpFechaFactura.Value, MascaraFechaAMD), numAPagarEn.Value, Periodo,
+                                                       Format(dtpAPartirDe.Value, MascaraFechaAMD), Anticipo, pNombreDeUsuario, Format(Now, MascaraFechaAMD)),
+                                "Ha ocurrido un error al registrar los datos generales de la cuenta.")
+    End Function
+
+    ''' <summary>
+    ''' Graba cada renglón del detalle (Secuencia = renglón + 1) y, si afecta existencias, las del
+    ''' producto local: 1 suma la cantidad (EmasP), 2 la deja como existencia (Een0EmasP).
+    ''' </summary>
+    Private Function ActualizarDetalleCXP() As Boolean
+        For Each vRow As DataGridViewRow In dgvProductos.Rows
+            Dim Cantidad As Decimal = Importe(vRow.Cells(gp_Cantidad).Value)
+            Dim PUnitario As Decimal = Importe(vRow.Cells(gp_PrecioUnitario).Value)
+            Dim Descuento As Decimal = Importe(vRow.Cells(gp_Descuento).Value)
+            Dim ImpR As Decimal = Importe(vRow.Cells(gp_ImpuestoR).Value)
+            Dim ImpT As Decimal = Importe(vRow.Cells(gp_ImpuestoT).Value)
+            Dim PUnitarioCI As Decimal = PUnitario
+            Dim ProductoLocal As String = Convert.ToString(vRow.Cells(gp_Buscar).Value).Trim
+            Dim Metodo As Integer = 0
+
+            If CBool(vRow.Cells(gp_EmasP).Value) Then
+                Metodo = 1
+            ElseIf CBool(vRow.Cells(gp_Een0EmasP).Value) Then
+                Metodo = 2
+            End If
+            If Cantidad <> 0 Then PUnitarioCI = (Cantidad * PUnitario - Descuento + ImpT - ImpR) / Cantidad
+
+            If Not RegistroCorrecto(oMantCXP.ActualizarDetalleCXP(pBaseDeDatos, pServidor, pProveedor, pCuenta, vRow.Index + 1,
+                                                                  Convert.ToString(vRow.Cells(gp_NoIdentificacion).Value), Convert.ToString(vRow.Cells(gp_Descripcion).Value),
+                                                                  ProductoLocal, Cantidad, Convert.ToString(vRow.Cells(gp_Unidad).Value),
+                                                                  Convert.ToString(vRow.Cells(gp_ClaveSAT).Value), Convert.ToString(vRow.Cells(gp_CveUnidad).Value),
+                                                                  PUnitario, PUnitarioCI, ImpR, ImpT, Descuento, 0, Nothing, Cantidad, True, True,
+                                                                  Format(Now, MascaraFechaAMD), Metodo),
+                                    "Ha ocurrido un error al registrar el detalle de productos de la cuenta.") Then
+                Return False
+            End If
+            If Metodo > 0 And ProductoLocal <> "" Then
+                If Not RegistroCorrecto(oMantCXP.ActualizarExistenciaCXP(pBaseDeDatos, pServidor, Almacen, ProductoLocal, Cantidad, Metodo),
+                                        "Ha ocurrido un error al actualizar las existencias del producto " & ProductoLocal & ".") Then
+                    Return False
+                End If
+            End If
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Los impuestos de cada concepto leídos del XML, con la Secuencia de su renglón (concepto + 1).
+    ''' </summary>
+    Private Function ActualizarInformacionDeImpuestosCXP() As Boolean
+        Return RegistrarImpuestos("T", ConImpT.impuesto, ConImpT.TasaOCuota, ConImpT.importe, ConImpT.Base, ConImpT.TipoFactor) AndAlso
+               RegistrarImpuestos("R", ConImpR.impuesto, ConImpR.TasaOCuota, ConImpR.importe, ConImpR.Base, ConImpR.TipoFactor)
+    End Function
+
+    Private Function RegistrarImpuestos(Tipo As String, Impuesto() As String, Tasa() As Double, ImporteImp() As Double, Base() As Double, TipoFactor() As String) As Boolean
+        If IsNothing(Impuesto) Then Return True
+        For h As Integer = 0 To UBound(Impuesto)
+            If Not String.IsNullOrEmpty(Impuesto(h)) Then
+                If Not RegistroCorrecto(oMantCXP.RegistrarImpuestosCXP(pBaseDeDatos, pServidor, pProveedor, pCuenta, h + 1, 1, Tipo, Impuesto(h),
+                                                                       Tasa(h), ImporteImp(h), Base(h), TipoFactor(h), Impuesto(h), CInt(Tasa(h) * 100)),
+                                        "Ha ocurrido un error al registrar los impuestos de la cuenta.") Then
+                    Return False
+                End If
+            End If
+        Next
+        Return True
+    End Function
+
+    Private Function ActualizaInformacionDeCalendarioDePagos() As Boolean
+        For Each vRow As DataGridViewRow In dgvDetalleDePagos.Rows
+            If Not RegistroCorrecto(oMantCXP.RegrabarCalendarioDePagosParaProveedor(pBaseDeDatos, pServidor, pProveedor, pCuenta,
+                                                                                    CInt(vRow.Cells(gdp_NumeroDePago).Value), vRow.Cells(gdp_FechaProgramada).Value,
+                                                                                    Importe(vRow.Cells(gdp_ImporteProgramado).Value), Nothing, Nothing,
+                                                                                    vRow.Cells(gdp_NumeroDeOperacion).Value, Importe(vRow.Cells(gdp_ImportePagado).Value),
+                                                                                    vRow.Cells(gdp_FechaDePago).Value, Nothing, vRow.Cells(gdp_Observaciones).Value,
+                                                                                    pNombreDeUsuario, Format(Now, MascaraFechaAMD)),
+                                    "Ha ocurrido un error al registrar el calendario de pagos.") Then
+                Return False
+            End If
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Lee el renglón de estado de un procedimiento y lo cierra; un Resultado "NOK" se avisa con
+    ''' Mensaje y devuelve False.
+    ''' </summary>
+    Private Function RegistroCorrecto(DatosLeidos As SqlClient.SqlDataReader, Mensaje As String) As Boolean
+        Dim Correcto As Boolean = True
+
+        If DatosLeidos.Read() Then
+            If DatosLeidos.Item("Resultado") = "NOK" Then
+                MsgBox(Mensaje & " " & DatosLeidos.Item("Codigo de error").ToString.Trim, MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "ERROR AL GRABAR")
+                Correcto = False
+            End If
+        End If
+        DatosLeidos.Close()
+        Return Correcto
+    End Function
+
+    Private Function Importe(Valor As Object) As Decimal
+        If IsNumeric(Valor) Then Return CDec(Valor)
+        Return 0
+    End Function
+
     Private Sub ActualizaInformacionDeImpuestos()
         Dim DatosLeidos As SqlClient.SqlDataReader = Nothing
 

@@ -482,6 +482,28 @@ Partial Public Class ucCapturaDeProductos
         Next
     End Sub
 
+    ''' <summary>
+    ''' Abre la cuenta del proveedor; la base de datos da su número, que se muestra en tbCuenta.
+    ''' </summary>
+    Private Sub CrearRegistro()
+        Dim DatosLeidos As SqlClient.SqlDataReader = Nothing
+
+        DatosLeidos = oMantCXP.CrearRegistro(pBaseDeDatos, pServidor, pProveedor, pNombreDeUsuario, Format(Now, MascaraFechaAMD))
+        If DatosLeidos.Read() Then
+            If DatosLeidos.Item("Resultado") = "OK" Then
+                Cuenta = DatosLeidos.Item("Llave")
+            Else
+                MsgBox("Ha ocurrido un error al crear la cuenta por pagar. " & DatosLeidos.Item("Codigo de error").ToString.Trim, MsgBoxStyle.Exclamation, "CREAR CUENTA")
+            End If
+        End If
+        DatosLeidos.Close()
+    End Sub
+
+    Private Function ObtenerEquivalenciaEnDias() As Integer
+        If cmbPeriodoDeTiempo.SelectedIndex < 0 Then Return 0
+        Return ArrEquivalencias(cmbPeriodoDeTiempo.SelectedIndex)
+    End Function
+
     Public Sub InicializarControl()
         ' Starting with Nota checked makes HabilitarControlesGenerales take the note branch until
         ' the user switches to invoice.

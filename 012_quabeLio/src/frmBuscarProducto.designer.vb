@@ -51,5 +51,5 @@ Partial Class frmBuscarProducto
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents UcBuscarP1 As clsBuscarP.ucBuscarP
+    Public WithEvents UcBuscarP1 As clsBuscarP.ucBuscarP
 End Class

@@ -1542,7 +1542,7 @@ Public Class clsNotaDeCredito40
         Complemento.NoCertificadoSAT = ""
         Complemento.SelloSAT = ""
 
-        If Boolean.Parse(Respuesta.Attributes.Item("esValido").Value) Then
+        If Boolean.Parse(Respuesta.Attributes("esValido").Value) Then
             ' Split with no arguments breaks the stamp node's XML at whitespace. Each attribute is
             ' then read from its own token of the form Name="value".
             Dim TimbreSeparado() As Object = Respuesta.FirstChild.OuterXml.Split()
@@ -1596,7 +1596,7 @@ Public Class clsNotaDeCredito40
             ListadoErrores.Append("\n")
 
             For Each Nodo As System.Xml.XmlNode In Respuesta.SelectNodes("//Error")
-                ListadoErrores.Append(Nodo.Attributes.Item("codigo").Value & " - " & Nodo.Attributes.Item("mensaje").Value & "\n")
+                ListadoErrores.Append(Nodo.Attributes("codigo").Value & " - " & Nodo.Attributes("mensaje").Value & "\n")
             Next
 
             ' Each provider error adds "codigo - mensaje" to MsgError.

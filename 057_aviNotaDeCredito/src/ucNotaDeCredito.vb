@@ -1317,7 +1317,7 @@ Public Class ucNotaDeCredito
                         MsgBox("Mensaje de advertencia: [" & mensajeError & "]", MsgBoxStyle.OkOnly, "ADVERTENCIA")
                     Else
                         MsgBox("Codigo de error: [" & codigoError.Trim & "]. Mensaje de error: [" & mensajeError & "]", MsgBoxStyle.OkOnly, "ERROR AL GENERAR FACTURA ELECTRONICA")
-                        oNotaDeCredito40.ReversarNotaDeCredito40(pServidor, pBaseDeDatos, CType(txtNotaDeCredito.Text.Trim, Integer))
+                        oNotaDeCredito40.ReversarNotaDeCredito40(pBaseDeDatos, pServidor, CType(txtNotaDeCredito.Text.Trim, Integer))
                     End If
                 End If
 

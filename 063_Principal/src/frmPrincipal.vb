@@ -48,8 +48,12 @@ Public Class frmPrincipal
         Agregar("Ventas", "Borrar información de ventas", GetType(aviBorraInformacion.ucBorraInformacion), "IniciarControl", "")
         Agregar("Ventas", "Cancelar tickets", GetType(aviCancTickets.ucCancTickets), "InicializarControl", "")
         Agregar("Ventas", "Revisión de ventas", GetType(clsRevisionDeVentas.ucRevisionDeVentas), "InicializarControl", "")
+        Agregar("Ventas", "Consulta de precios", GetType(aviConsPrecios.ucConsPrecios), "InicializarControl", "btnSalirClick")
+        Agregar("Facturación", "Cancelar facturas", GetType(aviCancelarFactura.ucCancelarFacturaGlobal), "InicializarControl", "")
+        Agregar("Facturación", "Notas de crédito", GetType(aviNotaDeCredito.ucNotaDeCredito), "InicializarControl", "")
         Agregar("Cuentas por cobrar", "Cuentas por cobrar", GetType(brariLia.ucCuentasPorCobrar), "InicializarControl", "")
         Agregar("Cuentas por pagar", "Pagos a proveedores", GetType(fendaRex.ucCXPDiaria), "", "CerrarElControl")
+        Agregar("Cuentas por pagar", "Captura de compras", GetType(jalsaRa.ucCuentasPorPagar), "InicializarControl", "")
         Agregar("Reportes", "Ventas diarias", GetType(aviRptVentasDiarias.ucRptVentasDiarias), "InicializarControl", "")
         Agregar("Reportes", "Corte de caja", GetType(aviRptCorteDeCaja.ucCorteDeCaja), "InicializarControl", "")
         Agregar("Reportes", "Compras", GetType(aviRptDeCompras.ucRptDeCompras), "InicializarControl", "")
@@ -73,13 +77,13 @@ Public Class frmPrincipal
     End Sub
 
     ''' <summary>
-    ''' Crea el control, le asigna servidor, base de datos, usuario, almacén, caja y ancho del ticket (los
-    ''' que tenga), lo acomoda en la ventana y llama a su método de inicio (si tiene).
+    ''' Crea el control, le asigna servidor, base de datos, usuario, almacén, caja, ancho del ticket, cliente
+    ''' genérico y versión de las facturas (los que tenga), lo acomoda en la ventana y llama a su método de inicio (si tiene).
     ''' </summary>
     Public Function Abrir(Tipo As Type, MetodoDeInicio As String, EventoDeCierre As String) As Control
         CerrarElControl()
         Dim uc As Control = CType(Activator.CreateInstance(Tipo), Control)
-        For Each Propiedad As String In {"Servidor", "BaseDeDatos", "NombreDeUsuario", "Almacen", "Caja", "Ticket58", "Ticket80"}
+        For Each Propiedad As String In {"Servidor", "BaseDeDatos", "NombreDeUsuario", "Almacen", "Caja", "Ticket58", "Ticket80", "ClienteGenerico", "VersionFactura"}
             Dim pi As PropertyInfo = Tipo.GetProperty(Propiedad)
             If pi IsNot Nothing AndAlso pi.CanWrite Then
                 pi.SetValue(uc, Convert.ChangeType(ConfigurationManager.AppSettings(Propiedad), pi.PropertyType), Nothing)

@@ -8,7 +8,14 @@ BEGIN
            COALESCE(SUM(v.`Global de importe de venta` + v.`Total de impuestos retenidos` + v.`Total de impuestos trasladados`
                         + v.`Global de aportacion excenta`
                         - COALESCE((SELECT SUM(p.`Total pagado`) FROM AVI025PAG p
-                                    WHERE p.Almacen = v.Almacen AND p.Caja = v.Caja AND p.Operacion = v.Operacion), 0)), 0) AS `Total Cobrado`
+                                    WHERE p.Almacen = v.Almacen AND p.Caja = v.Caja AND p.Operacion = v.Operacion), 0)), 0) AS `Total Cobrado`,
+           -- 022_clsVentas: the same debt as Saldo, and the customer's limits to be warned of it or denied credit (its alarm).
+           COALESCE(SUM(v.`Global de importe de venta` + v.`Total de impuestos retenidos` + v.`Total de impuestos trasladados`
+                        + v.`Global de aportacion excenta`
+                        - COALESCE((SELECT SUM(p.`Total pagado`) FROM AVI025PAG p
+                                    WHERE p.Almacen = v.Almacen AND p.Caja = v.Caja AND p.Operacion = v.Operacion), 0)), 0) AS Saldo,
+           (SELECT c.`Limite para notificacion de adeudo` FROM AVI023CLI c WHERE c.Cliente = Cliente) AS `Limite para notificacion de adeudo`,
+           (SELECT c.`Limite para negacion de credito` FROM AVI023CLI c WHERE c.Cliente = Cliente) AS `Limite para negacion de credito`
     FROM AVI028V01 v
     WHERE v.Cliente = Cliente;
 END //

@@ -10,5 +10,15 @@ CREATE TABLE AVI025DOC (
     Documento            VARCHAR(50)    NULL,
     Valor                DECIMAL(18,2)  NOT NULL DEFAULT 0,
     NumeroDeInstitucion  INT            NULL,
+    -- 038_syroLia: a document handed for a credit instalment (sp_GrabarPagoPorAbonoDocumentos) with the SPEI and account data that
+    -- 020's CFDI payment complement writes (Pago RfcEmisorCtaOrd, CtaOrdenante, RfcEmisorCtaBen, CtaBeneficiario, TipoCadPago...).
+    RFCEmisorCuentaOrdenante  VARCHAR(13)    NULL,
+    CtaOrdenante              VARCHAR(50)    NULL,
+    RfcEmisorCtaBen           VARCHAR(13)    NULL,
+    CtaBeneficiario           VARCHAR(50)    NULL,
+    TipoCadenaPago            VARCHAR(10)    NULL,
+    CertPago                  VARCHAR(1000)  NULL,
+    CadPago                   VARCHAR(1000)  NULL,
+    SelloPago                 VARCHAR(1000)  NULL,
     KEY (Almacen, Caja, Operacion)
 );

@@ -31,5 +31,11 @@ CREATE TABLE AVI028V01 (
     -- Who cancelled or restored the sale last, and when (sp_CancelarDescancelarVenta).
     Usuario                          VARCHAR(15)    NULL,
     `Fecha de actualizacion`         DATE           NULL,
+    -- 022_clsVentas ucCaja: the seller's commission, the credit terms (down payment, number of payments) and the remarks
+    -- printed on the invoice (sp_RegrabarVendedorDeVenta, sp_RegrabarClienteDeVenta, sp_RegrabarObservacionesVenta).
+    `Porcentaje de comision`         DECIMAL(18,4)  NOT NULL DEFAULT 0,
+    `Importe de anticipo`            DECIMAL(18,2)  NOT NULL DEFAULT 0,
+    `Numero de pagos`                INT            NOT NULL DEFAULT 0,
+    Observaciones                    VARCHAR(254)   NULL,
     PRIMARY KEY (Almacen, Caja, Operacion)
 );

@@ -14,6 +14,11 @@ CREATE TABLE AVI044COB (
     `Importe de abono`    DECIMAL(18,2) NOT NULL DEFAULT 0,
     `Letra de factura`    VARCHAR(25)   NULL,
     Factura               INT           NULL,
+    -- 038_syroLia ucCXCDiaria collects an instalment: who recorded it and when (sp_RegrabarCobroPorAbonoAlCredito), and the
+    -- credit's balance before it (sp_ActualizaSaldoAnteriorEnCadaCobro), the ImpSaldoAnt of its CFDI payment complement.
+    Usuario                   VARCHAR(15)   NULL,
+    `Fecha de actualizacion`  DATE          NULL,
+    `Saldo anterior`          DECIMAL(18,2) NOT NULL DEFAULT 0,
     KEY (Almacen, Caja, Operacion),
     KEY (Credito, NumeroDeAbono)
 );

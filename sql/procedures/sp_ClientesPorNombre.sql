@@ -1,0 +1,9 @@
+-- Every customer ordered by name (evdeRia.clsConsClientes.ConsultaClientesPorNombre; 017_clsBuscarCotizacion fills cboCliente).
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_ClientesPorNombre()
+BEGIN
+    SELECT c.Cliente, c.Nombre
+    FROM AVI023CLI c
+    ORDER BY c.Nombre;
+END //
+DELIMITER ;

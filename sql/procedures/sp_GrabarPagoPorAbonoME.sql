@@ -1,0 +1,36 @@
+-- Adds the foreign currency handed for an instalment (evdeRia.clsMantPagos.GrabarPagoPorAbonoME; 038 ucCXCDiaria, after
+-- sp_GrabarPagoPorAbonoAlCredito): Importe in the currency whose SAT code is Moneda (AVI011MON.Clave), at TipoDeCambio, worth
+-- ValorMXN pesos, on the instalment's payment row; the payment's total and change and the instalment's paid amount follow.
+-- Status row: Resultado 'OK' or 'NOK' with "Codigo de error"; Llave is the instalment number.
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_GrabarPagoPorAbonoME(IN Credito INT, IN NumeroDeAbono INT, IN Moneda CHAR(3), IN Importe DOUBLE,
+    IN TipoDeCambio DOUBLE, IN ValorMXN DOUBLE)
+BEGIN
+    DECLARE vAlmacen INT;
+    DECLARE vCaja INT;
+    DECLARE vOperacion BIGINT;
+    DECLARE Mensaje TEXT;
+    DECLARE EXIT HANDLER FOR SQLEXCEPTION
+    BEGIN
+        GET DIAGNOSTICS CONDITION 1 Mensaje = MESSAGE_TEXT;
+        SELECT 'NOK' AS Resultado, NumeroDeAbono AS Llave, Mensaje AS `Codigo de error`;
+    END;
+    SELECT b.Almacen, b.Caja, b.Operacion INTO vAlmacen, vCaja, vOperacion
+    FROM AVI044COB b WHERE b.Credito = Credito AND b.NumeroDeAbono = NumeroDeAbono LIMIT 1;
+    UPDATE AVI025PAG p
+    SET p.`Importe en moneda extranjera` = p.`Importe en moneda extranjera` + Importe,
+        p.`Tipo de moneda` = (SELECT m.`Tipo de moneda` FROM AVI011MON m WHERE m.Clave = Moneda LIMIT 1),
+        p.`Valor de cambio` = TipoDeCambio, p.`Total pagado` = p.`Total pagado` + ValorMXN
+    WHERE p.Almacen = vAlmacen AND p.Caja = vCaja AND p.Operacion = vOperacion AND p.Consecutivo = NumeroDeAbono;
+    IF ROW_COUNT() = 0 THEN
+        SELECT 'NOK' AS Resultado, NumeroDeAbono AS Llave, 'No existe el pago del abono' AS `Codigo de error`;
+    ELSE
+        UPDATE AVI025PAG p SET p.`Cambio entregado` = GREATEST(p.`Total pagado` - p.`Total a pagar`, 0)
+        WHERE p.Almacen = vAlmacen AND p.Caja = vCaja AND p.Operacion = vOperacion AND p.Consecutivo = NumeroDeAbono;
+        UPDATE AVI044COB b SET b.`Importe de abono` = (SELECT LEAST(p.`Total pagado`, p.`Total a pagar`) FROM AVI025PAG p
+            WHERE p.Almacen = vAlmacen AND p.Caja = vCaja AND p.Operacion = vOperacion AND p.Consecutivo = NumeroDeAbono)
+        WHERE b.Credito = Credito AND b.NumeroDeAbono = NumeroDeAbono;
+        SELECT 'OK' AS Resultado, NumeroDeAbono AS Llave, '' AS `Codigo de error`;
+    END IF;
+END //
+DELIMITER ;

@@ -1,0 +1,10 @@
+-- Every sub-customer ordered by name (evdeRia.clsConsSubClientes.ConsultaSubClientesPorNombre; 022_clsVentas fills its
+-- sub-customer combo).
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_SubClientesPorNombre()
+BEGIN
+    SELECT s.`Sub cliente`, s.Descripcion
+    FROM AVI023SUB s
+    ORDER BY s.Descripcion;
+END //
+DELIMITER ;

@@ -1,0 +1,9 @@
+-- Every seller ordered by name (evdeRia.clsMantVendedores.ConsultaVendedores; 017_clsBuscarCotizacion fills cboVendedor).
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_VendedoresPorNombre()
+BEGIN
+    SELECT v.Vendedor, v.Nombre
+    FROM AVI049VEN v
+    ORDER BY v.Nombre;
+END //
+DELIMITER ;

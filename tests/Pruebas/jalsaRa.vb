@@ -1,0 +1,232 @@
+Imports CrystalDecisions.CrystalReports.Engine
+
+''' <summary>
+''' Captura de compras (008_jalsaRa) desde el menú Cuentas por pagar: las cuentas de un proveedor
+''' (ucCuentasPorPagar) y, en su ventana, la captura de una nota o de una factura leída de su CFDI
+''' (ucCapturaDeProductos) con su calendario de pagos; la matriz de pagos (041) y el reporte de compras
+''' (033) leen lo capturado. Cada prueba usa un proveedor nuevo.
+''' </summary>
+Public Class PruebasCapturaDeCompras
+
+    Private Shared ReadOnly Almacen As Integer = CInt(Configuration.ConfigurationManager.AppSettings("Almacen"))
+
+    ''' <summary>La tienda de pruebas, elegible en la captura, y un proveedor nuevo; devuelve su número.</summary>
+    Private Shared Function ProveedorNuevo() As Integer
+        ValorDe("INSERT INTO AVI001GEN ([Permitir seleccionar almacen]) SELECT 1 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM AVI001GEN)")
+        ValorDe("UPDATE AVI001GEN SET [Permitir seleccionar almacen] = 1")
+        ValorDe("INSERT IGNORE INTO AVI002ALM (Almacen, Nombre) VALUES (@p0, 'Almacen de pruebas')", Almacen)
+        Dim Proveedor = CInt(ValorDe("SELECT COALESCE(MAX(Proveedor), 0) + 1 FROM AVI014PRV"))
+        ValorDe("INSERT INTO AVI014PRV (Proveedor, Nombre) VALUES (@p0, @p1)", Proveedor, "PROVEEDOR " & Proveedor)
+        Return Proveedor
+    End Function
+
+    ''' <summary>Abre Captura de compras con el proveedor y pulsa Nuevo; Captura se aplica a la ventana de la captura.</summary>
+    Private Shared Function CapturarCompra(Proveedor As Integer, Captura As Action(Of Form)) As Control
+        Dim uc = AbrirDesdeElMenu("Cuentas por pagar", "Captura de compras")
+        Escribir(uc, "txtProveedor", CStr(Proveedor))
+        Pulsar(uc, "btnAceptar")
+        ' Con la ventana ya en su ciclo de mensajes, para que se contesten los mensajes que muestre.
+        CuandoSeAbra(Of Form)(Sub(f) f.BeginInvoke(New Action(Sub() Captura(f))))
+        Pulsar(uc, "btnNuevo")
+        Return uc
+    End Function
+
+    ''' <summary>Registra a mano un producto de la nota.</summary>
+    Private Shared Sub IngresarProducto(f As Form, Codigo As String, Cantidad As String, Precio As String)
+        Escribir(f, "tbCNoIdentificacion", Codigo)
+        Escribir(f, "tbCDescripcion", "PRODUCTO " & Codigo)
+        Escribir(f, "tbCCantidad", Cantidad)
+        Escribir(f, "tbCPUnitario", Precio)
+        Ctl(Of ComboBox)(f, "cboCClaveDeUnidad").SelectedIndex = 0
+        Pulsar(f, "btnIngresar")
+    End Sub
+
+    ''' <summary>Pide pagar la cuenta en Pagos abonos mensuales.</summary>
+    Private Shared Sub PagarEn(f As Form, Pagos As Integer)
+        Ctl(Of NumericUpDown)(f, "numAPagarEn").Value = Pagos
+        Dim Periodo = Ctl(Of ComboBox)(f, "cmbPeriodoDeTiempo")
+        Periodo.SelectedIndex = Periodo.FindStringExact("MES(ES)")
+    End Sub
+
+    Private Shared Sub ElegirAlmacen(f As Form)
+        Ctl(Of C1.Win.C1List.C1Combo)(f, "cboAlmacenes").Text = "Almacen de pruebas"
+    End Sub
+
+    <Fact>
+    Public Sub CapturaUnaNotaConSuCalendarioYLaMatrizYElReporteLaLeen()
+        Dim Proveedor = ProveedorNuevo()
+        Dim Producto = "P" & Proveedor
+        ValorDe("INSERT INTO AVI010EXI (Almacen, Producto, Existencia) VALUES (@p0, @p1, 5)", Almacen, Producto)
+
+        Dim uc = CapturarCompra(Proveedor,
+            Sub(f)
+                ElegirAlmacen(f)
+                Escribir(f, "tbNota", "77")
+                Ctl(Of CheckBox)(f, "chbEmasP").Checked = True
+                IngresarProducto(f, Producto, "10", "2.50")
+                Pulsar(f, "btnHomologarCodigos")
+                PagarEn(f, 2)
+                Pulsar(f, "btnAceptar")
+            End Sub)
+
+        Assert.Equal({"El registro ha sido actualizado correctamente."}, Mensajes)
+        Assert.Equal(77, CInt(ValorDe("SELECT Nota FROM AVI045CXP WHERE Proveedor = @p0 AND Cuenta = 1", Proveedor)))
+        Assert.Equal(25D, CDec(ValorDe("SELECT [Total a pagar] FROM AVI045CXP WHERE Proveedor = @p0 AND Cuenta = 1", Proveedor)))
+        Assert.Equal(Producto, ValorDe("SELECT [Producto local] FROM AVI045PCP WHERE Proveedor = @p0 AND Secuencia = 1", Proveedor))
+        Assert.Equal(25D, CDec(ValorDe("SELECT SUM([Importe programado]) FROM AVI045CDP WHERE Proveedor = @p0 HAVING COUNT(*) = 2", Proveedor)))
+        Assert.Equal(15.0, CDbl(ValorDe("SELECT Existencia FROM AVI010EXI WHERE Almacen = @p0 AND Producto = @p1", Almacen, Producto)))
+        Dim Cuentas = Ctl(Of DataGridView)(uc, "dgvCuentasPorPagar")
+        Assert.Equal("$25.00", Cuentas.Rows.Cast(Of DataGridViewRow)().Single().Cells(9).Value)
+
+        ' El botón de la cuenta la muestra como se grabó.
+        Dim Productos = 0, Total = ""
+        CuandoSeAbra(Of Form)(
+            Sub(f)
+                Productos = Ctl(Of DataGridView)(f, "dgvProductos").Rows.Count
+                Total = Ctl(Of TextBox)(f, "tbTotal").Text
+                f.Close()
+            End Sub)
+        MarcarCasilla(uc, "dgvCuentasPorPagar", 0, 0)
+        Assert.Equal(1, Productos)
+        Assert.Equal("25.00", Total)
+
+        uc = AbrirDesdeElMenu("Cuentas por pagar", "Pagos a proveedores")
+        Pulsar(uc, "btnBuscar")
+        Dim Matriz = Ctl(Of DataGridView)(uc, "dgvMatrizCXP").Rows.Cast(Of DataGridViewRow)().Single(Function(r) CInt(r.Cells(0).Value) = Proveedor)
+        Assert.Equal(25D, CDec(Matriz.Cells(3).Value))
+
+        Dim Carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "rpt008")
+        IO.Directory.CreateDirectory(Carpeta)
+        IO.File.WriteAllText(IO.Path.Combine(Carpeta, "rpt40c01.rpt"), "")
+        ValorDe("UPDATE AVI002ALM SET [Ruta de reportes] = @p1 WHERE Almacen = @p0", Almacen, Carpeta)
+        uc = AbrirDesdeElMenu("Reportes", "Compras")
+        Pulsar(uc, "btnGenerar")
+        Dim Reporte = CType(CType(Ctl(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(uc, "CrystalReportViewer1").ReportSource, ReportDocument).Datos, DataTable)
+        Assert.Equal(25D, CDec(Reporte.Rows.Cast(Of DataRow)().Single(Function(r) CInt(r("Proveedor")) = Proveedor)("Total a pagar")))
+    End Sub
+
+    <Fact>
+    Public Sub ModificaElCalendarioDeLaCuentaElegidaSinBorrarla()
+        Dim Proveedor = ProveedorNuevo()
+        ValorDe("INSERT INTO AVI045CXP (Proveedor, Cuenta, Almacen, Fecha, Nota, [Sub total], [Total a pagar], [Cantidad de pagos], [Periodo de tiempo], [A partir de]) " &
+                "VALUES (@p0, 1, @p1, '2026-01-10', 79, 30, 30, 1, 4, '2026-01-10')", Proveedor, Almacen)
+        ValorDe("INSERT INTO AVI045PCP (Proveedor, Cuenta, Secuencia, Producto, Descripcion, Cantidad, [Precio unitario]) VALUES (@p0, 1, 1, 'X', 'X', 3, 10)", Proveedor)
+        ValorDe("INSERT INTO AVI045CDP (Proveedor, Cuenta, [Numero de pago], [Fecha programada], [Importe programado]) VALUES (@p0, 1, 1, '2026-02-09', 30)", Proveedor)
+
+        Dim uc = AbrirDesdeElMenu("Cuentas por pagar", "Captura de compras")
+        Escribir(uc, "txtProveedor", CStr(Proveedor))
+        Pulsar(uc, "btnAceptar")
+        MarcarCasilla(uc, "dgvCuentasPorPagar", 1, 0)
+        Dim Nota = ""
+        CuandoSeAbra(Of Form)(Sub(f) f.BeginInvoke(New Action(
+            Sub()
+                Nota = Ctl(Of TextBox)(f, "tbNota").Text
+                ElegirAlmacen(f)
+                PagarEn(f, 3)
+                Pulsar(f, "btnAceptar")
+            End Sub)))
+        Pulsar(uc, "btnModificar")
+
+        Assert.Equal("79", Nota)
+        Assert.Equal("10.00,10.00,10.00", ValorDe("SELECT GROUP_CONCAT([Importe programado] ORDER BY [Numero de pago]) FROM AVI045CDP WHERE Proveedor = @p0", Proveedor))
+        Assert.Equal(3, CInt(ValorDe("SELECT [Cantidad de pagos] FROM AVI045CXP WHERE Proveedor = @p0 AND Nota = 79", Proveedor)))
+        Assert.Equal(1, Ctl(Of DataGridView)(uc, "dgvCuentasPorPagar").Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub NoGrabaSinAlmacenNiProductosNiConProductosSinHomologarYAlCancelarBorraLaCuenta()
+        Dim Proveedor = ProveedorNuevo()
+        Dim Cuentas = 0
+        CapturarCompra(Proveedor,
+            Sub(f)
+                Escribir(f, "tbNota", "78")
+                Pulsar(f, "btnAceptar")
+                ElegirAlmacen(f)
+                Pulsar(f, "btnAceptar")
+                Ctl(Of CheckBox)(f, "chbEmasP").Checked = True
+                IngresarProducto(f, "SIN-LOCAL", "1", "10")
+                PagarEn(f, 1)
+                Pulsar(f, "btnAceptar")
+                Cuentas = CInt(ValorDe("SELECT COUNT(*) FROM AVI045CXP WHERE Proveedor = @p0", Proveedor))
+                Pulsar(f, "btnCancelar")
+            End Sub)
+
+        Assert.Equal({"Debe seleccionar el almacen donde se recibe la mercancia.", "Debe registrar al menos un producto.",
+                      "Existen 1 productos que afectan existencias sin un producto local.",
+                      "Al cancelar el proceso se borrará toda la información registrada. Desea salir del registro?"}, Mensajes)
+        Assert.Equal(1, Cuentas)
+        Assert.Equal(0, CInt(ValorDe("SELECT COUNT(*) FROM AVI045CXP WHERE Proveedor = @p0", Proveedor)))
+        Assert.Equal(0, CInt(ValorDe("SELECT COUNT(*) FROM AVI045PCP WHERE Proveedor = @p0", Proveedor)))
+    End Sub
+
+    <Fact>
+    Public Sub CapturaUnaFacturaDesdeSuCFDIConSusImpuestosYElProductoLocalBuscado()
+        Dim Proveedor = ProveedorNuevo()
+        Dim Producto = "P" & Proveedor
+        ValorDe("INSERT INTO AVI010PRO (Producto, Descripcion) VALUES (@p0, 'LAPIZ LOCAL')", Producto)
+        ValorDe("INSERT INTO AVI010EXI (Almacen, Producto, Existencia) VALUES (@p0, @p1, 5)", Almacen, Producto)
+        Dim Archivo = IO.Path.Combine(IO.Path.GetTempPath(), "cfdi008.xml")
+        IO.File.WriteAllText(Archivo,
+            "<?xml version=""1.0"" encoding=""UTF-8""?>" &
+            "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" Version=""3.3"" Serie=""FA"" Folio=""1234"" SubTotal=""300.00"" Total=""348.00"">" &
+            "<cfdi:Emisor Rfc=""AAA010101AAA"" Nombre=""PROVEEDOR"" RegimenFiscal=""601""/><cfdi:Conceptos>" &
+            Concepto("LAP-01", "100", "2.00", "200.00", "32.00") & Concepto("GOM-09", "20", "5.00", "100.00", "16.00") &
+            "</cfdi:Conceptos><cfdi:Impuestos TotalImpuestosTrasladados=""48.00""><cfdi:Traslados>" &
+            "<cfdi:Traslado Impuesto=""002"" TipoFactor=""Tasa"" TasaOCuota=""0.160000"" Importe=""48.00""/></cfdi:Traslados></cfdi:Impuestos>" &
+            "</cfdi:Comprobante>")
+
+        Dim Leido = ""
+        CapturarCompra(Proveedor,
+            Sub(f)
+                ElegirAlmacen(f)
+                Ctl(Of RadioButton)(f, "rbFactura").Checked = True
+                ElegirArchivo(Archivo)
+                Pulsar(f, "btnLeerXML")
+                Leido = $"{Ctl(Of TextBox)(f, "tbSerie").Text}-{Ctl(Of TextBox)(f, "tbFactura").Text} {Ctl(Of DataGridView)(f, "dgvProductos").Rows.Count} " &
+                        $"{Ctl(Of TextBox)(f, "tbSubTotal").Text} {Ctl(Of TextBox)(f, "tbImpuestosT").Text} {Ctl(Of TextBox)(f, "tbTotal").Text}"
+                ' El primer concepto suma a las existencias del producto local que se busca en su celda Buscar.
+                Ctl(Of DataGridView)(f, "dgvProductos").FirstDisplayedScrollingColumnIndex = 12
+                MarcarCasilla(f, "dgvProductos", 15, 0)
+                CuandoSeAbra(Of Global.quabeLio.frmBuscarProducto)(
+                    Sub(b)
+                        Escribir(b, "txtCadena", Producto)
+                        Pulsar(b, "btnBuscar")
+                        Pulsar(b, "btnAceptar")
+                    End Sub)
+                MarcarCasilla(f, "dgvProductos", 13, 0)
+                PagarEn(f, 1)
+                Pulsar(f, "btnAceptar")
+            End Sub)
+
+        Assert.Equal("FA-1234 2 300.00 48.00 348.00", Leido)
+        Assert.Equal(Producto, ValorDe("SELECT [Producto local] FROM AVI045PCP WHERE Proveedor = @p0 AND Secuencia = 1", Proveedor))
+        Assert.Equal(105.0, CDbl(ValorDe("SELECT Existencia FROM AVI010EXI WHERE Almacen = @p0 AND Producto = @p1", Almacen, Producto)))
+        Assert.Equal({"El registro ha sido actualizado correctamente."}, Mensajes)
+        Assert.Equal("FA 1234 348.00", ValorDe("SELECT CONCAT([Letra de factura], ' ', Factura, ' ', [Total a pagar]) FROM AVI045CXP WHERE Proveedor = @p0", Proveedor))
+        Assert.Equal("1 002 0.160000 32.00,2 002 0.160000 16.00",
+                     ValorDe("SELECT GROUP_CONCAT(CONCAT(Secuencia, ' ', Impuesto, ' ', Tasa, ' ', Importe) ORDER BY Secuencia) FROM AVI045ICP WHERE Proveedor = @p0 AND [Tipo de impuesto] = 'T'", Proveedor))
+    End Sub
+
+    Private Shared Function Concepto(Codigo As String, Cantidad As String, Precio As String, Importe As String, Iva As String) As String
+        Return $"<cfdi:Concepto ClaveProdServ=""44121706"" NoIdentificacion=""{Codigo}"" Cantidad=""{Cantidad}"" ClaveUnidad=""H87"" Unidad=""PIEZA"" " &
+               $"Descripcion=""PRODUCTO {Codigo}"" ValorUnitario=""{Precio}"" Importe=""{Importe}""><cfdi:Impuestos><cfdi:Traslados>" &
+               $"<cfdi:Traslado Base=""{Importe}"" Impuesto=""002"" TipoFactor=""Tasa"" TasaOCuota=""0.160000"" Importe=""{Iva}""/>" &
+               "</cfdi:Traslados></cfdi:Impuestos></cfdi:Concepto>"
+    End Function
+
+    ''' <summary>
+    ''' Cuando se abra el diálogo de abrir archivo de Mono, escribe Ruta en su nombre de archivo y pulsa Open.
+    ''' </summary>
+    Private Shared Sub ElegirArchivo(Ruta As String)
+        Dim Reloj As New Timer With {.Interval = 100}
+        AddHandler Reloj.Tick,
+            Sub()
+                Dim Dialogo = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(d) d.Visible AndAlso d.GetType().Name = "DialogForm")
+                If Dialogo Is Nothing Then Return
+                Reloj.Dispose()
+                Dialogo.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Ruta
+                Dialogo.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+            End Sub
+        Reloj.Start()
+    End Sub
+End Class
