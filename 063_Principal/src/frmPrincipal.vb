@@ -58,6 +58,7 @@ Public Class frmPrincipal
         Agregar("Reportes", "Corte de caja", GetType(aviRptCorteDeCaja.ucCorteDeCaja), "InicializarControl", "")
         Agregar("Reportes", "Compras", GetType(aviRptDeCompras.ucRptDeCompras), "InicializarControl", "")
         Agregar("Reportes", "Existencias", GetType(belvaTra.ucRptExistencias), "InicializarControl", "")
+        Agregar("Reportes", "Estadística de ventas", GetType(aviEstadisticaVtasPorFecha.ucEstadisticaVtasPorFecha), "InicializarControl", "")
         Agregar("Configuración", "Parámetros generales", GetType(AviParametrosGenerales.ucParametrosGenerales), "InicializarControl", "")
         Agregar("Configuración", "Almacenes", GetType(norraNix.ucAlmacen), "InicializarControl", "CerrarElControl")
         Agregar("Configuración", "Grupos y usuarios", GetType(aviAutGruposYUsuarios.ucAutGruposYUsuarios), "InicializarControl", "btnSalirClick")

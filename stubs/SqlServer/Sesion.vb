@@ -211,8 +211,12 @@ Public Class SesionTds
         Enviar(w)
     End Sub
 
-    ''' <summary>What MariaDB's MSSQL mode lacks: TOP n (becomes LIMIT n) and the dbo schema prefix.</summary>
+    ''' <summary>
+    ''' What MariaDB's MSSQL mode lacks: TOP n (becomes LIMIT n), the dbo schema prefix, and a number written
+    ''' against the next keyword ("= 1And", which SQL Server reads as "1 And"), outside of quoted text.
+    ''' </summary>
     Public Shared Function Traducir(sql As String) As String
+        sql = Regex.Replace(sql, "'[^']*'|(?<![\w.])\d+(?=(and|or)\b)", Function(m) If(m.Value.StartsWith("'"), m.Value, m.Value & " "), RegexOptions.IgnoreCase)
         sql = Regex.Replace(sql, "\.\[?dbo\]?\.", ".", RegexOptions.IgnoreCase)
         sql = Regex.Replace(sql, "(?<![\w\]])\[?dbo\]?\.", "", RegexOptions.IgnoreCase)
         Dim top = Regex.Match(sql, "^(\s*select\s+(?:distinct\s+)?)top\s*\(?\s*(\d+)\s*\)?\s+", RegexOptions.IgnoreCase)
