@@ -65,6 +65,6 @@ Partial Class frmSeleccionDeImpresion
         Me.PerformLayout()
 
     End Sub
-    Friend WithEvents UcSeleccionDeImpresion1 As valvoTra.ucSeleccionDeImpresion
+    Public WithEvents UcSeleccionDeImpresion1 As valvoTra.ucSeleccionDeImpresion
     Friend WithEvents txtCliente As System.Windows.Forms.TextBox
 End Class

@@ -160,14 +160,37 @@ Public Class frmComplementarFactura
         End If
     End Sub
 
+    ''' <summary>
+    ''' The Borrar button of a row takes that UUID off the list once the user confirms, as in 045's
+    ''' ucSeleccionDeImpresion; the row shows red while the question is open.
+    ''' </summary>
+    Private Sub dgvUUIDRelacionados_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvUUIDRelacionados.CellClick
+        If e.ColumnIndex <> dgv_Borrar OrElse e.RowIndex < 0 Then Exit Sub
+        With dgvUUIDRelacionados
+            For Cont As Integer = 0 To .Rows(e.RowIndex).Cells.Count - 1
+                .Item(Cont, e.RowIndex).Style.BackColor = Color.Red
+                .Item(Cont, e.RowIndex).Style.ForeColor = Color.Yellow
+            Next
+            If MsgBox("El UUID: [" & .Item(dgv_UUID, e.RowIndex).Value & "] será borrado de la lista, desea continuar.?",
+                      MsgBoxStyle.Exclamation Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "BORRAR UUID") = MsgBoxResult.No Then
+                For Cont As Integer = 0 To .Rows(e.RowIndex).Cells.Count - 1
+                    .Item(Cont, e.RowIndex).Style.BackColor = Color.Empty
+                    .Item(Cont, e.RowIndex).Style.ForeColor = Color.Black
+                Next
+            Else
+                .Rows.RemoveAt(e.RowIndex)
+            End If
+        End With
+    End Sub
+
     Private Sub btnBorrarTipoDeRelacion_Click(sender As Object, e As EventArgs) Handles btnBorrarTipoDeRelacion.Click
         cboTipoDeRelacion.SelectedIndex = -1
     End Sub
 
     Private Sub btnBuscarCliente_Click(sender As Object, e As EventArgs) Handles btnBuscarCliente.Click
         Cursor = Cursors.WaitCursor
-        ' UsoCFDI is read-only, so VB passes a copy and nothing is written back to it.
-        ClicEnBtnBuscarCliente(pBaseDeDatos, pServidor, LimiteDeCredito, Disponible, txtCliente, txtNombreDelCliente, txtAlarma, ttCotizacion, PersonaFoM, UsoCFDI)
+        ' The customer's own use comes back in usoCFDIxCliente, which LlenarCombos preselects.
+        ClicEnBtnBuscarCliente(pBaseDeDatos, pServidor, LimiteDeCredito, Disponible, txtCliente, txtNombreDelCliente, txtAlarma, ttCotizacion, PersonaFoM, usoCFDIxCliente)
         If txtNombreDelCliente.Text > "" Then
             LlenarCombos()
             HabilitaDeshabilitaControles(True)
@@ -397,9 +420,9 @@ Public Class frmComplementarFactura
             End If
             If dsSAT.Tables("UsoCFDISAT").Rows.Count > 0 Then
                 LlenarComboUsoCFDI()
-                ' Array.IndexOf returns -1 when the value is not found, which leaves the combo
-                ' with no selection.
-                Dim VarAux As Integer = Array.IndexOf(ArrUSO, Me.UsoCFDI)
+                ' Preselects the customer's own use. Array.IndexOf returns -1 when the value is
+                ' not found, which leaves the combo with no selection.
+                Dim VarAux As Integer = Array.IndexOf(ArrUSO, usoCFDIxCliente)
                 cboUsoCFDI.SelectedIndex = VarAux
             End If
         End If
@@ -553,6 +576,8 @@ Public Class frmComplementarFactura
 
                 Resultado = BuscarInformacionDelCliente(pBaseDeDatos, pServidor, CInt(txtCliente.Text), ManejaSistemaDePuntos, LimiteDeCredito, Disponible, txtAlarma.Text, PersonaFoM, usoCFDIxCliente, FacturarModoPrueba, Addenda, txtNombreDelCliente.Text, Lista, Cliente, Informacion, PuntosAcumulados, PuntosXVenta, PuntosXVenta1)
                 If Resultado = True Then
+                    ' As the search does: the typed customer is the receptor when picking related UUIDs.
+                    pCliente = CInt(txtCliente.Text)
                     LlenarCombos()
                 Else
                     LimpiarInformacionDelCliente(txtCliente.Text, txtNombreDelCliente.Text)

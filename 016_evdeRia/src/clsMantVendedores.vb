@@ -12,4 +12,20 @@ Public Class clsMantVendedores
         AbrirConexion(cnn)
         Return cmd.ExecuteReader
     End Function
+
+    ''' <summary>
+    ''' Un vendedor con su Nombre y su "Porcentaje de comision" (022_clsVentas, al teclear el vendedor de una venta o
+    ''' cotización); sin renglón cuando no existe.
+    ''' </summary>
+    Public Function ConsultaDatosVendedor(ByVal BdD As String, ByVal Srvr As String, ByVal Vendedor As Integer) As SqlClient.SqlDataReader
+        Dim cnn As New SqlClient.SqlConnection
+        Dim cmd As New SqlClient.SqlCommand
+
+        cnn = Nothing : cmd = Nothing
+        BaseDeDatos = BdD : Server = Srvr : PrepararConexion(cnn)
+        PrepararComandoPA(cnn, cmd, "sp_DatosVendedor")
+        cmd.Parameters.Add("@Vendedor", SqlDbType.Int).Value = Vendedor
+        AbrirConexion(cnn)
+        Return cmd.ExecuteReader
+    End Function
 End Class

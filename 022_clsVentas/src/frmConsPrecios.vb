@@ -8,6 +8,10 @@ Public Class frmConsPrecios
         End If
     End Sub
 
+    Private Sub UcConsPrecios1_btnSalirClick() Handles UcConsPrecios1.btnSalirClick
+        Me.Hide()
+    End Sub
+
     Private Sub frmConsPrecios_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         UcConsPrecios1.InicializarControl()
         UcConsPrecios1.Focus()

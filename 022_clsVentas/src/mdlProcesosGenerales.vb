@@ -1240,7 +1240,7 @@ Module mdlProcesosGenerales
                                                            ByRef ListaDePrecios As Integer, _
                                                            ByRef ImpPrecPorUnidad As Decimal, _
                                                            ByRef ImpImpRetPU As Decimal, _
-                                                           ByVal ImpImpTraPU As Decimal, _
+                                                           ByRef ImpImpTraPU As Decimal, _
                                                            ByRef ImpPrecPorUnidadSI As Decimal, _
                                                            ByRef ImpTotalGlobalSI As Decimal, _
                                                            ByRef ImpTotalGlobal As Decimal, _

@@ -17,8 +17,6 @@ Imports System.Web.Services
 Partial Public Class ucCaja
     Inherits System.Windows.Forms.UserControl
 #Region "Definiciones"
-    Private cDetImpRet As Object()(,) ' Para Retenciones
-    Private cDetImpTra As Object()(,) ' Para Traslados
 
 
 #End Region
@@ -306,7 +304,7 @@ Partial Public Class ucCaja
         Dim MsjError As String = ""
         ' a) Debemos Crear el Archivo PDF
         oImpNota = New clsImprimirNota.clsImprimirNota
-        oImpNota.ImprimirNota(pServidor, pBaseDeDatos, Almacen, Caja, Operacion, 0, 0, pPrefijo)
+        oImpNota.ImprimirNota(pServidor, pBaseDeDatos, Almacen, Caja, Operacion, 0, pPrefijo, "")
     End Sub
 #End Region
 

@@ -29,12 +29,6 @@ Partial Public Class ucCaja
     Inherits System.Windows.Forms.UserControl
 
     'Variables para registrar los articulos en la transaccion
-    ''' <summary>
-    ''' Jagged: each element is a two-dimensional Object array, and the whole structure is handed to
-    ''' the addenda.
-    ''' </summary>
-    Dim cDetImpRet()(,)
-    Dim cDetImpTra()(,)
 
     'Almacena el nombre del programa que se esta mostrando
     '******************************************************
@@ -309,7 +303,7 @@ Partial Public Class ucCaja
         btnCancelar.Enabled = Habilitar
     End Sub
 
-    Private Sub imgBELTAVEL_Click(sender As Object, e As EventArgs)
+    Private Sub imgBELTAVEL_Click(sender As Object, e As EventArgs) Handles imgBELTAVEL.Click
         Dim PaginaHelp As New Process
         ' With a web address as FileName, Start relies on the shell to open it in the default
         ' browser. On .NET Framework UseShellExecute defaults to True.
@@ -390,7 +384,7 @@ Partial Public Class ucCaja
 
         ' Demo mode needs both values to match. CERDemostracion is trimmed and RFCDemostracion is
         ' not. pRFCAlmacen and pCERAlmacen are Object, so these comparisons are late-bound.
-        If pRFCAlmacen = RFCDemostracion And pCERAlmacen = CERDemostracion.Trim Then ' modificacion del 03/01/17
+        If pRFCAlmacen = RFCDemostracion And pCERAlmacen = Trim(CERDemostracion) Then ' modificacion del 03/01/17
             INFDemostracion = True
         Else
             INFDemostracion = False

@@ -138,12 +138,13 @@ Partial Public Class ucCaja
     Friend WithEvents Borrar As System.Windows.Forms.DataGridViewButtonColumn
     Friend WithEvents Label15 As System.Windows.Forms.Label
     Friend WithEvents txtRenglones As System.Windows.Forms.TextBox
+    Friend WithEvents imgBELTAVEL As System.Windows.Forms.PictureBox
 
     ''' <summary>
     ''' Handlers must match the signature of txtTotalAPagarChangeEventHandler. A RaiseEvent with no
     ''' subscribers does nothing.
     ''' </summary>
-    Public Event txtTotalAPagarChange As txtTotalAPagarChangeEventHandler
+    Public Event txtTotalAPagarChange As ucCotizador.txtTotalAPagarChangeEventHandler
 
     Private EnviarMensajeRF As Integer
     Private dsInformacion As DataSet
@@ -191,8 +192,8 @@ Partial Public Class ucCaja
     ''' Each element of this jagged array is its own two-dimensional table, so elements may differ
     ''' in row and column count. Any element is Nothing until it is assigned.
     ''' </summary>
-    Private cDetImpRet As Object()(,)
-    Private cDetImpTra As Object()(,)
+    Private cDetImpRet(500)(,) As Object
+    Private cDetImpTra(500)(,) As Object
     Private cAportacionExcenta As Decimal
     Private cValorSignificativo As Integer
     Private cListaDePrecios As Integer
@@ -246,7 +247,7 @@ Partial Public Class ucCaja
     Private pCambio As Decimal
     Private pTotalEnPuntos As Decimal
     Private pCodigoDeFin As String
-    Private Programa As String
+    Private Programa As String = "O"
     Private ModoDeOperacion As Integer
     Private ArrPrecios As Object(,)
     ''' <summary>

@@ -3,7 +3,7 @@ Imports clsNumDeSerie
 Partial Public Class ucCotizador
     Inherits System.Windows.Forms.UserControl
 
-    Private Sub dgvCaja_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs)
+    Private Sub dgvCaja_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvCaja.CellClick
 
         If e.ColumnIndex >= 0 Then
             ' Clicks only act while no capture is in progress (state 0), so a half-entered line

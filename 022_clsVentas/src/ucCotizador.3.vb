@@ -137,9 +137,9 @@ Partial Public Class ucCotizador
 
             If TeclaEntrada = Keys.Enter Then
 
-                ImporteDescontado = dgvCaja.Item(CProducto.ImporteDescontado, cNumeroDeRenglon).Value
-                ImpRetPU = dgvCaja.Item(CProducto.ImpRet_PU, cNumeroDeRenglon).Value
-                ImpTraPU = dgvCaja.Item(CProducto.ImpTra_PU, cNumeroDeRenglon).Value
+                ImporteDescontado = dgvCaja.Item(clsVentas.CProducto.ImporteDescontado, cNumeroDeRenglon).Value
+                ImpRetPU = dgvCaja.Item(clsVentas.CProducto.ImpRet_PU, cNumeroDeRenglon).Value
+                ImpTraPU = dgvCaja.Item(clsVentas.CProducto.ImpTra_PU, cNumeroDeRenglon).Value
 
                 AcumulaImportesEnTotales(PrecioPorUnidad, 0,
                                          ImpRetPU, ImpTraPU, 0, ImporteDescontado,
@@ -228,7 +228,7 @@ Partial Public Class ucCotizador
                 PrecioPorUnidadSI = Math.Round(PrecioPorUnidad - PrecioPorUnidad / NumDelTasa, 6)
                 ImpTraPU = Math.Round(PrecioPorUnidad - PrecioPorUnidadSI, 6)
 
-                TotalGlobal = Math.Round(PrecioPorUnidad * dgvCaja.Item(CProducto.Cantidad, cNumeroDeRenglon).Value, 6)
+                TotalGlobal = Math.Round(PrecioPorUnidad * dgvCaja.Item(clsVentas.CProducto.Cantidad, cNumeroDeRenglon).Value, 6)
                 ImpTraG = Math.Round(TotalGlobal - TotalGlobal / NumDelTasa, 6)
 
                 TotalGlobalSI = Math.Round(TotalGlobal - ImpTraG, 6)

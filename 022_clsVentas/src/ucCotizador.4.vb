@@ -373,7 +373,7 @@ Partial Public Class ucCotizador
         End If
     End Sub
 
-    Private Sub imgBELTAVEL_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub imgBELTAVEL_Click(sender As System.Object, e As System.EventArgs) Handles imgBELTAVEL.Click
         Dim Proceso As New System.Diagnostics.Process
         With Proceso
             ' Process.Start with a web address opens it in the default browser.

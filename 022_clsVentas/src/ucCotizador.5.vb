@@ -236,13 +236,13 @@ Partial Public Class ucCotizador
 
     End Sub
 
-    Private Sub dgvCaja_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs)
+    Private Sub dgvCaja_RowsAdded(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsAddedEventArgs) Handles dgvCaja.RowsAdded
         ' The row count is recounted from the grid on every add. For example, 1234 rows show as
         ' "1,234", and zero shows as "0".
         txtRenglones.Text = Format(dgvCaja.Rows.Count, "###,###,###,##0")
     End Sub
 
-    Private Sub dgvCaja_RowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs)
+    Private Sub dgvCaja_RowsRemoved(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewRowsRemovedEventArgs) Handles dgvCaja.RowsRemoved
         ' The count is recounted after removal too, so the box always matches the grid rather than
         ' a running total.
         txtRenglones.Text = Format(dgvCaja.Rows.Count, "###,###,###,##0")

@@ -192,13 +192,6 @@ Partial Public Class ucCotizador
     Dim cImporteDescontado As Decimal
     Dim cImpuestosRetenidos As Decimal
     Dim cImpuestosTrasladados As Decimal
-    ''' <summary>
-    ''' An array of two-dimensional Object arrays, and cDetImpTra below has the same shape. The
-    ''' outer array and each element start as Nothing, so each must be created with ReDim or an
-    ''' assignment before any index is read.
-    ''' </summary>
-    Dim cDetImpRet()(,) As Object
-    Dim cDetImpTra()(,) As Object
     Dim cAportacionExcenta As Decimal
     Dim cValorEnPuntos As Decimal
     ''' <summary>

@@ -11,6 +11,10 @@ Public Class ucListasDePrecios
     Dim oProcGenerales As New clsProcGenerales.clsProcGenerales
     Dim ArrPorcentajes() As Decimal
     Dim ArrListasDePrecios() As Integer
+    Private pAlmacen As Integer = 0
+    Private pServidor As String = ""
+    Private pBaseDeDatos As String = ""
+    Private pNombreDeUsuario As String = ""
 #End Region
 
 #Region " Codigo bajo escrutinio "
@@ -150,7 +154,7 @@ Public Class ucListasDePrecios
 
                 While .Read
                     ' Cargamos datos del producto y de la moneda del mismo
-                    If Not bolMonedaLocalizada Then
+                    If Not bolMonedaLocalizada OrElse rsDatosDelProducto("Producto").ToString.Trim <> .Item("Producto").ToString.Trim Then
                         rsDatosDelProducto = oMantProductos.ConsultaDatosProducto(BaseDeDatos, Servidor, .Item("Producto"))
                         If rsDatosDelProducto.HasRows Then
                             rsDatosDelProducto.Read()

@@ -15,6 +15,8 @@ Public Class frmPrincipal
     <STAThread>
     Public Shared Sub Main()
         Application.EnableVisualStyles()
+        ' Un error que ningún control atiende se muestra y el programa sigue, como lo hace .NET con su diálogo.
+        AddHandler Application.ThreadException, Sub(s, e) MsgBox(e.Exception.Message, MsgBoxStyle.Critical, "ERROR")
         Application.Run(New frmPrincipal)
     End Sub
 
@@ -42,6 +44,7 @@ Public Class frmPrincipal
         Agregar("Catálogos", "Porcentajes de listas de precios", GetType(aviMantPorcGenerales.ucMantPorcGenerales), "InicializarControl", "")
         Agregar("Catálogos", "Clientes", GetType(brireBex.ucClientes), "InicializarControl", "CerrarElControl")
         Agregar("Catálogos", "Productos", GetType(quabeLio.ucMantProductos33), "InicializarControl", "")
+        Agregar("Catálogos", "Listas de precios", GetType(aviListasDePrecios.ucListasDePrecios), "InicializarControl", "")
         Agregar("Caja", "Abrir caja", GetType(aviAbrirCaja.ucAbrirCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Caja", "Cerrar caja", GetType(aviCerrarCaja.ucCerrarCaja), "ControlesInicioOperacion", "btnSalirClick")
         Agregar("Caja", "Vales de caja", GetType(aviValeDeCaja.ucValeDeCaja), "InicializarControl", "")
@@ -49,8 +52,11 @@ Public Class frmPrincipal
         Agregar("Ventas", "Cancelar tickets", GetType(aviCancTickets.ucCancTickets), "InicializarControl", "")
         Agregar("Ventas", "Revisión de ventas", GetType(clsRevisionDeVentas.ucRevisionDeVentas), "InicializarControl", "")
         Agregar("Ventas", "Consulta de precios", GetType(aviConsPrecios.ucConsPrecios), "InicializarControl", "btnSalirClick")
+        Agregar("Ventas", "Caja", GetType(clsVentas.ucCaja), "ControlesEnInicioDeOperacion", "")
+        Agregar("Ventas", "Cotizaciones", GetType(clsVentas.ucCotizador), "ControlesEnInicioDeOperacion", "")
         Agregar("Facturación", "Cancelar facturas", GetType(aviCancelarFactura.ucCancelarFacturaGlobal), "InicializarControl", "")
         Agregar("Facturación", "Notas de crédito", GetType(aviNotaDeCredito.ucNotaDeCredito), "InicializarControl", "")
+        Agregar("Facturación", "Reimprimir facturas", GetType(aviReimprimirFactura.ucReimprimirFactura), "InicializarControl", "")
         Agregar("Cuentas por cobrar", "Cuentas por cobrar", GetType(brariLia.ucCuentasPorCobrar), "InicializarControl", "")
         Agregar("Cuentas por pagar", "Pagos a proveedores", GetType(fendaRex.ucCXPDiaria), "", "CerrarElControl")
         Agregar("Cuentas por pagar", "Captura de compras", GetType(jalsaRa.ucCuentasPorPagar), "InicializarControl", "")
@@ -89,6 +95,10 @@ Public Class frmPrincipal
             If pi IsNot Nothing AndAlso pi.CanWrite Then
                 pi.SetValue(uc, Convert.ChangeType(ConfigurationManager.AppSettings(Propiedad), pi.PropertyType), Nothing)
             End If
+        Next
+        ' Los controles que guardan lo que reciben en campos públicos p<Ajuste> (pServidor, pCaja, ...).
+        For Each Campo As FieldInfo In Tipo.GetFields().Where(Function(f) f.Name.StartsWith("p") AndAlso ConfigurationManager.AppSettings(f.Name.Substring(1)) IsNot Nothing)
+            Campo.SetValue(uc, Convert.ChangeType(ConfigurationManager.AppSettings(Campo.Name.Substring(1)), Campo.FieldType))
         Next
 
         ' El evento de cierre llama a CerrarElControl, sea cual sea su firma.

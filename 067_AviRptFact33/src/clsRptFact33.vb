@@ -89,7 +89,13 @@ Public Class clsRptFact33
     ''' <summary>Abre con el visor del sistema el PDF que DescargarArchivosDeFacturas33 dejo junto a su ZIP.</summary>
     Public Sub MostrarPDFDeFacturas33(ByVal RutaDelArchivo As String, ByVal ArchivoZIP As String)
         Dim ArchivoPDF As String = RutaDelArchivo & Path.ChangeExtension(ArchivoZIP, ".pdf")
-        If File.Exists(ArchivoPDF) Then Process.Start(ArchivoPDF)
+        If File.Exists(ArchivoPDF) Then
+            Try
+                Process.Start(ArchivoPDF)
+            Catch ex As Exception
+                MsgBox("Se descargo la factura en [" & ArchivoPDF & "] pero no se pudo mostrar: " & ex.Message, MsgBoxStyle.Information, "FACTURA")
+            End Try
+        End If
     End Sub
 
     Private Sub AgregarTabla(ByVal ds As DataSet, ByVal Nombre As String, ByVal rsDatos As SqlDataReader)

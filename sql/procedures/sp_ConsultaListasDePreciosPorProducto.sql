@@ -6,7 +6,20 @@ CREATE OR REPLACE PROCEDURE sp_ConsultaListasDePreciosPorProducto(IN Producto VA
 BEGIN
     SELECT g.Lista, g.Descripcion, g.Porcentaje, g.Signo, g.`Mostrar como opcion de precio`, g.`Cantidad de producto`,
            COALESCE(l.`Diferencia en relacion a lista base`, 0) AS `Diferencia en relacion a lista base`,
-           COALESCE(l.`Precio de venta`, 0) AS `Precio de venta`, COALESCE(l.Descuento, 0) AS Descuento
+           COALESCE(l.`Precio de venta`, 0) AS `Precio de venta`, COALESCE(l.Descuento, 0) AS Descuento,
+           -- 051's grid: the product, the price less the discount %, the taxes, the free contribution, "Precio final"
+           -- (price less the discount plus the contribution, as 018 frmCapturaLDP computes it) and the discount's validity.
+           TRIM(Producto) AS Producto,
+           ROUND(IF(l.Descuento > 0, l.`Precio de venta` - l.`Precio de venta` * l.Descuento / 100,
+                    COALESCE(l.`Precio de venta`, 0)), 6) AS `Precio menos descuento`,
+           COALESCE(l.`Impuestos retenidos`, 0) AS `Impuestos retenidos`,
+           COALESCE(l.`Impuestos trasladados`, 0) AS `Impuestos trasladados`,
+           COALESCE(l.`Aportacion libre`, 0) AS `Aportacion libre`,
+           ROUND(IF(l.Descuento > 0, l.`Precio de venta` - l.`Precio de venta` * l.Descuento / 100,
+                    COALESCE(l.`Precio de venta`, 0)) + COALESCE(l.`Aportacion libre`, 0), 6) AS `Precio final`,
+           COALESCE(l.`Hasta agotar existencias`, 0) AS `Hasta agotar existencias`,
+           DATE_FORMAT(l.`Vigencia desde`, '%Y-%m-%d') AS `Vigencia desde`,
+           DATE_FORMAT(l.`Vigencia hasta`, '%Y-%m-%d') AS `Vigencia hasta`
     FROM AVI015PLP g
     LEFT JOIN AVI010PLP l ON l.Lista = g.Lista AND l.Producto = TRIM(Producto)
     WHERE COALESCE(Todas, 0) <> 0 OR l.Producto IS NOT NULL

@@ -1,11 +1,10 @@
 -- Writes one line of a quotation, adding it or replacing the one with its sequence, and brings the quotation's totals up to
 -- its lines whose value counts (evdeRia.clsMantCotizaciones.GrabarCotizacionDetalle, through 022_clsVentas
--- clsRegistrarProductoSP.ProcesarCotizacion). PrecioUnitario is without taxes, PrecioUnitarioCImp with them. The caller sends
--- "@ClaveProdServ " with a trailing blank, so the parameter is named as sent. Status row: Resultado 'OK', or 'NOK' with
--- "Codigo de error".
+-- clsRegistrarProductoSP.ProcesarCotizacion). PrecioUnitario is without taxes, PrecioUnitarioCImp with them. Status row:
+-- Resultado 'OK', or 'NOK' with "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarCotizacionDetalle(IN Almacen INT, IN Operacion BIGINT, IN Secuencia INT, IN Producto VARCHAR(50),
-    IN `ClaveProdServ ` VARCHAR(8), IN Descripcion VARCHAR(1000), IN Cantidad DOUBLE, IN Unidad VARCHAR(50), IN ClaveUnidad VARCHAR(5),
+    IN ClaveProdServ VARCHAR(8), IN Descripcion VARCHAR(1000), IN Cantidad DOUBLE, IN Unidad VARCHAR(50), IN ClaveUnidad VARCHAR(5),
     IN TipoDeMoneda VARCHAR(3), IN PrecioUnitario DOUBLE, IN PrecioUnitarioCImp DOUBLE, IN ImpuestosRetenidos DOUBLE,
     IN ImpuestosTrasladados DOUBLE, IN ImporteDeDescuento DOUBLE, IN ImporteDeAportacionExcenta DOUBLE, IN ImporteDeCotizacion DOUBLE,
     IN ImporteDeCotizacionCImp DOUBLE, IN PorcentajeDeDescuento DOUBLE, IN ListaDePrecios INT, IN ValorSignificativo BOOLEAN,
@@ -21,7 +20,7 @@ BEGIN
                            `Precio unitario`, `Precio unitario con impuestos`, `Impuestos retenidos`, `Impuestos trasladados`,
                            `Importe de descuento`, `Importe de aportacion excenta`, `Importe de cotizacion`, `Importe de cotizacion con impuestos`,
                            `Porcentaje de descuento`, `Lista de precios`, `Valor significativo`, `Numero de serie`, `Valor en puntos`)
-    VALUES (Almacen, Operacion, Secuencia, TRIM(Producto), TRIM(`ClaveProdServ `), TRIM(Descripcion), COALESCE(Cantidad, 0), TRIM(Unidad),
+    VALUES (Almacen, Operacion, Secuencia, TRIM(Producto), TRIM(ClaveProdServ), TRIM(Descripcion), COALESCE(Cantidad, 0), TRIM(Unidad),
             TRIM(ClaveUnidad), TRIM(TipoDeMoneda), COALESCE(PrecioUnitario, 0), COALESCE(PrecioUnitarioCImp, 0), COALESCE(ImpuestosRetenidos, 0),
             COALESCE(ImpuestosTrasladados, 0), COALESCE(ImporteDeDescuento, 0), COALESCE(ImporteDeAportacionExcenta, 0),
             COALESCE(ImporteDeCotizacion, 0), COALESCE(ImporteDeCotizacionCImp, 0), COALESCE(PorcentajeDeDescuento, 0),

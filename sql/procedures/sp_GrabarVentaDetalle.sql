@@ -1,12 +1,11 @@
 -- Writes one line of a sale, adding it or replacing the one with its sequence, and brings the sale's totals up to its
 -- lines: amount without taxes, discount, taxes and exempt contribution of the lines whose value counts (Valor
 -- significativo) (evdeRia.clsMantOpCaja.GrabarVentaDetalle, through 022_clsVentas clsRegistrarProductoSP.ProcesarVenta).
--- PrecioUnitario is without taxes, PrecioUnitarioCImp with them. The caller sends "@ClaveProdServ " with a trailing blank,
--- so the parameter is named as sent; the product's SAT keys and currency are read from the product itself. Status row:
--- Resultado 'OK', or 'NOK' with "Codigo de error".
+-- PrecioUnitario is without taxes, PrecioUnitarioCImp with them; the product's SAT keys and currency are read from the
+-- product itself. Status row: Resultado 'OK', or 'NOK' with "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarVentaDetalle(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Secuencia INT,
-    IN Producto VARCHAR(50), IN `ClaveProdServ ` VARCHAR(8), IN Descripcion VARCHAR(1000), IN Cantidad DOUBLE, IN Unidad VARCHAR(50),
+    IN Producto VARCHAR(50), IN ClaveProdServ VARCHAR(8), IN Descripcion VARCHAR(1000), IN Cantidad DOUBLE, IN Unidad VARCHAR(50),
     IN ClaveUnidad VARCHAR(5), IN TipoDeMoneda VARCHAR(3), IN PrecioUnitario DOUBLE, IN PrecioUnitarioCImp DOUBLE,
     IN ImpuestosRetenidos DOUBLE, IN ImpuestosTrasladados DOUBLE, IN ImporteDeDescuento DOUBLE, IN ImporteDeAportacionExcenta DOUBLE,
     IN ImporteDeVenta DOUBLE, IN ImporteDeVentaCImp DOUBLE, IN PorcentajeDeDescuento DOUBLE, IN ListaDePrecios INT,

@@ -10,5 +10,8 @@ CREATE TABLE Comprobante40PPD (
     total             DECIMAL(18,2)  NOT NULL DEFAULT 0,
     Receptor_numero   INT            NULL,
     Complemento_UUID  VARCHAR(36)    NULL,
+    -- 055_aviReimprimirFactura: the number of the receipt's payment (NumeroDePago of the complement), printed on the reprint
+    -- (sp_ConsultaComplementoPagosXCredito).
+    NumeroDePago      INT            NOT NULL DEFAULT 0,
     PRIMARY KEY (Credito, NumeroDeAbono)
 );

@@ -316,7 +316,7 @@ Public Class SesionTds
             w.ErrorToken(2812, 16, "Could not find stored procedure '" & nombre & "'.", "")
             Return False
         End If
-        Dim Del = Function(dp As ParametroMariaDB) ps.FirstOrDefault(Function(p) String.Equals(p.Nombre.TrimStart("@"c), dp.Nombre, StringComparison.OrdinalIgnoreCase))
+        Dim Del = Function(dp As ParametroMariaDB) ps.FirstOrDefault(Function(p) String.Equals(p.Nombre.TrimStart("@"c).TrimEnd(), dp.Nombre, StringComparison.OrdinalIgnoreCase))
         For Each p In ps
             If Not definicion.Any(Function(dp) Del(dp) Is p) Then
                 w.ErrorToken(8145, 16, p.Nombre & " is not a parameter for procedure " & proc & ".", proc)

@@ -1,0 +1,18 @@
+-- The products that have a price in one list (evdeRia.clsMantListasDePrecios.ConsultaListasDePreciosPorLista), with
+-- the columns of 051 ucListasDePrecios's grid: "Precio menos descuento" is the price less the discount % and
+-- "Precio final" that plus the free contribution, as 018 frmCapturaLDP computes it.
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_ConsultaListasDePreciosPorLista(IN ListaDePrecios INT)
+BEGIN
+    SELECT x.*, ROUND(x.`Precio menos descuento` + x.`Aportacion libre`, 6) AS `Precio final`
+    FROM (SELECT l.Lista, l.Producto, l.`Diferencia en relacion a lista base`, l.`Precio de venta`, l.Descuento,
+                 ROUND(IF(l.Descuento > 0, l.`Precio de venta` - l.`Precio de venta` * l.Descuento / 100,
+                          l.`Precio de venta`), 6) AS `Precio menos descuento`,
+                 l.`Impuestos retenidos`, l.`Impuestos trasladados`, l.`Aportacion libre`, l.`Hasta agotar existencias`,
+                 DATE_FORMAT(l.`Vigencia desde`, '%Y-%m-%d') AS `Vigencia desde`,
+                 DATE_FORMAT(l.`Vigencia hasta`, '%Y-%m-%d') AS `Vigencia hasta`
+          FROM AVI010PLP l
+          WHERE l.Lista = ListaDePrecios) x
+    ORDER BY x.Producto;
+END //
+DELIMITER ;

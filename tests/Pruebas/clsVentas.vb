@@ -1,0 +1,271 @@
+''' <summary>
+''' La caja (022_clsVentas ucCaja) y el cotizador (ucCotizador) desde el menú Ventas: la captura de productos con sus precios e
+''' impuestos (el servicio AVI5m), el cobro con el diálogo de pago de 019, el ticket, la factura 4.0 de 020 y las cotizaciones
+''' que se guardan, se vuelven a abrir y se hacen venta. Cada prueba hace sus propios productos y clientes.
+''' </summary>
+Public Class PruebasVentas
+
+    Private Shared ReadOnly Ajustes As System.Collections.Specialized.NameValueCollection = System.Configuration.ConfigurationManager.AppSettings
+    Private Shared ReadOnly Almacen As Integer = CInt(Ajustes("Almacen")), Caja As Integer = CInt(Ajustes("Caja"))
+
+    ''' <summary>
+    ''' Un producto nuevo con su Precio (con IVA del 16%) en la lista base; su presentación deja cambiar la cantidad o el importe
+    ''' al venderlo. Devuelve su código.
+    ''' </summary>
+    Private Shared Function Producto(Descripcion As String, Precio As Decimal, Optional CambiarCantidad As Boolean = True,
+                                     Optional CambiarImporte As Boolean = False) As String
+        Dim Codigo = "V" & Guid.NewGuid().ToString("N").Substring(0, 9).ToUpper()
+        Dim Presentacion = 92200 + If(CambiarCantidad, 1, 0) + If(CambiarImporte, 2, 0)
+        ValorDe("INSERT IGNORE INTO AVI009PRE (Presentacion, Descripcion, [Permitir cambiar cantidad de producto], [Permitir cambiar importe del producto]) " &
+                "VALUES (@p0, 'PIEZA', @p1, @p2)", Presentacion, CambiarCantidad, CambiarImporte)
+        ValorDe("INSERT IGNORE INTO AVI015IMP (Llave, [Tipo de impuesto], Impuesto, Descripcion, Porcentaje, ClaveImpuesto) VALUES (606, 'T', 'IVA', 'IVA 16%', 16, '002')")
+        ValorDe("INSERT INTO AVI010PRO (Producto, Descripcion, ClaveProdServ, ClaveUnidad, Presentacion) VALUES (@p0, @p1, '27111602', 'H87', @p2)",
+                Codigo, Descripcion, Presentacion)
+        ValorDe("INSERT INTO AVI010PLP (Producto, Lista, [Precio de venta]) VALUES (@p0, 0, @p1)", Codigo, Precio)
+        ValorDe("INSERT INTO AVI010PLI (Producto, Lista, Secuencia, [Tipo de impuesto], ClaveImpuesto, Impuesto, Porcentaje, Tasa) " &
+                "VALUES (@p0, 0, 1, 'T', '002', 'IVA', 2, 16)", Codigo)
+        Return Codigo
+    End Function
+
+    ''' <summary>Abre la pantalla Titulo de Ventas en la tienda y caja de la configuración, en el modo de captura Manual o automático.</summary>
+    Private Shared Function Abrir(Titulo As String, Manual As Boolean) As Control
+        ValorDe("INSERT IGNORE INTO AVI002ALM (Almacen, Nombre) VALUES (@p0, 'Almacen de pruebas')", Almacen)
+        ValorDe("INSERT IGNORE INTO AVI003CAJ (Almacen, Caja) VALUES (@p0, @p1)", Almacen, Caja)
+        ValorDe("INSERT IGNORE INTO AVI023CLI (Cliente, Nombre) VALUES (@p0, 'PUBLICO EN GENERAL')", CInt(Ajustes("ClienteGenerico")))
+        Dim uc = AbrirDesdeElMenu("Ventas", Titulo)
+        Ctl(Of CheckBox)(uc, "chkProcesarManual").Checked = Manual
+        Return uc
+    End Function
+
+    ''' <summary>Escribe Texto en el cuadro Nombre y da Enter.</summary>
+    Private Shared Sub Teclear(uc As Control, Nombre As String, Texto As String)
+        Escribir(uc, Nombre, Texto)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ctl(Of Control)(uc, Nombre), {New KeyPressEventArgs(ChrW(13))})
+        Inactivo()
+    End Sub
+
+    ''' <summary>Cuando se abra el diálogo de pago, entrega Importe en efectivo y registra el pago.</summary>
+    Private Shared Sub PagarEnEfectivo(Importe As String)
+        CuandoSeAbra(Of clsCapturarPago.frmCapturaDePago)(
+            Sub(f)
+                Escribir(f, "txtImporteMN", Importe)
+                Pulsar(f, "btnRegistrar")
+            End Sub)
+    End Sub
+
+    ''' <summary>Cuando se abra la elección de impresión, pulsa Boton (y, para la factura, Ir con el uso del CFDI del cliente).</summary>
+    Private Shared Sub Imprimir(Boton As String)
+        CuandoSeAbra(Of brariLia.frmSeleccionDeImpresion)(
+            Sub(f)
+                Pulsar(f, Boton)
+                If Boton = "btnFactura" Then Pulsar(f, "btnIr")
+            End Sub)
+    End Sub
+
+    Private Shared Function Venta(Operacion As Long, Campo As String) As Object
+        Return ValorDe("SELECT [" & Campo & "] FROM AVI028V01 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion)
+    End Function
+
+    ''' <summary>La operación de la última venta de la caja.</summary>
+    Private Shared Function UltimaVenta() As Long
+        Return CLng(ValorDe("SELECT COALESCE(MAX(Operacion), 0) FROM AVI028V01 WHERE Almacen = @p0 AND Caja = @p1", Almacen, Caja))
+    End Function
+
+    ''' <summary>El número del último trabajo de la cola PDF de CUPS (0 si no hay).</summary>
+    Private Shared Function UltimoTrabajoDeImpresion() As Integer
+        Dim Salida = Process.Start(New ProcessStartInfo("lpstat", "-W all -o PDF") With {.RedirectStandardOutput = True, .UseShellExecute = False}).StandardOutput.ReadToEnd()
+        Return Text.RegularExpressions.Regex.Matches(Salida, "^PDF-(\d+)", Text.RegularExpressions.RegexOptions.Multiline).Cast(Of Text.RegularExpressions.Match)().
+            Select(Function(m) CInt(m.Groups(1).Value)).DefaultIfEmpty(0).Max()
+    End Function
+
+    <Fact>
+    Public Sub VendeDosProductosEnEfectivoYImprimeElTicket()
+        Dim Martillo = Producto("MARTILLO", 116), Clavos = Producto("CLAVOS", 58, CambiarCantidad:=False)
+        Dim uc = Abrir("Caja", Manual:=False)
+        Teclear(uc, "txtCaptura", Martillo)
+        Assert.Equal("1.000", Ctl(Of TextBox)(uc, "txtCaptura").Text)
+        Teclear(uc, "txtCaptura", "2")
+        Teclear(uc, "txtCaptura", Clavos)
+        Assert.Equal("290.00", Ctl(Of TextBox)(uc, "txtTotalAPagar").Text)
+        Assert.Equal("40.00", Ctl(Of TextBox)(uc, "txtImpuestos").Text)
+
+        Dim Trabajo = UltimoTrabajoDeImpresion()
+        PagarEnEfectivo("300")
+        Imprimir("btnTicket")
+        Pulsar(uc, "btnRegistrar")
+
+        Dim Operacion = UltimaVenta()
+        Assert.Equal({250D, 40D}, {CDec(Venta(Operacion, "Global de importe de venta")), CDec(Venta(Operacion, "Total de impuestos trasladados"))})
+        Assert.Equal(2L, CLng(ValorDe("SELECT COUNT(*) FROM AVI028V02 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Producto IN (@p3, @p4)",
+                                      Almacen, Caja, Operacion, Martillo, Clavos)))
+        Assert.Equal(2D, CDec(ValorDe("SELECT Cantidad FROM AVI028V02 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Producto = @p3",
+                                      Almacen, Caja, Operacion, Martillo)))
+        Assert.Equal({290D, 300D, 10D}, {CDec(ValorDe("SELECT [Total a pagar] FROM AVI025PAG WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0", Almacen, Caja, Operacion)),
+                                         CDec(ValorDe("SELECT Importe FROM AVI025PAG WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0", Almacen, Caja, Operacion)),
+                                         CDec(ValorDe("SELECT [Cambio entregado] FROM AVI025PAG WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0", Almacen, Caja, Operacion))})
+        Assert.True(UltimoTrabajoDeImpresion() > Trabajo)
+        ' La caja queda lista para otra venta.
+        Assert.Equal(0, Ctl(Of DataGridView)(uc, "dgvCaja").Rows.Count)
+        Assert.Equal("0.00", Ctl(Of TextBox)(uc, "txtTotalAPagar").Text)
+    End Sub
+
+    ''' <summary>Un cliente nuevo con RFC, régimen y uso de CFDI, para facturarle.</summary>
+    Private Shared Function ClienteConRFC() As Integer
+        Dim Cliente = CInt(ValorDe("SELECT COALESCE(MAX(Cliente), 0) + 1 FROM AVI023CLI"))
+        ValorDe("INSERT INTO AVI023CLI (Cliente, Nombre, RFC, CodigoPostal, Pais, ClaveRegimenFiscal, RegimenFiscal, UsoCFDI) " &
+                "VALUES (@p0, 'JUAN PEREZ LOPEZ', 'PELJ700101AB1', '06000', 'MEX', 612, 'Personas Fisicas con Actividades Empresariales', 'G03')", Cliente)
+        Return Cliente
+    End Function
+
+    ''' <summary>Vende un martillo al Cliente y lo cobra en efectivo, pidiendo la factura.</summary>
+    Private Shared Sub VenderConFactura(Cliente As Integer)
+        Dim Martillo = Producto("MARTILLO", 116)
+        Dim uc = Abrir("Caja", Manual:=False)
+        Teclear(uc, "txtCliente", CStr(Cliente))
+        Teclear(uc, "txtCaptura", Martillo)
+        Teclear(uc, "txtCaptura", "1")
+        PagarEnEfectivo("116")
+        Imprimir("btnFactura")
+        Pulsar(uc, "btnRegistrar")
+    End Sub
+
+    <Fact>
+    Public Sub FacturaLaVentaCobradaConCFDI40()
+        PrepararLaTiendaParaTimbrar()
+        Dim Cliente = ClienteConRFC()
+        PonerPaquete()
+        Try
+            VenderConFactura(Cliente)
+        Finally
+            QuitarPaquete()
+        End Try
+        Dim Operacion = UltimaVenta()
+        Assert.Equal(Cliente, CInt(Venta(Operacion, "Cliente")))
+        Assert.True(CLng(Venta(Operacion, "Numero de Factura")) > 0)
+        Assert.Equal("4.0", Venta(Operacion, "Version de factura"))
+        Dim UUID = CStr(ValorDe("SELECT Complemento_UUID FROM Comprobante40 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion))
+        Assert.Matches("^[0-9A-Fa-f-]{36}$", UUID)
+        Assert.Equal(116D, CDec(ValorDe("SELECT Total FROM Comprobante40 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion)))
+    End Sub
+
+    <Fact>
+    Public Sub SinPaqueteDeTimbresNoFacturaEImprimeElTicket()
+        PrepararLaTiendaParaTimbrar()
+        Dim Cliente = ClienteConRFC()
+        Dim Trabajo = UltimoTrabajoDeImpresion()
+        VenderConFactura(Cliente)
+        Dim Operacion = UltimaVenta()
+        Assert.Equal(0L, CLng(Venta(Operacion, "Numero de Factura")))
+        Assert.Contains(Mensajes, Function(m) m.StartsWith("Codigo de error: [ERR."))
+        Assert.True(UltimoTrabajoDeImpresion() > Trabajo)
+    End Sub
+
+    ''' <summary>En el cotizador (modo manual) captura Cantidad del Producto: descripción, cantidad y el precio de la lista.</summary>
+    Private Shared Sub CotizarEnManual(uc As Control, Codigo As String, Cantidad As String)
+        Teclear(uc, "txtCaptura", Codigo)
+        Teclear(uc, "txtCaptura", Ctl(Of TextBox)(uc, "txtCaptura").Text)
+        Teclear(uc, "txtCaptura", Cantidad)
+        Dim Precios = Ctl(Of ComboBox)(uc, "cboPrecio")
+        Assert.True(Precios.Visible)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Precios, {New KeyPressEventArgs(ChrW(13))})
+        Inactivo()
+    End Sub
+
+    <Fact>
+    Public Sub GuardaUnaCotizacionYLaVuelveAAbrir()
+        Dim Martillo = Producto("MARTILLO", 116), Clavos = Producto("CLAVOS", 58)
+        Dim uc = Abrir("Cotizaciones", Manual:=True)
+        Pulsar(uc, "btnNuevaCotizacion")
+        CotizarEnManual(uc, Martillo, "3")
+        CotizarEnManual(uc, Clavos, "1")
+        Dim Cotizacion = CLng(Ctl(Of TextBox)(uc, "txtCotizacion").Text)
+        Assert.True(Cotizacion > 0)
+        Escribir(uc, "txtObservaciones", "ENTREGA EN OBRA")
+        Pulsar(uc, "btnRegistrar")
+        Assert.Equal({406D, 56D}, {CDec(ValorDe("SELECT [Global de importe de cotizacion] + [Total de impuestos trasladados] FROM AVI028C01 WHERE Almacen = @p0 AND Operacion = @p1", Almacen, Cotizacion)),
+                                   CDec(ValorDe("SELECT [Total de impuestos trasladados] FROM AVI028C01 WHERE Almacen = @p0 AND Operacion = @p1", Almacen, Cotizacion))})
+        Assert.Equal("ENTREGA EN OBRA", ValorDe("SELECT Observaciones FROM AVI028C01 WHERE Almacen = @p0 AND Operacion = @p1", Almacen, Cotizacion))
+        Assert.Equal(0, Ctl(Of DataGridView)(uc, "dgvCaja").Rows.Count)
+
+        Teclear(uc, "txtCotizacion", CStr(Cotizacion))
+        Dim dgv = Ctl(Of DataGridView)(uc, "dgvCaja")
+        Assert.Equal({Martillo, Clavos}, dgv.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value)))
+        Assert.Equal("3.000", dgv.Item(4, 0).Value)
+        Assert.Equal("406.00", Ctl(Of TextBox)(uc, "txtTotalAPagar").Text)
+        Assert.True(Ctl(Of Button)(uc, "btnImprimir").Enabled)
+    End Sub
+
+    <Fact>
+    Public Sub LaCajaHaceVentaUnaCotizacion()
+        Dim Clavos = Producto("CLAVOS", 58)
+        Dim uc = Abrir("Cotizaciones", Manual:=True)
+        Pulsar(uc, "btnNuevaCotizacion")
+        CotizarEnManual(uc, Clavos, "4")
+        Dim Cotizacion = Ctl(Of TextBox)(uc, "txtCotizacion").Text
+        Pulsar(uc, "btnRegistrar")
+
+        uc = Abrir("Caja", Manual:=False)
+        Teclear(uc, "txtCotizacion", Cotizacion)
+        Assert.Equal("232.00", Ctl(Of TextBox)(uc, "txtTotalAPagar").Text)
+        Dim Operacion = UltimaVenta()
+        Assert.Equal(4D, CDec(ValorDe("SELECT Cantidad FROM AVI028V02 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Producto = @p3",
+                                      Almacen, Caja, Operacion, Clavos)))
+        Assert.Equal(32D, CDec(ValorDe("SELECT SUM(Importe) FROM AVI028IRT WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion)))
+        PagarEnEfectivo("232")
+        Imprimir("btnNada")
+        Pulsar(uc, "btnRegistrar")
+        Assert.Equal(232D, CDec(ValorDe("SELECT [Total pagado] FROM AVI025PAG WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion)))
+    End Sub
+
+    <Fact>
+    Public Sub BorrarUnRenglonLoQuitaDeLaVentaYCancelarQuitaLaVenta()
+        Dim Martillo = Producto("MARTILLO", 116, CambiarCantidad:=False), Clavos = Producto("CLAVOS", 58, CambiarCantidad:=False)
+        Dim uc = Abrir("Caja", Manual:=False)
+        Teclear(uc, "txtCaptura", Martillo)
+        Teclear(uc, "txtCaptura", Clavos)
+        Dim Operacion = UltimaVenta()
+        Dim dgv = Ctl(Of DataGridView)(uc, "dgvCaja")
+        dgv.FirstDisplayedScrollingColumnIndex = dgv.Columns("Borrar").Index
+        MarcarCasilla(uc, "dgvCaja", dgv.Columns("Borrar").Index, 0)
+        Assert.Contains(Mensajes, Function(m) m.Contains(Martillo))
+        Assert.Equal({Clavos}, dgv.Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells(1).Value)))
+        Assert.Equal("58.00", Ctl(Of TextBox)(uc, "txtTotalAPagar").Text)
+        Assert.Equal(50D, CDec(Venta(Operacion, "Global de importe de venta")))
+        Assert.Equal(0L, CLng(ValorDe("SELECT COUNT(*) FROM AVI028V02 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Producto = @p3",
+                                      Almacen, Caja, Operacion, Martillo)))
+
+        Pulsar(uc, "btnCancelar")
+        Assert.Null(Venta(Operacion, "Operacion"))
+        Assert.Equal(0, dgv.Rows.Count)
+    End Sub
+
+    <Fact>
+    Public Sub UnCodigoQueNoEsProductoSeBuscaPorSusPalabras()
+        Dim Descripcion = "SERRUCHO " & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+        Dim Serrucho = Producto(Descripcion, 232, CambiarCantidad:=False)
+        Dim uc = Abrir("Caja", Manual:=False)
+        CuandoSeAbra(Of clsVentas.frmBuscarPorProducto)(Sub(f) Pulsar(f, "btnAceptar"))
+        Teclear(uc, "txtCaptura", Descripcion)
+        Assert.Equal(Serrucho, Ctl(Of DataGridView)(uc, "dgvCaja").Item(1, 0).Value)
+        Assert.Equal("232.00", Ctl(Of TextBox)(uc, "txtTotalAPagar").Text)
+    End Sub
+
+    <Fact>
+    Public Sub UnProductoDePrecioLibreTomaElPrecioQueSeTeclea()
+        Dim Servicio = Producto("INSTALACION", 0, CambiarImporte:=True)
+        Dim uc = Abrir("Caja", Manual:=False)
+        CuandoSeAbra(Of clsVentas.frmCalculaProductoLibre)(
+            Sub(f)
+                Ctl(Of TextBox)(f, "txtPrecio").Text = "580"
+                Ctl(Of Button)(f, "btnAceptar").PerformClick()
+            End Sub)
+        Teclear(uc, "txtCaptura", Servicio)
+        Teclear(uc, "txtCaptura", "2")
+        Assert.Equal({"1,000.00", "160.00", "1,160.00"}, {Ctl(Of TextBox)(uc, "txtSubTotal").Text, Ctl(Of TextBox)(uc, "txtImpuestos").Text,
+                                                          Ctl(Of TextBox)(uc, "txtTotalAPagar").Text})
+        Dim Operacion = UltimaVenta()
+        Assert.Equal(1160D, CDec(ValorDe("SELECT [Importe de venta con impuestos] FROM AVI028V02 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Producto = @p3",
+                                         Almacen, Caja, Operacion, Servicio)))
+        Assert.Equal(160D, CDec(ValorDe("SELECT SUM(Importe) FROM AVI028IRT WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion)))
+    End Sub
+End Class
