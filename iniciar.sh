@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Starts the program: builds it, starts MariaDB and the SQL Server stand-in (stubs/SqlServer), the PDF
-# printer (stubs/Impresora), the mail server (stubs/Correo) and the PAC stand-in (stubs/PAC), and opens
+# printer (stubs/Impresora), the mail server (stubs/Correo), the PAC stand-in (stubs/PAC) and the FTP server (stubs/FTP), and opens
 # the main window (under Xvfb when there is no display).
 set -euo pipefail
 cd "$(dirname "$0")"
@@ -8,6 +8,7 @@ stubs/SqlServer/start.sh
 stubs/Impresora/start.sh
 stubs/Correo/start.sh
 stubs/PAC/start.sh
+stubs/FTP/start.sh
 dotnet build 063_Principal/src/Principal.vbproj -nologo -v q
 export MONO_IOMAP=all LANG=es_MX.UTF-8 FONTCONFIG_FILE=$PWD/063_Principal/src/fonts.conf
 programa=063_Principal/src/bin/Debug/Principal.exe

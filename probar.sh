@@ -1,6 +1,6 @@
 #!/usr/bin/env bash
 # Builds the solution, starts MariaDB and the SQL Server stand-in (stubs/SqlServer), the PDF printer
-# (stubs/Impresora), the mail server (stubs/Correo) and the PAC stand-in (stubs/PAC), and runs the tests
+# (stubs/Impresora), the mail server (stubs/Correo), the PAC stand-in (stubs/PAC) and the FTP server (stubs/FTP), and runs the tests
 # under Xvfb. Needs the Debian packages that .ci/run installs and the .NET SDK.
 set -euo pipefail
 cd "$(dirname "$0")"
@@ -9,5 +9,7 @@ stubs/SqlServer/start.sh
 stubs/Impresora/start.sh
 stubs/Correo/start.sh
 stubs/PAC/start.sh
+stubs/FTP/start.sh
 dotnet build PuntoDeVenta.sln -nologo -v q
-xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test tests/Pruebas/Pruebas.vbproj --no-build -nologo "$@"
+# A test left waiting on a window stops the run after 40 minutes instead of holding it.
+timeout -k 30 2400 xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test tests/Pruebas/Pruebas.vbproj --no-build -nologo "$@"

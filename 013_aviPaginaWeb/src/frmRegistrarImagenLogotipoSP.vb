@@ -56,6 +56,15 @@ Public Class frmRegistrarImagenLogotipoSP
         End Set
     End Property
 
+    ''' <summary>
+    ''' Servidor FTP de la página: el ajuste ServidorFTPWeb del programa o, si no lo tiene, ftp.servidorweb.example.
+    ''' </summary>
+    Private ReadOnly Property ServidorFTPWeb As String
+        Get
+            Return If(System.Configuration.ConfigurationManager.AppSettings("ServidorFTPWeb"), "ftp.servidorweb.example")
+        End Get
+    End Property
+
 #End Region
 
 #Region "Registrar Imagen"
@@ -139,9 +148,9 @@ Public Class frmRegistrarImagenLogotipoSP
         If Resultado = -1 Then
             Try
                 Dim ArchivoRequest As System.Net.FtpWebRequest
-                ' The remote name is the short name of the chosen file, while the bytes are read
+                ' The remote name is logotipo.jpg, the one deleted above, and the bytes are read
                 ' from the local logotipo.jpg.
-                ArchivoRequest = DirectCast(System.Net.WebRequest.Create(New Uri("ftp://ftp.servidorweb.example" & pPuertoFTPWeb.Trim & "/" & pCarpetaImagesWeb.Trim & "/" & ArchivoNombrecorto.Trim)), System.Net.FtpWebRequest)
+                ArchivoRequest = DirectCast(System.Net.WebRequest.Create(New Uri("ftp://" & ServidorFTPWeb & pPuertoFTPWeb.Trim & "/" & pCarpetaImagesWeb.Trim & "/" & NombreImagen)), System.Net.FtpWebRequest)
                 ArchivoRequest.Method = System.Net.WebRequestMethods.Ftp.UploadFile
                 ArchivoRequest.Credentials = New System.Net.NetworkCredential(pUsuarioFTPWeb, pPasswordFTPWeb)
                 Dim ArchivoContenido() As Byte = System.IO.File.ReadAllBytes(ArchivoNombreIMG)
@@ -178,7 +187,7 @@ Public Class frmRegistrarImagenLogotipoSP
     Private Function CreateFTPWebRequest(ByVal Carpeta As String, ByVal Archivo As String, Metodo As String) As Net.FtpWebRequest
         Try
             'FTP Request and credentials
-            Dim FTPRequest = DirectCast(System.Net.WebRequest.Create(New Uri("ftp://ftp.servidorweb.example" & pPuertoFTPWeb.Trim & "/" & Carpeta.Trim & "/" & Archivo)), System.Net.FtpWebRequest)
+            Dim FTPRequest = DirectCast(System.Net.WebRequest.Create(New Uri("ftp://" & ServidorFTPWeb & pPuertoFTPWeb.Trim & "/" & Carpeta.Trim & "/" & Archivo)), System.Net.FtpWebRequest)
             FTPRequest.Credentials = New System.Net.NetworkCredential(pUsuarioFTPWeb.Trim, pPasswordFTPWeb.Trim)
             FTPRequest.Method = Metodo
             ' This forces active-mode FTP, so the server connects back to the client for data.

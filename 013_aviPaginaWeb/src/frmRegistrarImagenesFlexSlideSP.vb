@@ -42,6 +42,15 @@ Public Class frmRegistrarImagenesFlexSlideSP
         End Set
     End Property
 
+    ''' <summary>
+    ''' Servidor FTP de la página: el ajuste ServidorFTPWeb del programa o, si no lo tiene, servidorimagenes.example.
+    ''' </summary>
+    Private ReadOnly Property ServidorFTPWeb As String
+        Get
+            Return If(System.Configuration.ConfigurationManager.AppSettings("ServidorFTPWeb"), "servidorimagenes.example")
+        End Get
+    End Property
+
 #End Region
 
     Public WriteOnly Property CarpetaImagesWeb As String
@@ -157,7 +166,7 @@ Public Class frmRegistrarImagenesFlexSlideSP
                         ' own leading colon (for example ":21") or be empty. Unlike
                         ' CreateFTPWebRequest, this request keeps the default passive mode and
                         ' passes the credentials untrimmed.
-                        Dim MyFTPW As FtpWebRequest = CType(System.Net.WebRequest.Create("ftp://servidorimagenes.example" + pPuertoFTPWeb.Trim + "/" + pCarpetaImagesWeb.Trim + "/" + mNombreImagenArchivo.Trim), FtpWebRequest)
+                        Dim MyFTPW As FtpWebRequest = CType(System.Net.WebRequest.Create("ftp://" + ServidorFTPWeb + pPuertoFTPWeb.Trim + "/" + pCarpetaImagesWeb.Trim + "/" + mNombreImagenArchivo.Trim), FtpWebRequest)
                         MyFTPW.Method = WebRequestMethods.Ftp.UploadFile
                         MyFTPW.Credentials = (New System.Net.NetworkCredential(pUsuarioFTPWeb, pPasswordFTPWeb))
                         Dim bFile() As Byte = File.ReadAllBytes(mRutaCompletaImagen)
@@ -196,7 +205,7 @@ Public Class frmRegistrarImagenesFlexSlideSP
             Dim request As FtpWebRequest
             ' Archivo is not trimmed, unlike the folder. pPuertoFTPWeb, Carpeta and the
             ' credentials must not be Nothing.
-            request = CType(System.Net.WebRequest.Create("ftp://servidorimagenes.example" + pPuertoFTPWeb.Trim + "/" + Carpeta.Trim + "/" + Archivo), FtpWebRequest)
+            request = CType(System.Net.WebRequest.Create("ftp://" + ServidorFTPWeb + pPuertoFTPWeb.Trim + "/" + Carpeta.Trim + "/" + Archivo), FtpWebRequest)
             ' Grabar
             request.Credentials = (New System.Net.NetworkCredential(pUsuarioFTPWeb.Trim, pPasswordFTPWeb.Trim))
             request.Method = Metodo

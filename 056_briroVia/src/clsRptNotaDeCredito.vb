@@ -10,7 +10,7 @@ Public Class clsRptNotaDeCredito
         Dim dssck As New DataSet
 
         'Cadena de conexion
-        Dim Cadena As String = "Database=" & BDD & "; Uid=sa; Pwd=YOUR_PASSWORD;Server=" & SRV
+        Dim Cadena As String = "Database=" & BDD & "; Uid=" & Configuration.ConfigurationManager.AppSettings("UsuarioSQL") & "; Pwd=" & Configuration.ConfigurationManager.AppSettings("PasswordSQL") & ";Server=" & SRV
 
         'Conexion sql
         Using Conexion As New SqlConnection(Cadena)

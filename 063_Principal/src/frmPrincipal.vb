@@ -68,6 +68,7 @@ Public Class frmPrincipal
         Agregar("Configuración", "Parámetros generales", GetType(AviParametrosGenerales.ucParametrosGenerales), "InicializarControl", "")
         Agregar("Configuración", "Almacenes", GetType(norraNix.ucAlmacen), "InicializarControl", "CerrarElControl")
         Agregar("Configuración", "Grupos y usuarios", GetType(aviAutGruposYUsuarios.ucAutGruposYUsuarios), "InicializarControl", "btnSalirClick")
+        Agregar("Configuración", "Página web", GetType(aviPaginaWeb.ucPaginaWeb), "InicializarControl", "CerrarElControl")
     End Sub
 
     ''' <summary>

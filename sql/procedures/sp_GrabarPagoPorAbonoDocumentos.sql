@@ -29,7 +29,8 @@ BEGIN
     UPDATE AVI025PAG p
     SET p.`Importe en documentos` = p.`Importe en documentos` + vValorMN, p.`Total pagado` = p.`Total pagado` + vValorMN
     WHERE p.Almacen = vAlmacen AND p.Caja = vCaja AND p.Operacion = vOperacion AND p.Consecutivo = NumeroDeAbono;
-    IF ROW_COUNT() = 0 THEN
+    IF NOT EXISTS (SELECT 1 FROM AVI025PAG x WHERE x.Almacen = vAlmacen AND x.Caja = vCaja AND x.Operacion = vOperacion
+                                                 AND x.Consecutivo = NumeroDeAbono) THEN
         SELECT 'NOK' AS Resultado, 0 AS Llave, 'No existe el pago del abono' AS `Codigo de error`;
     ELSE
         SELECT COALESCE(MAX(d.Secuencia), 0) + 1 INTO vSecuencia FROM AVI025DOC d

@@ -22,7 +22,8 @@ BEGIN
         p.`Tipo de moneda` = (SELECT m.`Tipo de moneda` FROM AVI011MON m WHERE m.Clave = Moneda LIMIT 1),
         p.`Valor de cambio` = TipoDeCambio, p.`Total pagado` = p.`Total pagado` + ValorMXN
     WHERE p.Almacen = vAlmacen AND p.Caja = vCaja AND p.Operacion = vOperacion AND p.Consecutivo = NumeroDeAbono;
-    IF ROW_COUNT() = 0 THEN
+    IF NOT EXISTS (SELECT 1 FROM AVI025PAG x WHERE x.Almacen = vAlmacen AND x.Caja = vCaja AND x.Operacion = vOperacion
+                                                 AND x.Consecutivo = NumeroDeAbono) THEN
         SELECT 'NOK' AS Resultado, NumeroDeAbono AS Llave, 'No existe el pago del abono' AS `Codigo de error`;
     ELSE
         UPDATE AVI025PAG p SET p.`Cambio entregado` = GREATEST(p.`Total pagado` - p.`Total a pagar`, 0)

@@ -13,6 +13,7 @@ Public Module Ventanas
     Public ReadOnly Respuestas As New Queue(Of DialogResult)
     Private ReadOnly Acciones As New List(Of KeyValuePair(Of Type, Action(Of Form)))
     Private WithEvents Vigilante As Timer
+    Private Anterior As Form
 
     ''' <summary>
     ''' Abre la ventana principal y pulsa la entrada Titulo del menú Grupo; devuelve el control abierto.
@@ -23,7 +24,10 @@ Public Module Ventanas
         Acciones.Clear()
         If Vigilante Is Nothing Then Vigilante = New Timer With {.Interval = 100}
         Vigilante.Start()
+        ' Una sola ventana principal abierta, como la de una persona: la anterior se cierra.
+        If Anterior IsNot Nothing Then Anterior.Dispose()
         Dim Principal As New Principal.frmPrincipal
+        Anterior = Principal
         Principal.Show()
         Dim Menu As MenuStrip = Principal.MainMenuStrip
         Dim mnuGrupo = Menu.Items.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = Grupo)
@@ -98,18 +102,35 @@ Public Module Ventanas
         Acciones.Add(New KeyValuePair(Of Type, Action(Of Form))(GetType(T), Sub(f) Accion(CType(f, T))))
     End Sub
 
+    ''' <summary>
+    ''' Si la ventana terminó de mostrarse (Mono ya lanzó su Shown): en una máquina lenta el reloj llega mientras
+    ''' Mono espera a que X muestre la ventana, antes de crear sus controles y de correr su Load.
+    ''' </summary>
+    Public Function Mostrada(f As Form) As Boolean
+        Return CBool(GetType(Form).GetField("shown_raised", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)) AndAlso
+            CInt(GetType(Form).GetField("is_changing_visible_state", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)) = 0
+    End Function
+
     Private Sub Vigilante_Tick(sender As Object, e As EventArgs) Handles Vigilante.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+            If Not f.Visible OrElse Not Mostrada(f) Then
+                Continue For
+            ElseIf f.GetType().Name = "MessageBoxForm" Then
                 Mensajes.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                 Dim Botones = CType(f.GetType().GetField("msgbox_buttons", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), MessageBoxButtons)
                 f.DialogResult = If(Respuestas.Count > 0, Respuestas.Dequeue(), If(Botones = MessageBoxButtons.YesNo OrElse Botones = MessageBoxButtons.YesNoCancel, DialogResult.Yes, DialogResult.OK))
-            ElseIf f.Visible Then
+            Else
                 Dim i = Acciones.FindIndex(Function(a) a.Key Is f.GetType())
                 If i >= 0 Then
                     Dim Accion = Acciones(i).Value
                     Acciones.RemoveAt(i)
-                    Accion(f)
+                    ' Una acción que falla cierra su diálogo, para que las pruebas siguientes no lo hereden.
+                    Try
+                        Accion(f)
+                    Catch
+                        f.Close()
+                        Throw
+                    End Try
                 End If
             End If
         Next

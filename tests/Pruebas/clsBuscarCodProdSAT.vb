@@ -39,7 +39,7 @@ Public Class BuscarCodProdSAT
         Dim Texto As String = Nothing
         Dim Vigia As New Timer With {.Interval = 100}
         AddHandler Vigia.Tick, Sub()
-                                   Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible)
+                                   Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible AndAlso Mostrada(x))
                                    If f IsNot Nothing Then Texto = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)) : f.DialogResult = DialogResult.OK
                                End Sub
         Vigia.Start()

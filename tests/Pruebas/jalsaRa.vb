@@ -221,7 +221,7 @@ Public Class PruebasCapturaDeCompras
         Dim Reloj As New Timer With {.Interval = 100}
         AddHandler Reloj.Tick,
             Sub()
-                Dim Dialogo = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(d) d.Visible AndAlso d.GetType().Name = "DialogForm")
+                Dim Dialogo = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(d) d.Visible AndAlso Mostrada(d) AndAlso d.GetType().Name = "DialogForm")
                 If Dialogo Is Nothing Then Return
                 Reloj.Dispose()
                 Dialogo.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Ruta

@@ -34,8 +34,10 @@ Public Class norraNix
     Public Sub BuscaModificaYVuelveALeerElAlmacen()
         Dim Nombre = "ALMACEN " & Guid.NewGuid().ToString("N").Substring(0, 8)
         Dim Almacen = NuevoAlmacen(Nombre)
-        ValorDe("INSERT INTO AVI005CDM ([Tipo de movimiento], [Concepto de movimiento], Descripcion) VALUES (2, @p0, @p1)", Almacen, "VENTA " & Nombre)
-        ValorDe("INSERT INTO AVI023CLI (Cliente, Nombre, RFC) VALUES (@p0, @p1, 'XAXX010101000')", Almacen, "PUBLICO " & Nombre)
+        Dim Concepto = CInt(ValorDe("SELECT COALESCE(MAX([Concepto de movimiento]), 0) + 1 FROM AVI005CDM"))
+        ValorDe("INSERT INTO AVI005CDM ([Tipo de movimiento], [Concepto de movimiento], Descripcion) VALUES (2, @p0, @p1)", Concepto, "VENTA " & Nombre)
+        Dim Cliente = CInt(ValorDe("SELECT COALESCE(MAX(Cliente), 0) + 1 FROM AVI023CLI"))
+        ValorDe("INSERT INTO AVI023CLI (Cliente, Nombre, RFC) VALUES (@p0, @p1, 'XAXX010101000')", Cliente, "PUBLICO " & Nombre)
 
         Dim uc = AbrirDesdeElMenu("Configuración", "Almacenes")
         ElegirEnBuscar(Nombre)
@@ -55,7 +57,7 @@ Public Class norraNix
         Pulsar(uc, "btnBuscarRegimen")
         ' El cliente genérico: su número y Enter traen su nombre.
         Dim txtCliente = Ctl(Of TextBox)(uc, "txtClienteGenerico")
-        txtCliente.Text = CStr(Almacen)
+        txtCliente.Text = CStr(Cliente)
         GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(txtCliente, {New KeyPressEventArgs(ChrW(13))})
         Assert.Equal("PUBLICO " & Nombre, Ctl(Of TextBox)(uc, "txtNombreCteGenerico").Text)
         Pulsar(uc, "btnAceptar")
@@ -63,7 +65,7 @@ Public Class norraNix
         Assert.True(uc.IsDisposed)
         Assert.Equal("AV. JUAREZ 10", ValorDe("SELECT Calle FROM AVI002ALM WHERE Almacen = @p0", Almacen))
         Assert.Equal(601, ValorDe("SELECT ClaveRegimenFiscal FROM AVI002ALM WHERE Almacen = @p0", Almacen))
-        Assert.Equal(Almacen, ValorDe("SELECT [Concepto de movimiento para salida por venta] FROM AVI002ALM WHERE Almacen = @p0", Almacen))
+        Assert.Equal(Concepto, ValorDe("SELECT [Concepto de movimiento para salida por venta] FROM AVI002ALM WHERE Almacen = @p0", Almacen))
 
         uc = AbrirAlmacen(Almacen)
         Assert.Equal({"AV. JUAREZ 10", "A", "15", "601", "General de Ley Personas Morales"},
@@ -139,7 +141,7 @@ Public Class norraNix
         Dim Reloj As New Timer With {.Interval = 100}
         AddHandler Reloj.Tick,
             Sub()
-                Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = "DialogForm")
+                Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso Mostrada(x) AndAlso x.GetType().Name = "DialogForm")
                 If f Is Nothing Then Exit Sub
                 Reloj.Stop()
                 f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = Ruta

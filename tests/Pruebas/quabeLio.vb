@@ -31,7 +31,7 @@ Public Class MantProductos
         Dim Textos As New List(Of String)
         Dim Vigia As New Timer With {.Interval = 100}
         AddHandler Vigia.Tick, Sub()
-                                   Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible)
+                                   Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible AndAlso Mostrada(x))
                                    If f Is Nothing Then Exit Sub
                                    Textos.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
                                    f.DialogResult = DialogResult.OK

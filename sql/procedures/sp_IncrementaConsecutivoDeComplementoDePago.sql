@@ -1,0 +1,13 @@
+-- Moves the payment-receipt counter of a store once its receipt is stamped (evdeRia.clsMantAlmacenes.IncrementaConsecutivoComplementoDePago,
+-- 020_clsFactura 33PPD / 40PPD). Status row: Resultado 'OK' with the folio taken in Llave, or 'NOK' when the store does not exist.
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_IncrementaConsecutivoDeComplementoDePago(IN Almacen INT, IN Caja INT)
+BEGIN
+    UPDATE AVI002ALM a SET a.`Consecutivo de complementos de pago` = a.`Consecutivo de complementos de pago` + 1 WHERE a.Almacen = Almacen;
+    IF ROW_COUNT() > 0 THEN
+        SELECT 'OK' AS Resultado, a.`Consecutivo de complementos de pago` AS Llave, '' AS `Codigo de error` FROM AVI002ALM a WHERE a.Almacen = Almacen;
+    ELSE
+        SELECT 'NOK' AS Resultado, 0 AS Llave, 'No existe el almacen' AS `Codigo de error`;
+    END IF;
+END //
+DELIMITER ;
