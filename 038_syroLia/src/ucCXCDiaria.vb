@@ -236,6 +236,8 @@ Public Class ucCXCDiaria
                 Posicion = Array.IndexOf(Arr, Fecha)
 
                 'Limpiar grid y columnas
+                ' Mono's grid fails removing the current row when the rows above it are hidden (name filter).
+                dgvMatrizCXC.CurrentCell = Nothing
                 For Filas As Integer = dgvMatrizCXC.Rows.Count - 1 To 0 Step -1
                     dgvMatrizCXC.Rows.RemoveAt(Filas)
                 Next Filas
@@ -413,7 +415,7 @@ Public Class ucCXCDiaria
     ''' when the previous one answered "OK". Results are copied into the p fields only when
     ''' TotalDelPago is above zero, so a zero capture leaves them and CodigoDeFin untouched.
     ''' </summary>
-    Private Sub MuestraLaVentanaDeRegistroDePago(Cliente As Integer, Credito As Integer, NumeroDeAbono As Integer, TotalAPagar As Decimal, Almacen As Integer, Caja As Integer, Operacion As Long, ByRef CodigoDeFin)
+    Private Sub MuestraLaVentanaDeRegistroDePago(Cliente As Integer, Credito As Integer, NumeroDeAbono As Integer, TotalAPagar As Decimal, Almacen As Integer, Caja As Integer, Operacion As Long, ByRef CodigoDeFin As Object)
         Dim DR As SqlClient.SqlDataReader = Nothing
         Dim oMantPagos As New evdeRia.clsMantPagos
 
@@ -550,7 +552,7 @@ Public Class ucCXCDiaria
     ''' is empty when the invoice has no CFDI version.
     ''' </summary>
     Private Sub RegistrarElPagoDelAbono(Cliente As Integer, PersonaFoM As String, UsoCFDICliente As String, ImprimirTicket As String, Credito As Integer, NumeroDeAbono As Integer, TotalAPagar As Decimal,
-                                        VersionCFDI, Almacen As Integer, Caja As Integer, Operacion As Long)
+                                        VersionCFDI As Object, Almacen As Integer, Caja As Integer, Operacion As Long)
         'Ejecuta las transacciones de la aplicación de un abono
         '-----------------------------------------------------------
         Dim oMantConsCatSAT As New evdeRia.clsConsCatSAT
@@ -619,7 +621,7 @@ Public Class ucCXCDiaria
     ''' clicked: 4 - 1 = 3 differs from 2, so the payment is refused. The ByRef outputs are set only
     ''' on success.
     ''' </summary>
-    Private Function ObtenerInformacionDeAbono(Credito As Integer, Fecha, VersionCFDI, ByRef Almacen As Integer, ByRef Caja As Integer, ByRef Operacion As Long, ByRef ImporteDeAbono As Decimal) As Integer
+    Private Function ObtenerInformacionDeAbono(Credito As Integer, Fecha As Object, VersionCFDI As Object, ByRef Almacen As Integer, ByRef Caja As Integer, ByRef Operacion As Long, ByRef ImporteDeAbono As Decimal) As Integer
         'Recibe el credito y regresa el numeroDeAbono(OK) de la lista de abonos pendientes de pago o cero si
         'todos esos abonos están pagados, tambien regresa los datos de almacen,caja y operacion donde se encuentra
         'el anticipo que representa ese número de abono
@@ -689,7 +691,7 @@ Public Class ucCXCDiaria
     ''' credit, 2 operation and 3 UUID; the slot index x is stored as the sequence. Nothing means no
     ''' relations and no calls.
     ''' </summary>
-    Private Sub UUIDRelacionados(TipoDeRelacionCFDI, UUIDsRelacionados, Almacen As Integer, Caja As Integer, Operacion As Long)
+    Private Sub UUIDRelacionados(TipoDeRelacionCFDI As Object, UUIDsRelacionados As Object, Almacen As Integer, Caja As Integer, Operacion As Long)
         'Actualiza los UUIDs relacionados que se han ingresado a mano para el CFDI
         '---------------------------------------------------------------------------
         Dim oMantOpCaja As New evdeRia.clsMantOpCaja

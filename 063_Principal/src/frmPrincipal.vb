@@ -58,6 +58,7 @@ Public Class frmPrincipal
         Agregar("Facturación", "Notas de crédito", GetType(aviNotaDeCredito.ucNotaDeCredito), "InicializarControl", "")
         Agregar("Facturación", "Reimprimir facturas", GetType(aviReimprimirFactura.ucReimprimirFactura), "InicializarControl", "")
         Agregar("Cuentas por cobrar", "Cuentas por cobrar", GetType(brariLia.ucCuentasPorCobrar), "InicializarControl", "")
+        Agregar("Cuentas por cobrar", "Cobranza diaria", GetType(syroLia.ucCXCDiaria), "", "CerrarElControl")
         Agregar("Cuentas por pagar", "Pagos a proveedores", GetType(fendaRex.ucCXPDiaria), "", "CerrarElControl")
         Agregar("Cuentas por pagar", "Captura de compras", GetType(jalsaRa.ucCuentasPorPagar), "InicializarControl", "")
         Agregar("Reportes", "Ventas diarias", GetType(aviRptVentasDiarias.ucRptVentasDiarias), "InicializarControl", "")

@@ -162,7 +162,8 @@ Public Class PruebasCapturaDeCompras
     <Fact>
     Public Sub CapturaUnaFacturaDesdeSuCFDIConSusImpuestosYElProductoLocalBuscado()
         Dim Proveedor = ProveedorNuevo()
-        Dim Producto = "P" & Proveedor
+        ' Un código que ningún otro contenga: la búsqueda encuentra los que lo contienen.
+        Dim Producto = "P" & Proveedor & "L" & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
         ValorDe("INSERT INTO AVI010PRO (Producto, Descripcion) VALUES (@p0, 'LAPIZ LOCAL')", Producto)
         ValorDe("INSERT INTO AVI010EXI (Almacen, Producto, Existencia) VALUES (@p0, @p1, 5)", Almacen, Producto)
         Dim Archivo = IO.Path.Combine(IO.Path.GetTempPath(), "cfdi008.xml")
