@@ -23,7 +23,7 @@ Public Class PruebasBorraInformacion
                              "INSERT INTO AVI028IRT (Almacen, Caja, Operacion) VALUES (@A, 1, @O)",
                              "INSERT INTO AVI025DOC (Almacen, Caja, Operacion) VALUES (@A, 1, @O)",
                              "INSERT INTO AVI043CXC (Almacen, Caja, Operacion) VALUES (@A, 1, @O)",
-                             "INSERT INTO AVI044COB (Almacen, Caja, Operacion) VALUES (@A, 1, @O)"}
+                             "INSERT INTO AVI044COB (Almacen, Caja, Operacion, Credito) SELECT @A, 1, @O, Credito FROM AVI043CXC WHERE Almacen = @A AND Caja = 1 AND Operacion = @O"}
                 Using cmd As New SqlCommand(Texto, cnn)
                     cmd.Parameters.AddWithValue("@A", Almacen)
                     cmd.Parameters.AddWithValue("@O", Operacion)

@@ -21,7 +21,7 @@ Public Class PruebasNotaDeCredito
             UUID = Guid.NewGuid().ToString().ToUpper()
             ValorDe("INSERT INTO Comprobante40 (Almacen, Caja, Operacion, Consecutivo, version, serie, folio, fecha, formaDePago, subtotal, total, " &
                     "TotalImpuestosTrasladados, Moneda, TipoCambio, tipoDeComprobante, Receptor_numero, Receptor_rfc, Receptor_nombre, Complemento_version, " &
-                    "Complemento_UUID) VALUES (@p0, @p1, @p2, 1, '4.0', 'G', @p2, @p3, '01', 100, 116, 16, 'MXN', '1', 'I', @p4, 'CACX7605101P8', " &
+                    "Complemento_UUID) VALUES (@p0, @p1, @p2, 1, '4.0', 'N', @p2, @p3, '01', 100, 116, 16, 'MXN', '1', 'I', @p4, 'CACX7605101P8', " &
                     "'CLIENTE DE PRUEBA', '1.1', @p5)", Almacen, Caja, Operacion, Format(Now, "yyyy-MM-ddTHH:mm:ss"), Cliente, UUID)
             ValorDe("INSERT INTO ImpuestoRT40 (Almacen, Caja, Operacion, Consecutivo, Secuencia, Base, TipoDeImpuesto, impuesto, TipoFactor, tasa, importe, " &
                     "ClaveImpuesto, Porcentaje) VALUES (@p0, @p1, @p2, 1, 1, 100, 'T', '002', 'Tasa', 0.16, 16, '002', 16)", Almacen, Caja, Operacion)

@@ -59,12 +59,8 @@ Public Class PruebasReimprimirFactura
     ''' <summary>Pulsa el botón de la columna Nombre en la fila Fila de la rejilla.</summary>
     Private Shared Sub PulsarCelda(uc As Control, Rejilla As String, Nombre As String, Fila As Integer)
         Dim dgv = Ctl(Of DataGridView)(uc, Rejilla)
-        Dim NumeroDeColumna = dgv.Columns(Nombre).Index
-        ' La celda de la fila pedida, sin depender de dónde la dibujó la rejilla (un clic por posición cae en otra fila
-        ' si la rejilla aún no se ha acomodado).
-        dgv.CurrentCell = dgv(NumeroDeColumna, Fila)
-        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dgv, {New DataGridViewCellEventArgs(NumeroDeColumna, Fila)})
-        Inactivo()
+        dgv.FirstDisplayedScrollingColumnIndex = dgv.Columns(Nombre).Index
+        MarcarCasilla(uc, Rejilla, dgv.Columns(Nombre).Index, Fila)
     End Sub
 
     <Fact>
