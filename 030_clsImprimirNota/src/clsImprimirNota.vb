@@ -48,24 +48,24 @@ Public Class clsImprimirNota
         End If
         rsCaja.Close()
 
-        If Membrete > 0 Then AgregarRenglones(Renglones, oDatosTicket.DatosTicketEncabezado(BaseDeDatos, Servidor, Caja, Membrete))
+        If Membrete > 0 Then AgregarRenglones(Renglones, oDatosTicket.DatosTicketEncabezado(BaseDeDatos, Servidor, Caja, Membrete), Columnas)
         Renglones.Add("")
-        Renglones.Add(Centrado("NOTA DE VENTA No. " & If(Prefijo, "").Trim & Operacion))
-        If Reimpresion <> 0 Then Renglones.Add(Centrado("*** REIMPRESION ***"))
+        Renglones.Add(Centrado("NOTA DE VENTA No. " & If(Prefijo, "").Trim & Operacion, Columnas))
+        If Reimpresion <> 0 Then Renglones.Add(Centrado("*** REIMPRESION ***", Columnas))
         Dim rsTotales As SqlClient.SqlDataReader = oDatosTicket.DatosTicketTotales(BaseDeDatos, Servidor, Almacen, Caja, Operacion)
         rsTotales.Read()
-        If rsTotales("Venta cancelada") Then Renglones.Add(Centrado("*** VENTA CANCELADA ***"))
+        If rsTotales("Venta cancelada") Then Renglones.Add(Centrado("*** VENTA CANCELADA ***", Columnas))
         Renglones.Add("")
         Renglones.Add(DosColumnas("Almacen: " & Almacen & "   Caja: " & Caja & "   Operacion: " & Operacion,
-                                  "Fecha: " & rsVenta("Fecha de venta").ToString & "   Hora: " & rsVenta("Hora de venta").ToString))
-        Renglones.Add(Cortado("Cliente: " & rsVenta("Cliente").ToString & " " & rsVenta("Nombre").ToString.Trim))
-        If Not IsDBNull(rsVenta("NombreDelVendedor")) Then Renglones.Add(Cortado("Vendedor: " & rsVenta("NombreDelVendedor").ToString.Trim))
+                                  "Fecha: " & rsVenta("Fecha de venta").ToString & "   Hora: " & rsVenta("Hora de venta").ToString, Columnas))
+        Renglones.Add(Cortado("Cliente: " & rsVenta("Cliente").ToString & " " & rsVenta("Nombre").ToString.Trim, Columnas))
+        If Not IsDBNull(rsVenta("NombreDelVendedor")) Then Renglones.Add(Cortado("Vendedor: " & rsVenta("NombreDelVendedor").ToString.Trim, Columnas))
 
         Dim rsDomicilio As SqlClient.SqlDataReader = oMantOpCaja.ObtenerDomicilioDeEntrega(BaseDeDatos, Servidor, Almacen, Caja, Operacion)
         If rsDomicilio.Read() Then
-            Renglones.Add("Domicilio de entrega: " & Cortado(rsDomicilio("Domicilio").ToString.Trim))
+            Renglones.Add("Domicilio de entrega: " & Cortado(rsDomicilio("Domicilio").ToString.Trim, Columnas))
             For Each Campo In {"Entre calles", "Colonia", "Municipio", "Estado", "Referencia", "Recibe", "Observaciones"}
-                If rsDomicilio(Campo).ToString.Trim > "" Then Renglones.Add(Cortado("  " & Campo & ": " & rsDomicilio(Campo).ToString.Trim))
+                If rsDomicilio(Campo).ToString.Trim > "" Then Renglones.Add(Cortado("  " & Campo & ": " & rsDomicilio(Campo).ToString.Trim, Columnas))
             Next
         End If
         rsDomicilio.Close()
@@ -82,7 +82,7 @@ Public Class clsImprimirNota
                           Ajustado(rsVenta("Descripcion").ToString.Trim, AnchoDescripcion) &
                           Format(rsVenta("Precio unitario con impuestos"), "#,##0.00").PadLeft(11) &
                           Format(rsVenta("Importe de venta con impuestos"), "#,##0.00").PadLeft(12))
-            If rsVenta("Numero de serie").ToString.Trim > "" Then Renglones.Add(Cortado(Space(16) & "Serie: " & rsVenta("Numero de serie").ToString.Trim))
+            If rsVenta("Numero de serie").ToString.Trim > "" Then Renglones.Add(Cortado(Space(16) & "Serie: " & rsVenta("Numero de serie").ToString.Trim, Columnas))
         Loop While rsVenta.Read()
         rsVenta.Close()
         Renglones.Add(New String("-"c, Columnas))
@@ -97,71 +97,14 @@ Public Class clsImprimirNota
 
         If Leyenda > 0 Then
             Renglones.Add("")
-            AgregarRenglones(Renglones, oDatosTicket.DatosTicketLeyenda(BaseDeDatos, Servidor, Caja, Leyenda))
+            AgregarRenglones(Renglones, oDatosTicket.DatosTicketLeyenda(BaseDeDatos, Servidor, Caja, Leyenda), Columnas)
         End If
 
         Try
-            MandarAImprimir("Nota de venta " & Almacen & "-" & Caja & "-" & Operacion, Renglones, ArchivoDeSalida)
+            MandarAImprimir("Nota de venta " & Almacen & "-" & Caja & "-" & Operacion, Renglones, Columnas, 0, ArchivoDeSalida)
         Catch ex As Exception
             Return 2
         End Try
         Return 0
     End Function
-
-    ' Los renglones del membrete o de la leyenda, centrados.
-    Private Sub AgregarRenglones(Renglones As List(Of String), rs As SqlClient.SqlDataReader)
-        While rs.Read()
-            Renglones.Add(Centrado(rs("Descripcion").ToString.Trim))
-        End While
-        rs.Close()
-    End Sub
-
-    Private Function Cortado(Texto As String) As String
-        Return Ajustado(Texto, Columnas).TrimEnd()
-    End Function
-
-    ' El texto cortado o rellenado a Ancho caracteres.
-    Private Function Ajustado(Texto As String, Ancho As Integer) As String
-        Return If(Texto.Length > Ancho, Texto.Substring(0, Ancho), Texto.PadRight(Ancho))
-    End Function
-
-    Private Function Centrado(Texto As String) As String
-        Texto = Cortado(Texto)
-        Return Texto.PadLeft((Columnas + Texto.Length) \ 2)
-    End Function
-
-    Private Function DosColumnas(Izquierda As String, Derecha As String) As String
-        Return Ajustado(Izquierda, Columnas - Derecha.Length - 1) & " " & Derecha
-    End Function
-
-    ' Manda los renglones a la impresora predeterminada, en hojas del papel de la impresora con la letra de ancho fijo llevada
-    ' a la escala en que caben Columnas caracteres (Mono da a la letra anchos de punto entero). Mono dibuja en puntos lo que
-    ' recibe en centésimas de pulgada (achica la página): las posiciones van en puntos, y cada renglón en un punto.
-    Private Sub MandarAImprimir(Nombre As String, Renglones As List(Of String), ArchivoDeSalida As String)
-        Dim Siguiente As Integer = 0
-        Using Letra As New Font(FontFamily.GenericMonospace, 10)
-            Dim Documento As New Printing.PrintDocument With {.DocumentName = Nombre}
-            If ArchivoDeSalida <> "" Then
-                Documento.PrinterSettings.PrintToFile = True
-                Documento.PrinterSettings.PrintFileName = ArchivoDeSalida
-            End If
-            Documento.DefaultPageSettings.Margins = New Printing.Margins(50, 50, 50, 50)
-            AddHandler Documento.PrintPage,
-                Sub(s As Object, ev As Printing.PrintPageEventArgs)
-                    ev.Graphics.PageUnit = GraphicsUnit.Point
-                    Dim Escala As Single = ev.MarginBounds.Width * 0.72F /
-                        ev.Graphics.MeasureString(New String("0"c, Columnas), Letra, 100000, StringFormat.GenericTypographic).Width
-                    Dim Alto As Single = ev.Graphics.MeasureString("Áj", Letra).Height
-                    ev.Graphics.ScaleTransform(Escala, Escala)
-                    Dim y As Single = ev.MarginBounds.Top * 0.72F / Escala
-                    While Siguiente < Renglones.Count AndAlso y + Alto <= ev.MarginBounds.Bottom * 0.72F / Escala
-                        ev.Graphics.DrawString(Renglones(Siguiente), Letra, Brushes.Black, ev.MarginBounds.Left * 0.72F / Escala, y, StringFormat.GenericTypographic)
-                        y += Alto
-                        Siguiente += 1
-                    End While
-                    ev.HasMorePages = Siguiente < Renglones.Count
-                End Sub
-            Documento.Print()
-        End Using
-    End Sub
 End Class

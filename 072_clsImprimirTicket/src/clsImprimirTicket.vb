@@ -92,63 +92,10 @@ Public Class clsImprimirTicket
         End If
 
         Try
-            MandarAImprimir("Ticket " & Almacen & "-" & Caja & "-" & Operacion, Renglones, Columnas, If(Ticket58, 58, 80))
+            MandarAImprimir("Ticket " & Almacen & "-" & Caja & "-" & Operacion, Renglones, Columnas, If(Ticket58, 58, 80), "")
         Catch ex As Exception
             CodigoDeError = "2"
             MensajeDeError = ex.Message
         End Try
-    End Sub
-
-    ' Los renglones del membrete o de la leyenda, centrados.
-    Private Sub AgregarRenglones(Renglones As List(Of String), rs As SqlClient.SqlDataReader, Columnas As Integer)
-        While rs.Read()
-            Renglones.Add(Centrado(rs("Descripcion").ToString.Trim, Columnas))
-        End While
-        rs.Close()
-    End Sub
-
-    Private Function Cortado(Texto As String, Columnas As Integer) As String
-        Return If(Texto.Length > Columnas, Texto.Substring(0, Columnas), Texto)
-    End Function
-
-    Private Function Centrado(Texto As String, Columnas As Integer) As String
-        Texto = Cortado(Texto, Columnas)
-        Return Texto.PadLeft((Columnas + Texto.Length) \ 2)
-    End Function
-
-    ' El texto a la izquierda y el importe pegado al margen derecho.
-    Private Function DosColumnas(Izquierda As String, Derecha As String, Columnas As Integer) As String
-        Return Cortado(Izquierda, Columnas - Derecha.Length - 1).PadRight(Columnas - Derecha.Length) & Derecha
-    End Function
-
-    ' Manda los renglones a la impresora predeterminada en un papel de AnchoEnMm de ancho y del largo del ticket, con la letra
-    ' de ancho fijo llevada a la escala en que caben Columnas caracteres (Mono da a la letra anchos de punto entero). Mono
-    ' dibuja en puntos lo que recibe en centésimas de pulgada (achica la página): las posiciones van en puntos, y cada
-    ' renglón en un punto.
-    Private Sub MandarAImprimir(Nombre As String, Renglones As List(Of String), Columnas As Integer, AnchoEnMm As Integer)
-        Const Margen As Integer = 10
-        Dim Ancho As Integer = CInt(AnchoEnMm / 25.4 * 100)
-        Dim Escala, Alto As Single
-        Using Letra As New Font(FontFamily.GenericMonospace, 10)
-            Using Medida As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(Medida)
-                g.PageUnit = GraphicsUnit.Point
-                Escala = (Ancho - 2 * Margen) * 0.72F / g.MeasureString(New String("0"c, Columnas), Letra, 100000, StringFormat.GenericTypographic).Width
-                Alto = g.MeasureString("Áj", Letra).Height
-            End Using
-            Dim Documento As New Printing.PrintDocument With {.DocumentName = Nombre}
-            Documento.DefaultPageSettings.Margins = New Printing.Margins(Margen, Margen, Margen, Margen)
-            Documento.DefaultPageSettings.PaperSize = New Printing.PaperSize(Nombre, Ancho, CInt(2 * Margen + Renglones.Count * Alto * Escala / 0.72F))
-            AddHandler Documento.PrintPage,
-                Sub(s As Object, ev As Printing.PrintPageEventArgs)
-                    ev.Graphics.PageUnit = GraphicsUnit.Point
-                    ev.Graphics.ScaleTransform(Escala, Escala)
-                    Dim y As Single = ev.MarginBounds.Top * 0.72F / Escala
-                    For Each Renglon In Renglones
-                        ev.Graphics.DrawString(Renglon, Letra, Brushes.Black, ev.MarginBounds.Left * 0.72F / Escala, y, StringFormat.GenericTypographic)
-                        y += Alto
-                    Next
-                End Sub
-            Documento.Print()
-        End Using
     End Sub
 End Class

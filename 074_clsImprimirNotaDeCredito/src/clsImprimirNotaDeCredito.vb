@@ -34,15 +34,15 @@ Public Class clsImprimirNotaDeCredito
         End If
         rsAlmacen.Close()
 
-        If Membrete > 0 Then AgregarRenglones(Renglones, oDatosTicket.DatosTicketEncabezado(BaseDeDatos, Servidor, 0, Membrete))
+        If Membrete > 0 Then AgregarRenglones(Renglones, oDatosTicket.DatosTicketEncabezado(BaseDeDatos, Servidor, 0, Membrete), Columnas)
         Renglones.Add("")
-        Renglones.Add(Centrado("NOTA DE CREDITO No. " & Format(NotaDeCredito, "0000000")))
-        If Reimpresion <> 0 Then Renglones.Add(Centrado("*** REIMPRESION ***"))
-        If rsNota("Nota cancelada") Then Renglones.Add(Centrado("*** CANCELADA ***"))
+        Renglones.Add(Centrado("NOTA DE CREDITO No. " & Format(NotaDeCredito, "0000000"), Columnas))
+        If Reimpresion <> 0 Then Renglones.Add(Centrado("*** REIMPRESION ***", Columnas))
+        If rsNota("Nota cancelada") Then Renglones.Add(Centrado("*** CANCELADA ***", Columnas))
         Renglones.Add("")
         Renglones.Add("Fecha: " & rsNota("Fecha").ToString & "   Hora: " & rsNota("Hora").ToString)
-        Renglones.Add(Cortado("Cliente: " & rsNota("Cliente").ToString & " " & rsNota("Nombre").ToString.Trim))
-        Renglones.Add(Cortado("Concepto: " & rsNota("Descripcion").ToString.Trim))
+        Renglones.Add(Cortado("Cliente: " & rsNota("Cliente").ToString & " " & rsNota("Nombre").ToString.Trim, Columnas))
+        Renglones.Add(Cortado("Concepto: " & rsNota("Descripcion").ToString.Trim, Columnas))
         Dim Valor As Decimal = rsNota("Valor")
 
         ' Cantidad, unidad, descripción (en tantos renglones como pida) e importe de cada renglón de la nota.
@@ -66,67 +66,14 @@ Public Class clsImprimirNotaDeCredito
 
         If Leyenda > 0 Then
             Renglones.Add("")
-            AgregarRenglones(Renglones, oDatosTicket.DatosTicketLeyenda(BaseDeDatos, Servidor, 0, Leyenda))
+            AgregarRenglones(Renglones, oDatosTicket.DatosTicketLeyenda(BaseDeDatos, Servidor, 0, Leyenda), Columnas)
         End If
 
         Try
-            MandarAImprimir("Nota de credito " & NotaDeCredito, Renglones, ArchivoDeSalida)
+            MandarAImprimir("Nota de credito " & NotaDeCredito, Renglones, Columnas, 0, ArchivoDeSalida)
         Catch ex As Exception
             Return 2
         End Try
         Return 0
     End Function
-
-    ' Los renglones del membrete o de la leyenda, centrados.
-    Private Sub AgregarRenglones(Renglones As List(Of String), rs As SqlClient.SqlDataReader)
-        While rs.Read()
-            Renglones.Add(Centrado(rs("Descripcion").ToString.Trim))
-        End While
-        rs.Close()
-    End Sub
-
-    Private Function Cortado(Texto As String) As String
-        Return Ajustado(Texto, Columnas).TrimEnd()
-    End Function
-
-    ' El texto cortado o rellenado a Ancho caracteres.
-    Private Function Ajustado(Texto As String, Ancho As Integer) As String
-        Return If(Texto.Length > Ancho, Texto.Substring(0, Ancho), Texto.PadRight(Ancho))
-    End Function
-
-    Private Function Centrado(Texto As String) As String
-        Texto = Cortado(Texto)
-        Return Texto.PadLeft((Columnas + Texto.Length) \ 2)
-    End Function
-
-    ' Manda los renglones a la impresora predeterminada, en hojas del papel de la impresora con la letra de ancho fijo llevada
-    ' a la escala en que caben Columnas caracteres (Mono da a la letra anchos de punto entero). Mono dibuja en puntos lo que
-    ' recibe en centésimas de pulgada (achica la página): las posiciones van en puntos, y cada renglón en un punto.
-    Private Sub MandarAImprimir(Nombre As String, Renglones As List(Of String), ArchivoDeSalida As String)
-        Dim Siguiente As Integer = 0
-        Using Letra As New Font(FontFamily.GenericMonospace, 10)
-            Dim Documento As New Printing.PrintDocument With {.DocumentName = Nombre}
-            If ArchivoDeSalida <> "" Then
-                Documento.PrinterSettings.PrintToFile = True
-                Documento.PrinterSettings.PrintFileName = ArchivoDeSalida
-            End If
-            Documento.DefaultPageSettings.Margins = New Printing.Margins(50, 50, 50, 50)
-            AddHandler Documento.PrintPage,
-                Sub(s As Object, ev As Printing.PrintPageEventArgs)
-                    ev.Graphics.PageUnit = GraphicsUnit.Point
-                    Dim Escala As Single = ev.MarginBounds.Width * 0.72F /
-                        ev.Graphics.MeasureString(New String("0"c, Columnas), Letra, 100000, StringFormat.GenericTypographic).Width
-                    Dim Alto As Single = ev.Graphics.MeasureString("Áj", Letra).Height
-                    ev.Graphics.ScaleTransform(Escala, Escala)
-                    Dim y As Single = ev.MarginBounds.Top * 0.72F / Escala
-                    While Siguiente < Renglones.Count AndAlso y + Alto <= ev.MarginBounds.Bottom * 0.72F / Escala
-                        ev.Graphics.DrawString(Renglones(Siguiente), Letra, Brushes.Black, ev.MarginBounds.Left * 0.72F / Escala, y, StringFormat.GenericTypographic)
-                        y += Alto
-                        Siguiente += 1
-                    End While
-                    ev.HasMorePages = Siguiente < Renglones.Count
-                End Sub
-            Documento.Print()
-        End Using
-    End Sub
 End Class
