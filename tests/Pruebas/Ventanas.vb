@@ -25,7 +25,13 @@ Public Module Ventanas
         If Vigilante Is Nothing Then Vigilante = New Timer With {.Interval = 100}
         Vigilante.Start()
         ' Una sola ventana principal abierta, como la de una persona: la anterior se cierra.
-        If Anterior IsNot Nothing Then Anterior.Dispose()
+        If Anterior IsNot Nothing Then
+            Anterior.Dispose()
+            ' La libgdiplus de Mono se cae (double free) si el finalizador borra letras mientras la ventana usa otras: las
+            ' de la ventana cerrada se borran aquí, con la prueba detenida.
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+        End If
         Dim Principal As New Principal.frmPrincipal
         Anterior = Principal
         Principal.Show()
@@ -103,10 +109,45 @@ Public Module Ventanas
     End Sub
 
     ''' <summary>
+    ''' Hace Accion dentro de un diálogo contestando con Aceptar los mensajes que salgan (el vigilante no los atiende
+    ''' mientras atiende el diálogo); devuelve sus textos.
+    ''' </summary>
+    Public Function Contestando(Accion As Action) As List(Of String)
+        Dim Textos As New List(Of String)
+        Dim Vigia As New Timer With {.Interval = 100}
+        AddHandler Vigia.Tick, Sub()
+                                   Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible AndAlso Mostrada(x))
+                                   If f Is Nothing Then Exit Sub
+                                   Textos.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                                   f.DialogResult = DialogResult.OK
+                               End Sub
+        Vigia.Start()
+        Accion()
+        Vigia.Dispose()
+        Return Textos
+    End Function
+
+    ''' <summary>
+    ''' Cuando se abra el diálogo de abrir archivo de Mono, escribe Ruta en su nombre de archivo y pulsa Abrir.
+    ''' </summary>
+    Public Sub ElegirArchivo(Ruta As String)
+        Dim Reloj As New Timer With {.Interval = 100}
+        AddHandler Reloj.Tick,
+            Sub()
+                Dim Dialogo = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(d) d.Visible AndAlso Mostrada(d) AndAlso d.GetType().Name = "DialogForm")
+                If Dialogo Is Nothing Then Return
+                Reloj.Dispose()
+                Dialogo.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = Ruta
+                CType(Dialogo.AcceptButton, Button).PerformClick()
+            End Sub
+        Reloj.Start()
+    End Sub
+
+    ''' <summary>
     ''' Si la ventana terminó de mostrarse (Mono ya lanzó su Shown): en una máquina lenta el reloj llega mientras
     ''' Mono espera a que X muestre la ventana, antes de crear sus controles y de correr su Load.
     ''' </summary>
-    Public Function Mostrada(f As Form) As Boolean
+    Private Function Mostrada(f As Form) As Boolean
         Return CBool(GetType(Form).GetField("shown_raised", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)) AndAlso
             CInt(GetType(Form).GetField("is_changing_visible_state", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)) = 0
     End Function

@@ -127,23 +127,6 @@ Public Class aviPaginaWeb
         dgv.EndEdit()
     End Sub
 
-    ''' <summary>
-    ''' En el próximo diálogo de abrir archivo escribe Ruta como nombre de archivo y pulsa Abrir.
-    ''' </summary>
-    Private Shared Sub ElegirArchivo(Ruta As String)
-        Dim Reloj As New Timer With {.Interval = 100}
-        AddHandler Reloj.Tick,
-            Sub()
-                Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso Mostrada(x) AndAlso TypeOf x.AcceptButton Is Button AndAlso x.GetType().DeclaringType Is GetType(CommonDialog))
-                If f Is Nothing Then Return
-                Reloj.Dispose()
-                Dim Nombre = f.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown)
-                Nombre.Text = Ruta
-                CType(f.AcceptButton, Button).PerformClick()
-            End Sub
-        Reloj.Start()
-    End Sub
-
     ''' <summary>Una imagen JPG nueva, distinta en cada llamada, en la carpeta temporal.</summary>
     Private Shared Function ImagenJpg() As String
         Dim Ruta = IO.Path.Combine(IO.Path.GetTempPath(), "pagina" & Guid.NewGuid().ToString("N").Substring(0, 8) & ".jpg")

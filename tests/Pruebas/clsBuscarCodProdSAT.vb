@@ -31,23 +31,6 @@ Public Class BuscarCodProdSAT
         Application.DoEvents()
     End Sub
 
-    ''' <summary>
-    ''' Hace Accion dentro del diálogo y devuelve el texto del mensaje que mostró, que se cierra con Aceptar (el
-    ''' vigilante de Ventanas no atiende los mensajes que salen mientras se atiende el diálogo).
-    ''' </summary>
-    Private Shared Function Mensaje(Accion As Action) As String
-        Dim Texto As String = Nothing
-        Dim Vigia As New Timer With {.Interval = 100}
-        AddHandler Vigia.Tick, Sub()
-                                   Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible AndAlso Mostrada(x))
-                                   If f IsNot Nothing Then Texto = CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)) : f.DialogResult = DialogResult.OK
-                               End Sub
-        Vigia.Start()
-        Accion()
-        Vigia.Dispose()
-        Return Texto
-    End Function
-
     <Fact>
     Public Sub BuscaPorTextoYEligeUnaClave()
         Dim Encontradas As String() = Nothing
@@ -87,9 +70,9 @@ Public Class BuscarCodProdSAT
                                  Escribir(b, "txtCadena", "bebidas")
                                  Pulsar(b, "btnBuscar")
                                  Elegir(b, "50200000")
-                                 Textos.Add(Mensaje(Sub() Pulsar(b, "btnAceptar")))
+                                 Textos.AddRange(Contestando(Sub() Pulsar(b, "btnAceptar")))
                                  Escribir(b, "txtCadena", "zzqx")
-                                 Textos.Add(Mensaje(Sub() Pulsar(b, "btnBuscar")))
+                                 Textos.AddRange(Contestando(Sub() Pulsar(b, "btnBuscar")))
                              End Sub)
         Assert.Equal({"El registro seleccionado no es elegible. Solo puede seleccionar registros cuya SubClave sea igual o mayor a [00]",
                       "No se encontro información con las palabras solicitadas."}, Textos)

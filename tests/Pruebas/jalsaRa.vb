@@ -214,20 +214,4 @@ Public Class PruebasCapturaDeCompras
                $"<cfdi:Traslado Base=""{Importe}"" Impuesto=""002"" TipoFactor=""Tasa"" TasaOCuota=""0.160000"" Importe=""{Iva}""/>" &
                "</cfdi:Traslados></cfdi:Impuestos></cfdi:Concepto>"
     End Function
-
-    ''' <summary>
-    ''' Cuando se abra el diálogo de abrir archivo de Mono, escribe Ruta en su nombre de archivo y pulsa Open.
-    ''' </summary>
-    Private Shared Sub ElegirArchivo(Ruta As String)
-        Dim Reloj As New Timer With {.Interval = 100}
-        AddHandler Reloj.Tick,
-            Sub()
-                Dim Dialogo = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(d) d.Visible AndAlso Mostrada(d) AndAlso d.GetType().Name = "DialogForm")
-                If Dialogo Is Nothing Then Return
-                Reloj.Dispose()
-                Dialogo.Controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = Ruta
-                Dialogo.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
-            End Sub
-        Reloj.Start()
-    End Sub
 End Class

@@ -134,22 +134,6 @@ Public Class norraNix
         Assert.Equal(CLng(0), ValorDe("SELECT COUNT(*) FROM AVI002CFI WHERE Almacen = @p0", Almacen))
     End Sub
 
-    ''' <summary>
-    ''' En el diálogo de abrir archivo que muestre el programa (el de Mono), escribe Ruta como nombre de archivo y pulsa Abrir.
-    ''' </summary>
-    Private Shared Sub ElegirArchivo(Ruta As String)
-        Dim Reloj As New Timer With {.Interval = 100}
-        AddHandler Reloj.Tick,
-            Sub()
-                Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso Mostrada(x) AndAlso x.GetType().Name = "DialogForm")
-                If f Is Nothing Then Exit Sub
-                Reloj.Stop()
-                f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = Ruta
-                CType(f.AcceptButton, Button).PerformClick()
-            End Sub
-        Reloj.Start()
-    End Sub
-
     <Fact>
     Public Sub CargaYGuardaElArchivoPFX()
         Dim Almacen = NuevoAlmacen("ALMACEN CON PFX")

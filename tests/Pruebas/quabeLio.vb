@@ -23,25 +23,6 @@ Public Class MantProductos
         Ctl(Of ComboBox)(uc, "cmbTipoDeMoneda").SelectedItem = "PESO"
     End Sub
 
-    ''' <summary>
-    ''' Hace Accion dentro de un diálogo contestando con Aceptar los mensajes que salgan (el vigilante de Ventanas
-    ''' no los atiende mientras atiende el diálogo); devuelve sus textos.
-    ''' </summary>
-    Private Shared Function Contestando(Accion As Action) As List(Of String)
-        Dim Textos As New List(Of String)
-        Dim Vigia As New Timer With {.Interval = 100}
-        AddHandler Vigia.Tick, Sub()
-                                   Dim f = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible AndAlso Mostrada(x))
-                                   If f Is Nothing Then Exit Sub
-                                   Textos.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                                   f.DialogResult = DialogResult.OK
-                               End Sub
-        Vigia.Start()
-        Accion()
-        Vigia.Dispose()
-        Return Textos
-    End Function
-
     <Fact>
     Public Sub AltaConsultaCambioYBaja()
         Dim Codigo = CodigoNuevo()
