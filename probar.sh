@@ -1,10 +1,10 @@
 #!/usr/bin/env bash
 # Builds the solution, starts MariaDB and the SQL Server stand-in (stubs/SqlServer), the PDF printer
 # (stubs/Impresora), the mail server (stubs/Correo), the PAC stand-in (stubs/PAC) and the FTP server (stubs/FTP), and runs the tests
-# under Xvfb. Needs the Debian packages that .ci/run installs and the .NET SDK.
+# under Xvfb, on databases made anew (AVI_BASES_NUEVAS=1). Needs the Debian packages that .ci/run installs and the .NET SDK.
 set -euo pipefail
 cd "$(dirname "$0")"
-export MONO_IOMAP=all LANG=es_MX.UTF-8 FONTCONFIG_FILE=$PWD/063_Principal/src/fonts.conf
+export AVI_BASES_NUEVAS=1 MONO_IOMAP=all LANG=es_MX.UTF-8 FONTCONFIG_FILE=$PWD/063_Principal/src/fonts.conf
 stubs/SqlServer/start.sh
 stubs/Impresora/start.sh
 stubs/Correo/start.sh

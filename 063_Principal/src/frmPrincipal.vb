@@ -24,6 +24,8 @@ Public Class frmPrincipal
         Text = "Punto de venta y facturación"
         Size = New Size(1100, 760)
         StartPosition = FormStartPosition.CenterScreen
+        ' Maximizada, como la ventana de una caja: los controles que se acomodan en ella crecen con la pantalla.
+        WindowState = FormWindowState.Maximized
         MainMenuStrip = mnuPrincipal
         Controls.Add(mnuPrincipal)
         AddHandler Application.Idle, AddressOf HabilitarTrasUnDialogo

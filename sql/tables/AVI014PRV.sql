@@ -1,5 +1,5 @@
 -- Suppliers (proveedores); 012's product screen offers them (sp_ProveedoresPorNombre). No screen of the tree keeps
--- them yet, so rows are added directly.
+-- them yet: sp_GrabarProveedor adds one (README).
 CREATE TABLE AVI014PRV (
     Proveedor                INT           NOT NULL AUTO_INCREMENT,
     Nombre                   VARCHAR(100)  NOT NULL,

@@ -1,5 +1,6 @@
 #!/usr/bin/env bash
-# Stand-in for SQL Server: starts a private MariaDB, creates the databases from sql/, starts the stand-in,
+# Stand-in for SQL Server: starts a private MariaDB, creates the databases from sql/ that it lacks
+# (AVI_BASES_NUEVAS=1: all of them anew), starts the stand-in,
 # and waits until both answer. Usage: stubs/SqlServer/start.sh [folder]   (folder: data, sockets, logs;
 # default $AVI_SQL_DIR or /tmp/avi-sql). Settings: MARIADB_PORT (3307), TDS_PORT (14330),
 # MARIADB_USER / MARIADB_PASSWORD (avi / avi). The program then connects with

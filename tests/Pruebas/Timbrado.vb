@@ -73,7 +73,7 @@ Public Module Timbrado
                 "[Letra de facturas] = COALESCE(NULLIF([Letra de facturas], ''), 'G'), [Ruta de utilerias] = @p1, [Ruta archivo de facturas PDF] = @p2, " &
                 "[Ruta archivo de facturas XML] = @p3, [Ruta archivos log] = @p4, [Ruta de reportes] = @p5, NombreKey = 'llave.pem', ArchivoKey = @p6, " &
                 "NombreCer = 'certificado.txt', ArchivoCer = @p7 WHERE Almacen = @p0", CInt(Ajustes("Almacen")),
-                Carpeta & "utilerias/", Carpeta & "pdf/", Carpeta & "xml/", Carpeta & "log/", Carpeta & "reportes/", LlavePEM, CertificadoTxt)
+                Carpeta & "utilerias/", Carpeta & "pdf/", Carpeta & "xml/", Carpeta & "log/", AppDomain.CurrentDomain.BaseDirectory, LlavePEM, CertificadoTxt)
         ValorDe("INSERT IGNORE INTO AVI023CLI (Cliente, Nombre) VALUES (@p0, 'PUBLICO EN GENERAL')", CInt(Ajustes("ClienteGenerico")))
         ValorDe("UPDATE AVI023CLI SET Nombre = 'PUBLICO EN GENERAL', RFC = 'XAXX010101000', CodigoPostal = '06000', Pais = 'MEX', " &
                 "ClaveRegimenFiscal = 616, UsoCFDI = 'S01' WHERE Cliente = @p0", CInt(Ajustes("ClienteGenerico")))

@@ -5,16 +5,20 @@ Imports CrystalDecisions.Windows.Forms
 ''' Cancelar tickets (025_aviCancTickets) desde el menú Ventas: en la caja 25 de la tienda de la configuración elige un
 ''' ticket, lo muestra (las tablas que recibe el visor) y lo cancela o lo descancela: la venta queda marcada, los productos
 ''' vuelven a la existencia o salen de ella y el número de serie vendido cambia de estado. El reporte del ticket de 80 mm
-''' (rptTicket.rpt) se busca en la carpeta actual.
+''' (rptTicket.rpt, una de las plantillas de Reportes/) se busca en la carpeta actual: la del programa, como lo inicia iniciar.sh.
 ''' </summary>
 Public Class PruebasCancTickets
+
+    Public Sub New()
+        IO.Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
+    End Sub
 
     Private Shared ReadOnly Almacen As Integer = CInt(System.Configuration.ConfigurationManager.AppSettings("Almacen"))
     Private Const Caja As Integer = 25
 
     ''' <summary>
     ''' La venta Operacion de la caja 25 de la tienda Tienda, del día Fecha: un televisor con la serie "SN" & Operacion y dos
-    ''' cables (200 más 32 de impuestos, pagó 250). La tienda tiene 4 televisores y 10 cables, y el archivo del reporte está.
+    ''' cables (200 más 32 de impuestos, pagó 250). La tienda tiene 4 televisores y 10 cables.
     ''' </summary>
     Private Shared Sub Venta(Operacion As Long, Fecha As Date, Optional Cancelada As Boolean = False, Optional Tienda As Integer = 0)
         If Tienda = 0 Then Tienda = Almacen
@@ -35,7 +39,6 @@ Public Class PruebasCancTickets
         ValorDe("INSERT INTO AVI010EXI (Almacen, Producto, Existencia) VALUES (@p0, 'TV025', 4), (@p0, 'CAB025', 10)", Tienda)
         ValorDe("DELETE FROM AVI010SER WHERE Serie = @p0", "SN" & Operacion)
         ValorDe("INSERT INTO AVI010SER (Producto, Serie, Vendido, Cancelado) VALUES ('TV025', @p0, @p1, @p2)", "SN" & Operacion, Not Cancelada, Cancelada)
-        IO.File.WriteAllText("rptTicket.rpt", "")
     End Sub
 
     ''' <summary>"cancelada;televisores;cables;vendido;cancelado": la venta, la existencia y su número de serie.</summary>
@@ -123,7 +126,8 @@ Public Class PruebasCancTickets
     <Fact>
     Public Sub SinElArchivoDelReporteNoMuestraNiCancela()
         Venta(2504, Today)
-        IO.File.Delete("rptTicket.rpt")
+        ' El programa corre en una carpeta sin las plantillas.
+        IO.Directory.SetCurrentDirectory(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "sin-plantillas")).FullName)
         Dim uc = Abrir(False)
         Elegir(uc, 2504)
         Assert.Equal("No se encuentra el archivo rptTicket.rpt necesario para generar el reporte.", Mensajes.Single())

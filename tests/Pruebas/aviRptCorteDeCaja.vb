@@ -4,22 +4,16 @@ Imports CrystalDecisions.Windows.Forms
 ''' <summary>
 ''' Corte de caja (061_aviRptCorteDeCaja), desde el menú Reportes: con la tienda, la caja y la fecha elegidas
 ''' arma las tablas del reporte (DSCorteDeCaja) y se las entrega al visor. Cada prueba usa su propia tienda y su
-''' propio día; el archivo del reporte se busca en la ruta de reportes de la tienda de la configuración.
+''' propio día; el archivo del reporte se busca en la ruta de reportes de la tienda de la configuración: la carpeta del
+''' programa, con las plantillas de Reportes/.
 ''' </summary>
 Public Class PruebasCorteDeCaja
 
     Private Shared ReadOnly Ajustes As System.Collections.Specialized.NameValueCollection = System.Configuration.ConfigurationManager.AppSettings
-    Private Shared ReadOnly Ruta As String = IO.Path.Combine(IO.Path.GetTempPath(), "avi061-reportes")
+    Private Shared ReadOnly Plantillas As String = AppDomain.CurrentDomain.BaseDirectory
 
-    ''' <summary>
-    ''' La tienda de la configuración con la carpeta de reportes (y el prefijo) dados, y en ella los archivos dados.
-    ''' </summary>
-    Private Shared Sub Reportes(Prefijo As String, ParamArray Archivos() As String)
-        If IO.Directory.Exists(Ruta) Then IO.Directory.Delete(Ruta, True)
-        IO.Directory.CreateDirectory(Ruta)
-        For Each Archivo In Archivos
-            IO.File.WriteAllText(IO.Path.Combine(Ruta, Archivo), "")
-        Next
+    ''' <summary>La tienda de la configuración con la carpeta de reportes y el prefijo dados.</summary>
+    Private Shared Sub Reportes(Ruta As String, Prefijo As String)
         ValorDe("INSERT IGNORE INTO AVI002ALM (Almacen, Nombre) VALUES (@p0, 'Almacen de pruebas')", CInt(Ajustes("Almacen")))
         ValorDe("UPDATE AVI002ALM SET [Ruta de reportes] = @p1, Prefijo = @p2 WHERE Almacen = @p0", CInt(Ajustes("Almacen")), Ruta, Prefijo)
     End Sub
@@ -78,14 +72,14 @@ Public Class PruebasCorteDeCaja
 
     <Fact>
     Public Sub EntregaAlVisorLasTablasDelCorteDelDia()
-        Reportes("", "rptCorteDeCaja.rpt")
+        Reportes(Plantillas, "")
         PrepararElDia(611, #2003-04-10#)
         Dim uc = Abrir(611, #2003-04-10#)
         Ctl(Of DateTimePicker)(uc, "dtpHoraDesde").Checked = False
         Pulsar(uc, "btnGenerar")
 
         Assert.Empty(Mensajes)
-        Assert.Equal(IO.Path.Combine(Ruta, "rptCorteDeCaja.rpt"), Reporte(uc).Nombre)
+        Assert.Equal(IO.Path.Combine(Plantillas, "rptCorteDeCaja.rpt"), Reporte(uc).Nombre)
         Assert.Equal({"RptEncabezado01.rpt", "RptEncabezado.rpt", "rptCCFondoDeCaja", "rptCCDetalleDePagos", "rptCCAbonosACreditos",
                       "rptCCValesDeCaja", "rptCCDetalleDeDocumentos", "rptCCTicketsCancelados", "rptCCEfectivoAEntregar"},
                      Reporte(uc).Subreports.Select(Function(s) s.Nombre))
@@ -106,7 +100,7 @@ Public Class PruebasCorteDeCaja
 
     <Fact>
     Public Sub ConLasHorasMarcadasSoloCuentaLoDeEseLapso()
-        Reportes("", "rptCorteDeCaja.rpt")
+        Reportes(Plantillas, "")
         PrepararElDia(612, #2003-04-11#)
         Dim uc = Abrir(612, #2003-04-11#)
         ' Al marcar la hora de inicio se marca también la de fin.
@@ -128,20 +122,22 @@ Public Class PruebasCorteDeCaja
         PrepararElDia(613, #2003-04-12#)
 
         ' El archivo con el prefijo de la tienda gana al simple.
-        Reportes("B", "rptCorteDeCaja.rpt", "BrptCorteDeCaja.rpt")
+        Reportes(Plantillas, "B")
+        IO.File.WriteAllText(IO.Path.Combine(Plantillas, "BrptCorteDeCaja.rpt"), "")
         Dim uc = Abrir(613, #2003-04-12#)
         Pulsar(uc, "btnGenerar")
-        Assert.Equal(IO.Path.Combine(Ruta, "BrptCorteDeCaja.rpt"), Reporte(uc).Nombre)
+        IO.File.Delete(IO.Path.Combine(Plantillas, "BrptCorteDeCaja.rpt"))
+        Assert.Equal(IO.Path.Combine(Plantillas, "BrptCorteDeCaja.rpt"), Reporte(uc).Nombre)
 
         ' Sin ningún archivo no se genera.
-        Reportes("B")
+        Reportes(IO.Path.Combine(Plantillas, "vacia"), "B")
         uc = Abrir(613, #2003-04-12#)
         Pulsar(uc, "btnGenerar")
         Assert.Null(Ctl(Of CrystalReportViewer)(uc, "CrystalReportViewer1").ReportSource)
         Assert.Equal({"No se encuentra el archivo necesario para generar el reporte alfabetico."}, Mensajes)
 
         ' La tienda basta para habilitar Generar; sin caja avisa.
-        Reportes("", "rptCorteDeCaja.rpt")
+        Reportes(Plantillas, "")
         uc = Abrir(613, #2003-04-12#)
         Pulsar(uc, "btnBorrarCaja")
         Assert.False(Ctl(Of ComboBox)(uc, "cmbCajeros").Enabled)

@@ -2,18 +2,16 @@ Imports CrystalDecisions.CrystalReports.Engine
 
 ''' <summary>
 ''' Reporte de compras (033_aviRptDeCompras), desde el menú Reportes: las cuentas por pagar de los proveedores 3301 y
-''' 3302 en días propios de 2033; la plantilla del reporte es un archivo de una carpeta temporal que la tienda de la
-''' configuración tiene como ruta de reportes.
+''' 3302 en días propios de 2033; la plantilla del reporte es la de Reportes/, en la carpeta del programa, que la tienda
+''' de la configuración tiene como ruta de reportes.
 ''' </summary>
 Public Class PruebasRptDeCompras
 
     Private Shared ReadOnly Almacen As Integer = CInt(Configuration.ConfigurationManager.AppSettings("Almacen"))
-    Private Shared ReadOnly Carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "rpt033")
+    Private Shared ReadOnly Carpeta As String = AppDomain.CurrentDomain.BaseDirectory
 
-    ''' <summary>La tienda (prefijo "C") con la plantilla general en su carpeta, y los proveedores 3301 y 3302.</summary>
+    ''' <summary>La tienda (prefijo "C") con la carpeta de las plantillas, y los proveedores 3301 y 3302.</summary>
     Private Shared Sub PrepararTienda()
-        IO.Directory.CreateDirectory(Carpeta)
-        IO.File.WriteAllText(IO.Path.Combine(Carpeta, "rpt40c01.rpt"), "")
         ValorDe("INSERT IGNORE INTO AVI002ALM (Almacen, Nombre) VALUES (@p0, 'Almacen de pruebas')", Almacen)
         ValorDe("UPDATE AVI002ALM SET Prefijo = 'C', [Ruta de reportes] = @p1 WHERE Almacen = @p0", Almacen, Carpeta)
         ValorDe("INSERT IGNORE INTO AVI014PRV (Proveedor, Nombre) VALUES (3301, 'Papelera 033'), (3302, 'Abarrotes 033')")

@@ -2,18 +2,16 @@ Imports CrystalDecisions.CrystalReports.Engine
 
 ''' <summary>
 ''' Reporte de ventas diarias (014_aviRptVentasDiarias), desde el menú Reportes. Las ventas de cada prueba son de la
-''' tienda de la configuración en días propios de 2003; la plantilla del reporte es un archivo de una carpeta temporal
-''' que la tienda tiene como ruta de reportes.
+''' tienda de la configuración en días propios de 2003; la plantilla del reporte es la de Reportes/, en la carpeta del
+''' programa, que la tienda tiene como ruta de reportes.
 ''' </summary>
 Public Class PruebasRptVentasDiarias
 
     Private Shared ReadOnly Almacen As Integer = CInt(Configuration.ConfigurationManager.AppSettings("Almacen"))
-    Private Shared ReadOnly Carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "rpt014")
+    Private Shared ReadOnly Carpeta As String = AppDomain.CurrentDomain.BaseDirectory
 
-    ''' <summary>La tienda (prefijo "V") con la plantilla general en su carpeta, sus cajas 1 y 2, y los clientes 1401 y 1402.</summary>
+    ''' <summary>La tienda (prefijo "V") con la carpeta de las plantillas, sus cajas 1 y 2, y los clientes 1401 y 1402.</summary>
     Private Shared Sub PrepararTienda()
-        IO.Directory.CreateDirectory(Carpeta)
-        IO.File.WriteAllText(IO.Path.Combine(Carpeta, "rpt028rvd.rpt"), "")
         ValorDe("INSERT INTO AVI001GEN ([Permitir seleccionar almacen]) SELECT 1 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM AVI001GEN)")
         ValorDe("INSERT IGNORE INTO AVI002ALM (Almacen, Nombre) VALUES (@p0, 'Almacen de pruebas')", Almacen)
         ValorDe("UPDATE AVI002ALM SET Prefijo = 'V', [Ruta de reportes] = @p1 WHERE Almacen = @p0", Almacen, Carpeta)

@@ -2,22 +2,19 @@ Imports CrystalDecisions.CrystalReports.Engine
 
 ''' <summary>
 ''' Reporte de existencias (026_belvaTra), desde el menú Reportes. Los productos de las pruebas (claves "E26...") tienen
-''' existencias en la tienda de la configuración; la plantilla del reporte es un archivo de una carpeta temporal que la
-''' tienda tiene como ruta de reportes.
+''' existencias en la tienda de la configuración; la plantilla del reporte es la de Reportes/, en la carpeta del programa,
+''' que la tienda tiene como ruta de reportes.
 ''' </summary>
 Public Class PruebasRptExistencias
 
     Private Shared ReadOnly Almacen As Integer = CInt(Configuration.ConfigurationManager.AppSettings("Almacen"))
-    Private Shared ReadOnly Carpeta As String = IO.Path.Combine(IO.Path.GetTempPath(), "rpt026")
+    Private Shared ReadOnly Carpeta As String = AppDomain.CurrentDomain.BaseDirectory
 
     ''' <summary>
-    ''' Las plantillas en la carpeta de la tienda; las marcas 2601 y 2602; y las existencias de cinco productos, uno de
+    ''' La carpeta de las plantillas como la de la tienda; las marcas 2601 y 2602; y las existencias de cinco productos, uno de
     ''' ellos solo en otra tienda.
     ''' </summary>
     Private Shared Sub PrepararExistencias()
-        IO.Directory.CreateDirectory(Carpeta)
-        IO.File.WriteAllText(IO.Path.Combine(Carpeta, "rpt16exi.rpt"), "")
-        IO.File.WriteAllText(IO.Path.Combine(Carpeta, "rpt16exi2.rpt"), "")
         ValorDe("INSERT IGNORE INTO AVI002ALM (Almacen, Nombre) VALUES (@p0, 'Almacen de pruebas')", Almacen)
         ValorDe("UPDATE AVI002ALM SET Prefijo = NULL, [Ruta de reportes] = @p1 WHERE Almacen = @p0", Almacen, Carpeta)
         ValorDe("REPLACE INTO AVI013MAR (Marca, Descripcion) VALUES (2601, 'MARCA 026 A'), (2602, 'MARCA 026 B')")

@@ -95,10 +95,7 @@ Public Class PruebasCapturaDeCompras
         Dim Matriz = Ctl(Of DataGridView)(uc, "dgvMatrizCXP").Rows.Cast(Of DataGridViewRow)().Single(Function(r) CInt(r.Cells(0).Value) = Proveedor)
         Assert.Equal(25D, CDec(Matriz.Cells(3).Value))
 
-        Dim Carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "rpt008")
-        IO.Directory.CreateDirectory(Carpeta)
-        IO.File.WriteAllText(IO.Path.Combine(Carpeta, "rpt40c01.rpt"), "")
-        ValorDe("UPDATE AVI002ALM SET [Ruta de reportes] = @p1 WHERE Almacen = @p0", Almacen, Carpeta)
+        ValorDe("UPDATE AVI002ALM SET [Ruta de reportes] = @p1 WHERE Almacen = @p0", Almacen, AppDomain.CurrentDomain.BaseDirectory)
         uc = AbrirDesdeElMenu("Reportes", "Compras")
         Pulsar(uc, "btnGenerar")
         Dim Reporte = CType(CType(Ctl(Of CrystalDecisions.Windows.Forms.CrystalReportViewer)(uc, "CrystalReportViewer1").ReportSource, ReportDocument).Datos, DataTable)
