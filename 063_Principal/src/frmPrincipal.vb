@@ -1,13 +1,15 @@
 ''' <summary>
 ''' Ventana principal del sistema. Su menú tiene una entrada por cada control de las partes que se
-''' compilan: la entrada crea el control, le pasa los valores de la configuración, lo inicia, lo
-''' acomoda en la ventana y lo quita cuando el control avisa que se cierra.
+''' compilan: la entrada crea el control, le pasa los valores de la configuración y el usuario que entró,
+''' lo inicia, lo acomoda en la ventana y lo quita cuando el control avisa que se cierra. El usuario ve
+''' las entradas que su grupo tiene autorizadas.
 ''' </summary>
 Public Class frmPrincipal
     Inherits Form
 
     Private ReadOnly mnuPrincipal As New MenuStrip
     Private ucActivo As Control = Nothing
+    Private ReadOnly NombreDeUsuario As String
     Private ReadOnly FormasEnganchadas As New HashSet(Of Form)
     Private Shared ReadOnly EsMono As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
     Private Shared ReadOnly CeldaSucia As FieldInfo = GetType(DataGridView).GetField("isCurrentCellDirty", BindingFlags.NonPublic Or BindingFlags.Instance)
@@ -17,15 +19,26 @@ Public Class frmPrincipal
         Application.EnableVisualStyles()
         ' Un error que ningún control atiende se muestra y el programa sigue, como lo hace .NET con su diálogo.
         AddHandler Application.ThreadException, Sub(s, e) MsgBox(e.Exception.Message, MsgBoxStyle.Critical, "ERROR")
-        Application.Run(New frmPrincipal)
+        Dim Principal = Entrar()
+        If Principal IsNot Nothing Then Application.Run(Principal)
     End Sub
 
-    Public Sub New()
+    ''' <summary>
+    ''' Pide el usuario y su contraseña (frmAcceso); devuelve la ventana principal del usuario que entró, o Nothing
+    ''' si se canceló.
+    ''' </summary>
+    Public Shared Function Entrar() As frmPrincipal
+        Using Acceso As New frmAcceso
+            If Acceso.ShowDialog() <> DialogResult.OK Then Return Nothing
+            Return New frmPrincipal(Acceso.Usuario, Acceso.Grupo)
+        End Using
+    End Function
+
+    Private Sub New(Usuario As String, Grupo As Integer)
+        NombreDeUsuario = Usuario
         Text = "Punto de venta y facturación"
         Size = New Size(1100, 760)
         StartPosition = FormStartPosition.CenterScreen
-        ' Maximizada, como la ventana de una caja: los controles que se acomodan en ella crecen con la pantalla.
-        WindowState = FormWindowState.Maximized
         MainMenuStrip = mnuPrincipal
         Controls.Add(mnuPrincipal)
         AddHandler Application.Idle, AddressOf HabilitarTrasUnDialogo
@@ -72,6 +85,28 @@ Public Class frmPrincipal
         Agregar("Configuración", "Almacenes", GetType(norraNix.ucAlmacen), "InicializarControl", "CerrarElControl")
         Agregar("Configuración", "Grupos y usuarios", GetType(aviAutGruposYUsuarios.ucAutGruposYUsuarios), "InicializarControl", "btnSalirClick")
         Agregar("Configuración", "Página web", GetType(aviPaginaWeb.ucPaginaWeb), "InicializarControl", "CerrarElControl")
+        MostrarLoAutorizado(Grupo)
+    End Sub
+
+    ''' <summary>
+    ''' Deja a la vista las entradas del menú que el grupo tiene autorizadas entre las opciones de Grupos y usuarios
+    ''' (AVI004OPC: los grupos del menú con profundidad 1 y sus entradas, con 2, debajo), y los grupos con alguna.
+    ''' </summary>
+    Private Sub MostrarLoAutorizado(Grupo As Integer)
+        Dim Autorizadas As New HashSet(Of String)
+        Dim GrupoDelMenu As String = ""
+        Dim rs = New evdeRia.clsConsAutorizaciones().ConsultaAutorizacionesPorGrupo(ConfigurationManager.AppSettings("BaseDeDatos"), ConfigurationManager.AppSettings("Servidor"), Grupo)
+        While rs.Read()
+            If CInt(rs("Relationship")) = 1 Then GrupoDelMenu = rs("Text").ToString
+            If CInt(rs("Relationship")) = 2 AndAlso CBool(rs("Autorizado")) Then Autorizadas.Add(GrupoDelMenu & "|" & rs("Text").ToString)
+        End While
+        rs.Close()
+        For Each mnuGrupo As ToolStripMenuItem In mnuPrincipal.Items
+            For Each Entrada As ToolStripItem In mnuGrupo.DropDownItems
+                Entrada.Available = Autorizadas.Contains(mnuGrupo.Text & "|" & Entrada.Text)
+            Next
+            mnuGrupo.Available = mnuGrupo.DropDownItems.Cast(Of ToolStripItem)().Any(Function(e) e.Available)
+        Next
     End Sub
 
     ''' <summary>
@@ -97,12 +132,12 @@ Public Class frmPrincipal
         For Each Propiedad As String In {"Servidor", "BaseDeDatos", "NombreDeUsuario", "Almacen", "Caja", "Ticket58", "Ticket80", "ClienteGenerico", "VersionFactura"}
             Dim pi As PropertyInfo = Tipo.GetProperty(Propiedad)
             If pi IsNot Nothing AndAlso pi.CanWrite Then
-                pi.SetValue(uc, Convert.ChangeType(ConfigurationManager.AppSettings(Propiedad), pi.PropertyType), Nothing)
+                pi.SetValue(uc, Convert.ChangeType(Ajuste(Propiedad), pi.PropertyType), Nothing)
             End If
         Next
         ' Los controles que guardan lo que reciben en campos públicos p<Ajuste> (pServidor, pCaja, ...).
-        For Each Campo As FieldInfo In Tipo.GetFields().Where(Function(f) f.Name.StartsWith("p") AndAlso ConfigurationManager.AppSettings(f.Name.Substring(1)) IsNot Nothing)
-            Campo.SetValue(uc, Convert.ChangeType(ConfigurationManager.AppSettings(Campo.Name.Substring(1)), Campo.FieldType))
+        For Each Campo As FieldInfo In Tipo.GetFields().Where(Function(f) f.Name.StartsWith("p") AndAlso Ajuste(f.Name.Substring(1)) IsNot Nothing)
+            Campo.SetValue(uc, Convert.ChangeType(Ajuste(Campo.Name.Substring(1)), Campo.FieldType))
         Next
 
         ' El evento de cierre llama a CerrarElControl, sea cual sea su firma.
@@ -118,7 +153,24 @@ Public Class frmPrincipal
         uc.BringToFront()
         ucActivo = uc
         If MetodoDeInicio <> "" Then Tipo.GetMethod(MetodoDeInicio, Type.EmptyTypes).Invoke(uc, Nothing)
+        AjustarAnclados(uc)
         Return uc
+    End Function
+
+    ''' <summary>
+    ''' Mono escala un control de usuario anidado después de anclarlo, y el que está anclado abajo queda más alto que su
+    ''' contenedor (el estado de cuenta de Clientes pierde su botón Imprimir): se ajusta a él, y el ancla lo sigue.
+    ''' </summary>
+    Private Shared Sub AjustarAnclados(c As Control)
+        For Each h As Control In c.Controls
+            If TypeOf h Is UserControl AndAlso (h.Anchor And AnchorStyles.Bottom) <> 0 AndAlso h.Bottom > c.ClientSize.Height Then h.Height = c.ClientSize.Height - h.Top
+            AjustarAnclados(h)
+        Next
+    End Sub
+
+    ''' <summary>El valor que recibe un control: el usuario que entró, o el de la configuración.</summary>
+    Private Function Ajuste(Nombre As String) As String
+        Return If(Nombre = "NombreDeUsuario", NombreDeUsuario, ConfigurationManager.AppSettings(Nombre))
     End Function
 
     ''' <summary>
@@ -167,6 +219,9 @@ Public Class frmPrincipal
         ElseIf EsMono AndAlso c.GetType() Is GetType(ComboBox) Then
             RemoveHandler CType(c, ComboBox).SelectedIndexChanged, AddressOf AvisarCambioDeTexto
             AddHandler CType(c, ComboBox).SelectedIndexChanged, AddressOf AvisarCambioDeTexto
+        ElseIf EsMono AndAlso TypeOf c Is ToolBar AndAlso TypeOf c.FindForm() Is PrintPreviewDialog Then
+            RemoveHandler CType(c, ToolBar).ButtonClick, AddressOf ImprimirDesdeLaVista
+            AddHandler CType(c, ToolBar).ButtonClick, AddressOf ImprimirDesdeLaVista
         End If
         ' Los controles que se agreguen después también avisan.
         RemoveHandler c.ControlAdded, AddressOf Enganchar
@@ -174,6 +229,17 @@ Public Class frmPrincipal
         For Each h As Control In c.Controls
             Enganchar(h, Nothing)
         Next
+    End Sub
+
+    ''' <summary>
+    ''' El botón Imprimir de la vista previa de Mono, el primero de su barra, no imprime (solo escribe "do print here"): se
+    ''' imprime el documento como en .NET, a la impresora del documento.
+    ''' </summary>
+    Private Shared Sub ImprimirDesdeLaVista(sender As Object, e As ToolBarButtonClickEventArgs)
+        If CType(sender, ToolBar).Buttons.IndexOf(e.Button) <> 0 Then Return
+        Dim Documento = CType(CType(sender, Control).FindForm(), PrintPreviewDialog).Document
+        Documento.PrintController = New Printing.StandardPrintController
+        Documento.Print()
     End Sub
 
     Private Shared Sub AvisarCambioDeTexto(sender As Object, e As EventArgs)

@@ -1,6 +1,7 @@
 -- Users (usuarios) of a group of AVI004GRU: Perfil is the name the lists show, Password as the program sends it
 -- (NULL after a reset). Kept by 004_aviAutGruposYUsuarios (ucAutGruposYUsuarios, frmUsuarios, frmAsignarPassword)
--- through evdeRia.clsMantUsuarios / clsConsUsuarios. User 1 "Administrador" is the one the control protects.
+-- through evdeRia.clsMantUsuarios / clsConsUsuarios. User 1 "Administrador" is the one the control protects; it
+-- enters the program (063's access window) with the password "admin" until one is assigned in 004.
 CREATE TABLE AVI004USU (
     Usuario                  INT            NOT NULL AUTO_INCREMENT,
     Grupo                    INT            NOT NULL,
@@ -11,4 +12,4 @@ CREATE TABLE AVI004USU (
     PRIMARY KEY (Usuario),
     KEY (Grupo)
 );
-INSERT INTO AVI004USU (Usuario, Grupo, Perfil, Nombre, Ubicacion) VALUES (1, 1, 'Administrador', 'Administrador del sistema', '');
+INSERT INTO AVI004USU (Usuario, Grupo, Perfil, Nombre, Ubicacion, Password) VALUES (1, 1, 'Administrador', 'Administrador del sistema', '', 'admin');

@@ -16,12 +16,25 @@ Public Module Ventanas
     Private Anterior As Form
 
     ''' <summary>
-    ''' Abre la ventana principal y pulsa la entrada Titulo del menú Grupo; devuelve el control abierto.
+    ''' Abre la ventana principal del administrador y pulsa la entrada Titulo del menú Grupo; devuelve el control abierto.
     ''' </summary>
     Public Function AbrirDesdeElMenu(Grupo As String, Titulo As String) As Control
         Mensajes.Clear()
         Respuestas.Clear()
         Acciones.Clear()
+        Dim Principal = Entrar("Administrador", "admin")
+        Dim Menu As MenuStrip = Principal.MainMenuStrip
+        Dim mnuGrupo = Menu.Items.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = Grupo)
+        mnuGrupo.DropDownItems.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = Titulo).PerformClick()
+        Inactivo()
+        Return Principal.Controls.OfType(Of UserControl)().First()
+    End Function
+
+    ''' <summary>
+    ''' Inicia el programa como él lo hace: en su ventana de acceso escribe el usuario y la contraseña y acepta; devuelve
+    ''' la ventana principal que se abre (Nothing si no se entró).
+    ''' </summary>
+    Public Function Entrar(Usuario As String, Password As String) As Principal.frmPrincipal
         If Vigilante Is Nothing Then Vigilante = New Timer With {.Interval = 100}
         Vigilante.Start()
         ' Una sola ventana principal abierta, como la de una persona: la anterior se cierra.
@@ -32,14 +45,20 @@ Public Module Ventanas
             GC.Collect()
             GC.WaitForPendingFinalizers()
         End If
-        Dim Principal As New Principal.frmPrincipal
-        Anterior = Principal
-        Principal.Show()
-        Dim Menu As MenuStrip = Principal.MainMenuStrip
-        Dim mnuGrupo = Menu.Items.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = Grupo)
-        mnuGrupo.DropDownItems.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = Titulo).PerformClick()
+        ' Fuera del aviso del vigilante, para que éste conteste los mensajes de la ventana de acceso.
+        CuandoSeAbra(Of Principal.frmAcceso)(
+            Sub(f) f.BeginInvoke(New Action(
+                Sub()
+                    Escribir(f, "txtUsuario", Usuario)
+                    Escribir(f, "txtPassword", Password)
+                    Pulsar(f, "btnAceptar")
+                    If f.Visible Then f.Close()
+                End Sub)))
+        Dim Ventana = Principal.frmPrincipal.Entrar()
+        Anterior = Ventana
+        Ventana?.Show()
         Inactivo()
-        Return Principal.Controls.OfType(Of UserControl)().First()
+        Return Ventana
     End Function
 
     ''' <summary>El control llamado Nombre dentro de Raiz, a cualquier profundidad.</summary>

@@ -163,7 +163,7 @@ Public Class PruebasAutGruposYUsuarios
         Pulsar(uc, "btnAplicarCambios")
 
         Dim Autorizadas = Function() ValorDe("SELECT GROUP_CONCAT(Opcion ORDER BY Opcion) FROM AVI004AUT WHERE Grupo = @p0 AND Autorizado", Grupo)
-        Assert.Equal("200,201,202", Autorizadas())
+        Assert.Equal("200,201,202,203", Autorizadas())
         Assert.False(Ctl(Of Button)(uc, "btnAplicarCambios").Enabled)
 
         uc = Abrir()
@@ -172,7 +172,7 @@ Public Class PruebasAutGruposYUsuarios
         Assert.True(Nodos(Arbol.Nodes).First(Function(n) n.Text = "Abrir caja").Checked)
         Marcar(uc, "Abrir caja")
         Pulsar(uc, "btnAplicarCambios")
-        Assert.Equal("200,202", Autorizadas())
+        Assert.Equal("200,202,203", Autorizadas())
     End Sub
 
     <Fact>

@@ -44,7 +44,7 @@ Public Class aviFamilias
         Pulsar(uc, "btnAceptar")
         Assert.True(uc.IsDisposed)
         Assert.Equal(Descripcion & " M", ValorDe("Select Descripcion from AVI008FAM where Familia = @p0", Numero))
-        Assert.Equal("ADMIN", ValorDe("Select Usuario from AVI008FAM where Familia = @p0", Numero))
+        Assert.Equal("Administrador", ValorDe("Select Usuario from AVI008FAM where Familia = @p0", Numero))
 
         uc = AbrirDesdeElMenu("Catálogos", "Familias")
         Elegir(uc, Departamento)

@@ -51,7 +51,7 @@ Public Class aviLeyendas
         Pulsar(uc, "btnBuscar")
         fg = Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(uc, "fgDescripciones")
         Assert.Equal(CStr(Numero), Ctl(Of TextBox)(uc, "txtNumero").Text)
-        Assert.Equal("ADMIN", Ctl(Of TextBox)(uc, "txtUsuario").Text)
+        Assert.Equal("Administrador", Ctl(Of TextBox)(uc, "txtUsuario").Text)
         Assert.Equal(3, fg.Rows.Count)
         Assert.Equal({2, "Vuelva pronto"}, {fg(2, 0), fg(2, 1)})
 

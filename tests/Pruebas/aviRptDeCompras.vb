@@ -90,11 +90,14 @@ Public Class PruebasRptDeCompras
         ValorDe("UPDATE AVI002ALM SET [Ruta de reportes] = @p1 WHERE Almacen = @p0", Almacen, IO.Path.Combine(Carpeta, "vacia"))
         Ctl(Of DateTimePicker)(uc, "dtpFechaDesde").Value = #2033-07-01#
         Pulsar(uc, "btnGenerar")
-        ' Una tienda sin renglón no tiene ruta de reportes: tampoco hay plantilla.
+        Assert.Null(Reporte(uc))
+        Assert.Contains("No se encuentra el archivo necesario para generar el reporte alfabetico.", Mensajes)
+
+        ' Una tienda sin renglón no tiene ruta de reportes: la plantilla se busca en la carpeta en que corre el programa.
+        IO.Directory.SetCurrentDirectory(Carpeta)
         CType(uc, aviRptDeCompras.ucRptDeCompras).Almacen = 3399
         Pulsar(uc, "btnGenerar")
-        Assert.Null(Reporte(uc))
-        Assert.Equal(2, Mensajes.Where(Function(m) m = "No se encuentra el archivo necesario para generar el reporte alfabetico.").Count())
+        Assert.Equal("rpt40c01.rpt", Reporte(uc).Nombre)
     End Sub
 
 End Class

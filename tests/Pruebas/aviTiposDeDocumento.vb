@@ -30,7 +30,7 @@ Public Class aviTiposDeDocumento
         Pulsar(uc, "btnBuscar")
         Assert.Equal(CStr(a.Numero), Ctl(Of TextBox)(uc, "txtNumero").Text)
         Assert.Equal(Descripcion, Ctl(Of TextBox)(uc, "txtDescripcion").Text)
-        Assert.Equal("ADMIN", Ctl(Of TextBox)(uc, "txtUsuario").Text)
+        Assert.Equal("Administrador", Ctl(Of TextBox)(uc, "txtUsuario").Text)
 
         Pulsar(uc, "btnModificar")
         Escribir(uc, "txtDescripcion", Descripcion & " M")

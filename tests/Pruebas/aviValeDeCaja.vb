@@ -56,7 +56,7 @@ Public Class aviValeDeCaja
         Dim Vale = CInt(Mensajes.Single().Split(" "c).Last())
         Assert.Equal(1250.5D, CDec(ValorDe("SELECT Valor FROM AVI003VDC WHERE Almacen = @p0 AND Caja = @p1 AND [Vale de caja] = @p2 " &
                                            "AND [Nombre del cliente] = 'Juan Perez' AND Usuario = @p3 AND Fecha = @p4",
-                                           Almacen, Caja, Vale, Ajustes("NombreDeUsuario"), Format(Today, "yyyy-MM-dd"))))
+                                           Almacen, Caja, Vale, "Administrador", Format(Today, "yyyy-MM-dd"))))
         Assert.True(Activo(Vale))
         Assert.True(UltimoTrabajoDeImpresion() > Trabajo)
         ' La forma queda lista para otro vale.

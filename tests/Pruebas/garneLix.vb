@@ -87,12 +87,12 @@ Public Class EstadoDeCuenta
     Public Sub ImprimeElEstadoDeCuentaDesdeLaVistaPrevia()
         Dim uc = EstadoDeCuentaDe(NuevoCliente())
         Dim Trabajo = UltimoTrabajoDeImpresion()
-        ' El botón Imprimir de la vista previa de Mono no imprime, y la vista deja su propio controlador en el documento;
-        ' se imprime como el botón de Windows, a la impresora predeterminada.
+        ' El primer botón de la barra de la vista previa es Imprimir; se pulsa con la ventana ya inactiva, como una persona.
         CuandoSeAbra(Of PrintPreviewDialog)(
             Sub(v)
-                v.Document.PrintController = New Printing.StandardPrintController
-                v.Document.Print()
+                Inactivo()
+                Dim Barra = v.Controls.OfType(Of ToolBar)().Single()
+                GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Barra, {New ToolBarButtonClickEventArgs(Barra.Buttons(0))})
                 v.Close()
             End Sub)
         Pulsar(uc, "btnImprimir")
