@@ -520,9 +520,9 @@ Public Class clsMantClientes
         Call PrepararComandoPA(Cn, Cmd, "sp_ActualizaUsoCFDIxCliente")
 
         Cmd.Parameters.Add("@Cliente", SqlDbType.Int).Value = Cliente
-        ' Char(3) pads a shorter code with spaces and cuts a longer one to 3 characters. Nothing
+        ' Char(4) holds the CFDI 4.0 codes (CP01); it pads a shorter code with spaces. Nothing
         ' leaves @UsoCFDI out of the call.
-        Cmd.Parameters.Add("@UsoCFDI", SqlDbType.Char, 3).Value = UsoCFDI
+        Cmd.Parameters.Add("@UsoCFDI", SqlDbType.Char, 4).Value = UsoCFDI
 
         Call AbrirConexion(Cn)
         ActualizaUsoCFDIxCliente = Cmd.ExecuteReader

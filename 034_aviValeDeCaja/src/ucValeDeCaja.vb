@@ -14,6 +14,11 @@ Public Class ucValeDeCaja
     Private pNombreDeUsuario As String = ""
 
     ''' <summary>
+    ''' Raised once a new voucher is saved and printed, with its number (frmValeDeCajaDesdeNDC of 057).
+    ''' </summary>
+    Public Event ValeDeCajaGrabado(ByVal ValeDeCaja As Int64)
+
+    ''' <summary>
     ''' Current mode. Nuevo sets AgregandoRegistro, and saving, Cancelar or cancelling a voucher set
     ''' EnEspera again. Aceptar acts only in these two modes.
     ''' </summary>
@@ -317,6 +322,7 @@ Public Class ucValeDeCaja
             Cursor = Cursors.WaitCursor
             ReimprimirValeDeCaja(False)
             Cursor = Cursors.Default
+            RaiseEvent ValeDeCajaGrabado(rsDatos("Llave"))
         Else
             MsgBox("Hubo un problema al registrar el vale de caja. Notifique a su administrador de sistemas.", MsgBoxStyle.Information, "VALE DE CAJA")
             GrabarRegistro = 1

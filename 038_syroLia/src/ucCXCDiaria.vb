@@ -568,7 +568,7 @@ Public Class ucCXCDiaria
             .UcSeleccionDeImpresion1.Servidor = pServidor
             .UcSeleccionDeImpresion1.VentaOAbono = "A"
             .UcSeleccionDeImpresion1.DS = DS
-            .UcSeleccionDeImpresion1.UsoCFDI = UsoCFDINuevo
+            .UcSeleccionDeImpresion1.UsoCFDI = UsoCFDICliente
             .UcSeleccionDeImpresion1.Cliente = Cliente
             .UcSeleccionDeImpresion1.VersionCFDI = VersionCFDI
 

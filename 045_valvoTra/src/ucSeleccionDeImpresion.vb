@@ -396,13 +396,13 @@ Public Class ucSeleccionDeImpresion
         Me.Width = frm_Width
         If Mostrar = True Then
             Me.Height = frm_BigHeight
-            ' Preselects the entry flagged as predefined. If none is flagged, IndexOf gives -1 and
-            ' nothing is selected.
-            If cboUsoCFDI.Items.Count > 0 Then cboUsoCFDI.SelectedIndex = Array.IndexOf(ArrPredefinido, True)
+            ' Preselects the use the host handed in (UsoCFDI) when the list holds it, else the entry
+            ' flagged as predefined. If none is flagged, IndexOf gives -1 and nothing is selected.
+            If cboUsoCFDI.Items.Count > 0 Then cboUsoCFDI.SelectedIndex = If(Array.IndexOf(ArrUSO, pUsoCFDI) >= 0, Array.IndexOf(ArrUSO, pUsoCFDI), Array.IndexOf(ArrPredefinido, True))
         Else
             Me.Height = frm_SmallHeight
             ' Clearing the use on collapse makes the next expansion start again from the
-            ' predefined entry.
+            ' handed-in or predefined entry.
             cboUsoCFDI.SelectedIndex = -1
         End If
         pTamañoVertical = Me.Height

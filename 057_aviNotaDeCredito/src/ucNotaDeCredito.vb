@@ -445,6 +445,7 @@ Public Class ucNotaDeCredito
                     .UcValeDeCaja1.InicializarControl()
                     .WindowState = FormWindowState.Maximized
                     .ShowDialog(Me)
+                    NumeroDeOperacion = .ValeDeCaja
                 End With
 
                 ' Only a Tag of "1" from the voucher form saves the note and applies it. Any other

@@ -1,5 +1,6 @@
 -- Credit notes (notas de credito): the header that evdeRia.clsMantNotasDeCredito.GrabarDatosNotaDeCredito saves (057_aviNotaDeCredito),
--- the sale it comes from when there is one, and whether it was cancelled; 057 finds it through 042's finder by Descripcion.
+-- the sale it comes from when there is one, whether it was cancelled, and where it was applied (sp_AplicarNotaDeCredito: a
+-- sale, or 0s when 057 pays it out as a cash voucher); 057 finds it through 042's finder by Descripcion.
 -- Its lines are in AVI027NDD; 074_clsImprimirNotaDeCredito prints both (sp_DatosNotaDeCredito).
 CREATE TABLE AVI027NDC (
     `Nota de credito`    INT            NOT NULL AUTO_INCREMENT,
@@ -13,5 +14,9 @@ CREATE TABLE AVI027NDC (
     Valor                DECIMAL(18,2)  NOT NULL DEFAULT 0,
     `Nota por sobrante`  INT            NOT NULL DEFAULT 0,
     `Nota cancelada`     BOOLEAN        NOT NULL DEFAULT 0,
+    `Nota aplicada`      BOOLEAN        NOT NULL DEFAULT 0,
+    `Almacen de aplicacion`    INT      NULL,
+    `Caja de aplicacion`       INT      NULL,
+    `Operacion de aplicacion`  BIGINT   NULL,
     PRIMARY KEY (`Nota de credito`)
 );

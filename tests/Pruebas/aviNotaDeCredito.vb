@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Notas de crédito (057_aviNotaDeCredito ucNotaDeCredito) desde el menú Facturación: una nota a un cliente por parte de una
 ''' factura timbrada suya, grabada y timbrada como CFDI 4.0 de egreso (020 clsNotaDeCredito40 ante stubs/PAC), con su PDF y su
-''' XML guardados (021) e impresa (074); sin paquete de timbres (stubs/clsTimbres) se detiene en la revisión y se reversa.
+''' XML guardados (021) e impresa (074); sin paquete de timbres (stubs/clsTimbres) se detiene en la revisión y se reversa. O
+''' pagada con un vale de caja (034 dentro de frmValeDeCajaDesdeNDC), grabada y aplicada.
 ''' </summary>
 Public Class PruebasNotaDeCredito
 
@@ -152,6 +153,36 @@ Public Class PruebasNotaDeCredito
         Dim Trabajo = UltimoTrabajoDeImpresion()
         Pulsar(uc, "btnImprimir")
         Assert.True(UltimoTrabajoDeImpresion() > Trabajo)
+    End Sub
+
+    <Fact>
+    Public Sub ComoValeDeCajaLaNotaSeGrabaSeAplicaYElValeSeImprime()
+        Dim Cliente = ClienteConFacturas().Cliente
+        Dim uc = Capturar(Cliente, "29")
+        ConfirmarImporte(uc, 0, "29")
+        Ctl(Of RadioButton)(uc, "rbtnGenerarVDC").PerformClick()
+        Dim Trabajo = UltimoTrabajoDeImpresion()
+        Dim DelVale As List(Of String) = Nothing
+        CuandoSeAbra(Of aviNotaDeCredito.frmValeDeCajaDesdeNDC)(
+            Sub(f)
+                Pulsar(f, "btnNuevo")
+                Escribir(f, "txtValor", "29")
+                Escribir(f, "txtConcepto", "Nota de credito")
+                Escribir(f, "txtCliente", "CLIENTE DE PRUEBA " & Cliente)
+                DelVale = Contestando(Sub() Pulsar(f, "btnAceptar"))
+            End Sub)
+        Pulsar(uc, "btnAceptar")
+
+        ' El vale se graba e imprime, el diálogo termina y la nota se graba y se aplica fuera de una venta.
+        Dim Vale = CInt(DelVale.Single().Split(" "c).Last())
+        Assert.Equal("El registro se grabo con el numero " & Vale, DelVale.Single())
+        Assert.Equal({"El vale de caja se grabo con el numero " & Vale}, Mensajes)
+        Assert.Equal(29D, CDec(ValorDe("SELECT Valor FROM AVI003VDC WHERE Almacen = @p0 AND Caja = @p1 AND [Vale de caja] = @p2 AND Activo",
+                                       CInt(Ajustes("Almacen")), CInt(Ajustes("Caja")), Vale)))
+        Assert.True(UltimoTrabajoDeImpresion() > Trabajo)
+        Dim Nota = CInt(Texto(uc, "txtNotaDeCredito"))
+        Assert.Equal("29.00 1 0", ValorDe("SELECT CONCAT_WS(' ', Valor, [Nota aplicada], [Operacion de aplicacion]) FROM AVI027NDC " &
+                                         "WHERE [Nota de credito] = @p0 AND Cliente = @p1", Nota, Cliente))
     End Sub
 
     <Fact>

@@ -41,7 +41,7 @@ Public Class PruebasCXCDiaria
     Private Shared Function CreditoFacturado(Nombre As String, ParamArray Fechas() As String) As (Cliente As Integer, Credito As Integer, Operacion As Long)
         PrepararLaTiendaParaTimbrar()
         Dim c = CreditoConAbonos(Nombre, 580D, Fechas)
-        ValorDe("UPDATE AVI023CLI SET RFC = 'XOJI740919U48', CodigoPostal = '06000', Pais = 'MEX', ClaveRegimenFiscal = 612, UsoCFDI = 'G03' " &
+        ValorDe("UPDATE AVI023CLI SET RFC = 'XOJI740919U48', CodigoPostal = '06000', Pais = 'MEX', ClaveRegimenFiscal = 612, UsoCFDI = 'CP01' " &
                 "WHERE Cliente = @p0", c.Cliente)
         ValorDe("UPDATE AVI028V01 SET [Version de factura] = '4.0', [Letra de factura] = 'F', [Numero de Factura] = @p2 WHERE Almacen = @p0 AND Caja = @p1 " &
                 "AND Operacion = @p2", Almacen, Caja, c.Operacion)
@@ -240,7 +240,7 @@ Public Class PruebasCXCDiaria
         Assert.Equal({1160D, 580D, 580D}, {CDec(ValorDe("SELECT SaldoAnterior FROM DoctoRelacionado40PPD WHERE Credito = @p0", c.Credito)),
                                            CDec(ValorDe("SELECT ImporteDeAbono FROM DoctoRelacionado40PPD WHERE Credito = @p0", c.Credito)),
                                            CDec(ValorDe("SELECT SaldoInsoluto FROM DoctoRelacionado40PPD WHERE Credito = @p0", c.Credito))})
-        Assert.Equal("G03", ValorDe("SELECT UsoCFDI FROM AVI023CLI WHERE Cliente = @p0", c.Cliente))
+        Assert.Equal("CP01", ValorDe("SELECT UsoCFDI FROM AVI023CLI WHERE Cliente = @p0", c.Cliente))
         ' El PDF y el XML del comprobante quedan en la base de datos.
         Dim Xml = Text.Encoding.UTF8.GetString(CType(ValorDe("SELECT FacturaXML FROM FacturaPDFyXMLPPD WHERE Credito = @p0 AND NumeroDeAbono = 1", c.Credito), Byte()))
         Assert.Contains("pago20:DoctoRelacionado", Xml)
