@@ -532,7 +532,7 @@ Partial Public Class ucCapturaDeProductos
     ''' Lee el renglón de estado de un procedimiento y lo cierra; un Resultado "NOK" se avisa con
     ''' Mensaje y devuelve False.
     ''' </summary>
-    Private Function RegistroCorrecto(DatosLeidos As SqlClient.SqlDataReader, Mensaje As String) As Boolean
+    Friend Shared Function RegistroCorrecto(DatosLeidos As SqlClient.SqlDataReader, Mensaje As String) As Boolean
         Dim Correcto As Boolean = True
 
         If DatosLeidos.Read() Then
@@ -629,9 +629,47 @@ Partial Public Class ucCapturaDeProductos
 
 #Region "Cálculos"
 
+    ''' <summary>
+    ''' Vuelve a calcular el renglón iRenglon de los productos tras editar su celda iColumna (el
+    ''' precio unitario cuando se marca un impuesto), como llegan los conceptos del XML: el total es
+    ''' cantidad por precio unitario (o, editado el total, el precio es total entre cantidad), y sus
+    ''' impuestos, los marcados en las rejillas de traslados y de retenciones, cada uno su tasa en por
+    ''' ciento (columna 6, la de MostrarImpuestosDelProducto) sobre el total menos el descuento. Un
+    ''' impuesto escrito en su celda se queda. Después suma los totales de la cuenta.
+    ''' </summary>
     Private Sub CalculaPreciosDelGridDeProductos(iRenglon As Integer, iColumna As Integer)
+        If iRenglon < 0 Or iRenglon >= dgvProductos.Rows.Count Then Exit Sub
+        Dim Renglon As DataGridViewRow = dgvProductos.Rows(iRenglon)
+        Dim Cantidad As Decimal = Importe(Renglon.Cells(gp_Cantidad).Value)
+        Dim Total As Decimal = Math.Round(Cantidad * Importe(Renglon.Cells(gp_PrecioUnitario).Value), 2)
 
+        Select Case iColumna
+            Case gp_Cantidad, gp_PrecioUnitario, gp_Descuento, gp_Total
+                If iColumna = gp_Total Then
+                    Total = Importe(Renglon.Cells(gp_Total).Value)
+                    If Cantidad <> 0 Then Renglon.Cells(gp_PrecioUnitario).Value = Format(Total / Cantidad, "###,###,###,##0.00")
+                End If
+                Dim Base As Decimal = Total - Importe(Renglon.Cells(gp_Descuento).Value)
+                Renglon.Cells(gp_Total).Value = Format(Total, "###,###,###,##0.00")
+                Renglon.Cells(gp_ImpuestoT).Value = Format(ImpuestosMarcados(dgvImpuestosT, Base), "###,###,###,##0.00")
+                Renglon.Cells(gp_ImpuestoR).Value = Format(ImpuestosMarcados(dgvImpuestosR, Base), "###,###,###,##0.00")
+            Case gp_ImpuestoT, gp_ImpuestoR
+            Case Else
+                Exit Sub
+        End Select
+        SumarizaDetalleDeProductos(dgvProductos)
     End Sub
+
+    Private Function ImpuestosMarcados(Grid As DataGridView, Base As Decimal) As Decimal
+        Dim Suma As Decimal = 0
+
+        For Each vRow As DataGridViewRow In Grid.Rows
+            If CBool(vRow.Cells(it_IncluirImpuesto).Value) Then
+                Suma += Math.Round(Base * Importe(vRow.Cells(it_ValorMaximo).Value) / 100, 2)
+            End If
+        Next
+        Return Suma
+    End Function
 
     Private Sub CalcularCredito()
         Dim Total As Decimal = 0

@@ -333,12 +333,13 @@ Partial Public Class ucCapturaDeProductos
             pTotalDeLaCuenta += pTotEnLineaTota
         Next
 
-        tbTotal.Text = Format(pTotalDeLaCuenta, "###,###,###,##0.00")
+        ' Each line's total is before taxes, as the XML and the saved account give it: the total is
+        ' the subtotal plus transferred minus retained taxes, as ProcesarXMLxManual computes it. For
+        ' example, 1,000.00 of lines, 160.00 transferred and 0.00 retained give 1,160.00.
+        tbTotal.Text = Format(pTotalDeLaCuenta + pTotalDeImpTrasl - pTotalDeImpRet, "###,###,###,##0.00")
         tbImpuestosR.Text = Format(pTotalDeImpRet, "###,###,###,##0.00")
         tbImpuestosT.Text = Format(pTotalDeImpTrasl, "###,###,###,##0.00")
-        ' The subtotal is the total minus both tax totals. For example, 1,160.00 total, 160.00
-        ' transferred and 0.00 retained give 1,000.00.
-        tbSubTotal.Text = Format(pTotalDeLaCuenta - (pTotalDeImpTrasl + pTotalDeImpRet), "###,###,###,##0.00")
+        tbSubTotal.Text = Format(pTotalDeLaCuenta, "###,###,###,##0.00")
     End Sub
     Private Sub VerificaMostrarBotonAceptar()
         ' If the total is not numeric, both buttons keep their current state.

@@ -1,9 +1,10 @@
 Imports System.Data.SqlClient
 
 ''' <summary>
-''' Las cuentas por pagar de un proveedor: por pagar, pagadas y sobre-pagadas, con el calendario de
-''' pagos de la cuenta elegida; Nuevo captura una compra del proveedor, Modifica cambia la cuenta
-''' elegida y el botón de la cuenta la muestra, en una ventana con ucCapturaDeProductos.
+''' Las cuentas por pagar de un proveedor: por pagar, pagadas, sobre-pagadas y canceladas, con el
+''' calendario de pagos de la cuenta elegida, donde se paga (039) o se restaura un pago; Nuevo captura
+''' una compra del proveedor, Modifica cambia la cuenta elegida y el botón de la cuenta la muestra, en
+''' una ventana con ucCapturaDeProductos. Una cuenta se cancela, se reactiva o, cancelada, se borra.
 ''' </summary>
 Partial Public Class ucCuentasPorPagar
     Inherits System.Windows.Forms.UserControl
@@ -101,22 +102,99 @@ Partial Public Class ucCuentasPorPagar
     ''' Modifica la cuenta del renglón elegido: sus datos generales y su calendario de pagos.
     ''' </summary>
     Private Sub btnModificar_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnModificar.Click
-        If pCuenta > 0 Then CapturarCuenta(ModificandoRegistro, pCuenta)
+        If pCuenta > 0 And Not pCuentaCancelada Then CapturarCuenta(ModificandoRegistro, pCuenta)
     End Sub
 
     ''' <summary>
-    ''' El botón de la columna Cuenta (0) muestra la cuenta del renglón.
+    ''' El botón de la columna Cuenta (0) muestra la cuenta del renglón; el de Cancelar (10) la cancela.
     ''' </summary>
     Private Sub dgvCuentas_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvCuentasPorPagar.CellClick, dgvCuentasPagadas.CellClick, dgvCuentasSobrePagadas.CellClick
-        If e.RowIndex >= 0 And e.ColumnIndex = fpp_Cuenta Then
-            CapturarCuenta(ConsultandoRegistro, sender.Item(fpp_Cuenta, e.RowIndex).Value)
-        End If
+        If e.RowIndex < 0 Then Exit Sub
+        Dim Cuenta As Integer = sender.Item(fpp_Cuenta, e.RowIndex).Value
+
+        Select Case e.ColumnIndex
+            Case fpp_Cuenta
+                CapturarCuenta(ConsultandoRegistro, Cuenta)
+            Case fpp_Cancelar
+                If MsgBox("La cuenta " & Cuenta & " será cancelada. Desea continuar?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "CANCELAR CUENTA") = MsgBoxResult.Yes Then
+                    CancelarReactivarCuenta(Cuenta, 1)
+                End If
+        End Select
     End Sub
 
-    Private Sub dgvCuentas_RowEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvCuentasPorPagar.RowEnter, dgvCuentasPagadas.RowEnter, dgvCuentasSobrePagadas.RowEnter
+    ''' <summary>
+    ''' Muestra el calendario de pagos de la cuenta del renglón; el de una cuenta cancelada no admite pagos.
+    ''' </summary>
+    Private Sub dgvCuentas_RowEnter(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvCuentasPorPagar.RowEnter, dgvCuentasPagadas.RowEnter, dgvCuentasSobrePagadas.RowEnter, dgvCuentasCanceladas.RowEnter
         If CargandoInformacion Then Exit Sub
         pCuenta = sender.Item(fpp_Cuenta, e.RowIndex).Value
+        pCuentaCancelada = sender Is dgvCuentasCanceladas
         LlenarGridPagos()
+    End Sub
+
+    ''' <summary>
+    ''' En las canceladas, Cuenta (0) muestra la cuenta, Reactivar (10) la vuelve a las vigentes y
+    ''' Borrar (11) la borra con sus productos, impuestos y calendario de pagos.
+    ''' </summary>
+    Private Sub dgvCuentasCanceladas_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvCuentasCanceladas.CellClick
+        If e.RowIndex < 0 Then Exit Sub
+        Dim Cuenta As Integer = dgvCuentasCanceladas.Item(fc_Cuenta, e.RowIndex).Value
+
+        Select Case e.ColumnIndex
+            Case fc_Cuenta
+                CapturarCuenta(ConsultandoRegistro, Cuenta)
+            Case fc_Reactivar
+                If MsgBox("La cuenta " & Cuenta & " será reactivada. Desea continuar?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "REACTIVAR CUENTA") = MsgBoxResult.Yes Then
+                    CancelarReactivarCuenta(Cuenta, 0)
+                End If
+            Case fc_Borrar
+                If MsgBox("La cuenta " & Cuenta & " y toda su información serán borradas. Desea continuar?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "BORRAR CUENTA") = MsgBoxResult.Yes Then
+                    ucCapturaDeProductos.RegistroCorrecto(oMantCXP.BorrarCuentaCXP(pBaseDeDatos, pServidor, CInt(txtProveedor.Text), Cuenta),
+                                                          "Ha ocurrido un error al borrar la cuenta.")
+                    BuscarInformacion()
+                End If
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Pagar registra, en la ventana de captura de pagos (039), el primer pago no realizado de la
+    ''' cuenta por su importe programado; Cancelar restaura como no realizado un pago hecho. Los pagos
+    ''' de una cuenta cancelada no se tocan.
+    ''' </summary>
+    Private Sub dgvPagosCXP_CellClick(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvPagosCXP.CellClick
+        If e.RowIndex < 0 Or pCuentaCancelada Then Exit Sub
+        Dim Renglon As DataGridViewRow = dgvPagosCXP.Rows(e.RowIndex)
+        Dim Pago As Integer = Renglon.Cells(gp_NumeroDePago).Value
+
+        If e.ColumnIndex = dgvdPagar.Index And Renglon.Cells(dgvdPagar.Index).Value = "Pagar" Then
+            Dim Pendiente As DataGridViewRow = dgvPagosCXP.Rows.Cast(Of DataGridViewRow)().First(Function(r) r.Cells(dgvdPagar.Index).Value = "Pagar")
+            If Pendiente IsNot Renglon Then
+                MsgBox("No se permite saltarse pagos no realizados. Seleccione el primer pago no realizado", MsgBoxStyle.Critical, "PAGOS OMITIDOS")
+                Exit Sub
+            End If
+            Dim CapturaDePago As New clsCapturarPagoCXP.clsCapturaDePagoCXP
+            With CapturaDePago
+                .Servidor = pServidor
+                .BaseDeDatos = pBaseDeDatos
+                .TipoDeProceso = "P"
+                .Proveedor = CInt(txtProveedor.Text)
+                .Cuenta = pCuenta
+                .NumeroDePago = Pago
+                .NombreDeUsuario = pNombreDeUsuario
+                .ImporteDePago = Decimal.Parse(Renglon.Cells(gp_ImporteProgramado).Value, Globalization.NumberStyles.Currency)
+                .CapturarInformacion()
+                .Finalizar()
+            End With
+            BuscarInformacion()
+            LlenarGridPagos()
+        ElseIf e.ColumnIndex = dgvdCancelar.Index And Renglon.Cells(dgvdCancelar.Index).Value = "Cancelar" Then
+            If MsgBox("El pago " & Pago & " volverá a quedar como no realizado. Desea continuar?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "CANCELAR PAGO") = MsgBoxResult.Yes Then
+                ucCapturaDeProductos.RegistroCorrecto(oMantCXP.RestaurarPagoDeUnaCuentaDeUnProveedor(pBaseDeDatos, pServidor, CInt(txtProveedor.Text), pCuenta, Pago),
+                                                      "Ha ocurrido un error al restaurar el pago.")
+                BuscarInformacion()
+                LlenarGridPagos()
+            End If
+        End If
     End Sub
 
     Private Sub TabFacturas_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles TabFacturas.SelectedIndexChanged
@@ -154,6 +232,16 @@ Partial Public Class ucCuentasPorPagar
         BuscarInformacion()
     End Sub
 
+    ''' <summary>
+    ''' Cancela (Estatus 1) o reactiva (Estatus 0) la cuenta del proveedor y vuelve a leer las cuentas.
+    ''' </summary>
+    Private Sub CancelarReactivarCuenta(ByVal Cuenta As Integer, ByVal Estatus As Integer)
+        ucCapturaDeProductos.RegistroCorrecto(oMantCXP.CancelarReactivarCuentaCXP(pBaseDeDatos, pServidor, CInt(txtProveedor.Text), Cuenta, Estatus,
+                                                                                  pNombreDeUsuario, Format(Now, MascaraFechaAMD)),
+                                              "Ha ocurrido un error al cancelar o reactivar la cuenta.")
+        BuscarInformacion()
+    End Sub
+
     Private Sub HabilitarControles(ByVal Habilitar As Boolean)
         txtProveedor.Enabled = Habilitar
         btnBuscar.Enabled = Habilitar
@@ -178,8 +266,8 @@ Partial Public Class ucCuentasPorPagar
     End Sub
 
     ''' <summary>
-    ''' Busca el proveedor de txtProveedor y llena las cuentas por pagar ("-"), pagadas ("=") y
-    ''' sobre-pagadas ("+") con sus totales. Devuelve False si el proveedor no existe.
+    ''' Busca el proveedor de txtProveedor y llena las cuentas por pagar ("-"), pagadas ("="),
+    ''' sobre-pagadas ("+") y canceladas ("C") con sus totales. Devuelve False si el proveedor no existe.
     ''' </summary>
     Private Function BuscarInformacion() As Boolean
         Dim rsData As SqlDataReader = Nothing
@@ -196,9 +284,10 @@ Partial Public Class ucCuentasPorPagar
         rsData.Close()
 
         CargandoInformacion = True
-        LlenarGridCuentas(Proveedor, "-", dgvCuentasPorPagar, txtFPPAPagar, txtFPPAnticipo, txtFPPPagado, txtFPPSaldo)
-        LlenarGridCuentas(Proveedor, "=", dgvCuentasPagadas, txtFPAPagar, txtFPAnticipo, txtFPPagado, txtFPSaldo)
-        LlenarGridCuentas(Proveedor, "+", dgvCuentasSobrePagadas, txtFSPAPagar, txtFSPAnticipo, txtFSPPagado, txtFSPSaldo)
+        LlenarGridCuentas(Proveedor, "-", dgvCuentasPorPagar, txtFPPAPagar, txtFPPAnticipo, txtFPPPagado, txtFPPSaldo, "Cancelar")
+        LlenarGridCuentas(Proveedor, "=", dgvCuentasPagadas, txtFPAPagar, txtFPAnticipo, txtFPPagado, txtFPSaldo, "Cancelar")
+        LlenarGridCuentas(Proveedor, "+", dgvCuentasSobrePagadas, txtFSPAPagar, txtFSPAnticipo, txtFSPPagado, txtFSPSaldo, "Cancelar")
+        LlenarGridCuentas(Proveedor, "C", dgvCuentasCanceladas, txtFCAPagar, txtFCAnticipo, txtFCPagado, txtFCSaldo, "Reactivar", "Borrar")
         CargandoInformacion = False
         dgvPagosCXP.Rows.Clear()
         MoverTotalesSegunElTabSeleccionado(TabFacturas.SelectedIndex)
@@ -206,11 +295,12 @@ Partial Public Class ucCuentasPorPagar
     End Function
 
     ''' <summary>
-    ''' Llena la rejilla con las cuentas del tipo dado, en el orden de las columnas fpp_, y deja
-    ''' sus sumas en las cajas ocultas de la pestaña.
+    ''' Llena la rejilla con las cuentas del tipo dado, en el orden de las columnas fpp_ y con los
+    ''' Botones de la rejilla tras el saldo, y deja sus sumas en las cajas ocultas de la pestaña.
     ''' </summary>
     Private Sub LlenarGridCuentas(ByVal Proveedor As Integer, ByVal TipoDeRegistro As String, ByVal Grid As DataGridView,
-                                  ByVal APagar As TextBox, ByVal Anticipo As TextBox, ByVal Pagado As TextBox, ByVal Saldo As TextBox)
+                                  ByVal APagar As TextBox, ByVal Anticipo As TextBox, ByVal Pagado As TextBox, ByVal Saldo As TextBox,
+                                  ByVal ParamArray Botones() As String)
         Dim rsData As SqlDataReader = oMantCXP.ConsultaCuentasPorPagar(pBaseDeDatos, pServidor, Proveedor, TipoDeRegistro)
         Dim Totales(3) As Decimal
 
@@ -221,7 +311,7 @@ Partial Public Class ucCuentasPorPagar
                                         rsData("Letra de factura").ToString.Trim, rsData("Factura").ToString,
                                         rsData("Fecha de factura").ToString.Trim, Format(Importes(0), MascaraMoneda),
                                         Format(Importes(1), MascaraMoneda), Format(Importes(2), MascaraMoneda),
-                                        Format(Importes(3), MascaraMoneda)})
+                                        Format(Importes(3), MascaraMoneda)}.Concat(Botones).ToArray())
             For i As Integer = 0 To 3
                 Totales(i) += Importes(i)
             Next
@@ -245,6 +335,8 @@ Partial Public Class ucCuentasPorPagar
                 Cajas = {txtFPAPagar, txtFPAnticipo, txtFPPagado, txtFPSaldo}
             Case 2  'Sobre-pagadas
                 Cajas = {txtFSPAPagar, txtFSPAnticipo, txtFSPPagado, txtFSPSaldo}
+            Case 3  'Canceladas
+                Cajas = {txtFCAPagar, txtFCAnticipo, txtFCPagado, txtFCSaldo}
             Case Else
                 Exit Sub
         End Select
@@ -255,18 +347,22 @@ Partial Public Class ucCuentasPorPagar
     End Sub
 
     ''' <summary>
-    ''' El calendario de pagos de la cuenta pCuenta, en el orden de las columnas gp_.
+    ''' El calendario de pagos de la cuenta pCuenta, en el orden de las columnas gp_; un pago con
+    ''' importe y fecha de abono está hecho y lleva el botón Cancelar, los demás el de Pagar (ninguno
+    ''' en una cuenta cancelada).
     ''' </summary>
     Private Sub LlenarGridPagos()
         Dim rsData As SqlDataReader = oMantCXP.ObtenerInformacionDePagosCXP(pBaseDeDatos, pServidor, CInt(txtProveedor.Text), pCuenta)
 
         dgvPagosCXP.Rows.Clear()
         Do While rsData.Read()
+            Dim Pagado As Boolean = rsData("Importe de abono") > 0 And rsData("Fecha de abono").ToString.Trim > ""
             dgvPagosCXP.Rows.Add(New String() {Format(rsData("Numero de pago"), "000"), rsData("Fecha programada").ToString.Trim,
                                                Format(rsData("Importe programado"), MascaraMoneda), Format(rsData("Importe de abono"), MascaraMoneda),
                                                rsData("FormaDePagoDescripcion").ToString.Trim, rsData("Numero de operacion").ToString.Trim,
                                                rsData("BancoDescripcion").ToString.Trim, rsData("Fecha de abono").ToString.Trim,
-                                               rsData("Observaciones").ToString.Trim, "Pagar"})
+                                               rsData("Observaciones").ToString.Trim, IIf(Pagado Or pCuentaCancelada, "", "Pagar"),
+                                               IIf(Pagado And Not pCuentaCancelada, "Cancelar", "")})
         Loop
         rsData.Close()
         dgvPagosCXP.AutoResizeColumns()

@@ -208,6 +208,114 @@ Public Class PruebasCapturaDeCompras
                      ValorDe("SELECT GROUP_CONCAT(CONCAT(Secuencia, ' ', Impuesto, ' ', Tasa, ' ', Importe) ORDER BY Secuencia) FROM AVI045ICP WHERE Proveedor = @p0 AND [Tipo de impuesto] = 'T'", Proveedor))
     End Sub
 
+    <Fact>
+    Public Sub CapturaUnaNotaConElIvaMarcadoEnTrasladosYLaGrabaConSuImpuesto()
+        Dim Proveedor = ProveedorNuevo()
+        Dim Totales = ""
+        CapturarCompra(Proveedor,
+            Sub(f)
+                ElegirAlmacen(f)
+                Escribir(f, "tbNota", "81")
+                IngresarProducto(f, "A" & Proveedor, "10", "2.50")
+                IngresarProducto(f, "B" & Proveedor, "2", "50")
+                ' El IVA del 16 % de la segunda línea: se elige la línea y se marca el impuesto.
+                MarcarCasilla(f, "dgvProductos", 1, 1)
+                Dim Iva = Ctl(Of DataGridView)(f, "dgvImpuestosT").Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(0).Value) = "002" AndAlso CStr(r.Cells(6).Value) = "16")
+                MarcarCasilla(f, "dgvImpuestosT", 2, Iva.Index)
+                Totales = $"{Ctl(Of TextBox)(f, "tbSubTotal").Text} {Ctl(Of TextBox)(f, "tbImpuestosT").Text} {Ctl(Of TextBox)(f, "tbTotal").Text}"
+                PagarEn(f, 2)
+                Pulsar(f, "btnAceptar")
+            End Sub)
+
+        Assert.Equal("125.00 16.00 141.00", Totales)
+        Assert.Equal({"El registro ha sido actualizado correctamente."}, Mensajes)
+        Assert.Equal("125.00 16.00 141.00", ValorDe("SELECT CONCAT([Sub total], ' ', [Impuestos trasladados], ' ', [Total a pagar]) FROM AVI045CXP WHERE Proveedor = @p0", Proveedor))
+        Assert.Equal("0.00,16.00", ValorDe("SELECT GROUP_CONCAT([Impuestos trasladados] ORDER BY Secuencia) FROM AVI045PCP WHERE Proveedor = @p0", Proveedor))
+        Assert.Equal(141D, CDec(ValorDe("SELECT SUM([Importe programado]) FROM AVI045CDP WHERE Proveedor = @p0", Proveedor)))
+    End Sub
+
+    ''' <summary>Un proveedor nuevo con la cuenta 1, de 30.00 en dos pagos de 15.00; abre sus cuentas y elige la cuenta.</summary>
+    Private Shared Function CuentaDeDosPagos() As (uc As Control, Proveedor As Integer)
+        Dim Proveedor = ProveedorNuevo()
+        ValorDe("INSERT INTO AVI045CXP (Proveedor, Cuenta, Almacen, Fecha, Nota, [Sub total], [Total a pagar], [Cantidad de pagos], [Periodo de tiempo], [A partir de]) " &
+                "VALUES (@p0, 1, @p1, '2026-01-10', 82, 30, 30, 2, 4, '2026-01-10')", Proveedor, Almacen)
+        ValorDe("INSERT INTO AVI045CDP (Proveedor, Cuenta, [Numero de pago], [Fecha programada], [Importe programado]) VALUES (@p0, 1, 1, '2026-02-09', 15), (@p0, 1, 2, '2026-03-11', 15)", Proveedor)
+        Dim uc = AbrirDesdeElMenu("Cuentas por pagar", "Captura de compras")
+        Escribir(uc, "txtProveedor", CStr(Proveedor))
+        Pulsar(uc, "btnAceptar")
+        MarcarCasilla(uc, "dgvCuentasPorPagar", 1, 0)
+        Return (uc, Proveedor)
+    End Function
+
+    <Fact>
+    Public Sub PagaElPrimerPagoDesdeElCalendarioYLoRestaura()
+        Dim Cuenta = CuentaDeDosPagos()
+        Dim uc = Cuenta.uc, Proveedor = Cuenta.Proveedor
+        Dim Pagos = Ctl(Of DataGridView)(uc, "dgvPagosCXP")
+        Assert.Equal(2, Pagos.Rows.Count)
+
+        ' El segundo no se paga antes que el primero.
+        MarcarCasilla(uc, "dgvPagosCXP", 9, 1)
+        CuandoSeAbra(Of clsCapturarPagoCXP.frmCapturaDePagoCXP)(
+            Sub(f)
+                Dim cmb = Ctl(Of ComboBox)(f, "cmbFormaDePago")
+                cmb.SelectedIndex = cmb.FindStringExact("EFECTIVO")
+                Pulsar(f, "btnAceptar")
+            End Sub)
+        MarcarCasilla(uc, "dgvPagosCXP", 9, 0)
+
+        Assert.Equal("15.00 1", ValorDe("SELECT CONCAT([Importe de abono], ' ', [Forma de pago]) FROM AVI045CDP WHERE Proveedor = @p0 AND [Numero de pago] = 1", Proveedor))
+        Assert.Equal("$15.00", Ctl(Of DataGridView)(uc, "dgvCuentasPorPagar").Rows(0).Cells(8).Value)
+        Assert.Equal("Cancelar", Pagos.Rows(0).Cells(10).Value)
+
+        MarcarCasilla(uc, "dgvPagosCXP", 10, 0)
+        Assert.Equal({"No se permite saltarse pagos no realizados. Seleccione el primer pago no realizado",
+                      "El pago 1 volverá a quedar como no realizado. Desea continuar?"}, Mensajes)
+        Assert.Equal(0, CInt(ValorDe("SELECT COUNT(*) FROM AVI045CDP WHERE Proveedor = @p0 AND ([Importe de abono] <> 0 OR [Fecha de abono] IS NOT NULL)", Proveedor)))
+        Assert.Equal("$0.00", Ctl(Of DataGridView)(uc, "dgvCuentasPorPagar").Rows(0).Cells(8).Value)
+        Assert.Equal("Pagar", Pagos.Rows(0).Cells(9).Value)
+    End Sub
+
+    <Fact>
+    Public Sub CancelaLaCuentaQueSeVeEntreLasCanceladasSinPagosLaReactivaYLaBorra()
+        Dim Cuenta = CuentaDeDosPagos()
+        Dim uc = Cuenta.uc, Proveedor = Cuenta.Proveedor
+        MarcarCasilla(uc, "dgvCuentasPorPagar", 10, 0)
+
+        Assert.Equal(1, CInt(ValorDe("SELECT Estatus FROM AVI045CXP WHERE Proveedor = @p0", Proveedor)))
+        Assert.Equal(0, Ctl(Of DataGridView)(uc, "dgvCuentasPorPagar").Rows.Count)
+        Ctl(Of C1.Win.C1Command.C1DockingTab)(uc, "TabFacturas").SelectedIndex = 3
+        Dim Canceladas = Ctl(Of DataGridView)(uc, "dgvCuentasCanceladas")
+        Assert.Equal("1", Canceladas.Rows.Cast(Of DataGridViewRow)().Single().Cells(0).Value)
+        Assert.Equal("$30.00", Ctl(Of Label)(uc, "lblAPagar").Text)
+
+        ' Sus pagos se ven pero no se pagan.
+        MarcarCasilla(uc, "dgvCuentasCanceladas", 1, 0)
+        Dim Abierto = 0
+        CuandoSeAbra(Of clsCapturarPagoCXP.frmCapturaDePagoCXP)(Sub(f)
+                                                                    Abierto += 1
+                                                                    f.Close()
+                                                                End Sub)
+        MarcarCasilla(uc, "dgvPagosCXP", 9, 0)
+        Assert.Equal(2, Ctl(Of DataGridView)(uc, "dgvPagosCXP").Rows.Count)
+        Assert.Equal(0, Abierto)
+
+        MarcarCasilla(uc, "dgvCuentasCanceladas", 10, 0)
+        Assert.Equal({"La cuenta 1 será cancelada. Desea continuar?", "La cuenta 1 será reactivada. Desea continuar?"}, Mensajes)
+        Assert.Equal(0, CInt(ValorDe("SELECT Estatus FROM AVI045CXP WHERE Proveedor = @p0", Proveedor)))
+        Assert.Equal(0, Canceladas.Rows.Count)
+        Assert.Equal(1, Ctl(Of DataGridView)(uc, "dgvCuentasPorPagar").Rows.Count)
+
+        ' Cancelada otra vez, se borra con su calendario.
+        Ctl(Of C1.Win.C1Command.C1DockingTab)(uc, "TabFacturas").SelectedIndex = 0
+        MarcarCasilla(uc, "dgvCuentasPorPagar", 10, 0)
+        Ctl(Of C1.Win.C1Command.C1DockingTab)(uc, "TabFacturas").SelectedIndex = 3
+        MarcarCasilla(uc, "dgvCuentasCanceladas", 11, 0)
+        Assert.Equal("La cuenta 1 y toda su información serán borradas. Desea continuar?", Mensajes.Last())
+        Assert.Equal(0, CInt(ValorDe("SELECT (SELECT COUNT(*) FROM AVI045CXP WHERE Proveedor = @p0) + (SELECT COUNT(*) FROM AVI045CDP WHERE Proveedor = @p0)", Proveedor)))
+        Assert.Equal(0, Canceladas.Rows.Count)
+    End Sub
+
     Private Shared Function Concepto(Codigo As String, Cantidad As String, Precio As String, Importe As String, Iva As String) As String
         Return $"<cfdi:Concepto ClaveProdServ=""44121706"" NoIdentificacion=""{Codigo}"" Cantidad=""{Cantidad}"" ClaveUnidad=""H87"" Unidad=""PIEZA"" " &
                $"Descripcion=""PRODUCTO {Codigo}"" ValorUnitario=""{Precio}"" Importe=""{Importe}""><cfdi:Impuestos><cfdi:Traslados>" &
