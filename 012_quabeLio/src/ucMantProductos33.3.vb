@@ -77,7 +77,7 @@ Partial Public Class ucMantProductos33
             oDrP = oMantNumDeSerie.ObtenerNumerosDeSeriePorPPFL(pBaseDeDatos,
                                                                   pServidor,
                                                                   CStr(txtProducto.Text),
-                                                                  cmbProveedor.Text,
+                                                                  Llave(ArrProveedor, cmbProveedor),
                                                                   txtNFactura.Text,
                                                                   txtLFactura.Text)
         End If
@@ -278,10 +278,7 @@ Partial Public Class ucMantProductos33
                     ProcesoDeOperacion = 2
                 End If
             ElseIf Me.ProcesoDeOperacion = 6 Then  'Se esta duplicando un registro anterior
-                ' The typed code is stored before the existence check and stays stored even if
-                ' that code is rejected.
-                gNumeroDeProductoAnterior = txtProducto.Text.Trim
-
+                ' gNumeroDeProductoAnterior keeps the code shown when Copiar was pressed (btnCopiar_Click).
                 If ElProductoExiste() Then
                     MsgBox("El registro no puede ser dado de alta porque ya existe", vbOKOnly, "REGISTRO DUPLICADO")
                     txtProducto.Text = ""

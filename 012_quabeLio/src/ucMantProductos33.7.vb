@@ -83,6 +83,18 @@ Partial Public Class ucMantProductos33
         txtProducto.Focus()
     End Sub
 
+    ''' <summary>
+    ''' Duplica el producto que se ve: se escribe el código nuevo y, al grabarlo, lleva los datos de la pantalla y los
+    ''' precios del producto anterior.
+    ''' </summary>
+    Private Sub btnCopiar_Click(sender As Object, e As EventArgs) Handles btnCopiar.Click
+        gNumeroDeProductoAnterior = txtProducto.Text.Trim
+        ProcesoDeOperacion = 6
+        ControlesAgrega()
+        txtProducto.Text = ""
+        txtProducto.Focus()
+    End Sub
+
     Private Sub btnModificar_Click(sender As Object, e As EventArgs) Handles btnModificar.Click
         ProcesoDeOperacion = 3
         ControlesAgrega2()
@@ -202,6 +214,8 @@ Partial Public Class ucMantProductos33
                 Next
             End If
             pFotografia = Nothing
+            ' Los precios copiados pasan a la captura de precios, que los graba enseguida (ClickEnBotonAceptar).
+            If CopiarPrecios Then UcCapturarPrecios1.Producto = txtProducto.Text.Trim
             Return 0
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Critical, "ERROR AL GRABAR EL PRODUCTO")

@@ -1,5 +1,6 @@
 -- A product's price in one list (evdeRia.clsMantListasDePrecios.ConsultaListasDePreciosPorProductoYLista, read by
--- 059 ucCapturarPrecios); no row when the product has no price there. Porcentaje is the list's signed percentage;
+-- 059 ucCapturarPrecios); no row when the product has no price there. Porcentaje is the list's percentage with its
+-- sign, as sp_PorcGeneralesPorNumero answers it (011 keeps it already negative for the sign '-');
 -- the taxes are those saved for the product and list (AVI010PLI); "Precio final" is the price less the discount and
 -- "Precio menos impuestos" that less the taxes. The code arrives as Char(50), padded with spaces, hence the TRIM.
 DELIMITER //
@@ -11,7 +12,7 @@ BEGIN
            x.`Precio final`, x.`Hasta agotar existencias`, x.`Vigencia desde`, x.`Vigencia hasta`, x.`Valor en puntos`,
            x.`Cantidad inicial de producto para precio`, x.`Cantidad final de producto para precio`
     FROM (SELECT l.Lista, l.`Precio de venta`, l.`Diferencia en relacion a lista base`, l.Descuento,
-                 COALESCE(IF(g.Signo = '-', -g.Porcentaje, g.Porcentaje), 0) AS Porcentaje,
+                 COALESCE(IF(g.Signo = '-', -ABS(g.Porcentaje), ABS(g.Porcentaje)), 0) AS Porcentaje,
                  EXISTS (SELECT 1 FROM AVI010PLI i WHERE i.Producto = l.Producto AND i.Lista = l.Lista
                                                     AND TRIM(i.ClaveImpuesto) <> '') AS `Grava impuestos`,
                  COALESCE((SELECT SUM(i.`Impuesto fijo`) FROM AVI010PLI i WHERE i.Producto = l.Producto

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Listas de precios (051_aviListasDePrecios) desde Catálogos → Listas de precios: los precios de un producto por
-''' lista, la gráfica de porcentajes generales, los productos de una lista y la edición de un renglón con el diálogo
-''' de 018 (clsCapturaLDP.frmCapturaLDP).
+''' lista con los impuestos capturados en Catálogos → Productos, la gráfica de porcentajes generales, los productos de
+''' una lista y la edición de un renglón con el diálogo de 018 (clsCapturaLDP.frmCapturaLDP).
 ''' </summary>
 Public Class aviListasDePrecios
 
@@ -61,6 +61,24 @@ Public Class aviListasDePrecios
         Dim Punto = Puntos.First(Function(p) p.AxisLabel = "Lista:" & Lista)
         ' La gráfica no expone el valor de un punto sino en su campo YValue.
         Assert.Equal(-10.0, CDbl(GetType(DataVisualization.Charting.DataPoint).GetField("YValue", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Punto)))
+    End Sub
+
+    <Fact>
+    Public Sub MuestraLosImpuestosDeUnPrecioCapturadoEnProductosYNadaDeUnCodigoQueNoExiste()
+        ValorDe("INSERT IGNORE INTO AVI015PLP (Lista, Descripcion, Porcentaje, Signo) VALUES (0, 'Base', 0, '+')")
+        Dim Producto = MantProductos.CodigoNuevo()
+        Dim p = MantProductos.DarDeAlta(Producto)
+        MantProductos.Capturar(p, "Nivel")
+        MantProductos.CapturarPrecio(p, 1, 1, "174")
+        MantProductos.MarcarIva(p)
+        Pulsar(p, "btnAceptar")
+
+        Dim uc = PorProducto(Producto)
+        Dim Base = Renglon(uc, 0)
+        Assert.Equal({"174.00", "24.00"}, {CStr(Base.Cells("PrecioDeVenta").Value), CStr(Base.Cells("ImpTra").Value)})
+        Escribir(uc, "txtProducto", "Z" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper())
+        Pulsar(uc, "btnBuscar")
+        Assert.Empty(Mensajes)
     End Sub
 
     <Fact>

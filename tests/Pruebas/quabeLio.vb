@@ -1,22 +1,38 @@
 ''' <summary>
 ''' Catálogo de productos (012_quabeLio) desde el menú: alta de un código, captura y grabación, consulta,
-''' cambio y baja; búsqueda con el diálogo de productos, precios por lista, kit y fotografía.
+''' cambio, copia y baja; búsqueda con el diálogo de productos, precios por lista, kit, fotografía y números de serie.
 ''' </summary>
 Public Class MantProductos
 
-    Private Shared Function CodigoNuevo() As String
+    Friend Shared Function CodigoNuevo() As String
         Return "P" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper()
     End Function
 
     ''' <summary>Escribe el código y lo da de alta (el mensaje "no registrado" se contesta Sí).</summary>
-    Private Shared Function DarDeAlta(Codigo As String) As Control
+    Friend Shared Function DarDeAlta(Codigo As String) As Control
         Dim uc = AbrirDesdeElMenu("Catálogos", "Productos")
         Escribir(uc, "txtProducto", Codigo)
         Pulsar(uc, "btnAceptar")
         Return uc
     End Function
 
-    Private Shared Sub Capturar(uc As Control, Nombre As String)
+    ''' <summary>Escribe Valor en la celda (Fila, Columna) de la rejilla de precios, como al capturarla (la fila 1 es la lista 0).</summary>
+    Friend Shared Sub CapturarPrecio(uc As Control, Fila As Integer, Columna As Integer, Valor As String)
+        Ctl(Of TabControl)(uc, "tabProductos").SelectedTab = Ctl(Of TabPage)(uc, "pagPrecio")
+        Dim fg = Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(uc, "fgListasDePrecios")
+        fg.CurrentCell = CType(fg, DataGridView).Rows(Fila - 1).Cells(Columna)
+        fg.BeginEdit(True)
+        fg.EditingControl.Text = Valor
+        fg.EndEdit()
+    End Sub
+
+    ''' <summary>Marca el IVA de 16 % entre los impuestos trasladados de la captura de precios.</summary>
+    Friend Shared Sub MarcarIva(uc As Control)
+        Ctl(Of TabControl)(uc, "tcImpuestos").SelectedIndex = 1
+        MarcarCasilla(uc, "dgvImpTra", 2, Ctl(Of DataGridView)(uc, "dgvImpTra").Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells(3).Value) = "IVA" AndAlso CStr(r.Cells(6).Value) = "16").Index)
+    End Sub
+
+    Friend Shared Sub Capturar(uc As Control, Nombre As String)
         Escribir(uc, "txtNombre", Nombre)
         Escribir(uc, "txtCveProductoSAT", "43211507")
         Ctl(Of ComboBox)(uc, "cmbMedida").SelectedItem = "Pieza"
@@ -98,13 +114,60 @@ Public Class MantProductos
         Dim Codigo = CodigoNuevo()
         Dim uc = DarDeAlta(Codigo)
         Capturar(uc, "Producto con precio")
-        Dim fg = Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(uc, "fgListasDePrecios")
-        fg.CurrentCell = CType(fg, DataGridView).Rows(0).Cells(1)
-        fg.BeginEdit(True)
-        fg.EditingControl.Text = "116"
-        fg.EndEdit()
+        CapturarPrecio(uc, 1, 1, "116")
         Pulsar(uc, "btnAceptar")
         Assert.Equal(116.0, ValorDe("SELECT [Precio de venta] FROM AVI010PLP WHERE Producto = @p0 AND Lista = 0", Codigo))
+    End Sub
+
+    <Fact>
+    Public Sub AlVolverAAbrirElProductoLaListaConservaSuPorcentajeNegativo()
+        ValorDe("INSERT IGNORE INTO AVI015PLP (Lista, Descripcion, Porcentaje, Signo) VALUES (0, 'Base', 0, '+')")
+        Dim Porcentajes = AbrirDesdeElMenu("Catálogos", "Porcentajes de listas de precios")
+        Pulsar(Porcentajes, "btnNuevo")
+        Escribir(Porcentajes, "txtDescripcion", "Mayoreo")
+        Escribir(Porcentajes, "txtPorcentaje", "10")
+        Escribir(Porcentajes, "cmbSigno", "-")
+        Pulsar(Porcentajes, "btnAceptar")
+        Dim Lista = CInt(Mensajes.Last().Split("["c, "]"c)(1))
+        Dim Codigo = CodigoNuevo()
+        Dim uc = DarDeAlta(Codigo)
+        Capturar(uc, "Producto con mayoreo")
+        Dim fg = Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(uc, "fgListasDePrecios")
+        Dim Fila = Enumerable.Range(1, fg.Rows.Count - 1).First(Function(f) CInt(fg(f, 0)) = Lista)
+        CapturarPrecio(uc, Fila, 2, "-10")
+        CapturarPrecio(uc, 1, 1, "174")
+        Pulsar(uc, "btnAceptar")
+
+        Escribir(uc, "txtProducto", Codigo)
+        Pulsar(uc, "btnAceptar")
+        Pulsar(uc, "btnModificar")
+        Assert.Equal(-10D, CDec(fg(Fila, 2)))
+        CapturarPrecio(uc, 1, 1, "290")
+        ' Cada lista toma el precio de la anterior con su porcentaje: -10 % lo baja.
+        Assert.Equal(Math.Round(CDec(fg(Fila - 1, 1)) * 0.9D, 2), CDec(fg(Fila, 1)))
+    End Sub
+
+    <Fact>
+    Public Sub CopiaUnProductoConLosPreciosEImpuestosDelQueSeVe()
+        ValorDe("INSERT IGNORE INTO AVI015PLP (Lista, Descripcion, Porcentaje, Signo) VALUES (0, 'Base', 0, '+')")
+        Dim Anterior = CodigoNuevo(), Copia = CodigoNuevo()
+        Dim uc = DarDeAlta(Anterior)
+        Capturar(uc, "Original")
+        CapturarPrecio(uc, 1, 1, "116")
+        MarcarIva(uc)
+        Pulsar(uc, "btnAceptar")
+
+        Escribir(uc, "txtProducto", Anterior)
+        Pulsar(uc, "btnAceptar")
+        Pulsar(uc, "btnCopiar")
+        Escribir(uc, "txtProducto", Copia)
+        Pulsar(uc, "btnAceptar")
+        Escribir(uc, "txtNombre", "Copia")
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal("El registro ha sido grabado", Mensajes.Last())
+        Assert.Equal("Copia", ValorDe("SELECT Descripcion FROM AVI010PRO WHERE Producto = @p0", Copia))
+        Assert.Equal(116.0, ValorDe("SELECT [Precio de venta] FROM AVI010PLP WHERE Producto = @p0 AND Lista = 0", Copia))
+        Assert.Equal(16.0, ValorDe("SELECT [Impuesto calculado] FROM AVI010PLI WHERE Producto = @p0 AND Lista = 0 AND ClaveImpuesto = '002'", Copia))
     End Sub
 
     <Fact>
@@ -204,6 +267,27 @@ Public Class MantProductos
         Pulsar(uc, "btnAceptar")
         Dim Series = Ctl(Of DataGridView)(uc, "dgvSeriesRegistradas").Rows.Cast(Of DataGridViewRow)()
         Assert.Equal({"1|SN-1|Si", "2|SN-2|No"}, Series.Select(Function(r) r.Cells(0).Value & "|" & r.Cells(1).Value & "|" & r.Cells(2).Value).ToArray())
+    End Sub
+    <Fact>
+    Public Sub RegistraSeriesConProveedorYFacturaYMuestraLasDeEsaFactura()
+        Dim Codigo = CodigoNuevo(), Proveedor = "Proveedor " & Codigo
+        ValorDe("INSERT INTO AVI014PRV (Nombre) VALUES (@p0)", Proveedor)
+        ValorDe("INSERT INTO AVI010PRO (Producto, Descripcion) VALUES (@p0, 'Con series')", Codigo)
+
+        Dim uc = AbrirDesdeElMenu("Catálogos", "Productos")
+        Escribir(uc, "txtProducto", Codigo)
+        Pulsar(uc, "btnAceptar")
+        Pulsar(uc, "btnModificar")
+        Ctl(Of TabControl)(uc, "tabProductos").SelectedTab = Ctl(Of TabPage)(uc, "pagStock")
+        Ctl(Of CheckBox)(uc, "chkManejaNumerosDeSerie").Checked = True
+        Ctl(Of ComboBox)(uc, "cmbProveedor").SelectedItem = Proveedor
+        For Each Serie In {"10 A-1", "11 B-1", "11 B-2"}
+            Escribir(uc, "txtNFactura", Serie.Split(" "c)(0))
+            Escribir(uc, "txtNumeroDeSerie", Serie.Split(" "c)(1))
+            Pulsar(uc, "btnOk")
+        Next
+        Dim Series = Ctl(Of DataGridView)(uc, "dgvSeriesRegistradas").Rows.Cast(Of DataGridViewRow)()
+        Assert.Equal({"B-1", "B-2"}, Series.Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells(1).Value)).ToArray())
     End Sub
     <Fact>
     Public Sub LaClaveSatEscritaMuestraSuDescripcion()
