@@ -351,9 +351,7 @@ Public Class clsMantNumDeSerie
         'Inputs
         oCmd.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         oCmd.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
-        ' Operacion is Long but sent as Int, so it must lie within the 32-bit range or the
-        ' conversion fails when the command runs.
-        oCmd.Parameters.Add("@Operacion", SqlDbType.Int).Value = Operacion
+        oCmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         ' Size 1 means only the first character of Estado is sent.
         oCmd.Parameters.Add("@Estado", SqlDbType.NVarChar, 1).Value = Estado
         oCmd.Parameters.Add("@Estatus", SqlDbType.Bit).Value = Estatus

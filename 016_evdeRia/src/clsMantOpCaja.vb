@@ -994,7 +994,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@PorcentajeDeDescuento", SqlDbType.Float).Value = PorcentajeDeDescuento
         Cmm.Parameters.Add("@ListaDePrecios", SqlDbType.Int).Value = ListaDePrecios
         Cmm.Parameters.Add("@ValorSignificativo", SqlDbType.Bit).Value = ValorSignificativo
-        Cmm.Parameters.Add("@NumeroDeSerie", SqlDbType.Bit).Value = oProcGenerales.ValidaNulosCampoA(NumeroDeSerie, True)
+        Cmm.Parameters.Add("@NumeroDeSerie", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(NumeroDeSerie, True)
         Cmm.Parameters.Add("@ValorEnPuntos", SqlDbType.Float).Value = ValorEnPuntos
         AbrirConexion(Cnn)
         GrabarVentaDetalle = Cmm.ExecuteReader

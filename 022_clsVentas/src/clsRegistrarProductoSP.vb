@@ -104,8 +104,8 @@ Public Class clsRegistrarProductoSP
         End If
     End Sub
 
-    ' Avisa cuando la base de datos no registró lo que se le mandó, y cierra el resultado.
-    Private Sub Revisar(ByVal Resultado As SqlClient.SqlDataReader, ByVal Que As String)
+    ' Avisa cuando la base de datos no registró lo que se le mandó, y cierra el resultado (también para la caja).
+    Friend Shared Sub Revisar(ByVal Resultado As SqlClient.SqlDataReader, ByVal Que As String)
         If Resultado.Read() AndAlso Resultado("Resultado") <> "OK" Then
             MsgBox("Ocurrio un error al registrar " & Que.ToLower & " en la base de datos: [" & Resultado("Codigo de error") & "]. Notifique al encargado del sistema.",
                    MsgBoxStyle.Critical, "ERROR AL REGISTRAR " & Que)

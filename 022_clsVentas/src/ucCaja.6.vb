@@ -91,6 +91,7 @@ Partial Public Class ucCaja
         PMActivo = False
         MuestraLaFotografiaDelProducto(cProducto)
         btnCancelar.Enabled = True
+        If dsInformacion.Tables("Series").Rows.Count > 0 Then PideElNumeroDeSerie()
 
         If ModoDeOperacion = 0 Then
             If cPermiteCambiarCantidad Then
@@ -104,6 +105,30 @@ Partial Public Class ucCaja
             txtCaptura.Text = cDescripcion
             oProcGenerales.SeleccionaElTexto(txtCaptura)
             txtCaptura.Focus()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' El producto maneja números de serie: como en el cotizador, se escoge el de la pieza que se vende (076 frmNumDeSerie) y
+    ''' queda en su renglón, para grabarse con él; una serie que ya está en otro renglón de la venta no se acepta.
+    ''' </summary>
+    Private Sub PideElNumeroDeSerie()
+        Dim frm As New frmNumDeSerie
+        With frm.UcNumDeSerie1
+            .Servidor = pServidor
+            .BaseDeDatos = pBaseDeDatos
+            .Producto = cProducto
+            .NombreDeUsuario = pNombreDeUsuario
+        End With
+        frm.ShowDialog(Me)
+        Dim Serie As String = frm.UcNumDeSerie1.Serie.Trim
+        frm.Dispose()
+        If Serie = "" Then
+            MsgBox("Debe seleccionar un numero de serie del producto en venta", vbExclamation, "SELECCIONE UN NUMERO DE SERIE")
+        ElseIf dgvCaja.Rows.Cast(Of DataGridViewRow)().Any(Function(r) r.Index <> cNumeroDeRenglon AndAlso Convert.ToString(r.Cells("NumeroDeSerie").Value) = Serie) Then
+            MsgBox("El numero de serie: <" & Serie & "> ya esta registrado en otro producto.", vbExclamation, "NUMERO DE SERIE DUPLICADO")
+        Else
+            MueveNumeroDeSerieAlGrid(Serie, cNumeroDeRenglon, dgvCaja, cNumeroDeSerie)
         End If
     End Sub
 
@@ -399,38 +424,43 @@ Partial Public Class ucCaja
             pImporteEnVales = .ImporteEnVales
             pTotalME = .TotalME
             pSumaDeDocumentos = .SumaDeDocumentos
+            pDocumentos = .Documentos
             pSumaDeNDC = .SumaDeNDC
             pSaldoACredito = .SaldoACredito
             pCantidadDeAbonos = .CantidadDeAbonos
             pPagoInicial = .PagoInicial
+            pPeriodoDeTiempo = .PeriodoDeTiempo
+            pAPartirDe = .APartirDe
+            pPagos = .Pagos
             pSaldoEnPuntos = .SaldoEnPuntos
             pTotalDelPago = .TotalDelPago
-            pCambio = .Cambio
+            ' A crédito, lo que falta no es cambio: el diálogo lo da negativo.
+            pCambio = Math.Max(.Cambio, 0D)
         End With
         MostrarVentanaDeCambio(pCambio, IIf(pCodigoDeFin = "CREDITO", 1, 0), uv_IPSugerido, pSaldoEnPuntos)
     End Sub
 
     ''' <summary>
-    ''' Registra la venta cobrada: su pago (el 0 de la operación), su condición de contado o crédito (TipoDeProceso 1) y
-    ''' sus observaciones; abre el cajón y pregunta qué imprimir: nada, ticket, nota o factura (con el uso del CFDI y los
-    ''' CFDI relacionados que se escojan). Deja la caja lista para la siguiente venta.
+    ''' Registra la venta cobrada: su pago (el 0 de la operación) con sus documentos, su condición de contado o crédito
+    ''' (TipoDeProceso 1, con su cuenta por cobrar), sus observaciones y los números de serie vendidos; abre el cajón y pregunta
+    ''' qué imprimir: nada, ticket, nota o factura (con el uso del CFDI y los CFDI relacionados que se escojan). Deja la caja
+    ''' lista para la siguiente venta.
     ''' </summary>
     Private Sub RegistrarVenta(ByVal TipoDeProceso As Integer, ByVal ImprimirPrecioSugerido As Boolean, ByVal SaldoEnPuntos As Decimal)
         Dim Operacion As Long = CLng(txtOperacion.Text)
         Dim Total As Decimal = Math.Round(CDec(txtTotalAPagarO.Text), 2)
         Dim Resultado As SqlClient.SqlDataReader
 
-        Resultado = oMantPagos.GrabarPago(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, 0, Total, Nothing, pPagoInicial, pImporteMN,
-                                          pImporteEnVales, pTotalME, pSumaDeDocumentos, pSumaDeNDC, pCambio, 0, pCaja, pFechaDePago, pHoraDePago, pMetodoDePago)
-        If Resultado.Read() AndAlso Resultado("Resultado") <> "OK" Then
-            MsgBox("Ocurrio un error al registrar el pago de la venta: [" & Resultado("Codigo de error") & "]. Notifique al encargado del sistema.", MsgBoxStyle.Critical, "ERROR AL REGISTRAR EL PAGO")
-        End If
-        Resultado.Close()
+        clsRegistrarProductoSP.Revisar(oMantPagos.GrabarPago(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, 0, Total, Nothing, pPagoInicial, pImporteMN,
+                                                             pImporteEnVales, pTotalME, pSumaDeDocumentos, pSumaDeNDC, pCambio, 0, pCaja, pFechaDePago, pHoraDePago, pMetodoDePago), "EL PAGO")
+        GrabarDocumentosDelPago(Operacion)
         Resultado = oMantOpCaja.RegrabarClienteDeVenta(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, Val(txtCliente.Text),
                                                        If(cboSubCliente.SelectedIndex >= 0 AndAlso ArrSubCliente IsNot Nothing, ArrSubCliente(cboSubCliente.SelectedIndex), 0),
                                                        TipoDeProceso = 1, pPagoInicial, pCantidadDeAbonos)
         Resultado.Close()
+        If TipoDeProceso = 1 Then GrabarCredito(Operacion, Total)
         If txtObservaciones.Text.Trim > "" Then oMantOpCaja.RegrabarObservacionesVenta(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, txtObservaciones.Text.Trim).Close()
+        Call New evdeRia.clsMantNumDeSerie().ActualizaEstadoDeNumeroDeSerie(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, "V", False)
 
         Dim Impresora As String = ImpresoraDeTickets()
         If Impresora > "" Then AbreCajonDeDinero(Impresora)
@@ -470,6 +500,52 @@ Partial Public Class ucCaja
         UUIDsRelacionados = Nothing
         ControlesEnInicioDeOperacion()
         txtCaptura.Focus()
+    End Sub
+
+    ''' <summary>
+    ''' Graba los documentos (cheques, tarjetas, transferencias) con que se pagó la venta, que GrabarPago ya sumó. Sus columnas
+    ''' son las del grid de documentos del diálogo de pago (gd_ de 019): 0-6 fecha y hora de la operación, clave SPEI, tipo de
+    ''' cadena, certificado, cadena y sello del pago; 7 documento, 8 forma de pago; 10-15 número y nombre del banco emisor,
+    ''' nombre, RFC, tipo de cuenta y cuenta del ordenante; 16-23 lo mismo del receptor, concepto e IVA; 27 su valor en pesos.
+    ''' </summary>
+    Private Sub GrabarDocumentosDelPago(ByVal Operacion As Long)
+        If pDocumentos Is Nothing Then Exit Sub
+        For x As Integer = 0 To UBound(pDocumentos, 2)
+            If Trim(pDocumentos(8, x) & "") = "" Then Continue For
+            clsRegistrarProductoSP.Revisar(oMantPagos.GrabarDocumentoDePago(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, 0, pDocumentos(0, x), pDocumentos(1, x),
+                                                                            pDocumentos(2, x), pDocumentos(4, x), pDocumentos(5, x), pDocumentos(6, x), pDocumentos(8, x),
+                                                                            pDocumentos(7, x), CDec(pDocumentos(27, x)), pDocumentos(11, x), pDocumentos(10, x), pDocumentos(13, x),
+                                                                            pDocumentos(12, x), DBNull.Value, pDocumentos(14, x), pDocumentos(15, x), pDocumentos(3, x), DBNull.Value,
+                                                                            pDocumentos(17, x), pDocumentos(16, x), pDocumentos(19, x), pDocumentos(18, x), DBNull.Value,
+                                                                            pDocumentos(20, x), pDocumentos(21, x), pDocumentos(22, x), Val(pDocumentos(23, x) & "")), "EL DOCUMENTO")
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Abre la cuenta por cobrar de la venta a crédito con los abonos que calculó el diálogo de pago (Pagos: número, fecha de
+    ''' cobro e importe de cada uno), como la leen Cuentas por cobrar (007) y la Cobranza diaria (038); el primero, si hubo pago
+    ''' inicial, es ese pago, ya abonado con la venta.
+    ''' </summary>
+    Private Sub GrabarCredito(ByVal Operacion As Long, ByVal Total As Decimal)
+        Dim CXC As New evdeRia.clsMantCXC
+        Dim Cliente As Integer = Val(txtCliente.Text)
+        Dim Hoy As String = Format(Now, "yyyy-MM-dd")
+        Dim Resultado As SqlClient.SqlDataReader = CXC.GrabaCuentasPorCobrar(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, Cliente, DBNull.Value,
+                                                                            pCantidadDeAbonos, pPeriodoDeTiempo, pAPartirDe, pPagoInicial, Total,
+                                                                            pPagoInicial, pNombreDeUsuario, Hoy)
+        Dim Credito As Integer = If(Resultado.Read() AndAlso Resultado("Resultado") = "OK", CInt(Resultado("Credito")), 0)
+        Resultado.Close()
+        If Credito = 0 Then
+            MsgBox("Ocurrio un error al registrar la cuenta por cobrar de la venta. Notifique al encargado del sistema.", MsgBoxStyle.Critical, "ERROR AL REGISTRAR EL CREDITO")
+            Exit Sub
+        End If
+        For i As Integer = 0 To UBound(pPagos, 2)
+            Dim Abonado As Boolean = i = 0 And pPagoInicial > 0
+            clsRegistrarProductoSP.Revisar(CXC.GrabarCobros(pBaseDeDatos, pServidor, Credito, pPagos(0, i), pAlmacen, pCaja, Operacion, Cliente, DBNull.Value, DBNull.Value,
+                                                            pPagos(1, i), If(Abonado, pPagoInicial, CDec(pPagos(2, i))), IIf(Abonado, pPagoInicial, 0D), IIf(Abonado, pFechaDePago, DBNull.Value),
+                                                            IIf(Abonado, pHoraDePago, DBNull.Value), pNombreDeUsuario, Hoy), "EL ABONO")
+        Next
+        clsRegistrarProductoSP.Revisar(CXC.ActualizaSaldoAnteriorEnCadaCobro(pBaseDeDatos, pServidor, Credito), "EL SALDO DE LOS ABONOS")
     End Sub
 
     ''' <summary>La impresora de tickets de la caja, la del cajón de dinero; vacía si no tiene.</summary>

@@ -1,6 +1,6 @@
--- Removes one line of a sale with its taxes and brings the sale's totals down to the lines left
--- (evdeRia.clsMantOpCaja.BorrarVentaDetalle; 022_clsVentas ucCaja when a line is deleted or modified). Status row: Resultado
--- 'OK', or 'NOK' with "Codigo de error".
+-- Removes one line of a sale with its taxes, gives its quantity back to the store's stock (AVI010EXI), and brings the
+-- sale's totals down to the lines left (evdeRia.clsMantOpCaja.BorrarVentaDetalle; 022_clsVentas ucCaja when a line is
+-- deleted or modified). Status row: Resultado 'OK', or 'NOK' with "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarVentaDetalle(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Producto VARCHAR(50), IN Secuencia INT)
 BEGIN
@@ -10,6 +10,10 @@ BEGIN
         GET DIAGNOSTICS CONDITION 1 Mensaje = MESSAGE_TEXT;
         SELECT 'NOK' AS Resultado, Mensaje AS `Codigo de error`;
     END;
+    UPDATE AVI010EXI e JOIN AVI028V02 d ON d.Producto = e.Producto
+    SET e.Existencia = e.Existencia + d.Cantidad
+    WHERE e.Almacen = Almacen AND d.Almacen = Almacen AND d.Caja = Caja AND d.Operacion = Operacion AND d.Secuencia = Secuencia
+      AND d.Producto = TRIM(Producto);
     DELETE FROM AVI028V02 WHERE AVI028V02.Almacen = Almacen AND AVI028V02.Caja = Caja AND AVI028V02.Operacion = Operacion
                             AND AVI028V02.Secuencia = Secuencia AND AVI028V02.Producto = TRIM(Producto);
     DELETE FROM AVI028IRT WHERE AVI028IRT.Almacen = Almacen AND AVI028IRT.Caja = Caja AND AVI028IRT.Operacion = Operacion

@@ -2,7 +2,9 @@
 -- lines: amount without taxes, discount, taxes and exempt contribution of the lines whose value counts (Valor
 -- significativo) (evdeRia.clsMantOpCaja.GrabarVentaDetalle, through 022_clsVentas clsRegistrarProductoSP.ProcesarVenta).
 -- PrecioUnitario is without taxes, PrecioUnitarioCImp with them; the product's SAT keys and currency are read from the
--- product itself. Status row: Resultado 'OK', or 'NOK' with "Codigo de error".
+-- product itself. The line takes its quantity out of the store's stock (AVI010EXI), and a line written again gives back
+-- what it took, as a cancelled sale gives its lines back (sp_CancelarDescancelarVenta). Status row: Resultado 'OK', or
+-- 'NOK' with "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarVentaDetalle(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Secuencia INT,
     IN Producto VARCHAR(50), IN ClaveProdServ VARCHAR(8), IN Descripcion VARCHAR(1000), IN Cantidad DOUBLE, IN Unidad VARCHAR(50),
@@ -17,6 +19,9 @@ BEGIN
         GET DIAGNOSTICS CONDITION 1 Mensaje = MESSAGE_TEXT;
         SELECT 'NOK' AS Resultado, Mensaje AS `Codigo de error`;
     END;
+    UPDATE AVI010EXI e JOIN AVI028V02 d ON d.Producto = e.Producto
+    SET e.Existencia = e.Existencia + d.Cantidad
+    WHERE e.Almacen = Almacen AND d.Almacen = Almacen AND d.Caja = Caja AND d.Operacion = Operacion AND d.Secuencia = Secuencia;
     REPLACE INTO AVI028V02 (Almacen, Caja, Operacion, Secuencia, Producto, Descripcion, Cantidad, Unidad, `Precio unitario`,
                            `Precio unitario con impuestos`, `Importe de venta`, `Importe de venta con impuestos`, `Importe de descuento`,
                            `Numero de serie`, `Impuestos retenidos`, `Impuestos trasladados`, `Importe de aportacion excenta`,
@@ -26,6 +31,7 @@ BEGIN
             COALESCE(ImporteDeVentaCImp, 0), COALESCE(ImporteDeDescuento, 0), NULLIF(TRIM(NumeroDeSerie), ''),
             COALESCE(ImpuestosRetenidos, 0), COALESCE(ImpuestosTrasladados, 0), COALESCE(ImporteDeAportacionExcenta, 0),
             COALESCE(ValorSignificativo, 0), COALESCE(ListaDePrecios, 0), COALESCE(ValorEnPuntos, 0));
+    UPDATE AVI010EXI e SET e.Existencia = e.Existencia - COALESCE(Cantidad, 0) WHERE e.Almacen = Almacen AND e.Producto = TRIM(Producto);
     UPDATE AVI028V01 v
     JOIN (SELECT SUM(d.`Importe de venta`) AS Venta, SUM(d.`Importe de descuento`) AS Descuento,
                  SUM(d.`Impuestos retenidos`) AS Retenidos, SUM(d.`Impuestos trasladados`) AS Trasladados,

@@ -1,6 +1,7 @@
 -- Makes a quotation of the store the sale Operacion of the register (opened by sp_GrabarVenta): its customer, seller and
 -- lines, with their taxes (as the taxes of the catalogue, AVI015IMP, with their kind, SAT key and rate), and the sale's
--- totals (evdeRia.clsMantOpCaja.MoverCotizacionAVenta; 022_clsVentas ucCaja when a quotation is loaded). The quotation stays.
+-- totals (evdeRia.clsMantOpCaja.MoverCotizacionAVenta; 022_clsVentas ucCaja when a quotation is loaded); the lines take
+-- their quantities out of the store's stock (AVI010EXI), as sp_GrabarVentaDetalle does. The quotation stays.
 -- Status row: Resultado 'OK', or 'NOK' with "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_MoverCotizacionAVenta(IN OperacionC BIGINT, IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Usuario VARCHAR(15))
@@ -26,6 +27,11 @@ BEGIN
            d.`Importe de descuento`, d.`Impuestos retenidos`, d.`Impuestos trasladados`, d.`Importe de aportacion excenta`,
            d.`Valor significativo`, d.`Lista de precios`, d.`Valor en puntos`
     FROM AVI028C02 d WHERE d.Almacen = Almacen AND d.Operacion = OperacionC;
+    UPDATE AVI010EXI e
+    JOIN (SELECT d.Producto, SUM(d.Cantidad) AS Cantidad FROM AVI028C02 d
+          WHERE d.Almacen = Almacen AND d.Operacion = OperacionC GROUP BY d.Producto) s ON s.Producto = e.Producto
+    SET e.Existencia = e.Existencia - s.Cantidad
+    WHERE e.Almacen = Almacen;
     INSERT INTO AVI028IRT (Almacen, Caja, Operacion, Secuencia, Llave, Base, Importe)
     SELECT Almacen, Caja, Operacion, t.Secuencia,
            (SELECT i.Llave FROM AVI015IMP i WHERE i.`Tipo de impuesto` = t.`Tipo de impuesto` AND i.ClaveImpuesto = t.ClaveImpuesto

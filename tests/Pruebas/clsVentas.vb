@@ -268,4 +268,127 @@ Public Class PruebasVentas
                                          Almacen, Caja, Operacion, Servicio)))
         Assert.Equal(160D, CDec(ValorDe("SELECT SUM(Importe) FROM AVI028IRT WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion)))
     End Sub
+
+    Private Shared Function Existencia(Codigo As String) As Decimal
+        Return CDec(ValorDe("SELECT Existencia FROM AVI010EXI WHERE Almacen = @p0 AND Producto = @p1", Almacen, Codigo))
+    End Function
+
+    <Fact>
+    Public Sub LaVentaSacaDeLaExistenciaLoVendidoYUnRenglonBorradoLoDevuelve()
+        Dim Martillo = Producto("MARTILLO", 116), Clavos = Producto("CLAVOS", 58)
+        ValorDe("INSERT INTO AVI010EXI (Almacen, Producto, Existencia) VALUES (@p0, @p1, 20), (@p0, @p2, 50)", Almacen, Martillo, Clavos)
+        Dim uc = Abrir("Caja", Manual:=False)
+        Teclear(uc, "txtCaptura", Clavos)
+        Teclear(uc, "txtCaptura", "3")
+        Assert.Equal(47D, Existencia(Clavos))
+        Dim dgv = Ctl(Of DataGridView)(uc, "dgvCaja")
+        dgv.FirstDisplayedScrollingColumnIndex = dgv.Columns("Borrar").Index
+        MarcarCasilla(uc, "dgvCaja", dgv.Columns("Borrar").Index, 0)
+        Assert.Equal(50D, Existencia(Clavos))
+
+        Teclear(uc, "txtCaptura", Martillo)
+        Teclear(uc, "txtCaptura", "2")
+        Teclear(uc, "txtCaptura", Clavos)
+        Teclear(uc, "txtCaptura", "4")
+        PagarEnEfectivo("500")
+        Imprimir("btnNada")
+        Pulsar(uc, "btnRegistrar")
+        Assert.Equal({18D, 46D}, {Existencia(Martillo), Existencia(Clavos)})
+    End Sub
+
+    ''' <summary>Escoge en el combo Nombre de la ventana f el renglón que dice Texto.</summary>
+    Private Shared Sub Elegir(f As Control, Nombre As String, Texto As String)
+        Dim Combo = Ctl(Of ComboBox)(f, Nombre)
+        Combo.SelectedIndex = Combo.FindStringExact(Texto)
+        Inactivo()
+    End Sub
+
+    ''' <summary>Abre la pestaña Nombre de las formas de pago del diálogo de pago f.</summary>
+    Private Shared Sub Pestana(f As Control, Nombre As String)
+        Ctl(Of TabControl)(f, "TabFormasDePago").SelectedTab = Ctl(Of TabPage)(f, Nombre)
+        Inactivo()
+    End Sub
+
+    <Fact>
+    Public Sub UnaVentaACreditoAbreSuCuentaPorCobrarConElPagoInicialYSusAbonos()
+        Dim Cliente = ClienteConRFC()
+        Dim Sala = Producto("SALA", 2900)
+        Dim uc = Abrir("Caja", Manual:=False)
+        Teclear(uc, "txtCliente", CStr(Cliente))
+        Teclear(uc, "txtCaptura", Sala)
+        Teclear(uc, "txtCaptura", "1")
+        CuandoSeAbra(Of clsCapturarPago.frmCapturaDePago)(
+            Sub(f)
+                Escribir(f, "txtImporteMN", "1200")
+                Elegir(f, "cboMetodoDePago", "PAGO EN PARCIALIDADES O DIFERIDO")
+                Pestana(f, "tabCreditoLocal")
+                Elegir(f, "cboPeriodosDeTiempo", "QUINCENA(S)")
+                Ctl(Of NumericUpDown)(f, "nudNumeroDePagos").Value = 2
+                Pulsar(f, "btnRegistrar")
+            End Sub)
+        Imprimir("btnNada")
+        Pulsar(uc, "btnRegistrar")
+
+        Dim Operacion = UltimaVenta()
+        Assert.StartsWith(Today.ToString("yyyyMMdd"), CStr(Operacion))
+        Assert.True(CBool(Venta(Operacion, "Venta a credito")))
+        ' Lo que queda a crédito no es cambio entregado (el corte de caja lo resta del efectivo).
+        Assert.Equal("1200.00 0.00", ValorDe("SELECT CONCAT(Importe, ' ', [Cambio entregado]) FROM AVI025PAG WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2",
+                                             Almacen, Caja, Operacion))
+        Dim Credito = ValorDe("SELECT Credito FROM AVI043CXC WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Cliente = @p3", Almacen, Caja, Operacion, Cliente)
+        Assert.Equal("2900.00 3 QUINCENA(S)", ValorDe("SELECT CONCAT([Total a cobrar], ' ', [Cantidad de abonos], ' ', p.Descripcion) FROM AVI043CXC c " &
+                                                      "JOIN AVI014PDT p ON p.Periodo = c.[Periodo de tiempo] WHERE Credito = @p0", Credito))
+        Dim Dia = Function(n As Integer) Today.AddDays(n).ToString("yyyy-MM-dd")
+        Assert.Equal($"1 {Dia(0)} 1200.00 1200.00; 2 {Dia(15)} 850.00 0.00; 3 {Dia(30)} 850.00 0.00",
+                     ValorDe("SELECT GROUP_CONCAT(CONCAT(NumeroDeAbono, ' ', [Fecha de cobro], ' ', [Importe del cobro], ' ', [Importe de abono]) " &
+                             "ORDER BY NumeroDeAbono SEPARATOR '; ') FROM AVI044COB WHERE Credito = @p0", Credito))
+    End Sub
+
+    <Fact>
+    Public Sub LosDocumentosConQueSePagaSeGrabanConElPago()
+        Dim Comedor = Producto("COMEDOR", 2200)
+        Dim uc = Abrir("Caja", Manual:=False)
+        Teclear(uc, "txtCaptura", Comedor)
+        Teclear(uc, "txtCaptura", "1")
+        CuandoSeAbra(Of clsCapturarPago.frmCapturaDePago)(
+            Sub(f)
+                Pestana(f, "tabDocumentos")
+                Elegir(f, "cboFormaDePago", "CHEQUE NOMINATIVO")
+                Escribir(f, "txtNumeroDeDocumento", "4711")
+                Escribir(f, "txtValorDeDocumento", "1000")
+                Pulsar(f, "btnIr")
+                Escribir(f, "txtImporteMN", "1200")
+                Pulsar(f, "btnRegistrar")
+            End Sub)
+        Imprimir("btnNada")
+        Pulsar(uc, "btnRegistrar")
+
+        Dim Operacion = UltimaVenta()
+        Assert.Equal("02 4711 1000.00", ValorDe("SELECT GROUP_CONCAT(CONCAT(FormaDePago, ' ', Documento, ' ', Valor)) FROM AVI025DOC " &
+                                                "WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0", Almacen, Caja, Operacion))
+        Assert.Equal("1000.00 1200.00", ValorDe("SELECT CONCAT([Importe en documentos], ' ', Importe) FROM AVI025PAG " &
+                                                "WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0", Almacen, Caja, Operacion))
+    End Sub
+
+    <Fact>
+    Public Sub LaCajaPideElNumeroDeSerieYLoDejaVendido()
+        Dim Taladro = Producto("TALADRO", 1160, CambiarCantidad:=False)
+        ValorDe("UPDATE AVI010PRO SET [Maneja numeros de serie] = 1 WHERE Producto = @p0", Taladro)
+        ValorDe("INSERT INTO AVI010SER (Producto, Serie) VALUES (@p0, 'SN-A1'), (@p0, 'SN-A2')", Taladro)
+        Dim uc = Abrir("Caja", Manual:=False)
+        CuandoSeAbra(Of clsVentas.frmNumDeSerie)(
+            Sub(f)
+                Ctl(Of ListBox)(f, "lstSeries").SelectedIndex = 1
+                Pulsar(f, "btnAceptar")
+            End Sub)
+        Teclear(uc, "txtCaptura", Taladro)
+        PagarEnEfectivo("1160")
+        Imprimir("btnNada")
+        Pulsar(uc, "btnRegistrar")
+
+        Dim Operacion = UltimaVenta()
+        Assert.Equal("SN-A2", ValorDe("SELECT [Numero de serie] FROM AVI028V02 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Producto = @p3",
+                                      Almacen, Caja, Operacion, Taladro))
+        Assert.Equal("SN-A1 0, SN-A2 1", ValorDe("SELECT GROUP_CONCAT(CONCAT(Serie, ' ', Vendido) ORDER BY Serie SEPARATOR ', ') FROM AVI010SER WHERE Producto = @p0", Taladro))
+    End Sub
 End Class
