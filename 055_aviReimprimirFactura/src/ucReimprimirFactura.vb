@@ -16,10 +16,10 @@ Public Class ucReimprimirFactura
     Dim oMantExecutables As New evdeRia.clsMantExecutables
     Dim oProcGenerales As New clsProcGenerales.clsProcGenerales
     Dim oRptFact32 As New AviRptFact32.clsRptFact32
-    Dim oRptFact33 As New AviRptFact33.clsRptFact33
-    Dim oRptFact40 As New aviRptFact40.clsRptFact40
-    Dim oRptFact33PPD As New aviRptFact33PPD.clsRptFact33PPD
-    Dim oRptFact40PPD As New aviRptFact40PPD.clsRptFact40PPD
+    Dim oRptFact33 As New AviRptFact33.clsRptFact33 With {.MostrarPDF = True}
+    Dim oRptFact40 As New aviRptFact40.clsRptFact40 With {.MostrarPDF = True}
+    Dim oRptFact33PPD As New aviRptFact33PPD.clsRptFact33PPD With {.MostrarPDF = True}
+    Dim oRptFact40PPD As New aviRptFact40PPD.clsRptFact40PPD With {.MostrarPDF = True}
 
 #End Region
 

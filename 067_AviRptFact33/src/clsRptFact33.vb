@@ -16,6 +16,12 @@ Public Class clsRptFact33
     Private oMantCFDI33 As New evdeRia.clsMantCFDI33
 
     ''' <summary>
+    ''' Si GenerarReporteDeFactura33 muestra el PDF que genera: la reimpresión (055) lo pide; el timbrado (020) solo pide su nombre
+    ''' y su ruta.
+    ''' </summary>
+    Public Property MostrarPDF As Boolean
+
+    ''' <summary>
     ''' Genera el PDF de la factura. NombreDelReporte vacio usa rptFactura33.rpt de la ruta de reportes
     ''' del almacen; IncluirAddenda no vacio agrega la addenda. Devuelve el nombre y la ruta del PDF, o
     ''' ambos vacios cuando el comprobante no esta grabado.
@@ -44,6 +50,7 @@ Public Class clsRptFact33
         NombrePDF = rAlmacen("RFC").ToString.Trim & "_factura_" & Replace(Mid(rComprobante("fecha").ToString.Trim, 1, 10), "-", "") & "_" & rComprobante("serie").ToString.Trim & rComprobante("folio").ToString.Trim & ".pdf"
         ArchivoPDF = rAlmacen("Ruta archivo de facturas PDF").ToString.Trim & NombrePDF
         Reporte.ExportToDisk(ExportFormatType.PortableDocFormat, ArchivoPDF)
+        If MostrarPDF Then MostrarPDFDeFacturas33(rAlmacen("Ruta archivo de facturas PDF").ToString.Trim, NombrePDF)
     End Sub
 
     ''' <summary>
@@ -86,14 +93,17 @@ Public Class clsRptFact33
         End Using
     End Sub
 
-    ''' <summary>Abre con el visor del sistema el PDF que DescargarArchivosDeFacturas33 dejo junto a su ZIP.</summary>
+    ''' <summary>
+    ''' Abre con el visor de PDF del sistema el PDF que DescargarArchivosDeFacturas33 dejo junto a su ZIP (o el que genero
+    ''' GenerarReporteDeFactura33 o clsRptFact33PPD). Lo abre xdg-open: en Mono 6, Process.Start(ArchivoPDF) no se lo pasa.
+    ''' </summary>
     Public Sub MostrarPDFDeFacturas33(ByVal RutaDelArchivo As String, ByVal ArchivoZIP As String)
         Dim ArchivoPDF As String = RutaDelArchivo & Path.ChangeExtension(ArchivoZIP, ".pdf")
         If File.Exists(ArchivoPDF) Then
             Try
-                Process.Start(ArchivoPDF)
+                Process.Start("xdg-open", """" & ArchivoPDF & """")
             Catch ex As Exception
-                MsgBox("Se descargo la factura en [" & ArchivoPDF & "] pero no se pudo mostrar: " & ex.Message, MsgBoxStyle.Information, "FACTURA")
+                MsgBox("La factura quedo en [" & ArchivoPDF & "] pero no se pudo mostrar: " & ex.Message, MsgBoxStyle.Information, "FACTURA")
             End Try
         End If
     End Sub

@@ -12,6 +12,12 @@ Public Class clsRptFact40PPD
     Private oFacturar As New evdeRia.clsFacturacion
 
     ''' <summary>
+    ''' Si GenerarReporteDeFactura40PPD muestra el PDF que genera: la reimpresión (055) lo pide; el timbrado (020) solo pide
+    ''' su nombre y su ruta.
+    ''' </summary>
+    Public Property MostrarPDF As Boolean
+
+    ''' <summary>
     ''' Genera el PDF del pago NumeroDeAbono del credito; NombreDelReporte vacio usa rptFactura40PPD.rpt
     ''' de la ruta de reportes del almacen. Cliente y NumeroDePago van en el encabezado del reporte.
     ''' Devuelve el nombre y la ruta del PDF, vacios cuando el credito o su almacen no existen.
@@ -36,6 +42,8 @@ Public Class clsRptFact40PPD
         NombrePDF = rAlmacen("RFC").ToString.Trim & "_pago_" & Credito & "_" & NumeroDeAbono & ".pdf"
         ArchivoPDF = rAlmacen("Ruta archivo de facturas PDF").ToString.Trim & NombrePDF
         Reporte.ExportToDisk(ExportFormatType.PortableDocFormat, ArchivoPDF)
+        ' Como la factura: con el visor de PDF del sistema.
+        If MostrarPDF Then Call New aviRptFact40.clsRptFact40().MostrarPDFDeFacturas40(rAlmacen("Ruta archivo de facturas PDF").ToString.Trim, NombrePDF)
     End Sub
 
 End Class

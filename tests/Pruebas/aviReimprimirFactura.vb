@@ -1,8 +1,9 @@
 ''' <summary>
 ''' Reimprimir facturas (055_aviReimprimirFactura ucReimprimirFactura) desde el menú Facturación: lista las ventas facturadas
 ''' de la caja, las fechas y el cliente, reimprime la factura (069 genera su PDF; 067/069 bajan el PDF y el XML guardados) y
-''' muestra los abonos de una venta PPD. Las facturas se ponen con ValorDe en días propios de 2005, cada prueba con su cliente;
-''' los PDF quedan en una carpeta temporal que la tienda tiene como carpeta de facturas PDF.
+''' el comprobante de pago de un abono de una venta PPD (070), y muestra cada PDF con el visor de PDF del sistema (xpdf, por
+''' xdg-open). Las facturas se ponen con ValorDe en días propios de 2005, cada prueba con su cliente; los PDF quedan en una
+''' carpeta temporal que la tienda tiene como carpeta de facturas PDF.
 ''' </summary>
 Public Class PruebasReimprimirFactura
 
@@ -40,6 +41,54 @@ Public Class PruebasReimprimirFactura
         Return Operacion
     End Function
 
+    ''' <summary>
+    ''' El crédito de la venta PPD Operacion del Cliente, en dos abonos de 58: el 1 pagado, con su comprobante de pago timbrado
+    ''' (serie P, folio 501, NumeroDePago 7, un UUID nuevo), y el 2 sin pagar. Devuelve el crédito y el UUID del comprobante.
+    ''' </summary>
+    Private Shared Function CreditoConUnAbonoPagado(Operacion As Long, Cliente As Integer) As (Credito As Integer, UUID As String)
+        ValorDe("INSERT INTO AVI043CXC (Almacen, Caja, Operacion, Cliente, [Cantidad de abonos], [Total a cobrar]) VALUES (@p0, @p1, @p2, @p3, 2, 116)",
+                Almacen, Caja, Operacion, Cliente)
+        Dim Credito = CInt(ValorDe("SELECT Credito FROM AVI043CXC WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion))
+        ValorDe("INSERT INTO AVI044COB (Almacen, Caja, Operacion, Credito, NumeroDeAbono, [Fecha de cobro], [Importe del cobro], [Fecha de abono], " &
+                "[Importe de abono], [Letra de factura], Factura) VALUES (@p0, @p1, @p2, @p3, 1, '2005-07-01', 58, '2005-07-01', 58, 'P', 501), " &
+                "(@p0, @p1, @p2, @p3, 2, '2005-08-01', 58, NULL, 0, NULL, NULL)", Almacen, Caja, Operacion, Credito)
+        Dim UUID = Guid.NewGuid().ToString().ToUpper()
+        ValorDe("INSERT INTO Comprobante40PPD (Credito, NumeroDeAbono, serie, folio, Complemento_UUID, NumeroDePago) VALUES (@p0, 1, 'P', 501, @p1, 7)", Credito, UUID)
+        Return (Credito, UUID)
+    End Function
+
+    ''' <summary>
+    ''' Si el visor de PDF (xpdf, que xdg-open abre) muestra Archivo: espera hasta 10 s a un xpdf cuya línea de órdenes lo nombre,
+    ''' y cierra los que encuentre. Antes lleva el puntero a la esquina de la pantalla, fuera de la ventana del visor: Mono se
+    ''' queda preguntando por el puntero a una ventana ajena que desaparece debajo de él (BadWindow sin fin).
+    ''' </summary>
+    Private Shared Function SeMuestra(Archivo As String) As Boolean
+        Cursor.Position = New Drawing.Point(Screen.PrimaryScreen.Bounds.Right - 1, Screen.PrimaryScreen.Bounds.Bottom - 1)
+        Dim Limite = Now.AddSeconds(10)
+        Do
+            Dim Visores = IO.Directory.GetDirectories("/proc").Select(Function(d) IO.Path.GetFileName(d)).Where(Function(p) p.All(AddressOf Char.IsDigit)).
+                Where(Function(p)
+                          Dim Orden As String() = {}
+                          Try
+                              Orden = IO.File.ReadAllText("/proc/" & p & "/cmdline").Split(ChrW(0))
+                          Catch ex As IO.IOException
+                          End Try
+                          Return Orden.Length > 1 AndAlso IO.Path.GetFileName(Orden(0)).StartsWith("xpdf") AndAlso Orden.Contains(Archivo)
+                      End Function).ToList()
+            For Each Visor In Visores
+                Process.GetProcessById(CInt(Visor)).Kill()
+            Next
+            If Visores.Count > 0 Then Return True
+            Threading.Thread.Sleep(200)
+        Loop While Now < Limite
+        Return False
+    End Function
+
+    ''' <summary>El texto del PDF que escribe el reporte (stubs/CrystalDecisions), con sus renglones partidos vueltos a unir.</summary>
+    Private Shared Function TextoDe(Archivo As String) As String
+        Return Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(Archivo)).Replace(") Tj T*" & vbLf & "(  ", "")
+    End Function
+
     ''' <summary>Abre la pantalla desde el menú con las fechas Desde y Hasta, y elige la caja de la configuración (si Caja).</summary>
     Private Shared Function Abrir(Desde As Date, Hasta As Date, Optional ConCaja As Boolean = True) As Control
         Dim uc = AbrirDesdeElMenu("Facturación", "Reimprimir facturas")
@@ -64,7 +113,7 @@ Public Class PruebasReimprimirFactura
     End Sub
 
     <Fact>
-    Public Sub ListaLasFacturasDelClienteBuscadoYReimprimeUnaEnPDF()
+    Public Sub ListaLasFacturasDelClienteBuscado()
         Dim c = ClienteNuevo(), Otro = ClienteNuevo()
         Dim Operacion = Venta(c.Cliente, "2005/03/01", "4.0")
         Venta(c.Cliente, "2005/03/01", "")
@@ -89,15 +138,42 @@ Public Class PruebasReimprimirFactura
         Assert.Equal({CObj(UUID)}, Columna(uc, "dgvVentas", "cUUID"))
         Assert.Equal({CObj("PUE")}, Columna(uc, "dgvVentas", "MetodoDePago"))
         Assert.Equal(116D, CDec(Columna(uc, "dgvVentas", "cTotalDeLaVenta")(0)))
+    End Sub
 
-        ' Sin PDF guardado, el reporte de la factura se genera en la carpeta de facturas PDF de la tienda.
-        Dim Archivo = Carpeta & "AAA010101AAA_factura_20050301_R" & Operacion & ".pdf"
-        If IO.File.Exists(Archivo) Then IO.File.Delete(Archivo)
-        PulsarCelda(uc, "dgvVentas", "Reimprimir", 0)
-        Dim Texto = Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(Archivo))
-        Assert.StartsWith("%PDF", Texto)
-        Assert.Contains("rptFactura40.rpt", Texto)
-        Assert.Contains(UUID, Texto)
+    <Fact>
+    Public Sub ReimprimeDosFacturasYElComprobanteDeUnAbonoYMuestraCadaUno()
+        Dim c = ClienteNuevo()
+        Dim Contado = Venta(c.Cliente, "2005/09/01", "4.0"), Credito = Venta(c.Cliente, "2005/09/01", "4.0", "PPD")
+        Dim Pago = CreditoConUnAbonoPagado(Credito, c.Cliente)
+        Dim Uno = Carpeta & "AAA010101AAA_factura_20050901_R" & Contado & ".pdf", Otra = Carpeta & "AAA010101AAA_factura_20050901_R" & Credito & ".pdf"
+        Dim Comprobante = Carpeta & "AAA010101AAA_pago_" & Pago.Credito & "_1.pdf"
+        For Each Archivo In {Uno, Otra, Comprobante}
+            If IO.File.Exists(Archivo) Then IO.File.Delete(Archivo)
+        Next
+        Dim uc = Abrir(#2005-09-01#, #2005-09-01#)
+        Escribir(uc, "txtCliente", CStr(c.Cliente))
+        Pulsar(uc, "btnBuscar")
+        Dim Filas = Columna(uc, "dgvVentas", "cOperacion").Select(Function(o) CLng(o)).ToList()
+
+        ' Sin PDF guardado, el de cada factura se genera en la carpeta de facturas PDF de la tienda, con sus datos, y se muestra.
+        PulsarCelda(uc, "dgvVentas", "Reimprimir", Filas.IndexOf(Contado))
+        Assert.True(SeMuestra(Uno))
+        PulsarCelda(uc, "dgvVentas", "Reimprimir", Filas.IndexOf(Credito))
+        Assert.True(SeMuestra(Otra))
+        For Each Factura In {(Uno, Contado), (Otra, Credito)}
+            Dim Texto = TextoDe(Factura.Item1)
+            Assert.Contains("rptFactura40.rpt", Texto)
+            Assert.Contains("folio: " & Factura.Item2 & ";", Texto)
+            Assert.Contains(CStr(ValorDe("SELECT Complemento_UUID FROM Comprobante40 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Factura.Item2)), Texto)
+        Next
+
+        ' El comprobante del abono pagado de la venta PPD.
+        PulsarCelda(uc, "dgvVentas", "VerPagos", Filas.IndexOf(Credito))
+        PulsarCelda(uc, "dgvPagos", "RDPReimprimir", 0)
+        Assert.True(SeMuestra(Comprobante))
+        Dim Recibo = TextoDe(Comprobante)
+        Assert.Contains("rptFactura40PPD.rpt", Recibo)
+        Assert.Contains("Cliente: " & c.Cliente & "; NumeroDePago: 7; Credito: " & Pago.Credito & "; NumeroDeAbono: 1", Recibo)
         Assert.Empty(Mensajes)
     End Sub
 
@@ -106,7 +182,11 @@ Public Class PruebasReimprimirFactura
         Dim c = ClienteNuevo()
         Dim Operacion = Venta(c.Cliente, "2005/04/01", "3.3")
         Dim Nombre = "AAA010101AAA_factura_R" & Operacion
-        Dim PDF = Text.Encoding.ASCII.GetBytes("%PDF-1.4 factura " & Operacion), XML = Text.Encoding.UTF8.GetBytes("<cfdi:Comprobante Folio=""" & Operacion & """/>")
+        ' Un PDF de una página en blanco que el visor abre.
+        Dim PDF = Text.Encoding.ASCII.GetBytes("%PDF-1.4 factura " & Operacion & vbLf & "1 0 obj <</Type /Catalog /Pages 2 0 R>> endobj" & vbLf &
+                                               "2 0 obj <</Type /Pages /Kids [3 0 R] /Count 1>> endobj" & vbLf &
+                                               "3 0 obj <</Type /Page /Parent 2 0 R /MediaBox [0 0 200 200]>> endobj" & vbLf & "trailer <</Root 1 0 R>>" & vbLf & "%%EOF" & vbLf)
+        Dim XML = Text.Encoding.UTF8.GetBytes("<cfdi:Comprobante Folio=""" & Operacion & """/>")
         ValorDe("INSERT INTO FacturaPDFyXML (Almacen, Caja, Operacion, Consecutivo, NombrePDF, FacturaPDF, NombreXML, FacturaXML) " &
                 "VALUES (@p0, @p1, @p2, 0, @p3, @p4, @p5, @p6)", Almacen, Caja, Operacion, Nombre & ".pdf", PDF, Nombre & ".xml", XML)
         Dim uc = Abrir(#2005-04-01#, #2005-04-01#)
@@ -114,8 +194,9 @@ Public Class PruebasReimprimirFactura
         Pulsar(uc, "btnBuscar")
         Assert.Equal({CObj("3.3")}, Columna(uc, "dgvVentas", "Version"))
 
-        ' Después de dejar los archivos se abre el PDF con el visor del sistema; esta máquina no tiene.
-        Record.Exception(Sub() PulsarCelda(uc, "dgvVentas", "Reimprimir", 0))
+        ' Después de dejar los archivos se muestra el PDF guardado.
+        PulsarCelda(uc, "dgvVentas", "Reimprimir", 0)
+        Assert.True(SeMuestra(Carpeta & Nombre & ".pdf"))
         Assert.Equal(PDF, IO.File.ReadAllBytes(Carpeta & Nombre & ".pdf"))
         Assert.Equal(XML, IO.File.ReadAllBytes(Carpeta & Nombre & ".xml"))
         ' El ZIP guarda los nombres de sus archivos tal cual.
@@ -149,14 +230,8 @@ Public Class PruebasReimprimirFactura
         Dim Contado = Venta(c.Cliente, "2005/06/01", "4.0")
         Dim Operacion = Venta(c.Cliente, "2005/06/01", "4.0", "PPD")
         Venta(c.Cliente, "2005/06/01", "4.0", "PPD")
-        ValorDe("INSERT INTO AVI043CXC (Almacen, Caja, Operacion, Cliente, [Cantidad de abonos], [Total a cobrar]) VALUES (@p0, @p1, @p2, @p3, 2, 116)",
-                Almacen, Caja, Operacion, c.Cliente)
-        Dim Credito = CInt(ValorDe("SELECT Credito FROM AVI043CXC WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion))
-        ValorDe("INSERT INTO AVI044COB (Almacen, Caja, Operacion, Credito, NumeroDeAbono, [Fecha de cobro], [Importe del cobro], [Fecha de abono], " &
-                "[Importe de abono], [Letra de factura], Factura) VALUES (@p0, @p1, @p2, @p3, 1, '2005-07-01', 58, '2005-07-01', 58, 'P', 501), " &
-                "(@p0, @p1, @p2, @p3, 2, '2005-08-01', 58, NULL, 0, NULL, NULL)", Almacen, Caja, Operacion, Credito)
-        Dim UUID = Guid.NewGuid().ToString().ToUpper()
-        ValorDe("INSERT INTO Comprobante40PPD (Credito, NumeroDeAbono, serie, folio, Complemento_UUID, NumeroDePago) VALUES (@p0, 1, 'P', 501, @p1, 7)", Credito, UUID)
+        Dim Pago = CreditoConUnAbonoPagado(Operacion, c.Cliente)
+        Dim Credito = Pago.Credito, UUID = Pago.UUID
         Dim uc = Abrir(#2005-06-01#, #2005-06-01#)
         Escribir(uc, "txtCliente", CStr(c.Cliente))
         Pulsar(uc, "btnBuscar")
