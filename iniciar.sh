@@ -11,6 +11,7 @@ stubs/PAC/start.sh
 stubs/FTP/start.sh
 dotnet build 063_Principal/src/Principal.vbproj -nologo -v q
 export MONO_IOMAP=all LANG=es_MX.UTF-8 FONTCONFIG_FILE=$PWD/063_Principal/src/fonts.conf
-programa=063_Principal/src/bin/Debug/Principal.exe
-if [ -n "${DISPLAY:-}" ]; then exec mono "$programa"; fi
-exec xvfb-run -a -s "-screen 0 1280x1024x24" mono "$programa"
+# The program runs in its own folder: the modules it starts by name (022's quotation printer) are found beside it.
+cd 063_Principal/src/bin/Debug
+if [ -n "${DISPLAY:-}" ]; then exec mono Principal.exe; fi
+exec xvfb-run -a -s "-screen 0 1280x1024x24" mono Principal.exe

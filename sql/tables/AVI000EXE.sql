@@ -7,3 +7,6 @@ CREATE TABLE AVI000EXE (
     `Ruta alterna 1` VARCHAR(254)  NULL,
     PRIMARY KEY (Executable)
 );
+-- The quotation printing module that 022_clsVentas ucCotizador runs beside the program (stubs/AviRptCotizaciones).
+INSERT INTO AVI000EXE (Executable, `Nombre del exe`, Ruta, `Ruta alterna 1`) VALUES
+    ('ExeDeCotizaciones', 'AviRptCotizaciones.exe', NULL, NULL);
