@@ -182,9 +182,9 @@ Partial Public Class ucAlmacen
             Exit Sub
         End If
 
-        ' Both parts are upper-cased; Windows file lookups ignore case, so this still finds the
-        ' file written by openssl.
-        If Not File.Exists(UCase(txtRutaUtilerias.Text.Trim) & UCase(txtNombreArchivoKey.Text.Trim)) Then
+        ' Looks for the file under the name openssl was told to write, which a file system that
+        ' tells case apart finds too.
+        If Not File.Exists(txtRutaUtilerias.Text.Trim & txtNombreArchivoKey.Text.Trim) Then
             MsgBox("El archivo " & txtNombreArchivoKey.Text.Trim & " no fue creado. Proceso Cancelado", MsgBoxStyle.Critical, "CREACION DE ARCHIVO .PEM")
 
             Exit Sub

@@ -353,11 +353,14 @@ Public Class clsProcGenerales
 
     ''' <summary>
     ''' Ejecuta Archivo en la carpeta Carpeta, sin ventana, y espera a que termine. Devuelve su código de
-    ''' salida, o el código del error del sistema si no se pudo iniciar; 0 es éxito.
+    ''' salida, o el código del error del sistema si no se pudo iniciar; 0 es éxito. Un archivo .bat lo corre el
+    ''' intérprete de órdenes que está junto al programa (stubs/cmd), como en Windows lo hace cmd.exe.
     ''' </summary>
     Public Function EjecutarShell(ByVal Archivo As String, ByVal Argumentos As String, ByVal Carpeta As String) As Integer
+        If Archivo.EndsWith(".bat", StringComparison.OrdinalIgnoreCase) Then Argumentos = "/c """ & Archivo & """ " & Argumentos : Archivo = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "cmd.exe")
         Dim Inicio As New ProcessStartInfo(Archivo, Argumentos)
-        Inicio.WorkingDirectory = Carpeta
+        ' Mono cambia a la carpeta tal cual, sin leer "\" como separador: la carpeta que da el selector termina en "\".
+        Inicio.WorkingDirectory = Carpeta.Replace("\"c, Path.DirectorySeparatorChar)
         Inicio.UseShellExecute = False
         Inicio.CreateNoWindow = True
         Try

@@ -37,6 +37,35 @@ Public Module Timbrado
     End Sub
 
     ''' <summary>
+    ''' Una venta de 116.00 al cliente genérico en la tienda de la configuración, facturada y timbrada con 020
+    ''' (clsFactura40.GenerarCFDI4_0) con lo que la tienda tenga guardado y un paquete que se quita al terminar.
+    ''' Devuelve el archivo XML de la factura.
+    ''' </summary>
+    Public Function FacturaTimbrada() As String
+        Dim Almacen = CInt(Ajustes("Almacen")), Caja = CInt(Ajustes("Caja"))
+        Dim Operacion = CLng(ValorDe("SELECT COALESCE(MAX(Operacion), 0) + 1 FROM AVI028V01 WHERE Almacen = @p0 AND Caja = @p1", Almacen, Caja))
+        ValorDe("INSERT INTO AVI028V01 (Almacen, Caja, Operacion, [Fecha de venta], [Hora de venta], Cliente, [Global de importe de venta], " &
+                "[Total de impuestos trasladados]) VALUES (@p0, @p1, @p2, DATE_FORMAT(CURDATE(), '%Y/%m/%d'), '10:30:00', @p3, 100, 16)",
+                Almacen, Caja, Operacion, CInt(Ajustes("ClienteGenerico")))
+        ValorDe("INSERT INTO AVI028V02 (Almacen, Caja, Operacion, Secuencia, Producto, Descripcion, Cantidad, Unidad, [Precio unitario], " &
+                "[Precio unitario con impuestos], [Importe de venta], [Importe de venta con impuestos], [Impuestos trasladados]) " &
+                "VALUES (@p0, @p1, @p2, 1, 'P006', 'PRODUCTO 006', 1, 'PIEZA', 100, 116, 100, 116, 16)", Almacen, Caja, Operacion)
+        ValorDe("INSERT INTO AVI028IRT (Almacen, Caja, Operacion, Secuencia, Llave, Base, Importe) VALUES (@p0, @p1, @p2, 1, 606, 100, 16)", Almacen, Caja, Operacion)
+        ValorDe("INSERT INTO AVI025PAG (Almacen, Caja, Operacion, Consecutivo, [Total a pagar], [Total pagado], Importe) VALUES (@p0, @p1, @p2, 0, 116, 116, 116)",
+                Almacen, Caja, Operacion)
+        Dim NombrePDF = "", ArchivoPDF = "", NombreXML = "", ArchivoXML = "", Codigo = "", Mensaje = ""
+        PonerPaquete()
+        Try
+            Call New clsFactura.clsFactura40().GenerarCFDI4_0(Ajustes("Servidor"), Ajustes("BaseDeDatos"), Almacen, Caja, Operacion, 0, "I", False, "",
+                NombrePDF, ArchivoPDF, NombreXML, ArchivoXML, False, False, False, Codigo, Mensaje)
+        Finally
+            QuitarPaquete()
+        End Try
+        Assert.Equal("", Codigo & Mensaje)
+        Return ArchivoXML
+    End Function
+
+    ''' <summary>
     ''' La tienda de la configuración con su llave y certificado (hechos aquí) y sus carpetas del SAT, y su cliente genérico.
     ''' </summary>
     Public Sub PrepararLaTiendaParaTimbrar()

@@ -161,4 +161,63 @@ Public Class norraNix
         Assert.False(Ctl(Of Button)(uc, "btnCargarArchivoPFX").Enabled)
         IO.Directory.Delete(Carpeta) : IO.File.Delete(Archivo)
     End Sub
+
+    ''' <summary>openssl con Argumentos en la Carpeta.</summary>
+    Private Shared Sub Openssl(Carpeta As String, Argumentos As String)
+        Using p = Process.Start(New ProcessStartInfo("openssl", Argumentos) With {.WorkingDirectory = Carpeta, .UseShellExecute = False})
+            p.WaitForExit()
+            Assert.Equal(0, p.ExitCode)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CargaLaLlaveYElCertificadoDelSATConLosQueSeSellaLaFactura()
+        ' Un par de prueba como los del SAT: la llave en DER PKCS#8 con contraseña y su certificado en DER.
+        PrepararLaTiendaParaTimbrar()
+        Dim Almacen = CInt(Configuration.ConfigurationManager.AppSettings("Almacen"))
+        ' La carpeta se queda: el diálogo de archivos de Mono abre la última carpeta usada, y si ya no existe no acepta archivos.
+        Dim Carpeta = IO.Path.Combine(IO.Path.GetTempPath(), "csd" & Almacen)
+        IO.Directory.CreateDirectory(Carpeta)
+        Openssl(Carpeta, "genrsa -out llave.pem 2048")
+        Openssl(Carpeta, "pkcs8 -topk8 -in llave.pem -outform DER -out CSD.key -passout pass:12345678a")
+        Openssl(Carpeta, "req -new -x509 -key llave.pem -outform DER -out CSD.cer -subj /CN=EMPRESA -days 30")
+
+        Dim uc = AbrirAlmacen(Almacen)
+        Pulsar(uc, "btnModificar")
+        ' La carpeta de utilerías como la deja el selector de carpetas: con "\" al final.
+        Dim Utilerias = Ctl(Of TextBox)(uc, "txtRutaUtilerias").Text
+        Escribir(uc, "txtRutaUtilerias", Utilerias.TrimEnd("/"c) & "\")
+        Ctl(Of TabControl)(uc, "TabAlmacen").SelectedTab = Ctl(Of TabPage)(uc, "TabSAT")
+        Pulsar(uc, "btnQuitarArchivoKey")
+        Pulsar(uc, "btnQuitarArchivoCer")
+        ElegirArchivo(IO.Path.Combine(Carpeta, "CSD.key"))
+        ' La contraseña de la llave, en el InputBox que la pide.
+        CuandoSeAbra(Of Form)(
+            Sub(f)
+                f.Controls.OfType(Of TextBox)().First().Text = "12345678a"
+                CType(f.AcceptButton, Button).PerformClick()
+            End Sub)
+        Pulsar(uc, "btnCargarArchivoKey")
+        ElegirArchivo(IO.Path.Combine(Carpeta, "CSD.cer"))
+        Pulsar(uc, "btnCargarArchivoCer")
+        ' Se guarda la carpeta de antes: 020 guarda el código QR de la factura con Image.Save, que en Mono no lee "\" como separador.
+        Escribir(uc, "txtRutaUtilerias", Utilerias)
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal({"El registro [" & Almacen & "] se actualizo correctamente."}, Mensajes)
+        Assert.Equal({"CSD.key.pem", "CSD.cer.txt"}, {"NombreKey", "NombreCer"}.Select(Function(c) ValorDe("SELECT " & c & " FROM AVI002ALM WHERE Almacen = @p0", Almacen)))
+        Dim Certificado = IO.File.ReadAllBytes(IO.Path.Combine(Carpeta, "CSD.cer"))
+        Assert.Equal(Certificado, Convert.FromBase64String(Text.Encoding.ASCII.GetString(CType(ValorDe("SELECT ArchivoCer FROM AVI002ALM WHERE Almacen = @p0", Almacen), Byte())).TrimEnd(ChrW(0))))
+
+        ' La factura lleva ese certificado, y su sello es el de su cadena original con esa llave.
+        Dim Archivo = FacturaTimbrada()
+        Dim Factura = XDocument.Load(Archivo).Root
+        Assert.Equal(Convert.ToBase64String(Certificado), Factura.@Certificado)
+        Dim Cadena As New IO.StringWriter
+        Dim Xslt As New Xml.Xsl.XslCompiledTransform()
+        Xslt.Load(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SAT", "cadenaoriginal_4_0.xslt"))
+        Xslt.Transform(Archivo, Nothing, Cadena)
+        Dim Publica = Security.Cryptography.X509Certificates.RSACertificateExtensions.GetRSAPublicKey(New Security.Cryptography.X509Certificates.X509Certificate2(Certificado))
+        Assert.True(Publica.VerifyData(Text.Encoding.UTF8.GetBytes(Cadena.ToString()), Convert.FromBase64String(Factura.@Sello),
+                                       Security.Cryptography.HashAlgorithmName.SHA256, Security.Cryptography.RSASignaturePadding.Pkcs1))
+    End Sub
 End Class
