@@ -5,6 +5,9 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export AVI_BASES_NUEVAS=1 MONO_IOMAP=all LANG=es_MX.UTF-8 FONTCONFIG_FILE=$PWD/063_Principal/src/fonts.conf
+# Mono's file dialog opens on the folder it used last (~/.mono/mwf_config) or, when a test has removed it, on the
+# Desktop, and refuses to open a file while its folder does not exist.
+mkdir -p "$HOME/Desktop"
 stubs/SqlServer/start.sh
 stubs/Impresora/start.sh
 stubs/Correo/start.sh

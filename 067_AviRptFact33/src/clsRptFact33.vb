@@ -60,7 +60,6 @@ Public Class clsRptFact33
     ''' </summary>
     Public Sub DescargarArchivosDeFacturas33(ByVal SRV As String, ByVal BDD As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByRef DesdeOVentas As Integer, ByRef RutaDelArchivo As String, ByRef NumeroDeVenta As Integer, ByRef ArchivoZIP As String)
         DesdeOVentas = 0
-        NumeroDeVenta = Operacion
         Dim rsAlmacen As SqlDataReader = oMantAlmacenes.ConsultaDatosAlmacen(BDD, SRV, Almacen)
         If rsAlmacen.Read() Then RutaDelArchivo = rsAlmacen("Ruta archivo de facturas PDF").ToString.Trim
         rsAlmacen.Close()

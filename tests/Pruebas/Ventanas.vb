@@ -147,7 +147,8 @@ Public Module Ventanas
     End Function
 
     ''' <summary>
-    ''' Cuando se abra el diálogo de abrir archivo de Mono, escribe Ruta en su nombre de archivo y pulsa Abrir.
+    ''' Cuando se abra el diálogo de abrir archivo de Mono, escribe Ruta en su nombre de archivo y pulsa Abrir, fuera del
+    ''' aviso del reloj para que el vigilante conteste los mensajes del diálogo (el de la carpeta que recordaba y ya no existe).
     ''' </summary>
     Public Sub ElegirArchivo(Ruta As String)
         Dim Reloj As New Timer With {.Interval = 100}
@@ -156,8 +157,11 @@ Public Module Ventanas
                 Dim Dialogo = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(d) d.Visible AndAlso Mostrada(d) AndAlso d.GetType().Name = "DialogForm")
                 If Dialogo Is Nothing Then Return
                 Reloj.Dispose()
-                Dialogo.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = Ruta
-                CType(Dialogo.AcceptButton, Button).PerformClick()
+                Dialogo.BeginInvoke(New Action(
+                    Sub()
+                        Dialogo.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = Ruta
+                        CType(Dialogo.AcceptButton, Button).PerformClick()
+                    End Sub))
             End Sub
         Reloj.Start()
     End Sub

@@ -119,7 +119,7 @@ Public Class PruebasCancelarFactura
         ' Una factura global de enero-febrero (Meses 13) que el PAC no timbró.
         PrepararLaTiendaParaTimbrar()
         Dim UUID = Guid.NewGuid().ToString().ToUpper()
-        Dim Folio = CLng(ValorDe("SELECT COALESCE(MAX(folio), 0) + 1000 FROM Comprobante40"))
+        Dim Folio = CLng(ValorDe("SELECT COALESCE(MAX(folio), 0) + 1000 FROM Comprobante40 WHERE serie = 'G'"))
         ValorDe("INSERT INTO Comprobante40 (Almacen, Caja, Operacion, Consecutivo, serie, folio, total, version, Periodicidad, Meses, [Año], " &
                 "Emisor_rfc, Receptor_numero, Receptor_rfc, Complemento_UUID) VALUES (@p0, 99, @p1, 0, 'G', @p1, 50, '4.0', '05', '13', @p2, " &
                 "'AAA010101AAA', @p3, 'XAXX010101000', @p4)", CInt(Ajustes("Almacen")), Folio, CStr(Año), CInt(Ajustes("ClienteGenerico")), UUID)
