@@ -527,4 +527,37 @@ Partial Public Class ucCapturaDePago
         cboInstReceptora.SelectedIndex = -1
     End Sub
 
+    ''' <summary>
+    ''' Removes the chosen foreign-currency row, as its Borrar cell does (with the same confirmation).
+    ''' </summary>
+    Private Sub btnBorrarME_Click(sender As Object, e As EventArgs) Handles btnBorrarME.Click
+        If dgvFormaDePagoME.CurrentRow Is Nothing Then Exit Sub
+        dgvFormaDePagoME_CellClick(dgvFormaDePagoME, New DataGridViewCellEventArgs(dgvFormaDePagoME.Columns("dgvBorrarTDM").Index,
+                                                                                   dgvFormaDePagoME.CurrentRow.Index))
+    End Sub
+
+    ''' <summary>
+    ''' Picks the receiving institution, the business's own: the bank of the store's first financial account (kept with the
+    ''' store), and that account.
+    ''' </summary>
+    Private Sub btnInstitucion_Click(sender As Object, e As EventArgs) Handles btnInstitucion.Click
+        Dim Rs As SqlClient.SqlDataReader = oMantAlmacenes.ConsultaCuentasFinancieras(pBaseDeDatos, pServidor, pAlmacen)
+
+        If Rs.Read() Then
+            cboInstReceptora.SelectedIndex = Array.IndexOf(ArrBancos, Rs("Banco").ToString.Trim)
+            cboCuentaReceptora.SelectedIndex = cboCuentaReceptora.FindStringExact(Rs("Cuenta").ToString.Trim)
+        End If
+        Rs.Close()
+    End Sub
+
+    ''' <summary>
+    ''' A dialog left without Registrar reports CANCELADO and nothing paid.
+    ''' </summary>
+    Private Sub ucCapturaDePago_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If Not ClickEnRegistrar Then
+            pCodigoDeFin = "CANCELADO"
+            pTotalDelPago = 0
+        End If
+    End Sub
+
 End Class

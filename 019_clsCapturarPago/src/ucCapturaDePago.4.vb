@@ -644,8 +644,8 @@ Partial Public Class ucCapturaDePago
 
         txtSumaME.Text = 0
         For i = 0 To dgvFormaDePagoME.Rows.Count - 1
-            ' Column 2 holds the amount. An empty grid leaves the total at 0.
-            SumaTotalDeLaFormaDePagoME += dgvFormaDePagoME.Item(2, i).Value
+            ' The rows' value in pesos, which SumaTodo adds to the payment. An empty grid leaves the total at 0.
+            SumaTotalDeLaFormaDePagoME += dgvFormaDePagoME.Item(gdm_ValorMXN, i).Value
         Next
 
         txtSumaME.Text = SumaTotalDeLaFormaDePagoME

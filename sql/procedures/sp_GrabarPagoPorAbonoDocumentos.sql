@@ -1,8 +1,9 @@
 -- Adds a document (card, cheque, transfer) handed for an instalment (evdeRia.clsMantPagos.GrabarPagoPorAbonoDocumentos; 038
 -- ucCXCDiaria, after sp_GrabarPagoPorAbonoAlCredito): a row of AVI025DOC on the instalment's payment (SAT c_FormaPago, issuing
--- bank, document, value and the SPEI / account data of the payment complement); its value in pesos (Valor at TipoDeCambio when
--- given) adds to the payment's documents and total, and the change and the instalment's paid amount follow. The fields the
--- complement does not write (operation date and hour, SPEI key, bank names, receiving bank, concept, VAT) are not kept.
+-- bank, document, value, its currency and rate, the receiving bank and the SPEI / account data of the payment complement); its
+-- value in pesos (Valor at TipoDeCambio when given) is kept and adds to the payment's documents and total, and the change and the
+-- instalment's paid amount follow. The fields the complement does not write (operation date and hour, SPEI key, bank names,
+-- concept, VAT) are not kept.
 -- Status row: Resultado 'OK' or 'NOK' with "Codigo de error"; Llave is the document's Secuencia.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarPagoPorAbonoDocumentos(IN Credito INT, IN NumeroDeAbono INT, IN FechaOperacion CHAR(10),
@@ -36,11 +37,12 @@ BEGIN
         SELECT COALESCE(MAX(d.Secuencia), 0) + 1 INTO vSecuencia FROM AVI025DOC d
         WHERE d.Almacen = vAlmacen AND d.Caja = vCaja AND d.Operacion = vOperacion AND d.Consecutivo = NumeroDeAbono;
         INSERT INTO AVI025DOC (Almacen, Caja, Operacion, Consecutivo, Secuencia, FormaDePago, Institucion, Documento, Valor, NumeroDeInstitucion,
-                               RFCEmisorCuentaOrdenante, CtaOrdenante, RfcEmisorCtaBen, CtaBeneficiario, TipoCadenaPago, CertPago, CadPago, SelloPago)
+                               RFCEmisorCuentaOrdenante, CtaOrdenante, RfcEmisorCtaBen, CtaBeneficiario, TipoCadenaPago, CertPago, CadPago, SelloPago,
+                               Moneda, TipoDeCambio, InstitucionReceptora)
         VALUES (vAlmacen, vCaja, vOperacion, NumeroDeAbono, vSecuencia, FormaDePago, Institucion, TRIM(Documento), vValorMN,
                 IF(Institucion REGEXP '^[0-9]+$', CAST(Institucion AS INT), NULL), NULLIF(RFCEmisorCuentaOrdenante, ''), NULLIF(TRIM(CtaOrdenante), ''),
                 NULLIF(RFCReceptorCtaBen, ''), NULLIF(TRIM(CtaBeneficiario), ''), NULLIF(TRIM(TipoCadenaPago), ''), NULLIF(CertPago, ''),
-                NULLIF(CadPago, ''), NULLIF(SelloPago, ''));
+                NULLIF(CadPago, ''), NULLIF(SelloPago, ''), NULLIF(TRIM(Moneda), ''), TipoDeCambio, NULLIF(TRIM(InstitucionReceptora), ''));
         UPDATE AVI025PAG p SET p.`Cambio entregado` = GREATEST(p.`Total pagado` - p.`Total a pagar`, 0)
         WHERE p.Almacen = vAlmacen AND p.Caja = vCaja AND p.Operacion = vOperacion AND p.Consecutivo = NumeroDeAbono;
         UPDATE AVI044COB b SET b.`Importe de abono` = (SELECT LEAST(p.`Total pagado`, p.`Total a pagar`) FROM AVI025PAG p

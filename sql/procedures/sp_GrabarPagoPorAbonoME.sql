@@ -1,6 +1,7 @@
 -- Adds the foreign currency handed for an instalment (evdeRia.clsMantPagos.GrabarPagoPorAbonoME; 038 ucCXCDiaria, after
--- sp_GrabarPagoPorAbonoAlCredito): Importe in the currency whose SAT code is Moneda (AVI011MON.Clave), at TipoDeCambio, worth
--- ValorMXN pesos, on the instalment's payment row; the payment's total and change and the instalment's paid amount follow.
+-- sp_GrabarPagoPorAbonoAlCredito): Importe in the currency whose SAT code (AVI011MON.Clave) or, lacking one, number is Moneda,
+-- at TipoDeCambio, worth ValorMXN pesos, on the instalment's payment row; the payment's total and change and the instalment's
+-- paid amount follow.
 -- Status row: Resultado 'OK' or 'NOK' with "Codigo de error"; Llave is the instalment number.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarPagoPorAbonoME(IN Credito INT, IN NumeroDeAbono INT, IN Moneda CHAR(3), IN Importe DOUBLE,
@@ -19,7 +20,8 @@ BEGIN
     FROM AVI044COB b WHERE b.Credito = Credito AND b.NumeroDeAbono = NumeroDeAbono LIMIT 1;
     UPDATE AVI025PAG p
     SET p.`Importe en moneda extranjera` = p.`Importe en moneda extranjera` + Importe,
-        p.`Tipo de moneda` = (SELECT m.`Tipo de moneda` FROM AVI011MON m WHERE m.Clave = Moneda LIMIT 1),
+        p.`Tipo de moneda` = (SELECT m.`Tipo de moneda` FROM AVI011MON m
+                                WHERE m.Clave = Moneda OR CAST(m.`Tipo de moneda` AS CHAR) = TRIM(Moneda) LIMIT 1),
         p.`Valor de cambio` = TipoDeCambio, p.`Total pagado` = p.`Total pagado` + ValorMXN
     WHERE p.Almacen = vAlmacen AND p.Caja = vCaja AND p.Operacion = vOperacion AND p.Consecutivo = NumeroDeAbono;
     IF NOT EXISTS (SELECT 1 FROM AVI025PAG x WHERE x.Almacen = vAlmacen AND x.Caja = vCaja AND x.Operacion = vOperacion

@@ -1,8 +1,8 @@
 -- Writes one line of a sale, adding it or replacing the one with its sequence, and brings the sale's totals up to its
 -- lines: amount without taxes, discount, taxes and exempt contribution of the lines whose value counts (Valor
 -- significativo) (evdeRia.clsMantOpCaja.GrabarVentaDetalle, through 022_clsVentas clsRegistrarProductoSP.ProcesarVenta).
--- PrecioUnitario is without taxes, PrecioUnitarioCImp with them; the product's SAT keys and currency are read from the
--- product itself. Status row: Resultado 'OK', or 'NOK' with "Codigo de error".
+-- PrecioUnitario is without taxes, PrecioUnitarioCImp with them; the line keeps the currency it is sold in (TipoDeMoneda),
+-- the product's SAT keys are read from the product itself. Status row: Resultado 'OK', or 'NOK' with "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarVentaDetalle(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Secuencia INT,
     IN Producto VARCHAR(50), IN ClaveProdServ VARCHAR(8), IN Descripcion VARCHAR(1000), IN Cantidad DOUBLE, IN Unidad VARCHAR(50),
@@ -20,12 +20,12 @@ BEGIN
     REPLACE INTO AVI028V02 (Almacen, Caja, Operacion, Secuencia, Producto, Descripcion, Cantidad, Unidad, `Precio unitario`,
                            `Precio unitario con impuestos`, `Importe de venta`, `Importe de venta con impuestos`, `Importe de descuento`,
                            `Numero de serie`, `Impuestos retenidos`, `Impuestos trasladados`, `Importe de aportacion excenta`,
-                           `Valor significativo`, `Lista de precios`, `Puntos por venta`)
+                           `Valor significativo`, `Lista de precios`, `Puntos por venta`, Moneda)
     VALUES (Almacen, Caja, Operacion, Secuencia, TRIM(Producto), LEFT(TRIM(Descripcion), 100), COALESCE(Cantidad, 0),
             LEFT(TRIM(COALESCE(Unidad, '')), 20), COALESCE(PrecioUnitario, 0), COALESCE(PrecioUnitarioCImp, 0), COALESCE(ImporteDeVenta, 0),
             COALESCE(ImporteDeVentaCImp, 0), COALESCE(ImporteDeDescuento, 0), NULLIF(TRIM(NumeroDeSerie), ''),
             COALESCE(ImpuestosRetenidos, 0), COALESCE(ImpuestosTrasladados, 0), COALESCE(ImporteDeAportacionExcenta, 0),
-            COALESCE(ValorSignificativo, 0), COALESCE(ListaDePrecios, 0), COALESCE(ValorEnPuntos, 0));
+            COALESCE(ValorSignificativo, 0), COALESCE(ListaDePrecios, 0), COALESCE(ValorEnPuntos, 0), NULLIF(TRIM(TipoDeMoneda), ''));
     UPDATE AVI028V01 v
     JOIN (SELECT SUM(d.`Importe de venta`) AS Venta, SUM(d.`Importe de descuento`) AS Descuento,
                  SUM(d.`Impuestos retenidos`) AS Retenidos, SUM(d.`Impuestos trasladados`) AS Trasladados,

@@ -1,11 +1,12 @@
 -- Currencies by name under their SAT code (Clave), with the buying rate (evdeRia.clsConsTpoDeMoneda.ConsultaTiposDeMonedaPorNombre;
--- 019 ucCapturaDePago's currency combos, which look for "MXN" and read ValorDeCompra). Currencies without a code are left out.
+-- 019 ucCapturaDePago's currency combos, which look for "MXN" and read ValorDeCompra). A currency made in Catálogos → Tipos de
+-- moneda has no code: it goes under its number, by which sp_ConsultaHistorialTipoDeCambioTDM also finds it.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_TiposDeMonedaPorNombre()
 BEGIN
-    SELECT m.Clave AS Moneda, m.Descripcion, m.`Valor de cambio compra` AS ValorDeCompra
+    SELECT COALESCE(NULLIF(m.Clave, ''), CAST(m.`Tipo de moneda` AS CHAR)) AS Moneda, m.Descripcion,
+           m.`Valor de cambio compra` AS ValorDeCompra
     FROM AVI011MON m
-    WHERE m.Clave IS NOT NULL AND m.Clave <> ''
     ORDER BY m.Descripcion;
 END //
 DELIMITER ;

@@ -20,5 +20,9 @@ CREATE TABLE AVI025DOC (
     CertPago                  VARCHAR(1000)  NULL,
     CadPago                   VARCHAR(1000)  NULL,
     SelloPago                 VARCHAR(1000)  NULL,
+    -- The document's currency and rate (Valor is in pesos) and the receiving bank, as 019's payment dialog hands them.
+    Moneda                    CHAR(3)        NULL,
+    TipoDeCambio              DOUBLE         NULL,
+    InstitucionReceptora      VARCHAR(3)     NULL,
     KEY (Almacen, Caja, Operacion)
 );

@@ -21,5 +21,7 @@ CREATE TABLE AVI028V02 (
     `Valor significativo`            INT            NOT NULL DEFAULT 0,
     `Lista de precios`               INT            NOT NULL DEFAULT 0,
     `Puntos por venta`               DECIMAL(18,2)  NOT NULL DEFAULT 0,
+    -- The product's currency (its SAT code) as the register sells it (sp_GrabarVentaDetalle).
+    Moneda                           CHAR(3)        NULL,
     PRIMARY KEY (Almacen, Caja, Operacion, Secuencia)
 );
