@@ -128,12 +128,16 @@ Public Class PruebasCancTickets
         Venta(2504, Today)
         ' El programa corre en una carpeta sin las plantillas.
         IO.Directory.SetCurrentDirectory(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "sin-plantillas")).FullName)
-        Dim uc = Abrir(False)
-        Elegir(uc, 2504)
-        Assert.Equal("No se encuentra el archivo rptTicket.rpt necesario para generar el reporte.", Mensajes.Single())
-        Assert.False(Ctl(Of CrystalReportViewer)(uc, "CrystalReportViewer1").Visible)
-        Pulsar(uc, "btnCancelar")
-        Assert.Equal("0;4;10;1;0", Estado(2504))
+        Try
+            Dim uc = Abrir(False)
+            Elegir(uc, 2504)
+            Assert.Equal("No se encuentra el archivo rptTicket.rpt necesario para generar el reporte.", Mensajes.Single())
+            Assert.False(Ctl(Of CrystalReportViewer)(uc, "CrystalReportViewer1").Visible)
+            Pulsar(uc, "btnCancelar")
+            Assert.Equal("0;4;10;1;0", Estado(2504))
+        Finally
+            IO.Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory)
+        End Try
     End Sub
 
     <Fact>
