@@ -45,6 +45,7 @@ Partial Class ucAbonosYProductos
         Me.PRUnidad = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.PRPrecio = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.PRImporte = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.btnPagar = New System.Windows.Forms.Button()
         Me.btnSalir = New System.Windows.Forms.Button()
         CType(Me.dgvAbonos, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.dgvProductos, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -214,6 +215,16 @@ Partial Class ucAbonosYProductos
         Me.PRImporte.Name = "PRImporte"
         Me.PRImporte.ReadOnly = True
         '
+        'btnPagar
+        '
+        Me.btnPagar.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.btnPagar.Location = New System.Drawing.Point(569, 397)
+        Me.btnPagar.Name = "btnPagar"
+        Me.btnPagar.Size = New System.Drawing.Size(100, 30)
+        Me.btnPagar.TabIndex = 19
+        Me.btnPagar.Text = "&Pagar abono"
+        Me.btnPagar.Visible = False
+        '
         'btnSalir
         '
         Me.btnSalir.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
@@ -241,6 +252,7 @@ Partial Class ucAbonosYProductos
         Me.Controls.Add(Me.txtMoneda)
         Me.Controls.Add(Me.dgvAbonos)
         Me.Controls.Add(Me.dgvProductos)
+        Me.Controls.Add(Me.btnPagar)
         Me.Controls.Add(Me.btnSalir)
         Me.Name = "ucAbonosYProductos"
         Me.Size = New System.Drawing.Size(760, 435)
@@ -278,5 +290,6 @@ Partial Class ucAbonosYProductos
     Friend WithEvents PRUnidad As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents PRPrecio As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents PRImporte As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents btnPagar As System.Windows.Forms.Button
     Friend WithEvents btnSalir As System.Windows.Forms.Button
 End Class

@@ -1,8 +1,9 @@
 ''' <summary>
 ''' Los abonos de un crédito de un cliente (fecha e importe de cada cobro y lo pagado en él) y los productos de la venta
 ''' que lo originó. El anfitrión (ucCuentasPorCobrar) asigna los datos del crédito y al final TipoDeProceso, que los
-''' muestra: "P" al pagar, "C" al consultar. Los demás datos (versión del CFDI, RFC, régimen, persona física o moral,
-''' empresa, moneda, ticket, demostración) son los que el registro del pago ocupa.
+''' muestra: "P" al pagar, "C" al consultar. Con "P", Pagar abono cobra el abono elegido (btnPagar_Click) con la versión
+''' del CFDI, la persona física o moral y el ticket que recibe; RFC, régimen, empresa, moneda y demostración solo se
+''' guardan (el complemento de pago no se hace de demostración: pasa por la revisión del paquete de timbres).
 ''' </summary>
 Public Class ucAbonosYProductos
 
@@ -132,12 +133,45 @@ Public Class ucAbonosYProductos
     Public WriteOnly Property TipoDeProceso() As String
         Set(ByVal Value As String)
             pTipoDeProceso = Value
+            btnPagar.Visible = pTipoDeProceso = "P"
             If pTipoDeProceso = "P" Or pTipoDeProceso = "C" Then MostrarCredito()
         End Set
     End Property
 
     Private Sub btnSalir_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnSalir.Click
         RaiseEvent CerrarElControl()
+    End Sub
+
+    ''' <summary>
+    ''' Cobra el abono del renglón elegido como la Cobranza diaria (038 syroLia.ucCXCDiaria) cobra el de la fecha que se
+    ''' pulsa, con sus mismos métodos: revisa que sea el primero sin pagar, lo cobra con el diálogo de pago de 019 y, si el
+    ''' pago se registró, imprime lo que se elija (comprobante, nota o complemento de pago de la factura, que se timbra con
+    ''' el paquete de timbres). 038 usa este ensamblado (frmSeleccionDeImpresion), así que se crea por su nombre. Después se
+    ''' vuelven a leer los abonos.
+    ''' </summary>
+    Private Sub btnPagar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPagar.Click
+        If dgvAbonos.CurrentRow Is Nothing Then Exit Sub
+        Dim Almacen As Integer = 0, Caja As Integer = 0, Operacion As Long = 0, ImporteDelAbono As Decimal = 0
+        Dim Respuesta As Object = Nothing, UsoCFDI As String = ""
+        Dim oCobranza As Object = Activator.CreateInstance(Type.GetType("syroLia.ucCXCDiaria, syroLia", True))
+        oCobranza.Servidor = pServidor
+        oCobranza.BaseDeDatos = pBaseDeDatos
+        oCobranza.NombreDeUsuario = pNombreDeUsuario
+
+        Dim NumeroDeAbono As Integer = oCobranza.ObtenerInformacionDeAbono(pCredito, dgvAbonos.CurrentRow.Cells("ABFechaDeCobro").Value, pVersionCFDI,
+                                                                            Almacen, Caja, Operacion, ImporteDelAbono)
+        If NumeroDeAbono > 0 Then
+            oCobranza.MuestraLaVentanaDeRegistroDePago(pCliente, pCredito, NumeroDeAbono, ImporteDelAbono, Almacen, Caja, Operacion, Respuesta)
+            If Respuesta = "NORMAL" Then
+                Dim rsCliente As SqlClient.SqlDataReader = oMantClientes.ConsultaDatosClientes(pBaseDeDatos, pServidor, pCliente)
+                If rsCliente.Read() Then UsoCFDI = rsCliente.Item("UsoCFDI").ToString.Trim
+                rsCliente.Close()
+                oCobranza.RegistrarElPagoDelAbono(pCliente, pPersonaFoM, UsoCFDI, pImprimirTicket, pCredito, NumeroDeAbono, ImporteDelAbono,
+                                                  pVersionCFDI, Almacen, Caja, Operacion)
+            End If
+        End If
+        oCobranza.Dispose()
+        MostrarCredito()
     End Sub
 
     Private Sub MostrarCredito()

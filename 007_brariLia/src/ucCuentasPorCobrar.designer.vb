@@ -623,7 +623,6 @@ Partial Class ucCuentasPorCobrar
         '
         Me.CPCancelar.HeaderText = "Cancelar"
         Me.CPCancelar.Name = "CPCancelar"
-        Me.CPCancelar.Visible = False
         '
         'tabCreditosSobrePagados
         '

@@ -413,9 +413,11 @@ Public Class ucCXCDiaria
     ''' Opens the capture dialog and, when something was paid, saves it in this order: re-record the
     ''' collection, record the payment, then foreign currencies and documents; each step runs only
     ''' when the previous one answered "OK". Results are copied into the p fields only when
-    ''' TotalDelPago is above zero, so a zero capture leaves them and CodigoDeFin untouched.
+    ''' TotalDelPago is above zero, so a zero capture leaves them and CodigoDeFin untouched. Public, as are
+    ''' ObtenerInformacionDeAbono and RegistrarElPagoDelAbono: Cuentas por cobrar (007 ucAbonosYProductos) pays the
+    ''' instalment chosen there through them.
     ''' </summary>
-    Private Sub MuestraLaVentanaDeRegistroDePago(Cliente As Integer, Credito As Integer, NumeroDeAbono As Integer, TotalAPagar As Decimal, Almacen As Integer, Caja As Integer, Operacion As Long, ByRef CodigoDeFin As Object)
+    Public Sub MuestraLaVentanaDeRegistroDePago(Cliente As Integer, Credito As Integer, NumeroDeAbono As Integer, TotalAPagar As Decimal, Almacen As Integer, Caja As Integer, Operacion As Long, ByRef CodigoDeFin As Object)
         Dim DR As SqlClient.SqlDataReader = Nothing
         Dim oMantPagos As New evdeRia.clsMantPagos
 
@@ -551,7 +553,7 @@ Public Class ucCXCDiaria
     ''' payment receipt for any other version. The use-of-CFDI list is filtered by PersonaFoM, which
     ''' is empty when the invoice has no CFDI version.
     ''' </summary>
-    Private Sub RegistrarElPagoDelAbono(Cliente As Integer, PersonaFoM As String, UsoCFDICliente As String, ImprimirTicket As String, Credito As Integer, NumeroDeAbono As Integer, TotalAPagar As Decimal,
+    Public Sub RegistrarElPagoDelAbono(Cliente As Integer, PersonaFoM As String, UsoCFDICliente As String, ImprimirTicket As String, Credito As Integer, NumeroDeAbono As Integer, TotalAPagar As Decimal,
                                         VersionCFDI As Object, Almacen As Integer, Caja As Integer, Operacion As Long)
         'Ejecuta las transacciones de la aplicación de un abono
         '-----------------------------------------------------------
@@ -621,7 +623,7 @@ Public Class ucCXCDiaria
     ''' clicked: 4 - 1 = 3 differs from 2, so the payment is refused. The ByRef outputs are set only
     ''' on success.
     ''' </summary>
-    Private Function ObtenerInformacionDeAbono(Credito As Integer, Fecha As Object, VersionCFDI As Object, ByRef Almacen As Integer, ByRef Caja As Integer, ByRef Operacion As Long, ByRef ImporteDeAbono As Decimal) As Integer
+    Public Function ObtenerInformacionDeAbono(Credito As Integer, Fecha As Object, VersionCFDI As Object, ByRef Almacen As Integer, ByRef Caja As Integer, ByRef Operacion As Long, ByRef ImporteDeAbono As Decimal) As Integer
         'Recibe el credito y regresa el numeroDeAbono(OK) de la lista de abonos pendientes de pago o cero si
         'todos esos abonos están pagados, tambien regresa los datos de almacen,caja y operacion donde se encuentra
         'el anticipo que representa ese número de abono

@@ -1,7 +1,8 @@
 ''' <summary>
 ''' Cuentas por cobrar (007_brariLia ucCuentasPorCobrar) desde el menú: se elige un cliente con el diálogo de búsqueda o por
 ''' su número y se listan sus créditos por cobrar, pagados y sobrepagados, con sus totales; Pagar muestra los abonos y los
-''' productos del crédito (frmAbonosYProductos) y al cerrarse vuelve a leer los créditos.
+''' productos del crédito (frmAbonosYProductos), donde se paga un abono, y al cerrarse vuelve a leer los créditos; Cancelar
+''' cancela ante el PAC la factura de un crédito pagado.
 ''' </summary>
 Public Class CuentasPorCobrar
 
@@ -73,32 +74,116 @@ Public Class CuentasPorCobrar
         Assert.Equal({"$0.00", "$0.00", "$0.00"}, Totales(uc))
     End Sub
 
+    ''' <summary>
+    ''' Abre Pagar en el primer crédito por cobrar del cliente y, en el diálogo de abonos, paga el abono del renglón Renglon
+    ''' con el botón Pagar abono (fuera del aviso del vigilante, para que éste atienda el diálogo de pago y la elección de
+    ''' impresión); devuelve lo que el diálogo muestra luego: encabezado, importes abonados, productos y folios de los abonos.
+    ''' </summary>
+    Private Shared Function PagarDesdeElDialogo(uc As Control, Renglon As Integer) As (Encabezado As String(), Abonos As String(), Productos As String(), Folios As String())
+        Dim Vista As (Encabezado As String(), Abonos As String(), Productos As String(), Folios As String()) = Nothing
+        CuandoSeAbra(Of brariLia.frmAbonosYProductos)(
+            Sub(f)
+                Dim dgv = Ctl(Of DataGridView)(f, "dgvAbonos")
+                dgv.CurrentCell = dgv.Rows(Renglon).Cells("ABFechaDeCobro")
+                f.BeginInvoke(New Action(
+                    Sub()
+                        Pulsar(f, "btnPagar")
+                        Vista = ({"txtCliente", "txtOperacion", "txtFechaOrigen", "txtOrdenDeCompra", "txtMoneda"}.Select(Function(n) Ctl(Of TextBox)(f, n).Text).ToArray(),
+                                 Celdas(f, "dgvAbonos", "ABImporteDeAbono"), Celdas(f, "dgvProductos", "PRDescripcion"), Celdas(f, "dgvAbonos", "ABFolio"))
+                        Pulsar(f, "btnSalir")
+                    End Sub))
+            End Sub)
+        MarcarCasilla(uc, "dgvCreditosPorPagar", 18, 0)
+        Return Vista
+    End Function
+
     <Fact>
-    Public Sub PagarMuestraLosAbonosYProductosDelCreditoYAlCerrarReleeLosCreditos()
+    Public Sub PagarCobraElAbonoElegidoLoMuestraEnElDialogoYEnLosCreditosEImprimeSuComprobante()
         Dim Cliente = ClienteConCreditos("CLIENTE PAGAR")
         Dim uc = AbrirDesdeElMenu("Cuentas por cobrar", "Cuentas por cobrar")
         Escribir(uc, "txtCliente", CStr(Cliente))
         Pulsar(uc, "btnAceptar")
-
-        Dim Encabezado As String() = Nothing, Abonos As String() = Nothing, Productos As String() = Nothing
-        CuandoSeAbra(Of brariLia.frmAbonosYProductos)(
-            Sub(f)
-                Encabezado = {"txtCliente", "txtOperacion", "txtFechaOrigen", "txtOrdenDeCompra", "txtMoneda"}.Select(Function(n) Ctl(Of TextBox)(f, n).Text).ToArray()
-                Abonos = Celdas(f, "dgvAbonos", "ABImporteDeAbono")
-                Productos = Celdas(f, "dgvProductos", "PRDescripcion")
-                ' Mientras el diálogo está abierto se paga el segundo abono: al cerrarlo el crédito pasa a los pagados.
-                ValorDe("UPDATE AVI044COB SET [Importe de abono] = 500 WHERE Credito = (SELECT Credito FROM AVI043CXC WHERE Cliente = @p0 AND CreditoCliente = 1) " &
-                        "AND NumeroDeAbono = 2", Cliente)
-                Pulsar(f, "btnSalir")
-            End Sub)
-        MarcarCasilla(uc, "dgvCreditosPorPagar", 18, 0)
+        Dim Trabajo = PruebasCXCDiaria.UltimoTrabajoDeImpresion()
+        PruebasCXCDiaria.PagarEnEfectivo("500")
+        PruebasCXCDiaria.Imprimir("btnTicket")
+        ' El primer abono es el pago inicial, ya pagado; se paga el segundo.
+        Dim Vista = PagarDesdeElDialogo(uc, 1)
 
         Dim Operacion = "20240115" & Format(Cliente Mod 10000, "0000")
-        Assert.Equal({Cliente & " CLIENTE PAGAR", "1-1-" & Operacion, "2024/01/15", "OC-7", "MXN"}, Encabezado)
-        Assert.Equal({"$500.00", "$0.00"}, Abonos)
-        Assert.Equal({"SILLA"}, Productos)
+        Assert.Equal({Cliente & " CLIENTE PAGAR", "1-1-" & Operacion, "2024/01/15", "OC-7", "MXN"}, Vista.Encabezado)
+        Assert.Equal({"$500.00", "$500.00"}, Vista.Abonos)
+        Assert.Equal({"SILLA"}, Vista.Productos)
+        Assert.Equal({"Los valores introducidos son correctos..? Continuar..?"}, Mensajes)
+        Assert.True(PruebasCXCDiaria.UltimoTrabajoDeImpresion() > Trabajo)
+        ' Al cerrar, el crédito saldado pasa a los pagados.
         Assert.Empty(Celdas(uc, "dgvCreditosPorPagar", "CPPSaldo"))
+        Assert.Equal({"$0.00", "$0.00", "$0.00"}, Totales(uc))
         Assert.Equal({Operacion, "20240116" & Format(Cliente Mod 10000, "0000")}, Celdas(uc, "dgvCreditosPagados", "CPOperacion"))
+    End Sub
+
+    <Fact>
+    Public Sub SinPaqueteDeTimbresElComplementoDelAbonoPagadoSeDetiene()
+        Dim Nombre = "CXC " & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
+        Dim c = PruebasCXCDiaria.CreditoFacturado(Nombre, "1999-01-11", "1999-02-11")
+        Dim uc = AbrirDesdeElMenu("Cuentas por cobrar", "Cuentas por cobrar")
+        Escribir(uc, "txtCliente", CStr(c.Cliente))
+        Pulsar(uc, "btnAceptar")
+        PruebasCXCDiaria.PagarEnEfectivo("580")
+        PruebasCXCDiaria.Facturar()
+        Dim Vista = PagarDesdeElDialogo(uc, 0)
+
+        Assert.Equal({"Los valores introducidos son correctos..? Continuar..?",
+                      "Codigo de error: [ERR.PAQUETE]. Mensaje de error: [Error al obtener las credenciales para facturacion. Notifique a su " &
+                      "administrador de sistemas. Error: [1]]"}, Mensajes)
+        Assert.Equal({"$580.00", "$0.00"}, Vista.Abonos)
+        Assert.Equal({"", ""}, Vista.Folios)
+        Assert.Equal(0, CInt(ValorDe("SELECT COUNT(*) FROM Comprobante40PPD WHERE Credito = @p0", c.Credito)))
+        Assert.Equal({"$1,160.00", "$580.00", "$580.00"}, Totales(uc))
+    End Sub
+
+    <Fact>
+    Public Sub ConPaqueteCancelaAnteElPACLaFacturaDeUnCreditoPagado()
+        Dim Ajustes = Configuration.ConfigurationManager.AppSettings
+        Dim Almacen = CInt(Ajustes("Almacen")), Caja = CInt(Ajustes("Caja"))
+        PrepararLaTiendaParaTimbrar()
+        FacturaTimbrada()
+        Dim Operacion = CLng(ValorDe("SELECT MAX(Operacion) FROM AVI028V01 WHERE Almacen = @p0 AND Caja = @p1", Almacen, Caja))
+        Dim Cliente = CInt(ValorDe("SELECT COALESCE(MAX(Cliente), 0) + 1 FROM AVI023CLI"))
+        ValorDe("INSERT INTO AVI023CLI (Cliente, Nombre) VALUES (@p0, 'CLIENTE CANCELA')", Cliente)
+        ValorDe("INSERT INTO AVI043CXC (Almacen, Caja, Operacion, Cliente, [Total a cobrar]) VALUES (@p0, @p1, @p2, @p3, 116)", Almacen, Caja, Operacion, Cliente)
+        ValorDe("INSERT INTO AVI044COB (Almacen, Caja, Operacion, Credito, NumeroDeAbono, [Fecha de cobro], [Importe del cobro], [Importe de abono]) " &
+                "SELECT Almacen, Caja, Operacion, Credito, 1, '2024-01-15', 116, 116 FROM AVI043CXC WHERE Cliente = @p0", Cliente)
+        Dim uc = AbrirDesdeElMenu("Cuentas por cobrar", "Cuentas por cobrar")
+        Escribir(uc, "txtCliente", CStr(Cliente))
+        Pulsar(uc, "btnAceptar")
+        Ctl(Of C1.Win.C1Command.C1DockingTab)(uc, "TabCreditos").SelectedIndex = 1
+        CuandoSeAbra(Of brariLia.frmMotivo)(
+            Sub(f)
+                Escribir(f, "txtMotivo", "VENTA DEVUELTA")
+                Pulsar(f, "btnAceptar")
+            End Sub)
+        ' La columna del botón queda a la derecha: la rejilla se recorre hasta ella, como lo haría una persona.
+        Dim Pagados = Ctl(Of DataGridView)(uc, "dgvCreditosPagados")
+        Dim Cancelar = Pagados.Columns("CPCancelar").Index
+        Pagados.CurrentCell = Pagados.Item(Cancelar, 0)
+        PonerPaquete()
+        Try
+            MarcarCasilla(uc, "dgvCreditosPagados", Cancelar, 0)
+        Finally
+            QuitarPaquete()
+        End Try
+
+        Dim Factura = Function(Campos As String) ValorDe("SELECT " & Campos & " FROM Comprobante40 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion)
+        Assert.Equal({"La factura sera cancelada." & vbCrLf & vbCrLf & "Desea continuar...?"}, Mensajes)
+        Assert.Equal("1 Cancelable sin aceptación VENTA DEVUELTA", Factura("CONCAT(Cancelada, ' ', TipoDeCancelacion, ' ', MotivoDeCancelacion)"))
+        Assert.StartsWith(Today.ToString("yyyy-MM-dd"), CStr(Factura("FechaDeAcuse")))
+        ' El acuse del PAC queda con la factura, y al volver a buscar el crédito se ve cancelada.
+        Assert.Contains("Estatus=""201""", Text.Encoding.UTF8.GetString(CType(ValorDe("SELECT XMLCancelacion FROM FacturaPDFyXML WHERE Almacen = @p0 AND " &
+                                                                                     "Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion), Byte())))
+        Pulsar(uc, "btnCancelar")
+        Escribir(uc, "txtCliente", CStr(Cliente))
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal({"True"}, Celdas(uc, "dgvCreditosPagados", "CPCancelada"))
     End Sub
 
     <Fact>

@@ -38,7 +38,7 @@ Public Class PruebasCXCDiaria
     ''' Un crédito como los de CreditoConAbonos, de 580.00 por abono (500.00 más IVA), de una venta facturada con un CFDI 4.0 ya
     ''' timbrado, a un cliente con RFC de persona física, código postal y régimen, en la tienda preparada para timbrar.
     ''' </summary>
-    Private Shared Function CreditoFacturado(Nombre As String, ParamArray Fechas() As String) As (Cliente As Integer, Credito As Integer, Operacion As Long)
+    Friend Shared Function CreditoFacturado(Nombre As String, ParamArray Fechas() As String) As (Cliente As Integer, Credito As Integer, Operacion As Long)
         PrepararLaTiendaParaTimbrar()
         Dim c = CreditoConAbonos(Nombre, 580D, Fechas)
         ValorDe("UPDATE AVI023CLI SET RFC = 'XOJI740919U48', CodigoPostal = '06000', Pais = 'MEX', ClaveRegimenFiscal = 612, UsoCFDI = 'CP01' " &
@@ -54,7 +54,7 @@ Public Class PruebasCXCDiaria
     End Function
 
     ''' <summary>Cuando se abra la elección de impresión, pide la factura (el complemento de pago) con el uso que propone.</summary>
-    Private Shared Sub Facturar()
+    Friend Shared Sub Facturar()
         CuandoSeAbra(Of brariLia.frmSeleccionDeImpresion)(
             Sub(f)
                 Pulsar(f, "btnFactura")
@@ -88,7 +88,7 @@ Public Class PruebasCXCDiaria
     ''' Cuando se abra el diálogo de pago, entrega Importe en efectivo y registra el pago; el clic llega después, por la cola de
     ''' la ventana, para que se contesten los mensajes que muestra.
     ''' </summary>
-    Private Shared Sub PagarEnEfectivo(Importe As String)
+    Friend Shared Sub PagarEnEfectivo(Importe As String)
         CuandoSeAbra(Of clsCapturarPago.frmCapturaDePago)(
             Sub(f)
                 Escribir(f, "txtImporteMN", Importe)
@@ -97,16 +97,16 @@ Public Class PruebasCXCDiaria
     End Sub
 
     ''' <summary>Cuando se abra la elección de impresión, pulsa Boton.</summary>
-    Private Shared Sub Imprimir(Boton As String)
+    Friend Shared Sub Imprimir(Boton As String)
         CuandoSeAbra(Of brariLia.frmSeleccionDeImpresion)(Sub(f) Pulsar(f, Boton))
     End Sub
 
-    Private Shared Function Abono(Credito As Integer, Numero As Integer, Campo As String) As Object
+    Friend Shared Function Abono(Credito As Integer, Numero As Integer, Campo As String) As Object
         Return ValorDe("SELECT [" & Campo & "] FROM AVI044COB WHERE Credito = @p0 AND NumeroDeAbono = @p1", Credito, Numero)
     End Function
 
     ''' <summary>El número del último trabajo de la cola PDF de CUPS (0 si no hay).</summary>
-    Private Shared Function UltimoTrabajoDeImpresion() As Integer
+    Friend Shared Function UltimoTrabajoDeImpresion() As Integer
         Dim Salida = Process.Start(New ProcessStartInfo("lpstat", "-W all -o PDF") With {.RedirectStandardOutput = True, .UseShellExecute = False}).StandardOutput.ReadToEnd()
         Return Text.RegularExpressions.Regex.Matches(Salida, "^PDF-(\d+)", Text.RegularExpressions.RegexOptions.Multiline).Cast(Of Text.RegularExpressions.Match)().
             Select(Function(m) CInt(m.Groups(1).Value)).DefaultIfEmpty(0).Max()
