@@ -752,7 +752,7 @@ Public Class clsFactura33PPD
     ''' RSACryptoServiceProvider, and returns the result as Base64. On any exception it returns an
     ''' empty string and sets CodError and MsgError. The caller treats an empty string as failure.
     ''' </summary>
-    Private Function GetSello(ByVal XMLKey As String, ByVal CadenaOriginal As String, ByRef CodError As String, ByRef MsgError As String) As String
+    Friend Function GetSello(ByVal XMLKey As String, ByVal CadenaOriginal As String, ByRef CodError As String, ByRef MsgError As String) As String
         Dim rsa As New RSACryptoServiceProvider
         Dim ByteConverter As New UTF8Encoding(True)
         Dim sha256 As New SHA256CryptoServiceProvider()
@@ -775,7 +775,7 @@ Public Class clsFactura33PPD
     ''' Returns either a byte array or DBNull, so the result can be passed straight to a database
     ''' parameter. A Nothing PictureBox, or a failed copy, gives DBNull.
     ''' </summary>
-    Private Function Image2Bytes(ByVal PB As PictureBox)
+    Friend Function Image2Bytes(ByVal PB As PictureBox)
         Dim oMS As New System.IO.MemoryStream
         If Not IsNothing(PB) Then
             Try
@@ -797,7 +797,7 @@ Public Class clsFactura33PPD
     ''' and the result is 200x100. An image smaller than the box in both dimensions keeps its size.
     ''' Only OutOfMemoryException is caught, and it returns Nothing.
     ''' </summary>
-    Private Function CargarImagen(ByVal Imagen As Image, ByVal Ancho As Integer, ByVal Alto As Integer) As Image
+    Friend Function CargarImagen(ByVal Imagen As Image, ByVal Ancho As Integer, ByVal Alto As Integer) As Image
         Dim coeficiente As Double
         Dim anchoX As Double, altoX As Double
         Try
@@ -1116,7 +1116,7 @@ Public Class clsFactura33PPD
     ''' fills them from the provider's response. On rejection it sets CodError to "ERR:TIMBRADO" and
     ''' collects every //Error codigo and mensaje pair into MsgError.
     ''' </summary>
-    Private Sub GenerarTimbrado(ByRef Respuesta As XmlNode, ByRef Complemento As mdlCFDI3_3.Comprobante3_3.Complementos3_3, ByRef CodError As String, ByRef MsgError As String)
+    Friend Sub GenerarTimbrado(ByRef Respuesta As XmlNode, ByRef Complemento As mdlCFDI3_3.Comprobante3_3.Complementos3_3, ByRef CodError As String, ByRef MsgError As String)
         Complemento.Version = ""
         Complemento.UUID = ""
         Complemento.FechaTimbrado = ""

@@ -251,13 +251,13 @@ Module mdlArmarYRegistrarLaFactura33
         Decimales = 2
 
         ' The currency comes from the first detail row, and the exchange rate and decimals come
-        ' from the first "Moneda" row. The payment method that wins below can replace all three.
+        ' from the first "TipoDeCambio" row. The payment method that wins below can replace all three.
         If dsInformacion.Tables("VentaDetalle").Rows.Count > 0 Then
             Moneda = dsInformacion.Tables("VentaDetalle").Rows(0).Item("Moneda").ToString.Trim
         End If
-        If dsInformacion.Tables("Moneda").Rows.Count > 0 Then
-            TipoDeCambio = dsInformacion.Tables("Moneda").Rows(0).Item("ValorDeVenta")
-            Decimales = dsInformacion.Tables("Moneda").Rows(0).Item("Decimales")
+        If dsInformacion.Tables("TipoDeCambio").Rows.Count > 0 Then
+            TipoDeCambio = dsInformacion.Tables("TipoDeCambio").Rows(0).Item("ValorDeVenta")
+            Decimales = dsInformacion.Tables("TipoDeCambio").Rows(0).Item("Decimales")
         End If
 
         ' Any method other than "PUE" returns "99" without reading the payment rows. Moneda,

@@ -14,6 +14,7 @@ BEGIN
            d.`Importe de descuento`, d.`Numero de serie`, d.`Impuestos retenidos`, d.`Impuestos trasladados`,
            d.`Importe de aportacion excenta`, d.`Valor significativo`, d.`Lista de precios`, d.`Puntos por venta`,
            v.`Numero de Factura`, v.`Letra de factura`, v.`Fecha de factura`, v.`Version de factura`, v.`Condiciones de pago`,
+           v.`Numero de pagos`, v.Observaciones,
            v.Exportacion, v.Periodicidad, v.Meses, v.`Año`
     FROM AVI028V01 v
     JOIN AVI028V02 d ON d.Almacen = v.Almacen AND d.Caja = v.Caja AND d.Operacion = v.Operacion

@@ -38,10 +38,10 @@ Public Module Timbrado
 
     ''' <summary>
     ''' Una venta de 116.00 al cliente genérico en la tienda de la configuración, facturada y timbrada con 020
-    ''' (clsFactura40.GenerarCFDI4_0) con lo que la tienda tenga guardado y un paquete que se quita al terminar.
-    ''' Devuelve el archivo XML de la factura.
+    ''' (clsFactura40.GenerarCFDI4_0, o clsFactura33.GenerarCFDI3_3 con la Version 3.3) con lo que la tienda tenga guardado
+    ''' y un paquete que se quita al terminar. Devuelve el archivo XML de la factura.
     ''' </summary>
-    Public Function FacturaTimbrada() As String
+    Public Function FacturaTimbrada(Optional Version As String = "4.0") As String
         Dim Almacen = CInt(Ajustes("Almacen")), Caja = CInt(Ajustes("Caja"))
         Dim Operacion = CLng(ValorDe("SELECT COALESCE(MAX(Operacion), 0) + 1 FROM AVI028V01 WHERE Almacen = @p0 AND Caja = @p1", Almacen, Caja))
         ValorDe("INSERT INTO AVI028V01 (Almacen, Caja, Operacion, [Fecha de venta], [Hora de venta], Cliente, [Global de importe de venta], " &
@@ -56,8 +56,13 @@ Public Module Timbrado
         Dim NombrePDF = "", ArchivoPDF = "", NombreXML = "", ArchivoXML = "", Codigo = "", Mensaje = ""
         PonerPaquete()
         Try
-            Call New clsFactura.clsFactura40().GenerarCFDI4_0(Ajustes("Servidor"), Ajustes("BaseDeDatos"), Almacen, Caja, Operacion, 0, "I", False, "",
-                NombrePDF, ArchivoPDF, NombreXML, ArchivoXML, False, False, False, Codigo, Mensaje)
+            If Version = "3.3" Then
+                Call New clsFactura.clsFactura33().GenerarCFDI3_3(Ajustes("Servidor"), Ajustes("BaseDeDatos"), Almacen, Caja, Operacion, 0, "I", False, "",
+                    NombrePDF, ArchivoPDF, NombreXML, ArchivoXML, False, Codigo, Mensaje)
+            Else
+                Call New clsFactura.clsFactura40().GenerarCFDI4_0(Ajustes("Servidor"), Ajustes("BaseDeDatos"), Almacen, Caja, Operacion, 0, "I", False, "",
+                    NombrePDF, ArchivoPDF, NombreXML, ArchivoXML, False, False, False, Codigo, Mensaje)
+            End If
         Finally
             QuitarPaquete()
         End Try

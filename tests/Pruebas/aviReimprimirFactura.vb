@@ -62,7 +62,7 @@ Public Class PruebasReimprimirFactura
     ''' y cierra los que encuentre. Antes lleva el puntero a la esquina de la pantalla, fuera de la ventana del visor: Mono se
     ''' queda preguntando por el puntero a una ventana ajena que desaparece debajo de él (BadWindow sin fin).
     ''' </summary>
-    Private Shared Function SeMuestra(Archivo As String) As Boolean
+    Friend Shared Function SeMuestra(Archivo As String) As Boolean
         Cursor.Position = New Drawing.Point(Screen.PrimaryScreen.Bounds.Right - 1, Screen.PrimaryScreen.Bounds.Bottom - 1)
         Dim Limite = Now.AddSeconds(10)
         Do
@@ -85,12 +85,12 @@ Public Class PruebasReimprimirFactura
     End Function
 
     ''' <summary>El texto del PDF que escribe el reporte (stubs/CrystalDecisions), con sus renglones partidos vueltos a unir.</summary>
-    Private Shared Function TextoDe(Archivo As String) As String
+    Friend Shared Function TextoDe(Archivo As String) As String
         Return Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(Archivo)).Replace(") Tj T*" & vbLf & "(  ", "")
     End Function
 
     ''' <summary>Abre la pantalla desde el menú con las fechas Desde y Hasta, y elige la caja de la configuración (si Caja).</summary>
-    Private Shared Function Abrir(Desde As Date, Hasta As Date, Optional ConCaja As Boolean = True) As Control
+    Friend Shared Function Abrir(Desde As Date, Hasta As Date, Optional ConCaja As Boolean = True) As Control
         Dim uc = AbrirDesdeElMenu("Facturación", "Reimprimir facturas")
         Ctl(Of DateTimePicker)(uc, "dtpFechaDesde").Value = Desde
         Ctl(Of DateTimePicker)(uc, "dtpFechaHasta").Value = Hasta
@@ -101,12 +101,12 @@ Public Class PruebasReimprimirFactura
         Return uc
     End Function
 
-    Private Shared Function Columna(uc As Control, Rejilla As String, Nombre As String) As Object()
+    Friend Shared Function Columna(uc As Control, Rejilla As String, Nombre As String) As Object()
         Return Ctl(Of DataGridView)(uc, Rejilla).Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells(Nombre).Value).ToArray()
     End Function
 
     ''' <summary>Pulsa el botón de la columna Nombre en la fila Fila de la rejilla.</summary>
-    Private Shared Sub PulsarCelda(uc As Control, Rejilla As String, Nombre As String, Fila As Integer)
+    Friend Shared Sub PulsarCelda(uc As Control, Rejilla As String, Nombre As String, Fila As Integer)
         Dim dgv = Ctl(Of DataGridView)(uc, Rejilla)
         dgv.FirstDisplayedScrollingColumnIndex = dgv.Columns(Nombre).Index
         MarcarCasilla(uc, Rejilla, dgv.Columns(Nombre).Index, Fila)

@@ -62,17 +62,17 @@ Public Class PruebasVentas
             End Sub)
     End Sub
 
-    Private Shared Function Venta(Operacion As Long, Campo As String) As Object
+    Friend Shared Function Venta(Operacion As Long, Campo As String) As Object
         Return ValorDe("SELECT [" & Campo & "] FROM AVI028V01 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion)
     End Function
 
     ''' <summary>La operación de la última venta de la caja.</summary>
-    Private Shared Function UltimaVenta() As Long
+    Friend Shared Function UltimaVenta() As Long
         Return CLng(ValorDe("SELECT COALESCE(MAX(Operacion), 0) FROM AVI028V01 WHERE Almacen = @p0 AND Caja = @p1", Almacen, Caja))
     End Function
 
     ''' <summary>El número del último trabajo de la cola PDF de CUPS (0 si no hay).</summary>
-    Private Shared Function UltimoTrabajoDeImpresion() As Integer
+    Friend Shared Function UltimoTrabajoDeImpresion() As Integer
         Dim Salida = Process.Start(New ProcessStartInfo("lpstat", "-W all -o PDF") With {.RedirectStandardOutput = True, .UseShellExecute = False}).StandardOutput.ReadToEnd()
         Return Text.RegularExpressions.Regex.Matches(Salida, "^PDF-(\d+)", Text.RegularExpressions.RegexOptions.Multiline).Cast(Of Text.RegularExpressions.Match)().
             Select(Function(m) CInt(m.Groups(1).Value)).DefaultIfEmpty(0).Max()
@@ -110,17 +110,21 @@ Public Class PruebasVentas
     End Sub
 
     ''' <summary>Un cliente nuevo con RFC, régimen y uso de CFDI, para facturarle.</summary>
-    Private Shared Function ClienteConRFC() As Integer
+    Friend Shared Function ClienteConRFC() As Integer
         Dim Cliente = CInt(ValorDe("SELECT COALESCE(MAX(Cliente), 0) + 1 FROM AVI023CLI"))
         ValorDe("INSERT INTO AVI023CLI (Cliente, Nombre, RFC, CodigoPostal, Pais, ClaveRegimenFiscal, RegimenFiscal, UsoCFDI) " &
                 "VALUES (@p0, 'JUAN PEREZ LOPEZ', 'PELJ700101AB1', '06000', 'MEX', 612, 'Personas Fisicas con Actividades Empresariales', 'G03')", Cliente)
         Return Cliente
     End Function
 
-    ''' <summary>Vende un martillo al Cliente y lo cobra en efectivo, pidiendo la factura.</summary>
-    Private Shared Sub VenderConFactura(Cliente As Integer)
+    ''' <summary>
+    ''' Vende un martillo al Cliente y lo cobra en efectivo, pidiendo la factura (en la Version de CFDI dada, como la caja la
+    ''' recibe del ajuste VersionFactura; si no, la de la configuración).
+    ''' </summary>
+    Friend Shared Sub VenderConFactura(Cliente As Integer, Optional Version As String = Nothing)
         Dim Martillo = Producto("MARTILLO", 116)
         Dim uc = Abrir("Caja", Manual:=False)
+        If Version IsNot Nothing Then CType(uc, clsVentas.ucCaja).pVersionFactura = Version
         Teclear(uc, "txtCliente", CStr(Cliente))
         Teclear(uc, "txtCaptura", Martillo)
         Teclear(uc, "txtCaptura", "1")

@@ -1,0 +1,28 @@
+-- A payment (Pago node of the complement Pagos 1.0) of a customer's CFDI 3.3 payment receipt (evdeRia.clsMantCFDI33PPD.
+-- GrabarDatosComplementoPago33PPD, 020 clsFactura33PPD): date and hour, SAT c_FormaPago, currency and rate, amount, operation
+-- number, accounts and SPEI chain. It takes the customer's next payment number, which 020 hands to the document it pays. Status
+-- row: Resultado 'OK' with NumeroDePago, or 'ERROR' with the message in "Codigo de error".
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_GrabarDatosComplementoPago33PPD(IN Cliente INT, IN FechaDelPago CHAR(10), IN HoraDelPago CHAR(8), IN FormaDePagop CHAR(2),
+    IN MonedaP CHAR(3), IN TipoDeCambioP DOUBLE, IN Monto DOUBLE, IN Documento VARCHAR(50), IN RfcEmisorCuentaOrdenante VARCHAR(15),
+    IN Institucion CHAR(3), IN NomBancoOrdExt CHAR(3), IN CtaOrdenante VARCHAR(50), IN RfcEmisorCtaBen CHAR(15), IN CtaBeneficiario VARCHAR(50),
+    IN TipoCadenaPago CHAR(10), IN CertPago VARCHAR(1000), IN CadPago VARCHAR(1000), IN SelloPago VARCHAR(1000))
+BEGIN
+    DECLARE vNumeroDePago INT;
+    DECLARE Mensaje TEXT;
+    DECLARE EXIT HANDLER FOR SQLEXCEPTION
+    BEGIN
+        GET DIAGNOSTICS CONDITION 1 Mensaje = MESSAGE_TEXT;
+        SELECT 'ERROR' AS Resultado, Mensaje AS `Codigo de error`;
+    END;
+    SELECT COALESCE(MAX(p.NumeroDePago), 0) + 1 INTO vNumeroDePago FROM Pago33PPD p WHERE p.Cliente = Cliente;
+    INSERT INTO Pago33PPD (Cliente, NumeroDePago, FechaDelPago, HoraDelPago, FormaDePagoP, MonedaP, TipoDeCambioP, Monto, Documento,
+                           RfcEmisorCuentaOrdenante, Institucion, NomBancoOrdExt, CtaOrdenante, RfcEmisorCtaBen, CtaBeneficiario, TipoCadenaPago,
+                           CertPago, CadPago, SelloPago)
+    VALUES (Cliente, vNumeroDePago, FechaDelPago, HoraDelPago, FormaDePagop, MonedaP, COALESCE(TipoDeCambioP, 1), Monto, NULLIF(Documento, ''),
+            NULLIF(RfcEmisorCuentaOrdenante, ''), NULLIF(Institucion, ''), NULLIF(NomBancoOrdExt, ''), NULLIF(CtaOrdenante, ''),
+            NULLIF(RfcEmisorCtaBen, ''), NULLIF(CtaBeneficiario, ''), NULLIF(TipoCadenaPago, ''), NULLIF(CertPago, ''), NULLIF(CadPago, ''),
+            NULLIF(SelloPago, ''));
+    SELECT 'OK' AS Resultado, vNumeroDePago AS NumeroDePago, vNumeroDePago AS Llave, '' AS `Codigo de error`;
+END //
+DELIMITER ;

@@ -1,0 +1,21 @@
+-- The stamp (TimbreFiscalDigital 1.0), the QR image and the stamp's cadena original of a CFDI 3.2 of a sale
+-- (evdeRia.clsMantCFDI32.RegrabarDatosComplemento32, 020 clsFactura). Status row as sp_RegrabarDatosComprobante32.
+DELIMITER //
+CREATE OR REPLACE PROCEDURE sp_RegrabarDatosComplemento32(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,
+    IN version VARCHAR(5), IN UUID VARCHAR(36), IN FechaTimbrado VARCHAR(19), IN selloCFD TEXT, IN noCertificadoSAT VARCHAR(50),
+    IN selloSAT TEXT, IN CodigoQR LONGBLOB, IN CadenaOriginal TEXT)
+BEGIN
+    DECLARE Mensaje TEXT;
+    DECLARE EXIT HANDLER FOR SQLEXCEPTION
+    BEGIN
+        GET DIAGNOSTICS CONDITION 1 Mensaje = MESSAGE_TEXT;
+        SELECT 'ERROR' AS Resultado, Mensaje AS `Codigo de error`;
+    END;
+    UPDATE Comprobante32 c
+    SET c.Complemento_version = version, c.Complemento_UUID = UUID, c.Complemento_FechaTimbrado = FechaTimbrado,
+        c.Complemento_selloCFD = selloCFD, c.Complemento_noCertificadoSAT = noCertificadoSAT, c.Complemento_selloSAT = selloSAT,
+        c.Complemento_CodigoQR = CodigoQR, c.Complemento_CadenaOriginal = CadenaOriginal
+    WHERE c.Almacen = Almacen AND c.Caja = Caja AND c.Operacion = Operacion AND c.Consecutivo = Consecutivo;
+    SELECT 'OK' AS Resultado, '' AS `Codigo de error`;
+END //
+DELIMITER ;
