@@ -623,6 +623,7 @@ Partial Class ucCuentasPorCobrar
         '
         Me.CPCancelar.HeaderText = "Cancelar"
         Me.CPCancelar.Name = "CPCancelar"
+        Me.CPCancelar.Visible = False
         '
         'tabCreditosSobrePagados
         '

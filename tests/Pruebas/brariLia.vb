@@ -1,8 +1,7 @@
 ''' <summary>
 ''' Cuentas por cobrar (007_brariLia ucCuentasPorCobrar) desde el menú: se elige un cliente con el diálogo de búsqueda o por
 ''' su número y se listan sus créditos por cobrar, pagados y sobrepagados, con sus totales; Pagar muestra los abonos y los
-''' productos del crédito (frmAbonosYProductos), donde se paga un abono, y al cerrarse vuelve a leer los créditos; Cancelar
-''' cancela ante el PAC la factura de un crédito pagado.
+''' productos del crédito (frmAbonosYProductos), donde se paga un abono, y al cerrarse vuelve a leer los créditos.
 ''' </summary>
 Public Class CuentasPorCobrar
 
@@ -139,51 +138,6 @@ Public Class CuentasPorCobrar
         Assert.Equal({"", ""}, Vista.Folios)
         Assert.Equal(0, CInt(ValorDe("SELECT COUNT(*) FROM Comprobante40PPD WHERE Credito = @p0", c.Credito)))
         Assert.Equal({"$1,160.00", "$580.00", "$580.00"}, Totales(uc))
-    End Sub
-
-    <Fact>
-    Public Sub ConPaqueteCancelaAnteElPACLaFacturaDeUnCreditoPagado()
-        Dim Ajustes = Configuration.ConfigurationManager.AppSettings
-        Dim Almacen = CInt(Ajustes("Almacen")), Caja = CInt(Ajustes("Caja"))
-        PrepararLaTiendaParaTimbrar()
-        FacturaTimbrada()
-        Dim Operacion = CLng(ValorDe("SELECT MAX(Operacion) FROM AVI028V01 WHERE Almacen = @p0 AND Caja = @p1", Almacen, Caja))
-        Dim Cliente = CInt(ValorDe("SELECT COALESCE(MAX(Cliente), 0) + 1 FROM AVI023CLI"))
-        ValorDe("INSERT INTO AVI023CLI (Cliente, Nombre) VALUES (@p0, 'CLIENTE CANCELA')", Cliente)
-        ValorDe("INSERT INTO AVI043CXC (Almacen, Caja, Operacion, Cliente, [Total a cobrar]) VALUES (@p0, @p1, @p2, @p3, 116)", Almacen, Caja, Operacion, Cliente)
-        ValorDe("INSERT INTO AVI044COB (Almacen, Caja, Operacion, Credito, NumeroDeAbono, [Fecha de cobro], [Importe del cobro], [Importe de abono]) " &
-                "SELECT Almacen, Caja, Operacion, Credito, 1, '2024-01-15', 116, 116 FROM AVI043CXC WHERE Cliente = @p0", Cliente)
-        Dim uc = AbrirDesdeElMenu("Cuentas por cobrar", "Cuentas por cobrar")
-        Escribir(uc, "txtCliente", CStr(Cliente))
-        Pulsar(uc, "btnAceptar")
-        Ctl(Of C1.Win.C1Command.C1DockingTab)(uc, "TabCreditos").SelectedIndex = 1
-        CuandoSeAbra(Of brariLia.frmMotivo)(
-            Sub(f)
-                Escribir(f, "txtMotivo", "VENTA DEVUELTA")
-                Pulsar(f, "btnAceptar")
-            End Sub)
-        ' La columna del botón queda a la derecha: la rejilla se recorre hasta ella, como lo haría una persona.
-        Dim Pagados = Ctl(Of DataGridView)(uc, "dgvCreditosPagados")
-        Dim Cancelar = Pagados.Columns("CPCancelar").Index
-        Pagados.CurrentCell = Pagados.Item(Cancelar, 0)
-        PonerPaquete()
-        Try
-            MarcarCasilla(uc, "dgvCreditosPagados", Cancelar, 0)
-        Finally
-            QuitarPaquete()
-        End Try
-
-        Dim Factura = Function(Campos As String) ValorDe("SELECT " & Campos & " FROM Comprobante40 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion)
-        Assert.Equal({"La factura sera cancelada." & vbCrLf & vbCrLf & "Desea continuar...?"}, Mensajes)
-        Assert.Equal("1 Cancelable sin aceptación VENTA DEVUELTA", Factura("CONCAT(Cancelada, ' ', TipoDeCancelacion, ' ', MotivoDeCancelacion)"))
-        Assert.StartsWith(Today.ToString("yyyy-MM-dd"), CStr(Factura("FechaDeAcuse")))
-        ' El acuse del PAC queda con la factura, y al volver a buscar el crédito se ve cancelada.
-        Assert.Contains("Estatus=""201""", Text.Encoding.UTF8.GetString(CType(ValorDe("SELECT XMLCancelacion FROM FacturaPDFyXML WHERE Almacen = @p0 AND " &
-                                                                                     "Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion), Byte())))
-        Pulsar(uc, "btnCancelar")
-        Escribir(uc, "txtCliente", CStr(Cliente))
-        Pulsar(uc, "btnAceptar")
-        Assert.Equal({"True"}, Celdas(uc, "dgvCreditosPagados", "CPCancelada"))
     End Sub
 
     <Fact>
