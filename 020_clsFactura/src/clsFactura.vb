@@ -505,7 +505,7 @@ Public Class clsFactura
                     Exit Sub
                 End If
                 'Genero el PictureBox con la imagen del QRCode
-                Dim ImgQR As Image = Image.FromFile(IO.Path.Combine(RAU, "CodigoQR" & Comprobante.folio & ".jpg"))
+                Dim ImgQR As Image = Image.FromFile(IO.Path.Combine(RAU, "CodigoQR" & Comprobante.folio & ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar))
                 Try
                     XPB = New PictureBox
                     ' Passing the image's own width and height makes CargarImagen return a

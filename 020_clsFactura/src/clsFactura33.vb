@@ -324,7 +324,7 @@ Public Class clsFactura33
             Terminar(FAvance, TipoDeProceso, CodError, MsgError)
             Exit Sub
         End If
-        Using Imagen As Image = Image.FromFile(RAU & "CodigoQR" & Comprobante.Folio & ".jpg")
+        Using Imagen As Image = Image.FromFile((RAU & "CodigoQR" & Comprobante.Folio & ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar))
             CajaControlRev = New PictureBox With {.Image = oFactura33PPD.CargarImagen(Imagen, Imagen.Width, Imagen.Height)}
         End Using
 

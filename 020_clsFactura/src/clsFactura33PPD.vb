@@ -512,7 +512,7 @@ Public Class clsFactura33PPD
                     Exit Sub
                 End If
                 'Cargamos el código de barras QR en el objeto PictureBox
-                Dim oImagen As Image = Image.FromFile(System.IO.Path.Combine(RAU, "CodigoQR" & Comprobante3_3.Folio & ".jpg"))
+                Dim oImagen As Image = Image.FromFile(System.IO.Path.Combine(RAU, "CodigoQR" & Comprobante3_3.Folio & ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar))
                 Try
                     PictureBox1 = New PictureBox
                     ' The requested size equals the image's own size, so CargarImagen keeps the

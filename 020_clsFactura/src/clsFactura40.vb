@@ -670,7 +670,7 @@ Public Class clsFactura40
             End If
 
             'Obtenemos la imagen
-            Dim myfile As System.Drawing.Image = System.Drawing.Image.FromFile(Path.Combine(RAU, "CodigoQR" & Comprobante.Folio & ".jpg"))
+            Dim myfile As System.Drawing.Image = System.Drawing.Image.FromFile(Path.Combine(RAU, "CodigoQR" & Comprobante.Folio & ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar))
 
             Try
                 CajaControlRev = New PictureBox

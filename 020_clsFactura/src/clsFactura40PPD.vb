@@ -763,7 +763,7 @@ Public Class clsFactura40PPD
             ' is copied into PGImagen first, and the source is disposed, before
             ' BorrarArchivosGenerados deletes CodigoQR{Folio}.jpg further down. Moving that
             ' delete above the Dispose would leave the file in place.
-            CodigoQRTemp = Image.FromFile(System.IO.Path.Combine(RAU, "CodigoQR" & Comprobante.Folio & ".jpg"))
+            CodigoQRTemp = Image.FromFile(System.IO.Path.Combine(RAU, "CodigoQR" & Comprobante.Folio & ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar))
             Try
                 PGImagen = New PictureBox
                 ' Width and height are passed as the target size, so both ratios in

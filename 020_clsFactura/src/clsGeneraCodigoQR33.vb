@@ -93,6 +93,8 @@ Public Class clsGeneraCodigoQR33
                           Optional ByRef CodError As String = "",
                           Optional ByRef MsgError As String = "")
         Try
+            ' libgdiplus no lee "\" como separador, y la carpeta que da el selector de carpetas termina en "\".
+            Archivo = Archivo.Replace("\"c, IO.Path.DirectorySeparatorChar)
             Select Case FormatoDeImagen
                 Case fdi_jpg
                     imgQR.Save(Archivo, System.Drawing.Imaging.ImageFormat.Jpeg)

@@ -87,6 +87,8 @@ Public Class clsGeneraLeeCodigoQR
                           Optional ByRef CodError As String = "",
                           Optional ByRef MsgError As String = "")
         Try
+            ' libgdiplus no lee "\" como separador, y la carpeta que da el selector de carpetas termina en "\".
+            Archivo = Archivo.Replace("\"c, IO.Path.DirectorySeparatorChar)
             ' FormatoDeImagen stays 0, so the file is JPEG; values outside 0 to 3 write nothing
             ' and report no error.
             Select Case FormatoDeImagen

@@ -731,7 +731,7 @@ Public Class clsNotaDeCredito40
             ' Image.FromFile keeps the jpg locked until it is disposed. A copy goes to the
             ' PictureBox and the original is disposed, so BorrarArchivosGenerados can delete the
             ' file.
-            Dim FotoImportada As Image = Image.FromFile(Path.Combine(RAU, "CodigoQR" & Comprobante.Folio & ".jpg"))
+            Dim FotoImportada As Image = Image.FromFile(Path.Combine(RAU, "CodigoQR" & Comprobante.Folio & ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar))
             Try
                 Tmppicture = New PictureBox
                 Tmppicture.Image = CargarImagen(FotoImportada, FotoImportada.Width, FotoImportada.Height)

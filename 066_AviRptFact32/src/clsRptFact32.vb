@@ -37,8 +37,9 @@ Public Class clsRptFact32
         Dim ArchivoPDF As String = rAlmacen("Ruta archivo de facturas PDF").ToString.Trim & rAlmacen("RFC").ToString.Trim & "_factura_" & Replace(Mid(rComprobante("fecha").ToString.Trim, 1, 10), "-", "") & "_" & rComprobante("serie").ToString.Trim & rComprobante("folio").ToString.Trim & ".pdf"
         Reporte.ExportToDisk(ExportFormatType.PortableDocFormat, ArchivoPDF)
         Try
-            ' El visor de PDF del sistema, por xdg-open: en Mono 6, Process.Start(ArchivoPDF) no se lo pasa.
-            Process.Start("xdg-open", """" & ArchivoPDF & """")
+            ' El visor de PDF del sistema, por xdg-open: en Mono 6, Process.Start(ArchivoPDF) no se lo pasa. Recibe la ruta con
+            ' "/" por el "\" de la carpeta del selector de carpetas, que Mono lee como separador y xdg-open no.
+            Process.Start("xdg-open", """" & ArchivoPDF.Replace("\"c, IO.Path.DirectorySeparatorChar) & """")
         Catch ex As Exception
             MsgBox("Se genero la factura en [" & ArchivoPDF & "] pero no se pudo mostrar: " & ex.Message, MsgBoxStyle.Information, "FACTURA")
         End Try

@@ -95,12 +95,13 @@ Public Class clsRptFact40
     ''' <summary>
     ''' Abre con el visor de PDF del sistema el PDF que DescargarArchivosDeFacturas40 dejo junto a su ZIP (o el que genero
     ''' GenerarReporteDeFactura40 o clsRptFact40PPD). Lo abre xdg-open: en Mono 6, Process.Start(ArchivoPDF) no se lo pasa.
+    ''' xdg-open recibe la ruta con "/" por el "\" de la carpeta del selector de carpetas, que Mono lee como separador y él no.
     ''' </summary>
     Public Sub MostrarPDFDeFacturas40(ByVal RutaDelArchivo As String, ByVal ArchivoZIP As String)
         Dim ArchivoPDF As String = RutaDelArchivo & Path.ChangeExtension(ArchivoZIP, ".pdf")
         If File.Exists(ArchivoPDF) Then
             Try
-                Process.Start("xdg-open", """" & ArchivoPDF & """")
+                Process.Start("xdg-open", """" & ArchivoPDF.Replace("\"c, IO.Path.DirectorySeparatorChar) & """")
             Catch ex As Exception
                 MsgBox("La factura quedo en [" & ArchivoPDF & "] pero no se pudo mostrar: " & ex.Message, MsgBoxStyle.Information, "FACTURA")
             End Try

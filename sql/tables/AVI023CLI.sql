@@ -42,8 +42,9 @@ CREATE TABLE AVI023CLI (
     `Fecha de actualizacion`     DATE          NULL,
     -- 020_clsFactura: the customer's SAT c_UsoCFDI, written as Receptor UsoCFDI of its invoices.
     UsoCFDI                      VARCHAR(4)    NULL,
-    -- 007_brariLia (sp_DatosCliente): 'M' for a company's 12-character RFC, 'F' for a person's 13, else ''.
-    PersonaFisicaOMoral          VARCHAR(1)    AS (CASE CHAR_LENGTH(TRIM(COALESCE(RFC, ''))) WHEN 12 THEN 'M' WHEN 13 THEN 'F' ELSE '' END) VIRTUAL,
+    -- 007_brariLia (sp_DatosCliente): 'M' for a company's 12-character RFC, 'F' for a person's 13, else ''; counted
+    -- without the hyphens that 049's Clientes keeps in it (XXXX-999999-XXX), as its VerificaTipoDePersonaSAT counts.
+    PersonaFisicaOMoral          VARCHAR(1)    AS (CASE CHAR_LENGTH(REPLACE(TRIM(COALESCE(RFC, '')), '-', '')) WHEN 12 THEN 'M' WHEN 13 THEN 'F' ELSE '' END) VIRTUAL,
     -- 022_clsVentas: the debt at which the register warns of it (yellow alarm) or denies credit (red), 0 for none
     -- (sp_SaldoEnCreditoPorCliente).
     `Limite para notificacion de adeudo`  DECIMAL(18,2) NOT NULL DEFAULT 0,

@@ -15,7 +15,8 @@ Public Class PruebasReimprimirFactura
     Private Shared Function ClienteNuevo() As (Cliente As Integer, Nombre As String)
         IO.Directory.CreateDirectory(Carpeta)
         ValorDe("INSERT IGNORE INTO AVI002ALM (Almacen, Nombre) VALUES (@p0, 'Almacen de pruebas')", Almacen)
-        ValorDe("UPDATE AVI002ALM SET RFC = 'AAA010101AAA', [Ruta archivo de facturas PDF] = @p1 WHERE Almacen = @p0", Almacen, Carpeta)
+        ' La carpeta de PDF como la deja el selector de carpetas de Almacenes: con "\" al final.
+        ValorDe("UPDATE AVI002ALM SET RFC = 'AAA010101AAA', [Ruta archivo de facturas PDF] = @p1 WHERE Almacen = @p0", Almacen, Carpeta.TrimEnd("/"c) & "\")
         ValorDe("INSERT IGNORE INTO AVI003CAJ (Almacen, Caja) VALUES (@p0, @p1)", Almacen, Caja)
         Dim Cliente = CInt(ValorDe("SELECT COALESCE(MAX(Cliente), 0) + 1 FROM AVI023CLI"))
         Dim Nombre = "REIMPRESION " & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()

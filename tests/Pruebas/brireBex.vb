@@ -92,6 +92,24 @@ Public Class Clientes
     End Sub
 
     <Fact>
+    Public Sub AlClienteDadoDeAltaSeLeFacturaHastaLaRevisionDelPaqueteDeTimbres()
+        Dim uc = AbrirDesdeElMenu("Catálogos", "Clientes")
+        Pulsar(uc, "btnNuevo")
+        Escribir(uc, "txtRFC", NuevoRFC())
+        Escribir(uc, "txtNombre", "CLIENTE A FACTURAR")
+        norraNix.ElegirEnBuscar("Simplificado")
+        Pulsar(uc, "btnBuscarRegimen")
+        Pulsar(uc, "btnAceptar")
+        Dim Cliente = CInt(Mensajes.Last().Split(" "c).Last())
+
+        ' Con su RFC como lo guarda la pantalla, con guiones, la caja tiene los usos del CFDI de una persona física que
+        ' elegir, y la factura llega a la revisión del paquete de timbres, que no hay.
+        PruebasVentas.VenderConFactura(Cliente)
+        Assert.DoesNotContain("Debe especificar cual será el uso que se le dé al CFDI", Mensajes)
+        Assert.Contains(Mensajes, Function(m) m.StartsWith("Codigo de error: [ERR.PAQUETE]"))
+    End Sub
+
+    <Fact>
     Public Sub RechazaUnRFCMalFormadoORepetidoYElAltaSinNombreNiRegimen()
         Dim RFC = NuevoRFC(), Otro = NuevoCliente("CLIENTE CON RFC")
         ValorDe("UPDATE AVI023CLI SET RFC = @p0 WHERE Cliente = @p1", RFC, Otro)

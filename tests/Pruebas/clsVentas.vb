@@ -58,7 +58,9 @@ Public Class PruebasVentas
         CuandoSeAbra(Of brariLia.frmSeleccionDeImpresion)(
             Sub(f)
                 Pulsar(f, Boton)
-                If Boton = "btnFactura" Then Pulsar(f, "btnIr")
+                ' Si Ir no deja pedir la factura, con su mensaje se elige sin impresión para que la venta termine.
+                If Boton = "btnFactura" Then Mensajes.AddRange(Contestando(Sub() Pulsar(f, "btnIr")))
+                If f.Visible Then Pulsar(f, "btnNada")
             End Sub)
     End Sub
 

@@ -20,7 +20,7 @@ Public Class norraNix
     End Function
 
     ''' <summary>En el diálogo de búsqueda que se abra, busca Texto y elige el primer renglón.</summary>
-    Private Shared Sub ElegirEnBuscar(Texto As String)
+    Friend Shared Sub ElegirEnBuscar(Texto As String)
         CuandoSeAbra(Of aviCajas.frmBuscar)(
             Sub(f)
                 Escribir(f, "txtCadena", Texto)
@@ -200,15 +200,14 @@ Public Class norraNix
         Pulsar(uc, "btnCargarArchivoKey")
         ElegirArchivo(IO.Path.Combine(Carpeta, "CSD.cer"))
         Pulsar(uc, "btnCargarArchivoCer")
-        ' Se guarda la carpeta de antes: 020 guarda el código QR de la factura con Image.Save, que en Mono no lee "\" como separador.
-        Escribir(uc, "txtRutaUtilerias", Utilerias)
         Pulsar(uc, "btnAceptar")
         Assert.Equal({"El registro [" & Almacen & "] se actualizo correctamente."}, Mensajes)
         Assert.Equal({"CSD.key.pem", "CSD.cer.txt"}, {"NombreKey", "NombreCer"}.Select(Function(c) ValorDe("SELECT " & c & " FROM AVI002ALM WHERE Almacen = @p0", Almacen)))
         Dim Certificado = IO.File.ReadAllBytes(IO.Path.Combine(Carpeta, "CSD.cer"))
         Assert.Equal(Certificado, Convert.FromBase64String(Text.Encoding.ASCII.GetString(CType(ValorDe("SELECT ArchivoCer FROM AVI002ALM WHERE Almacen = @p0", Almacen), Byte())).TrimEnd(ChrW(0))))
 
-        ' La factura lleva ese certificado, y su sello es el de su cadena original con esa llave.
+        ' La factura, timbrada con la carpeta como la deja el selector, lleva ese certificado, y su sello es el de su cadena
+        ' original con esa llave.
         Dim Archivo = FacturaTimbrada()
         Dim Factura = XDocument.Load(Archivo).Root
         Assert.Equal(Convert.ToBase64String(Certificado), Factura.@Certificado)
