@@ -17,9 +17,11 @@ Partial Public Class ucCapturaDeProductos
             ' False.
             LimpiarElementosSeleccionadosIntereses()
             If rbFactura.Checked Then
-                If Not IsNothing(ConImpR.impuesto) Then
+                ' Leídas de la cuenta grabada, las retenciones son solo las de los renglones que las tienen, con su Secuencia.
+                Dim R As Integer = If(IsNothing(ConImpR.Secuencia), NumeroDeRegistro, Array.IndexOf(ConImpR.Secuencia, NumeroDeRegistro))
+                If Not IsNothing(ConImpR.impuesto) AndAlso R >= 0 Then
                     For iR As Integer = 0 To dgvImpuestosR.Rows.Count - 1
-                        If dgvImpuestosR.Item(0, iR).Value = ConImpR.impuesto(NumeroDeRegistro) And dgvImpuestosR.Item(6, iR).Value = ConImpR.TasaOCuota(NumeroDeRegistro) * 100 Then
+                        If dgvImpuestosR.Item(0, iR).Value = ConImpR.impuesto(R) And dgvImpuestosR.Item(6, iR).Value = ConImpR.TasaOCuota(R) * 100 Then
                             dgvImpuestosR.Item(2, iR).Value = True
                             dgvImpuestosR.Refresh()
                         End If
@@ -35,8 +37,7 @@ Partial Public Class ucCapturaDeProductos
                             End If
                         Else
                             ' Outside operation 2, transferred taxes are looked up one position
-                            ' before NumeroDeRegistro, while retained taxes use NumeroDeRegistro
-                            ' itself.
+                            ' before NumeroDeRegistro (the saved line's Secuencia).
                             If dgvImpuestosT.Item(0, iT).Value = ConImpT.impuesto(NumeroDeRegistro - 1) And dgvImpuestosT.Item(6, iT).Value = ConImpT.TasaOCuota(NumeroDeRegistro - 1) * 100 Then
                                 dgvImpuestosT.Item(2, iT).Selected = True
                                 dgvImpuestosT.Item(2, iT).Value = True

@@ -282,6 +282,8 @@ Partial Public Class ucCapturaDeProductos
                                     ElseIf sCurrentNodeName = "cfdi:Retencion" Then
 
                                         If ProcesarImpuestos Then
+                                            ' Los atributos de la retención son los del traslado (Base, Impuesto, TipoFactor, TasaOCuota, Importe).
+                                            AgregarTrasladoAlArray(ItemsXIMpRconceptos, reader.Name, reader.Value)
                                         End If
 
 

@@ -241,12 +241,11 @@ Public Class ucEstadoDeCuenta
     End Sub
 
     ''' <summary>
-    ''' Imprime el estado de cuenta que se muestra (los cuatro saldos y el detalle) desde una vista previa.
+    ''' Imprime el estado de cuenta que se muestra (los cuatro saldos y el detalle) en la impresora predeterminada, llevado
+    ''' al ancho de la hoja por mdlImpresion (030) como las notas y los tickets.
     ''' </summary>
     Private Sub btnImprimir_Click(sender As Object, e As EventArgs) Handles btnImprimir.Click
         Dim Lineas As New List(Of String)
-        Dim Siguiente As Integer = 0
-        Dim Documento As New Printing.PrintDocument With {.DocumentName = "Estado de cuenta del cliente " & pCliente}
         Lineas.Add("ESTADO DE CUENTA DEL CLIENTE " & pCliente & "  DEL " & pFecDsd & " AL " & pFecHst)
         Lineas.Add("")
         Lineas.Add(LineaDeSaldo(Label13.Text, txtCargosAnt, txtAbonosAnt, txtSaldoAnt))
@@ -262,24 +261,7 @@ Public Class ucEstadoDeCuenta
         Lineas.Add(LineaDeSaldo(Label15.Text, txtCargosPos, txtAbonosPos, txtSaldoPos))
         Lineas.Add(LineaDeSaldo(Label16.Text, txtCargosGlo, txtAbonosGlo, txtSaldoGlo))
 
-        ' Cada página escribe las líneas que le caben y deja las demás para la siguiente.
-        AddHandler Documento.BeginPrint, Sub() Siguiente = 0
-        AddHandler Documento.PrintPage,
-            Sub(s As Object, ev As Printing.PrintPageEventArgs)
-                Using Letra As New Font(FontFamily.GenericMonospace, 8)
-                    Dim Y As Single = ev.MarginBounds.Top
-                    While Siguiente < Lineas.Count AndAlso Y + Letra.GetHeight(ev.Graphics) <= ev.MarginBounds.Bottom
-                        ev.Graphics.DrawString(Lineas(Siguiente), Letra, Brushes.Black, ev.MarginBounds.Left, Y)
-                        Y += Letra.GetHeight(ev.Graphics)
-                        Siguiente += 1
-                    End While
-                End Using
-                ev.HasMorePages = Siguiente < Lineas.Count
-            End Sub
-
-        Using Vista As New PrintPreviewDialog With {.Document = Documento, .Width = 800, .Height = 700}
-            Vista.ShowDialog(Me)
-        End Using
+        MandarAImprimir("Estado de cuenta del cliente " & pCliente, Lineas, Lineas.Max(Function(l) l.Length), 0, "")
     End Sub
 
     Private Function LineaDeSaldo(Titulo As String, Cargos As TextBox, Abonos As TextBox, Saldo As TextBox) As String

@@ -12,7 +12,7 @@ Partial Public Class PruebasVentas
     ''' El texto (por el dispositivo txtwrite de Ghostscript) del PDF que cups-pdf deja en ~/PDF desde Desde y que contiene Marca;
     ''' espera hasta 30 segundos. Vacío si no llega.
     ''' </summary>
-    Private Shared Function HojaImpresa(Desde As Date, Marca As String) As String
+    Friend Shared Function HojaImpresa(Desde As Date, Marca As String) As String
         Dim Carpeta = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim Limite = Now.AddSeconds(30)
         Do

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' El estado de cuenta del cliente (036_garneLix ucEstadoDeCuenta) dentro de la ficha de clientes (049, Catálogos →
 ''' Clientes, pestaña Estado de cuenta): desde un renglón se abren la venta (frmVenta) y sus pagos (frmPagos), y el estado
-''' se imprime desde su vista previa a la impresora predeterminada (la cola PDF). Los saldos los prueba brireBex.vb.
+''' se imprime en la impresora predeterminada (la cola PDF). Los saldos los prueba brireBex.vb.
 ''' </summary>
 Public Class EstadoDeCuenta
 
@@ -84,27 +84,20 @@ Public Class EstadoDeCuenta
     End Sub
 
     <Fact>
-    Public Sub ImprimeElEstadoDeCuentaDesdeLaVistaPrevia()
-        Dim uc = EstadoDeCuentaDe(NuevoCliente())
-        Dim Trabajo = UltimoTrabajoDeImpresion()
-        ' El primer botón de la barra de la vista previa es Imprimir; se pulsa con la ventana ya inactiva, como una persona.
-        CuandoSeAbra(Of PrintPreviewDialog)(
-            Sub(v)
-                Inactivo()
-                Dim Barra = v.Controls.OfType(Of ToolBar)().Single()
-                GetType(ToolBar).GetMethod("OnButtonClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Barra, {New ToolBarButtonClickEventArgs(Barra.Buttons(0))})
-                v.Close()
-            End Sub)
+    Public Sub ImprimeElEstadoDeCuentaEnteroEnLaHoja()
+        Dim Cliente = NuevoCliente()
+        ' Una segunda venta del mes, sin pagos y de importes grandes.
+        ValorDe("INSERT INTO AVI028V01 (Almacen, Caja, Operacion, `Fecha de venta`, `Hora de venta`, Cliente, `Global de importe de venta`, `Total de impuestos trasladados`) " &
+                "VALUES (36, 1, @p0, '2025/01/20', '12:00:00', @p1, 108125, 17300)", Cliente * 10L + 1, Cliente)
+        Dim uc = EstadoDeCuentaDe(Cliente)
+        Dim Desde = Now.AddSeconds(-1)
         Pulsar(uc, "btnImprimir")
 
+        ' Los renglones llegan enteros a la hoja, hasta la última columna (Saldo).
+        Dim Hoja = PruebasVentas.HojaImpresa(Desde, "CLIENTE " & Cliente & " ")
         Assert.Empty(Mensajes)
-        Assert.True(UltimoTrabajoDeImpresion() > Trabajo)
+        Assert.Matches("OPERACION DE VENTA\s+580\.00\s+580\.00\s+0\.00", Hoja)
+        Assert.Matches("OPERACION DE VENTA\s+125,425\.00\s+0\.00\s+125,425\.00", Hoja)
+        Assert.Matches("Saldo global\s+Cargos\s+\$126,005\.00\s+Abonos\s+\$580\.00\s+Saldo\s+\$125,425\.00", Hoja)
     End Sub
-
-    ''' <summary>El número del último trabajo de la cola PDF de CUPS (0 si no hay).</summary>
-    Private Shared Function UltimoTrabajoDeImpresion() As Integer
-        Dim Salida = Process.Start(New ProcessStartInfo("lpstat", "-W all -o PDF") With {.RedirectStandardOutput = True, .UseShellExecute = False}).StandardOutput.ReadToEnd()
-        Return Text.RegularExpressions.Regex.Matches(Salida, "^PDF-(\d+)", Text.RegularExpressions.RegexOptions.Multiline).Cast(Of Text.RegularExpressions.Match)().
-            Select(Function(m) CInt(m.Groups(1).Value)).DefaultIfEmpty(0).Max()
-    End Function
 End Class

@@ -166,22 +166,23 @@ Public Class PruebasCapturaDeCompras
         Dim Archivo = IO.Path.Combine(IO.Path.GetTempPath(), "cfdi008.xml")
         IO.File.WriteAllText(Archivo,
             "<?xml version=""1.0"" encoding=""UTF-8""?>" &
-            "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" Version=""3.3"" Serie=""FA"" Folio=""1234"" SubTotal=""300.00"" Total=""348.00"">" &
+            "<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"" Version=""4.0"" Serie=""FA"" Folio=""1234"" SubTotal=""300.00"" Total=""340.00"">" &
             "<cfdi:Emisor Rfc=""AAA010101AAA"" Nombre=""PROVEEDOR"" RegimenFiscal=""601""/><cfdi:Conceptos>" &
-            Concepto("LAP-01", "100", "2.00", "200.00", "32.00") & Concepto("GOM-09", "20", "5.00", "100.00", "16.00") &
-            "</cfdi:Conceptos><cfdi:Impuestos TotalImpuestosTrasladados=""48.00""><cfdi:Traslados>" &
+            Concepto("LAP-01", "100", "2.00", "200.00", "32.00", "8.00") & Concepto("GOM-09", "20", "5.00", "100.00", "16.00") &
+            "</cfdi:Conceptos><cfdi:Impuestos TotalImpuestosRetenidos=""8.00"" TotalImpuestosTrasladados=""48.00"">" &
+            "<cfdi:Retenciones><cfdi:Retencion Impuesto=""002"" Importe=""8.00""/></cfdi:Retenciones><cfdi:Traslados>" &
             "<cfdi:Traslado Impuesto=""002"" TipoFactor=""Tasa"" TasaOCuota=""0.160000"" Importe=""48.00""/></cfdi:Traslados></cfdi:Impuestos>" &
             "</cfdi:Comprobante>")
 
         Dim Leido = ""
-        CapturarCompra(Proveedor,
+        Dim uc = CapturarCompra(Proveedor,
             Sub(f)
                 ElegirAlmacen(f)
                 Ctl(Of RadioButton)(f, "rbFactura").Checked = True
                 ElegirArchivo(Archivo)
                 Pulsar(f, "btnLeerXML")
                 Leido = $"{Ctl(Of TextBox)(f, "tbSerie").Text}-{Ctl(Of TextBox)(f, "tbFactura").Text} {Ctl(Of DataGridView)(f, "dgvProductos").Rows.Count} " &
-                        $"{Ctl(Of TextBox)(f, "tbSubTotal").Text} {Ctl(Of TextBox)(f, "tbImpuestosT").Text} {Ctl(Of TextBox)(f, "tbTotal").Text}"
+                        $"{Ctl(Of TextBox)(f, "tbSubTotal").Text} {Ctl(Of TextBox)(f, "tbImpuestosT").Text} {Ctl(Of TextBox)(f, "tbImpuestosR").Text} {Ctl(Of TextBox)(f, "tbTotal").Text}"
                 ' El primer concepto suma a las existencias del producto local que se busca en su celda Buscar.
                 Ctl(Of DataGridView)(f, "dgvProductos").FirstDisplayedScrollingColumnIndex = 12
                 MarcarCasilla(f, "dgvProductos", 15, 0)
@@ -196,13 +197,22 @@ Public Class PruebasCapturaDeCompras
                 Pulsar(f, "btnAceptar")
             End Sub)
 
-        Assert.Equal("FA-1234 2 300.00 48.00 348.00", Leido)
+        Assert.Equal("FA-1234 2 300.00 48.00 8.00 340.00", Leido)
         Assert.Equal(Producto, ValorDe("SELECT [Producto local] FROM AVI045PCP WHERE Proveedor = @p0 AND Secuencia = 1", Proveedor))
         Assert.Equal(105.0, CDbl(ValorDe("SELECT Existencia FROM AVI010EXI WHERE Almacen = @p0 AND Producto = @p1", Almacen, Producto)))
+        Assert.Equal("FA 1234 8.00 340.00", ValorDe("SELECT CONCAT([Letra de factura], ' ', Factura, ' ', [Impuestos retenidos], ' ', [Total a pagar]) FROM AVI045CXP WHERE Proveedor = @p0", Proveedor))
+        Assert.Equal("1 T 002 0.160000 32.00,1 R 002 0.040000 8.00,2 T 002 0.160000 16.00",
+                     ValorDe("SELECT GROUP_CONCAT(CONCAT(Secuencia, ' ', [Tipo de impuesto], ' ', Impuesto, ' ', Tasa, ' ', Importe) ORDER BY Secuencia, [Tipo de impuesto] DESC) FROM AVI045ICP WHERE Proveedor = @p0", Proveedor))
+
+        ' La cuenta grabada se vuelve a ver con su retención, que solo tiene su primer renglón.
+        Dim Vista = ""
+        CuandoSeAbra(Of Form)(Sub(f)
+                                  Vista = $"{Ctl(Of TextBox)(f, "tbImpuestosR").Text} {Ctl(Of TextBox)(f, "tbTotal").Text}"
+                                  f.Close()
+                              End Sub)
+        MarcarCasilla(uc, "dgvCuentasPorPagar", 0, 0)
+        Assert.Equal("8.00 340.00", Vista)
         Assert.Equal({"El registro ha sido actualizado correctamente."}, Mensajes)
-        Assert.Equal("FA 1234 348.00", ValorDe("SELECT CONCAT([Letra de factura], ' ', Factura, ' ', [Total a pagar]) FROM AVI045CXP WHERE Proveedor = @p0", Proveedor))
-        Assert.Equal("1 002 0.160000 32.00,2 002 0.160000 16.00",
-                     ValorDe("SELECT GROUP_CONCAT(CONCAT(Secuencia, ' ', Impuesto, ' ', Tasa, ' ', Importe) ORDER BY Secuencia) FROM AVI045ICP WHERE Proveedor = @p0 AND [Tipo de impuesto] = 'T'", Proveedor))
     End Sub
 
     <Fact>
@@ -313,10 +323,12 @@ Public Class PruebasCapturaDeCompras
         Assert.Equal(0, Canceladas.Rows.Count)
     End Sub
 
-    Private Shared Function Concepto(Codigo As String, Cantidad As String, Precio As String, Importe As String, Iva As String) As String
+    ''' <summary>Un concepto con su IVA trasladado del 16 % y, si se da, su IVA retenido del 4 %.</summary>
+    Private Shared Function Concepto(Codigo As String, Cantidad As String, Precio As String, Importe As String, Iva As String, Optional Retencion As String = "") As String
         Return $"<cfdi:Concepto ClaveProdServ=""44121706"" NoIdentificacion=""{Codigo}"" Cantidad=""{Cantidad}"" ClaveUnidad=""H87"" Unidad=""PIEZA"" " &
                $"Descripcion=""PRODUCTO {Codigo}"" ValorUnitario=""{Precio}"" Importe=""{Importe}""><cfdi:Impuestos><cfdi:Traslados>" &
                $"<cfdi:Traslado Base=""{Importe}"" Impuesto=""002"" TipoFactor=""Tasa"" TasaOCuota=""0.160000"" Importe=""{Iva}""/>" &
-               "</cfdi:Traslados></cfdi:Impuestos></cfdi:Concepto>"
+               "</cfdi:Traslados>" & If(Retencion = "", "", $"<cfdi:Retenciones><cfdi:Retencion Base=""{Importe}"" Impuesto=""002"" TipoFactor=""Tasa"" " &
+               $"TasaOCuota=""0.040000"" Importe=""{Retencion}""/></cfdi:Retenciones>") & "</cfdi:Impuestos></cfdi:Concepto>"
     End Function
 End Class
