@@ -219,9 +219,6 @@ Public Class frmPrincipal
         ElseIf EsMono AndAlso c.GetType() Is GetType(ComboBox) Then
             RemoveHandler CType(c, ComboBox).SelectedIndexChanged, AddressOf AvisarCambioDeTexto
             AddHandler CType(c, ComboBox).SelectedIndexChanged, AddressOf AvisarCambioDeTexto
-        ElseIf EsMono AndAlso TypeOf c Is ToolBar AndAlso TypeOf c.FindForm() Is PrintPreviewDialog Then
-            RemoveHandler CType(c, ToolBar).ButtonClick, AddressOf ImprimirDesdeLaVista
-            AddHandler CType(c, ToolBar).ButtonClick, AddressOf ImprimirDesdeLaVista
         End If
         ' Los controles que se agreguen después también avisan.
         RemoveHandler c.ControlAdded, AddressOf Enganchar
@@ -229,17 +226,6 @@ Public Class frmPrincipal
         For Each h As Control In c.Controls
             Enganchar(h, Nothing)
         Next
-    End Sub
-
-    ''' <summary>
-    ''' El botón Imprimir de la vista previa de Mono, el primero de su barra, no imprime (solo escribe "do print here"): se
-    ''' imprime el documento como en .NET, a la impresora del documento.
-    ''' </summary>
-    Private Shared Sub ImprimirDesdeLaVista(sender As Object, e As ToolBarButtonClickEventArgs)
-        If CType(sender, ToolBar).Buttons.IndexOf(e.Button) <> 0 Then Return
-        Dim Documento = CType(CType(sender, Control).FindForm(), PrintPreviewDialog).Document
-        Documento.PrintController = New Printing.StandardPrintController
-        Documento.Print()
     End Sub
 
     Private Shared Sub AvisarCambioDeTexto(sender As Object, e As EventArgs)
