@@ -1,5 +1,6 @@
 -- Changes a tax's type, name, description, percentage, user and date (evdeRia.clsMantImpuestos.RegrabarDatosImpuesto).
--- Status row: Resultado 'OK', or 'ERROR' with the reason in "Codigo de error"; Llave is the tax.
+-- Status row: Resultado 'OK', or 'ERROR' with the reason in "Codigo de error"; Llave is the tax. Its SAT key comes by the
+-- new name, as in sp_GrabarDatosImpuesto; a name that the SAT doesn't hold keeps the key it had.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosImpuesto(IN Llave INT, IN TipoDeImpuesto CHAR(1), IN Impuesto VARCHAR(50), IN Descripcion VARCHAR(50),
     IN Porcentaje DOUBLE, IN Usuario VARCHAR(15), IN FechaDeActualizacion VARCHAR(10))
@@ -15,7 +16,8 @@ BEGIN
     ELSE
         UPDATE AVI015IMP i
         SET i.`Tipo de impuesto` = TipoDeImpuesto, i.Impuesto = Impuesto, i.Descripcion = Descripcion, i.Porcentaje = Porcentaje,
-            i.Usuario = Usuario, i.`Fecha de actualizacion` = FechaDeActualizacion
+            i.Usuario = Usuario, i.`Fecha de actualizacion` = FechaDeActualizacion,
+            i.ClaveImpuesto = COALESCE((SELECT t.Impuesto FROM SAT.SATTasaOCuota t WHERE t.Nombre = TRIM(Impuesto) LIMIT 1), i.ClaveImpuesto)
         WHERE i.Llave = Llave;
         SELECT 'OK' AS Resultado, Llave AS Llave, '' AS `Codigo de error`;
     END IF;

@@ -1,9 +1,48 @@
 ''' <summary>
 ''' Catálogos de bancos y de tipos de moneda (062_AviBancos) desde el menú: alta, búsqueda con el diálogo
 ''' de búsqueda, cambio y baja; y las reglas de cada uno (descripción obligatoria, número inexistente,
-''' número que sigue al mayor, moneda usada en pagos).
+''' número que sigue al mayor, moneda usada en pagos); la moneda hecha aquí lleva su clave del SAT al
+''' producto y a sus precios en pesos.
 ''' </summary>
 Public Class PruebasAviBancos
+
+    ''' <summary>
+    ''' La moneda de clave USD, hecha en Catálogos → Tipos de moneda como DOLAR (compra 19, venta 20) si aún no está;
+    ''' devuelve su descripción.
+    ''' </summary>
+    Friend Shared Function Dolar() As String
+        If ValorDe("Select Descripcion from AVI011MON where Clave = 'USD'") Is Nothing Then
+            Dim uc = AbrirDesdeElMenu("Catálogos", "Tipos de moneda")
+            Pulsar(uc, "btnNuevo")
+            Escribir(uc, "tbNombre", "DOLAR")
+            Escribir(uc, "tbValorDeCompra", "19")
+            Escribir(uc, "tbValorDeVenta", "20")
+            Pulsar(uc, "btnAceptar")
+        End If
+        Return CStr(ValorDe("Select Descripcion from AVI011MON where Clave = 'USD'"))
+    End Function
+
+    <Fact>
+    Public Sub UnProductoEnLaMonedaHechaAquiLaConservaYMuestraSuPrecioEnPesos()
+        Dim Moneda = Dolar()
+        ValorDe("INSERT IGNORE INTO AVI015PLP (Lista, Descripcion, Porcentaje, Signo) VALUES (0, 'Base', 0, '+')")
+        Dim Producto = MantProductos.CodigoNuevo()
+        Dim p = MantProductos.DarDeAlta(Producto)
+        MantProductos.Capturar(p, "Taladro importado")
+        Ctl(Of ComboBox)(p, "cmbTipoDeMoneda").SelectedItem = Moneda
+        MantProductos.MarcarIva(p)
+        MantProductos.CapturarPrecio(p, 1, 1, "12.76")
+        Pulsar(p, "btnAceptar")
+        Escribir(p, "txtProducto", Producto)
+        Pulsar(p, "btnAceptar")
+        Assert.Equal(Moneda, Ctl(Of ComboBox)(p, "cmbTipoDeMoneda").Text)
+
+        Dim uc = AbrirDesdeElMenu("Catálogos", "Listas de precios")
+        Escribir(uc, "txtProducto", Producto)
+        Pulsar(uc, "btnBuscar")
+        Assert.Equal("255.20", Ctl(Of DataGridView)(uc, "dgvListasDePrecios").Rows.Cast(Of DataGridViewRow)().
+                     Where(Function(r) CStr(r.Cells("Lista").Value) = "0").Select(Function(r) CStr(r.Cells("PrecioMN").Value)).Single())
+    End Sub
 
     <Fact>
     Public Sub BancoAltaBusquedaCambioYBaja()

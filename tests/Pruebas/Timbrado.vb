@@ -50,7 +50,7 @@ Public Module Timbrado
         ValorDe("INSERT INTO AVI028V02 (Almacen, Caja, Operacion, Secuencia, Producto, Descripcion, Cantidad, Unidad, [Precio unitario], " &
                 "[Precio unitario con impuestos], [Importe de venta], [Importe de venta con impuestos], [Impuestos trasladados]) " &
                 "VALUES (@p0, @p1, @p2, 1, 'P006', 'PRODUCTO 006', 1, 'PIEZA', 100, 116, 100, 116, 16)", Almacen, Caja, Operacion)
-        ValorDe("INSERT INTO AVI028IRT (Almacen, Caja, Operacion, Secuencia, Llave, Base, Importe) VALUES (@p0, @p1, @p2, 1, 606, 100, 16)", Almacen, Caja, Operacion)
+        ValorDe("INSERT INTO AVI028IRT (Almacen, Caja, Operacion, Secuencia, Llave, Base, Importe) VALUES (@p0, @p1, @p2, 1, @p3, 100, 16)", Almacen, Caja, Operacion, IVA16())
         ValorDe("INSERT INTO AVI025PAG (Almacen, Caja, Operacion, Consecutivo, [Total a pagar], [Total pagado], Importe) VALUES (@p0, @p1, @p2, 0, 116, 116, 116)",
                 Almacen, Caja, Operacion)
         Dim NombrePDF = "", ArchivoPDF = "", NombreXML = "", ArchivoXML = "", Codigo = "", Mensaje = ""
@@ -112,6 +112,18 @@ Public Module Timbrado
         ValorDe("UPDATE AVI023CLI SET Nombre = 'PUBLICO EN GENERAL', RFC = 'XAXX010101000', CodigoPostal = '06000', Pais = 'MEX', " &
                 "ClaveRegimenFiscal = 616, UsoCFDI = 'S01' WHERE Cliente = @p0", CInt(Ajustes("ClienteGenerico")))
         ValorDe("INSERT IGNORE INTO AVI010PRO (Producto, Descripcion, ClaveProdServ, ClaveUnidad) VALUES ('P006', 'PRODUCTO 006', '01010101', 'H87')")
-        ValorDe("INSERT IGNORE INTO AVI015IMP (Llave, [Tipo de impuesto], Impuesto, Descripcion, Porcentaje, ClaveImpuesto) VALUES (606, 'T', 'IVA', 'IVA 16%', 16, '002')")
     End Sub
+
+    ''' <summary>
+    ''' El IVA trasladado del 16 % del catálogo de impuestos, dado de alta como lo hace Catálogos → Impuestos
+    ''' (evdeRia.clsMantImpuestos) si aún no está; devuelve su llave.
+    ''' </summary>
+    Public Function IVA16() As Integer
+        Const Consulta = "SELECT MIN(Llave) FROM AVI015IMP WHERE [Tipo de impuesto] = 'T' AND ClaveImpuesto = '002' AND Porcentaje = 16"
+        If ValorDe(Consulta) Is Nothing Then
+            Call New evdeRia.clsMantImpuestos().GrabarDatosImpuesto(Ajustes("BaseDeDatos"), Ajustes("Servidor"), "T", "IVA", "IVA 16%", 16, "PRUEBAS",
+                                                                      Format(Now, "yyyy-MM-dd")).Close()
+        End If
+        Return CInt(ValorDe(Consulta))
+    End Function
 End Module

@@ -160,8 +160,7 @@ Public Class PruebasCapturarPago
         ' Catálogos → Productos graba la moneda del producto con su clave del SAT.
         Dim Lista = CInt(ValorDe("SELECT COALESCE(MAX(Lista), 0) + 1 FROM AVI015PLP"))
         ValorDe("INSERT INTO AVI015PLP (Lista, Descripcion, Porcentaje, Signo) VALUES (@p0, 'Lista 019', 0, '+')", Lista)
-        ValorDe("INSERT INTO AVI011MON ([Tipo de moneda], Descripcion, [Valor de cambio compra], [Valor de cambio], Clave) " &
-                "SELECT MAX([Tipo de moneda]) + 1, 'DOLAR AMERICANO', 19, 20, 'USD' FROM AVI011MON HAVING NOT EXISTS (SELECT 1 FROM AVI011MON WHERE Clave = 'USD')")
+        PruebasAviBancos.Dolar()
         Dim Esperado As New List(Of String)
         For Each p In {(Moneda:="MXN", Precio:=10D, EnPesos:="10.00"), (Moneda:="USD", Precio:=50D, EnPesos:="1,000.00")}
             Dim Producto = "M" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper()

@@ -18,7 +18,7 @@ Public Class PruebasVentas
         Dim Presentacion = 92200 + If(CambiarCantidad, 1, 0) + If(CambiarImporte, 2, 0)
         ValorDe("INSERT IGNORE INTO AVI009PRE (Presentacion, Descripcion, [Permitir cambiar cantidad de producto], [Permitir cambiar importe del producto]) " &
                 "VALUES (@p0, 'PIEZA', @p1, @p2)", Presentacion, CambiarCantidad, CambiarImporte)
-        ValorDe("INSERT IGNORE INTO AVI015IMP (Llave, [Tipo de impuesto], Impuesto, Descripcion, Porcentaje, ClaveImpuesto) VALUES (606, 'T', 'IVA', 'IVA 16%', 16, '002')")
+        IVA16()
         ValorDe("INSERT INTO AVI010PRO (Producto, Descripcion, ClaveProdServ, ClaveUnidad, Presentacion) VALUES (@p0, @p1, '27111602', 'H87', @p2)",
                 Codigo, Descripcion, Presentacion)
         ValorDe("INSERT INTO AVI010PLP (Producto, Lista, [Precio de venta]) VALUES (@p0, 0, @p1)", Codigo, Precio)
@@ -214,7 +214,8 @@ Public Class PruebasVentas
         Dim Operacion = UltimaVenta()
         Assert.Equal(4D, CDec(ValorDe("SELECT Cantidad FROM AVI028V02 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Producto = @p3",
                                       Almacen, Caja, Operacion, Clavos)))
-        Assert.Equal(32D, CDec(ValorDe("SELECT SUM(Importe) FROM AVI028IRT WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion)))
+        Assert.Equal(32D, CDec(ValorDe("SELECT SUM(Importe) FROM AVI028IRT WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Llave = @p3",
+                                       Almacen, Caja, Operacion, IVA16())))
         PagarEnEfectivo("232")
         Imprimir("btnNada")
         Pulsar(uc, "btnRegistrar")

@@ -45,8 +45,8 @@ Public Class PruebasCXCDiaria
                 "WHERE Cliente = @p0", c.Cliente)
         ValorDe("UPDATE AVI028V01 SET [Version de factura] = '4.0', [Letra de factura] = 'F', [Numero de Factura] = @p2 WHERE Almacen = @p0 AND Caja = @p1 " &
                 "AND Operacion = @p2", Almacen, Caja, c.Operacion)
-        ValorDe("INSERT INTO AVI028IRT (Almacen, Caja, Operacion, Secuencia, Llave, Base, Importe) VALUES (@p0, @p1, @p2, 1, 606, @p3, @p4)",
-                Almacen, Caja, c.Operacion, 500D * Fechas.Length, 80D * Fechas.Length)
+        ValorDe("INSERT INTO AVI028IRT (Almacen, Caja, Operacion, Secuencia, Llave, Base, Importe) VALUES (@p0, @p1, @p2, 1, @p5, @p3, @p4)",
+                Almacen, Caja, c.Operacion, 500D * Fechas.Length, 80D * Fechas.Length, IVA16())
         ValorDe("INSERT INTO Comprobante40 (Almacen, Caja, Operacion, Consecutivo, version, serie, folio, fecha, total, Moneda, TipoCambio, Receptor_numero, " &
                 "Complemento_UUID) VALUES (@p0, @p1, @p2, 0, '4.0', 'F', @p2, '1998-01-05T10:00:00', @p3, 'MXN', '1', @p4, @p5)",
                 Almacen, Caja, c.Operacion, 580D * Fechas.Length, c.Cliente, Guid.NewGuid().ToString().ToUpper())
