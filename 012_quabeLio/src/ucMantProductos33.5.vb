@@ -66,6 +66,7 @@ ByRef ArrTdMV() As Decimal, ByRef ArrTdMDec() As Integer, ByRef ArrTdMPV As Obje
 
             chkProductoCancelado.CheckState = IIf(dsProductos.Tables("Productos").Rows(0).Item("Producto cancelado"), CheckState.Checked, CheckState.Unchecked)
             chkKitArmado.CheckState = IIf(dsProductos.Tables("Productos").Rows(0).Item("Kit armado"), CheckState.Checked, CheckState.Unchecked)
+            chkManejaNumerosDeSerie.CheckState = IIf(dsProductos.Tables("Productos").Rows(0).Item("Maneja numeros de serie"), CheckState.Checked, CheckState.Unchecked)
 
             txtObservaciones.Text = IIf(Len(dsProductos.Tables("Productos").Rows(0).Item("Observaciones").ToString.Trim) = 0, "", dsProductos.Tables("Productos").Rows(0).Item("Observaciones").ToString.Trim)
             txtCodigoAlterno.Text = IIf(Len(dsProductos.Tables("Productos").Rows(0).Item("Codigo de barras").ToString.Trim) = 0, "", dsProductos.Tables("Productos").Rows(0).Item("Codigo de barras").ToString.Trim)

@@ -328,11 +328,9 @@ Partial Public Class ucMantProductos33
 
 #Region "Precios"
     ''' <summary>
-    ''' Pasa a la captura de precios el tipo de moneda (la posición en el combo, que indexa los tipos de
-    ''' cambio), el precio de lista y los descuentos.
+    ''' Pasa a la captura de precios el precio de lista y los descuentos.
     ''' </summary>
     Private Sub MoverPdLyDescuentosACaptura()
-        UcCapturarPrecios1.TipoDeMoneda = Math.Max(cmbTipoDeMoneda.SelectedIndex, 0)
         UcCapturarPrecios1.PrecioDeLista = Numero(txtPrecioDeLista)
         UcCapturarPrecios1.Descuento1 = Numero(txtDcto1)
         UcCapturarPrecios1.Descuento2 = Numero(txtDcto2)
@@ -345,7 +343,15 @@ Partial Public Class ucMantProductos33
         UcCapturarPrecios1.CostoUnitario = Numero(txtCostoUnitario)
     End Sub
 
-    Private Sub PrecioDeLista_Validated(sender As Object, e As EventArgs) Handles cmbTipoDeMoneda.SelectionChangeCommitted, txtPrecioDeLista.Validated, txtDcto1.Validated, txtDcto2.Validated, txtDcto3.Validated, txtDcto4.Validated, txtDcto5.Validated
+    ''' <summary>
+    ''' La captura de precios recibe el tipo de moneda (la posición en el combo, que indexa los tipos de cambio) al
+    ''' elegirlo, y con él recalcula sus listas; al leer un producto llega antes que sus precios, que se ven como se grabaron.
+    ''' </summary>
+    Private Sub cmbTipoDeMoneda_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbTipoDeMoneda.SelectedIndexChanged
+        UcCapturarPrecios1.TipoDeMoneda = Math.Max(cmbTipoDeMoneda.SelectedIndex, 0)
+    End Sub
+
+    Private Sub PrecioDeLista_Validated(sender As Object, e As EventArgs) Handles txtPrecioDeLista.Validated, txtDcto1.Validated, txtDcto2.Validated, txtDcto3.Validated, txtDcto4.Validated, txtDcto5.Validated
         MoverPdLyDescuentosACaptura()
     End Sub
 
@@ -408,7 +414,7 @@ Partial Public Class ucMantProductos33
         If dgvProductosKit.CurrentRow IsNot Nothing Then dgvProductosKit.Rows.Remove(dgvProductosKit.CurrentRow)
     End Sub
 
-    Private Sub chkManejaNumerosDeSerie_CheckedChanged(sender As Object, e As EventArgs) Handles chkManejaNumerosDeSerie.CheckedChanged
+    Private Sub chkManejaNumerosDeSerie_CheckedChanged(sender As Object, e As EventArgs) Handles chkManejaNumerosDeSerie.CheckedChanged, chkManejaNumerosDeSerie.EnabledChanged
         chkManejaNumerosDeSerie.Text = IIf(chkManejaNumerosDeSerie.Checked, "Maneja numeros de serie", "No maneja numeros de serie")
         If chkManejaNumerosDeSerie.Enabled Then HabilitaCapturaNumerosDeSerie(chkManejaNumerosDeSerie.Checked)
     End Sub

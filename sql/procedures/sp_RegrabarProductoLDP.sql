@@ -1,8 +1,10 @@
 -- Rewrites a product's price in one list from the price-list row dialog (evdeRia.clsMantListasDePrecios.
 -- RegrabarProductoLDP, called by 018 frmCapturaLDP when 051 ucListasDePrecios edits a row): price, discount %, taxes,
 -- free contribution, "until stock runs out", the discount's validity (yyyy-MM-dd text, empty for none), points and the
--- update date; the difference against the base list and the quantity range stay as they are. ActualizarEnCascada and
--- AplicarPorcentaje are taken but not acted on: no caller sends a cascade (018's _AplicarCascada is never set).
+-- update date; the difference against the base list and the quantity range stay as they are. The product's taxes in
+-- that list (AVI010PLI, where 051 and 059 read them) take the new totals, each tax in proportion to its rate
+-- among those of its kind. ActualizarEnCascada and AplicarPorcentaje are taken but not acted on: no caller sends a
+-- cascade (018's _AplicarCascada is never set).
 -- Status row: Resultado 'OK', or 'NOK' with the message in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarProductoLDP(IN ActualizarEnCascada BOOLEAN, IN AplicarPorcentaje CHAR(1),
@@ -26,6 +28,13 @@ BEGIN
             l.`Vigencia desde` = NULLIF(TRIM(VigenciaDesde), ''), l.`Vigencia hasta` = NULLIF(TRIM(VigenciaHasta), ''),
             l.`Valor en puntos` = ValorEnPuntos, l.`Fecha de actualizacion` = FechaDeActualizacion
         WHERE l.Producto = TRIM(Producto) AND l.Lista = Lista;
+        UPDATE AVI010PLI i
+        JOIN (SELECT t.`Tipo de impuesto` AS Tipo, SUM(t.Tasa) AS Tasas, COUNT(*) AS Cuantos FROM AVI010PLI t
+              WHERE t.Producto = TRIM(Producto) AND t.Lista = Lista AND TRIM(t.ClaveImpuesto) <> ''
+              GROUP BY t.`Tipo de impuesto`) s ON s.Tipo = i.`Tipo de impuesto`
+        SET i.`Impuesto calculado` = IF(s.Tipo = 'T', ROUND(ImpuestosTrasladados * IF(s.Tasas > 0, i.Tasa / s.Tasas, 1 / s.Cuantos), 6), 0),
+            i.`Impuesto fijo` = IF(s.Tipo = 'R', ROUND(ImpuestosRetenidos * IF(s.Tasas > 0, i.Tasa / s.Tasas, 1 / s.Cuantos), 6), 0)
+        WHERE i.Producto = TRIM(Producto) AND i.Lista = Lista AND TRIM(i.ClaveImpuesto) <> '';
         SELECT 'OK' AS Resultado, '' AS `Codigo de error`;
     END IF;
 END //

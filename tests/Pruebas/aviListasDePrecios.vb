@@ -64,7 +64,7 @@ Public Class aviListasDePrecios
     End Sub
 
     <Fact>
-    Public Sub MuestraLosImpuestosDeUnPrecioCapturadoEnProductosYNadaDeUnCodigoQueNoExiste()
+    Public Sub MuestraLosImpuestosDeUnPrecioCapturadoEnProductosOEditadoYNadaDeUnCodigoQueNoExiste()
         ValorDe("INSERT IGNORE INTO AVI015PLP (Lista, Descripcion, Porcentaje, Signo) VALUES (0, 'Base', 0, '+')")
         Dim Producto = MantProductos.CodigoNuevo()
         Dim p = MantProductos.DarDeAlta(Producto)
@@ -76,6 +76,14 @@ Public Class aviListasDePrecios
         Dim uc = PorProducto(Producto)
         Dim Base = Renglon(uc, 0)
         Assert.Equal({"174.00", "24.00"}, {CStr(Base.Cells("PrecioDeVenta").Value), CStr(Base.Cells("ImpTra").Value)})
+        CuandoSeAbra(Of clsCapturaLDP.frmCapturaLDP)(
+            Sub(f)
+                Escribir(f, "txtPrecioDeVenta", "232")
+                Escribir(f, "txtImpuestosTrasladados", "32")
+                Pulsar(f, "btnAceptar")
+            End Sub)
+        Editar(uc, 0)
+        Assert.Equal({"232.00", "32.00"}, {CStr(Renglon(uc, 0).Cells("PrecioDeVenta").Value), CStr(Renglon(uc, 0).Cells("ImpTra").Value)})
         Escribir(uc, "txtProducto", "Z" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper())
         Pulsar(uc, "btnBuscar")
         Assert.Empty(Mensajes)

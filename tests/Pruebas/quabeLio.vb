@@ -299,4 +299,39 @@ Public Class MantProductos
         Inactivo()
         Assert.Equal("Computadores de escritorio", Ctl(Of TextBox)(uc, "txtDescProductoSAT").Text)
     End Sub
+    <Fact>
+    Public Sub ElProductoConNumerosDeSerieLosConservaAlLeerloYGrabarlo()
+        Dim Codigo = CodigoNuevo()
+        ValorDe("INSERT INTO AVI010PRO (Producto, Descripcion, `Maneja numeros de serie`) VALUES (@p0, 'Con series', 1)", Codigo)
+        Dim uc = AbrirDesdeElMenu("Catálogos", "Productos")
+        Escribir(uc, "txtProducto", Codigo)
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal("Maneja numeros de serie", Ctl(Of CheckBox)(uc, "chkManejaNumerosDeSerie").Text)
+        Pulsar(uc, "btnModificar")
+        Assert.True(Ctl(Of TextBox)(uc, "txtNumeroDeSerie").Enabled)
+        Capturar(uc, "Con series")
+        Pulsar(uc, "btnAceptar")
+        Assert.True(CBool(ValorDe("SELECT `Maneja numeros de serie` FROM AVI010PRO WHERE Producto = @p0", Codigo)))
+    End Sub
+    <Fact>
+    Public Sub AlLeerUnProductoSusPreciosSeVenYSeGrabanComoEstaban()
+        ValorDe("INSERT IGNORE INTO AVI015PLP (Lista, Descripcion, Porcentaje, Signo) VALUES (0, 'Base', 0, '+')")
+        Dim Lista = CInt(ValorDe("SELECT MAX(Lista) + 1 FROM AVI015PLP"))
+        ValorDe("INSERT INTO AVI015PLP (Lista, Descripcion, Porcentaje, Signo) VALUES (@p0, 'Lista 012', 0, '+')", Lista)
+        Dim Codigo = CodigoNuevo()
+        Dim uc = DarDeAlta(Codigo)
+        Capturar(uc, "Precio propio")
+        CapturarPrecio(uc, 1, 1, "116")
+        Pulsar(uc, "btnAceptar")
+        ' Un precio de esa lista que no sale de la lista 0, como lo deja Listas de precios.
+        ValorDe("UPDATE AVI010PLP SET `Precio de venta` = 150 WHERE Producto = @p0 AND Lista = @p1", Codigo, Lista)
+
+        Escribir(uc, "txtProducto", Codigo)
+        Pulsar(uc, "btnAceptar")
+        Dim fg = Ctl(Of C1.Win.C1FlexGrid.C1FlexGrid)(uc, "fgListasDePrecios")
+        Assert.Equal(150D, CDec(fg(Enumerable.Range(1, fg.Rows.Count - 1).First(Function(f) CInt(fg(f, 0)) = Lista), 1)))
+        Pulsar(uc, "btnModificar")
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal(150.0, ValorDe("SELECT `Precio de venta` FROM AVI010PLP WHERE Producto = @p0 AND Lista = @p1", Codigo, Lista))
+    End Sub
 End Class
