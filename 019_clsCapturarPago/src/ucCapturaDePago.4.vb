@@ -216,10 +216,10 @@ Partial Public Class ucCapturaDePago
 
         ' With zero payments the grid is not cleared and the function returns 0.
         If NumDePagos > 0 Then
-            ' The balance is split evenly and rounded to six decimals through a formatted string.
-            ' For example, 100 over 3 payments gives 33.333333 per payment. Only the last payment
-            ' also takes Diferencia.
-            MontoPago = Format(Saldo / NumDePagos, "0.000000")
+            ' The balance is split evenly in cents, as the instalments are stored, and the last
+            ' payment takes off Diferencia so that they add up to it: 24.80 over 3 payments gives
+            ' 8.27, 8.27 and 8.26.
+            MontoPago = Math.Round(Saldo / NumDePagos, 2)
             Diferencia = (MontoPago * NumDePagos) - Saldo
 
 
@@ -231,7 +231,7 @@ Partial Public Class ucCapturaDePago
                 ' fall at days 15, 30 and 45.
                 ElDia = DateAdd(DateInterval.Day, Intervalo, ElDia)
                 If i = NumDePagos Then
-                    MontoPago = MontoPago + Diferencia
+                    MontoPago = MontoPago - Diferencia
                 End If
 
                 ' With an initial payment the rows are numbered from 2, so number 1 is left for

@@ -91,7 +91,12 @@ Partial Public Class ucCaja
         PMActivo = False
         MuestraLaFotografiaDelProducto(cProducto)
         btnCancelar.Enabled = True
-        If dsInformacion.Tables("Series").Rows.Count > 0 Then PideElNumeroDeSerie()
+        If dsInformacion.Tables("Series").Rows.Count > 0 AndAlso Not PideElNumeroDeSerie() Then
+            ' Sin un número de serie aceptado el producto no se vende: su renglón sale del grid.
+            dgvCaja.Rows.RemoveAt(cNumeroDeRenglon)
+            DescartarLaCaptura()
+            Exit Sub
+        End If
 
         If ModoDeOperacion = 0 Then
             If cPermiteCambiarCantidad Then
@@ -110,9 +115,10 @@ Partial Public Class ucCaja
 
     ''' <summary>
     ''' El producto maneja números de serie: como en el cotizador, se escoge el de la pieza que se vende (076 frmNumDeSerie) y
-    ''' queda en su renglón, para grabarse con él; una serie que ya está en otro renglón de la venta no se acepta.
+    ''' queda en su renglón, para grabarse con él; una serie que ya está en otro renglón de la venta no se acepta. Devuelve si
+    ''' quedó una.
     ''' </summary>
-    Private Sub PideElNumeroDeSerie()
+    Private Function PideElNumeroDeSerie() As Boolean
         Dim frm As New frmNumDeSerie
         With frm.UcNumDeSerie1
             .Servidor = pServidor
@@ -129,7 +135,20 @@ Partial Public Class ucCaja
             MsgBox("El numero de serie: <" & Serie & "> ya esta registrado en otro producto.", vbExclamation, "NUMERO DE SERIE DUPLICADO")
         Else
             MueveNumeroDeSerieAlGrid(Serie, cNumeroDeRenglon, dgvCaja, cNumeroDeSerie)
+            Return True
         End If
+        Return False
+    End Function
+
+    ''' <summary>Olvida el producto en captura y deja la captura lista para otro.</summary>
+    Private Sub DescartarLaCaptura()
+        LimpiarCamposDeCapturaPorProducto(cProducto, cClaveProdServ, cDescripcion, cCantidad, cUnidad, cClaveUnidad, cNumeroDeSerie,
+                                          cPrecioPorUnidad, cImpRetPU, cImpTraPU, cPrecioPorUnidadSI, cTotalGlobalSI, cTotalGlobal,
+                                          cDescuento, cImporteDescontado, cImpuestosRetenidos, cImpuestosTrasladados, cDetImpRet, cDetImpTra,
+                                          cAportacionExcenta, cValorSignificativo, cListaDePrecios, cValorEnPuntos, cTipoDeMoneda, cPorcentajeDeDescuento,
+                                          cPermiteFracciones, cPermiteCambiarCantidad, cPermiteCambiarImporte, cPermiteCambiarDescripcion)
+        txtProcesoDeCaptura.Text = 0
+        txtCaptura.Text = ""
     End Sub
 
     Private Sub PideLaCantidad()
@@ -152,13 +171,7 @@ Partial Public Class ucCaja
             If txtProcesoDeCaptura.Text <> 0 And txtProcesoDeCaptura.Text <> 5 And dgvCaja.Rows.Count > cNumeroDeRenglon Then
                 dgvCaja.Rows.RemoveAt(cNumeroDeRenglon)
             End If
-            LimpiarCamposDeCapturaPorProducto(cProducto, cClaveProdServ, cDescripcion, cCantidad, cUnidad, cClaveUnidad, cNumeroDeSerie,
-                                              cPrecioPorUnidad, cImpRetPU, cImpTraPU, cPrecioPorUnidadSI, cTotalGlobalSI, cTotalGlobal,
-                                              cDescuento, cImporteDescontado, cImpuestosRetenidos, cImpuestosTrasladados, cDetImpRet, cDetImpTra,
-                                              cAportacionExcenta, cValorSignificativo, cListaDePrecios, cValorEnPuntos, cTipoDeMoneda, cPorcentajeDeDescuento,
-                                              cPermiteFracciones, cPermiteCambiarCantidad, cPermiteCambiarImporte, cPermiteCambiarDescripcion)
-            txtProcesoDeCaptura.Text = 0
-            txtCaptura.Text = ""
+            DescartarLaCaptura()
             Exit Sub
         End If
         If e.KeyChar <> ChrW(Keys.Enter) Then Exit Sub
@@ -422,7 +435,7 @@ Partial Public Class ucCaja
             pMetodoDePago = .MetodoDePago
             pImporteMN = .ImporteMN
             pImporteEnVales = .ImporteEnVales
-            pTotalME = .TotalME
+            pMonedaExtranjera = .MonedaExtranjera
             pSumaDeDocumentos = .SumaDeDocumentos
             pDocumentos = .Documentos
             pSumaDeNDC = .SumaDeNDC
@@ -452,7 +465,14 @@ Partial Public Class ucCaja
         Dim Resultado As SqlClient.SqlDataReader
 
         clsRegistrarProductoSP.Revisar(oMantPagos.GrabarPago(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, 0, Total, Nothing, pPagoInicial, pImporteMN,
-                                                             pImporteEnVales, pTotalME, pSumaDeDocumentos, pSumaDeNDC, pCambio, 0, pCaja, pFechaDePago, pHoraDePago, pMetodoDePago), "EL PAGO")
+                                                             pImporteEnVales, 0D, pSumaDeDocumentos, pSumaDeNDC, pCambio, 0, pCaja, pFechaDePago, pHoraDePago, pMetodoDePago), "EL PAGO")
+        ' La moneda extranjera, un renglón del diálogo por moneda (columnas gdm_ de 019: moneda, nombre, importe, tipo de cambio y
+        ' valor en pesos), queda en el pago con su tipo de cambio y suma su valor en pesos, como en la Cobranza diaria (038).
+        For x As Integer = 0 To UBound(pMonedaExtranjera, 2)
+            clsRegistrarProductoSP.Revisar(oMantPagos.GrabarPagoMonedaExtranjera(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, 0, x + 1, pMonedaExtranjera(0, x),
+                                                                                  CDec(pMonedaExtranjera(2, x)), CDec(pMonedaExtranjera(3, x)), CDec(pMonedaExtranjera(4, x))),
+                                           "LA MONEDA EXTRANJERA")
+        Next
         GrabarDocumentosDelPago(Operacion)
         Resultado = oMantOpCaja.RegrabarClienteDeVenta(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, Val(txtCliente.Text),
                                                        If(cboSubCliente.SelectedIndex >= 0 AndAlso ArrSubCliente IsNot Nothing, ArrSubCliente(cboSubCliente.SelectedIndex), 0),

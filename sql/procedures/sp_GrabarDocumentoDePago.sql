@@ -1,9 +1,10 @@
 -- Adds a document (cheque, card, transfer) handed in a payment of a sale (evdeRia.clsMantPagos.GrabarDocumentoDePago;
 -- 022_clsVentas ucCaja.RegistrarVenta, one per document of 019's payment dialog, after sp_GrabarPago has counted their sum):
 -- a row of AVI025DOC after the payment's others, with its SAT c_FormaPago (two digits, as 020 writes it in the CFDI), the
--- issuing bank's name and number, the document and its value, and the SPEI / account data of the payment complement. The
--- fields AVI025DOC has no column for (operation date and hour, SPEI key, names, RFCs and account types, the receiving bank,
--- concept, VAT) are not kept. Status row: Resultado 'OK' or 'NOK' with "Codigo de error"; Llave is the document's Secuencia.
+-- issuing bank's name and number, the document and its value, the receiving bank's number (the dialog's Institución) and the
+-- SPEI / account data of the payment complement. The fields AVI025DOC has no column for (operation date and hour, SPEI key,
+-- names, RFCs and account types, concept, VAT) are not kept.
+-- Status row: Resultado 'OK' or 'NOK' with "Codigo de error"; Llave is the document's Secuencia.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDocumentoDePago(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,
     IN FechaOperacion CHAR(10), IN HoraOperacion CHAR(8), IN ClaveSPEI CHAR(20), IN CertPago VARCHAR(1000), IN CadPago VARCHAR(1000),
@@ -24,11 +25,12 @@ BEGIN
     SELECT COALESCE(MAX(d.Secuencia), 0) + 1 INTO vSecuencia FROM AVI025DOC d
     WHERE d.Almacen = Almacen AND d.Caja = Caja AND d.Operacion = Operacion AND d.Consecutivo = Consecutivo;
     INSERT INTO AVI025DOC (Almacen, Caja, Operacion, Consecutivo, Secuencia, FormaDePago, Institucion, Documento, Valor, NumeroDeInstitucion,
-                           RFCEmisorCuentaOrdenante, CtaOrdenante, RfcEmisorCtaBen, CtaBeneficiario, TipoCadenaPago, CertPago, CadPago, SelloPago)
+                           RFCEmisorCuentaOrdenante, CtaOrdenante, RfcEmisorCtaBen, CtaBeneficiario, TipoCadenaPago, CertPago, CadPago, SelloPago,
+                           InstitucionReceptora)
     VALUES (Almacen, Caja, Operacion, Consecutivo, vSecuencia, LPAD(TRIM(FormaDePago), 2, '0'), NULLIF(TRIM(Institucion), ''), TRIM(Documento), COALESCE(Valor, 0),
             NumeroDeInstitucion, NULLIF(TRIM(RFCEmisorCuentaOrdenante), ''), NULLIF(TRIM(CuentaOrdenante), ''),
             NULLIF(TRIM(RFCReceptorCuentaBeneficiario), ''), NULLIF(TRIM(ReceptorCuenta), ''), NULLIF(TRIM(TipoCadenaPago), ''),
-            NULLIF(CertPago, ''), NULLIF(CadPago, ''), NULLIF(SelloPago, ''));
+            NULLIF(CertPago, ''), NULLIF(CadPago, ''), NULLIF(SelloPago, ''), NULLIF(TRIM(ReceptorNumDeInstitucion), ''));
     SELECT 'OK' AS Resultado, vSecuencia AS Llave, '' AS `Codigo de error`;
 END //
 DELIMITER ;

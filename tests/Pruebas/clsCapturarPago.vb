@@ -82,9 +82,12 @@ Public Class PruebasCapturarPago
 
         Assert.Equal({"17.5000", Dolar & " 17.50 350.00", "$1,000.00"}, Vista)
         Dim Operacion = CLng(ValorDe("SELECT MAX(Operacion) FROM AVI028V01 WHERE Almacen = @p0 AND Caja = @p1", Almacen, Caja))
-        Assert.Equal({350D, 1000D, 0D}, {"Importe en moneda extranjera", "Total pagado", "Cambio entregado"}.Select(
+        ' El pago guarda la moneda en su moneda, con su tipo de cambio, y su valor en pesos en el total.
+        Assert.Equal({20D, 17.5D, 1000D, 0D}, {"Importe en moneda extranjera", "Valor de cambio", "Total pagado", "Cambio entregado"}.Select(
                      Function(c) CDec(ValorDe("SELECT [" & c & "] FROM AVI025PAG WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0",
                                               Almacen, Caja, Operacion))))
+        Assert.Equal(Dolar, ValorDe("SELECT m.Descripcion FROM AVI025PAG p JOIN AVI011MON m ON m.[Tipo de moneda] = p.[Tipo de moneda] " &
+                                    "WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0", Almacen, Caja, Operacion))
     End Sub
 
     <Fact>

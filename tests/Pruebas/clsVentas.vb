@@ -327,7 +327,7 @@ Public Class PruebasVentas
                 Elegir(f, "cboMetodoDePago", "PAGO EN PARCIALIDADES O DIFERIDO")
                 Pestana(f, "tabCreditoLocal")
                 Elegir(f, "cboPeriodosDeTiempo", "QUINCENA(S)")
-                Ctl(Of NumericUpDown)(f, "nudNumeroDePagos").Value = 2
+                Ctl(Of NumericUpDown)(f, "nudNumeroDePagos").Value = 3
                 Pulsar(f, "btnRegistrar")
             End Sub)
         Imprimir("btnNada")
@@ -340,36 +340,49 @@ Public Class PruebasVentas
         Assert.Equal("1200.00 0.00", ValorDe("SELECT CONCAT(Importe, ' ', [Cambio entregado]) FROM AVI025PAG WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2",
                                              Almacen, Caja, Operacion))
         Dim Credito = ValorDe("SELECT Credito FROM AVI043CXC WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Cliente = @p3", Almacen, Caja, Operacion, Cliente)
-        Assert.Equal("2900.00 3 QUINCENA(S)", ValorDe("SELECT CONCAT([Total a cobrar], ' ', [Cantidad de abonos], ' ', p.Descripcion) FROM AVI043CXC c " &
+        Assert.Equal("2900.00 4 QUINCENA(S)", ValorDe("SELECT CONCAT([Total a cobrar], ' ', [Cantidad de abonos], ' ', p.Descripcion) FROM AVI043CXC c " &
                                                       "JOIN AVI014PDT p ON p.Periodo = c.[Periodo de tiempo] WHERE Credito = @p0", Credito))
         Dim Dia = Function(n As Integer) Today.AddDays(n).ToString("yyyy-MM-dd")
-        Assert.Equal($"1 {Dia(0)} 1200.00 1200.00; 2 {Dia(15)} 850.00 0.00; 3 {Dia(30)} 850.00 0.00",
+        ' Los abonos, en centavos, suman el saldo: el último lleva la diferencia.
+        Assert.Equal($"1 {Dia(0)} 1200.00 1200.00; 2 {Dia(15)} 566.67 0.00; 3 {Dia(30)} 566.67 0.00; 4 {Dia(45)} 566.66 0.00",
                      ValorDe("SELECT GROUP_CONCAT(CONCAT(NumeroDeAbono, ' ', [Fecha de cobro], ' ', [Importe del cobro], ' ', [Importe de abono]) " &
                              "ORDER BY NumeroDeAbono SEPARATOR '; ') FROM AVI044COB WHERE Credito = @p0", Credito))
     End Sub
 
     <Fact>
     Public Sub LosDocumentosConQueSePagaSeGrabanConElPago()
+        ' Institución escoge la primera cuenta de la tienda: la de esta prueba no queda para las demás.
+        Dim Banco = CInt(ValorDe("SELECT COALESCE(MAX(Banco), 0) + 1 FROM AVI012BAN"))
+        ValorDe("INSERT INTO AVI012BAN (Banco, Descripcion) VALUES (@p0, 'BANCO 022')", Banco)
+        ValorDe("INSERT INTO AVI002CFI (Almacen, Banco, Cuenta) VALUES (@p0, @p1, '012180009876543210')", Almacen, CStr(Banco))
         Dim Comedor = Producto("COMEDOR", 2200)
-        Dim uc = Abrir("Caja", Manual:=False)
-        Teclear(uc, "txtCaptura", Comedor)
-        Teclear(uc, "txtCaptura", "1")
-        CuandoSeAbra(Of clsCapturarPago.frmCapturaDePago)(
-            Sub(f)
-                Pestana(f, "tabDocumentos")
-                Elegir(f, "cboFormaDePago", "CHEQUE NOMINATIVO")
-                Escribir(f, "txtNumeroDeDocumento", "4711")
-                Escribir(f, "txtValorDeDocumento", "1000")
-                Pulsar(f, "btnIr")
-                Escribir(f, "txtImporteMN", "1200")
-                Pulsar(f, "btnRegistrar")
-            End Sub)
-        Imprimir("btnNada")
-        Pulsar(uc, "btnRegistrar")
+        Dim Receptora As String = Nothing
+        Try
+            Dim uc = Abrir("Caja", Manual:=False)
+            Teclear(uc, "txtCaptura", Comedor)
+            Teclear(uc, "txtCaptura", "1")
+            CuandoSeAbra(Of clsCapturarPago.frmCapturaDePago)(
+                Sub(f)
+                    Pestana(f, "tabDocumentos")
+                    Elegir(f, "cboFormaDePago", "CHEQUE NOMINATIVO")
+                    Pulsar(f, "btnInstitucion")
+                    Escribir(f, "txtNumeroDeDocumento", "4711")
+                    Escribir(f, "txtValorDeDocumento", "1000")
+                    Pulsar(f, "btnIr")
+                    Receptora = CStr(Ctl(Of DataGridView)(f, "dgvDocumentos").Item("dgvNumInstReceptora", 0).Value).Trim
+                    Escribir(f, "txtImporteMN", "1200")
+                    Pulsar(f, "btnRegistrar")
+                End Sub)
+            Imprimir("btnNada")
+            Pulsar(uc, "btnRegistrar")
+        Finally
+            ValorDe("DELETE FROM AVI002CFI WHERE Almacen = @p0 AND Banco = @p1", Almacen, CStr(Banco))
+        End Try
 
         Dim Operacion = UltimaVenta()
-        Assert.Equal("02 4711 1000.00", ValorDe("SELECT GROUP_CONCAT(CONCAT(FormaDePago, ' ', Documento, ' ', Valor)) FROM AVI025DOC " &
-                                                "WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0", Almacen, Caja, Operacion))
+        Assert.NotEmpty(Receptora)
+        Assert.Equal("02 4711 1000.00 " & Receptora, ValorDe("SELECT GROUP_CONCAT(CONCAT(FormaDePago, ' ', Documento, ' ', Valor, ' ', InstitucionReceptora)) FROM AVI025DOC " &
+                                                            "WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0", Almacen, Caja, Operacion))
         Assert.Equal("1000.00 1200.00", ValorDe("SELECT CONCAT([Importe en documentos], ' ', Importe) FROM AVI025PAG " &
                                                 "WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0", Almacen, Caja, Operacion))
     End Sub
@@ -380,12 +393,19 @@ Public Class PruebasVentas
         ValorDe("UPDATE AVI010PRO SET [Maneja numeros de serie] = 1 WHERE Producto = @p0", Taladro)
         ValorDe("INSERT INTO AVI010SER (Producto, Serie) VALUES (@p0, 'SN-A1'), (@p0, 'SN-A2')", Taladro)
         Dim uc = Abrir("Caja", Manual:=False)
-        CuandoSeAbra(Of clsVentas.frmNumDeSerie)(
-            Sub(f)
-                Ctl(Of ListBox)(f, "lstSeries").SelectedIndex = 1
-                Pulsar(f, "btnAceptar")
-            End Sub)
-        Teclear(uc, "txtCaptura", Taladro)
+        ' La segunda vez la serie ya está en otro renglón, y la tercera se cierra la ventana sin escoger: no agregan renglón.
+        For Each Escoger In {True, True, False}
+            CuandoSeAbra(Of clsVentas.frmNumDeSerie)(
+                Sub(f)
+                    If Not Escoger Then f.Close() : Return
+                    Ctl(Of ListBox)(f, "lstSeries").SelectedIndex = 1
+                    Pulsar(f, "btnAceptar")
+                End Sub)
+            Teclear(uc, "txtCaptura", Taladro)
+        Next
+        Assert.Contains(Mensajes, Function(m) m.Contains("<SN-A2> ya esta registrado"))
+        Assert.Contains(Mensajes, Function(m) m.StartsWith("Debe seleccionar un numero de serie"))
+        Assert.Equal({"SN-A2"}, Ctl(Of DataGridView)(uc, "dgvCaja").Rows.Cast(Of DataGridViewRow)().Select(Function(r) CStr(r.Cells("NumeroDeSerie").Value)))
         PagarEnEfectivo("1160")
         Imprimir("btnNada")
         Pulsar(uc, "btnRegistrar")
