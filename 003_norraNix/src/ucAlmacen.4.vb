@@ -19,7 +19,7 @@ Partial Public Class ucAlmacen
                 .ShowNewFolderButton = False
                 Dim result As DialogResult = .ShowDialog()
                 If result = DialogResult.OK Then
-                    txtRutaXML.Text = .SelectedPath
+                    txtRutaXML.Text = .SelectedPath.TrimEnd("\"c) & "\"
                 End If
 
                 .Dispose()
@@ -41,7 +41,7 @@ Partial Public Class ucAlmacen
                 .ShowNewFolderButton = False
                 Dim result As DialogResult = .ShowDialog()
                 If result = DialogResult.OK Then
-                    txtRutaLOGS.Text = .SelectedPath
+                    txtRutaLOGS.Text = .SelectedPath.TrimEnd("\"c) & "\"
                 End If
 
                 .Dispose()

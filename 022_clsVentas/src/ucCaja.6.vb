@@ -435,6 +435,7 @@ Partial Public Class ucCaja
             pMetodoDePago = .MetodoDePago
             pImporteMN = .ImporteMN
             pImporteEnVales = .ImporteEnVales
+            pTotalME = .TotalME
             pMonedaExtranjera = .MonedaExtranjera
             pSumaDeDocumentos = .SumaDeDocumentos
             pDocumentos = .Documentos
@@ -465,9 +466,9 @@ Partial Public Class ucCaja
         Dim Resultado As SqlClient.SqlDataReader
 
         clsRegistrarProductoSP.Revisar(oMantPagos.GrabarPago(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, 0, Total, Nothing, pPagoInicial, pImporteMN,
-                                                             pImporteEnVales, 0D, pSumaDeDocumentos, pSumaDeNDC, pCambio, 0, pCaja, pFechaDePago, pHoraDePago, pMetodoDePago), "EL PAGO")
-        ' La moneda extranjera, un renglón del diálogo por moneda (columnas gdm_ de 019: moneda, nombre, importe, tipo de cambio y
-        ' valor en pesos), queda en el pago con su tipo de cambio y suma su valor en pesos, como en la Cobranza diaria (038).
+                                                             pImporteEnVales, pTotalME, pSumaDeDocumentos, pSumaDeNDC, pCambio, 0, pCaja, pFechaDePago, pHoraDePago, pMetodoDePago), "EL PAGO")
+        ' El pago lleva en pesos toda la moneda extranjera; cada renglón del diálogo (columnas gdm_ de 019: moneda, nombre,
+        ' importe, tipo de cambio y valor en pesos) queda además por su cuenta, numerado, para la factura.
         For x As Integer = 0 To UBound(pMonedaExtranjera, 2)
             clsRegistrarProductoSP.Revisar(oMantPagos.GrabarPagoMonedaExtranjera(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, 0, x + 1, pMonedaExtranjera(0, x),
                                                                                   CDec(pMonedaExtranjera(2, x)), CDec(pMonedaExtranjera(3, x)), CDec(pMonedaExtranjera(4, x))),

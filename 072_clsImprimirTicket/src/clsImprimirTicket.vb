@@ -77,9 +77,7 @@ Public Class clsImprimirTicket
         If rsPagos.Read() AndAlso rsPagos("Consecutivo") = 0 Then
             For Each Forma In {("Efectivo:", "Importe"), ("Vales:", "Importe en vales"), ("Moneda extranjera:", "Importe en moneda extranjera"),
                                ("Documentos:", "Importe en documentos"), ("Notas de credito:", "Importe en documentos internos")}
-                ' La moneda extranjera está en su moneda: se muestra su valor en pesos, al tipo de cambio con que se recibió.
-                Dim Valor As Decimal = rsPagos(Forma.Item2) * If(Forma.Item2 = "Importe en moneda extranjera", rsPagos("Valor de cambio"), 1)
-                If Valor <> 0 Then Renglones.Add(DosColumnas(Forma.Item1, Format(Valor, "#,##0.00"), Columnas))
+                If rsPagos(Forma.Item2) <> 0 Then Renglones.Add(DosColumnas(Forma.Item1, Format(rsPagos(Forma.Item2), "#,##0.00"), Columnas))
             Next
             Renglones.Add(DosColumnas("Total pagado:", Format(TotalPagado, "#,##0.00"), Columnas))
             Renglones.Add(DosColumnas("Cambio:", Format(Cambio, "#,##0.00"), Columnas))

@@ -149,6 +149,7 @@ Public Module Ventanas
     ''' <summary>
     ''' Cuando se abra el diálogo de abrir archivo de Mono, escribe Ruta en su nombre de archivo y pulsa Abrir, fuera del
     ''' aviso del reloj para que el vigilante conteste los mensajes del diálogo (el de la carpeta que recordaba y ya no existe).
+    ''' Con Ruta Nothing acepta lo que el diálogo propone (la carpeta del selector de carpetas).
     ''' </summary>
     Public Sub ElegirArchivo(Ruta As String)
         Dim Reloj As New Timer With {.Interval = 100}
@@ -159,7 +160,7 @@ Public Module Ventanas
                 Reloj.Dispose()
                 Dialogo.BeginInvoke(New Action(
                     Sub()
-                        Dialogo.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = Ruta
+                        If Ruta IsNot Nothing Then Dialogo.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = Ruta
                         CType(Dialogo.AcceptButton, Button).PerformClick()
                     End Sub))
             End Sub

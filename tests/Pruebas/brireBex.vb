@@ -242,9 +242,12 @@ Public Class Clientes
     Public Sub ProcesaElEstadoDeCuentaDelCliente()
         Dim Cliente = NuevoCliente("CLIENTE CON VENTAS")
         Dim O = Cliente * 10L
+        ' Dos ventas de contado pagadas con cambio, antes del periodo y en él: sus pagos abonan lo que se quedó, no el cambio.
         ValorDe("INSERT INTO AVI028V01 (Almacen, Caja, Operacion, `Fecha de venta`, `Hora de venta`, Cliente, `Global de importe de venta`, `Total de impuestos trasladados`) " &
-                "VALUES (49, 1, @p0, '2024/12/20', '10:00:00', @p2, 1000, 160), (49, 1, @p1, '2025/01/10', '10:00:00', @p2, 500, 80)", O + 1, O + 2, Cliente)
-        ValorDe("INSERT INTO AVI025PAG (Almacen, Caja, Operacion, Consecutivo, `Total a pagar`, `Total pagado`) VALUES (49, 1, @p0, 0, 1160, 1160), (49, 1, @p1, 0, 580, 300)", O + 1, O + 2)
+                "VALUES (49, 1, @p0, '2024/12/20', '10:00:00', @p2, 1000, 160), (49, 1, @p1, '2025/01/10', '10:00:00', @p2, 500, 80), " &
+                "(49, 1, @p3, '2025/01/15', '10:00:00', @p2, 300, 48)", O + 1, O + 2, Cliente, O + 3)
+        ValorDe("INSERT INTO AVI025PAG (Almacen, Caja, Operacion, Consecutivo, `Total a pagar`, `Total pagado`, `Cambio entregado`) " &
+                "VALUES (49, 1, @p0, 0, 1160, 1500, 340), (49, 1, @p1, 0, 580, 300, 0), (49, 1, @p2, 0, 348, 500, 152)", O + 1, O + 2, O + 3)
 
         Dim uc = AbrirCliente(Cliente)
         Dim Tabs = Ctl(Of TabControl)(uc, "TabClientes")
@@ -254,7 +257,7 @@ Public Class Clientes
         Pulsar(uc, "btnProcesar")
 
         Dim dgv = Ctl(Of DataGridView)(uc, "dgvDetalle")
-        Assert.Equal({O + 2}, dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) CLng(r.Cells("ecOperacion").Value)))
+        Assert.Equal({$"{O + 2} 280.00", $"{O + 3} 0.00"}, dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("ecOperacion").Value & " " & CDec(r.Cells("ecSaldo").Value)))
         Assert.Equal({"$0.00", "$280.00", "$280.00"}, {"txtSaldoAnt", "txtSaldoAct", "txtSaldoGlo"}.Select(Function(n) Ctl(Of TextBox)(uc, n).Text))
     End Sub
 

@@ -55,7 +55,7 @@ Public Class PruebasCapturarPago
     End Sub
 
     <Fact>
-    Public Sub UnaVentaPagadaEnParteEnDolaresMuestraElTipoDeCambioYSuValorEnPesos()
+    Public Sub UnaVentaPagadaEnDolaresYEurosGuardaCadaMonedaConSuTipoDeCambioYElPagoEnPesos()
         Dim Dolar = "DOLAR " & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
         Dim Monedas = AbrirDesdeElMenu("Catálogos", "Tipos de moneda")
         Pulsar(Monedas, "btnNuevo")
@@ -63,15 +63,19 @@ Public Class PruebasCapturarPago
         Escribir(Monedas, "tbValorDeCompra", "17.5")
         Escribir(Monedas, "tbValorDeVenta", "18.25")
         Pulsar(Monedas, "btnAceptar")
+        Dim Numero = CInt(ValorDe("SELECT MAX([Tipo de moneda]) + 1 FROM AVI011MON"))
+        Dim Euro = "EURO " & Numero
+        ValorDe("INSERT INTO AVI011MON ([Tipo de moneda], Descripcion, [Valor de cambio compra], [Valor de cambio]) VALUES (@p0, @p1, 20, 21)", Numero, Euro)
 
         Dim uc = CajaConUnProducto(1000)
         Dim Vista As New List(Of String)
         EnElDialogoDePago(Vista,
             Sub(f)
                 AgregarMonedaExtranjera(f, Dolar, "20")
-                Pestana(f, "tabMonedaNacional")
-                Escribir(f, "txtImporteMN", "650")
                 Vista.Add(Ctl(Of TextBox)(f, "txtValorDeCambio").Text)
+                AgregarMonedaExtranjera(f, Euro, "5")
+                Pestana(f, "tabMonedaNacional")
+                Escribir(f, "txtImporteMN", "550")
                 Vista.AddRange(Ctl(Of DataGridView)(f, "dgvFormaDePagoME").Rows.Cast(Of DataGridViewRow)().Select(
                                Function(r) CStr(r.Cells(1).Value) & " " & CDec(r.Cells(3).Value).ToString("0.00") & " " & CDec(r.Cells(4).Value).ToString("0.00")))
                 Vista.Add(Ctl(Of TextBox)(f, "txtTotalDelPago").Text)
@@ -80,14 +84,20 @@ Public Class PruebasCapturarPago
         CuandoSeAbra(Of brariLia.frmSeleccionDeImpresion)(Sub(f) Pulsar(f, "btnNada"))
         Pulsar(uc, "btnRegistrar")
 
-        Assert.Equal({"17.5000", Dolar & " 17.50 350.00", "$1,000.00"}, Vista)
+        Assert.Equal({"17.5000", Dolar & " 17.50 350.00", Euro & " 20.00 100.00", "$1,000.00"}, Vista)
         Dim Operacion = CLng(ValorDe("SELECT MAX(Operacion) FROM AVI028V01 WHERE Almacen = @p0 AND Caja = @p1", Almacen, Caja))
-        ' El pago guarda la moneda en su moneda, con su tipo de cambio, y su valor en pesos en el total.
-        Assert.Equal({20D, 17.5D, 1000D, 0D}, {"Importe en moneda extranjera", "Valor de cambio", "Total pagado", "Cambio entregado"}.Select(
+        ' El pago guarda en pesos lo que se dio en moneda extranjera (así lo suman el ticket y el corte de caja).
+        Assert.Equal({450D, 1000D, 0D}, {"Importe en moneda extranjera", "Total pagado", "Cambio entregado"}.Select(
                      Function(c) CDec(ValorDe("SELECT [" & c & "] FROM AVI025PAG WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0",
                                               Almacen, Caja, Operacion))))
-        Assert.Equal(Dolar, ValorDe("SELECT m.Descripcion FROM AVI025PAG p JOIN AVI011MON m ON m.[Tipo de moneda] = p.[Tipo de moneda] " &
-                                    "WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0", Almacen, Caja, Operacion))
+        ' Cada moneda queda en su renglón, en su moneda y con su tipo de cambio, y así la lee la factura.
+        Assert.Equal($"1 {Dolar} 20.00 17.5000 350.00; 2 {Euro} 5.00 20.0000 100.00",
+                     ValorDe("SELECT GROUP_CONCAT(CONCAT(l.Secuencia, ' ', m.Descripcion, ' ', l.Importe, ' ', l.[Valor de cambio], ' ', l.ValorMXN) " &
+                             "ORDER BY l.Secuencia SEPARATOR '; ') FROM AVI025PME l JOIN AVI011MON m ON m.[Tipo de moneda] = l.[Tipo de moneda] " &
+                             "WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0", Almacen, Caja, Operacion))
+        Dim Factura = New evdeRia.clsFacturacion().DSDatosParaFacturar(Ajustes("BaseDeDatos"), Ajustes("Servidor"), Almacen, Caja, Operacion, 0)
+        Assert.Equal({"20.00 17.5000 350.00", "5.00 20.0000 100.00"}, Factura.Tables("MonedasDePago").Rows.Cast(Of DataRow)().Select(
+                     Function(r) CDec(r("Importe")).ToString("0.00") & " " & CDec(r("TipoDeCambio")).ToString("0.0000") & " " & CDec(r("ValorMXN")).ToString("0.00")))
     End Sub
 
     <Fact>

@@ -326,11 +326,13 @@ Public Class PruebasVentas
         Teclear(uc, "txtCaptura", "1")
         CuandoSeAbra(Of clsCapturarPago.frmCapturaDePago)(
             Sub(f)
-                Escribir(f, "txtImporteMN", "1200")
+                ' El pago inicial se da ya escogidos el periodo y los abonos: los abonos se vuelven a calcular sobre lo que queda.
                 Elegir(f, "cboMetodoDePago", "PAGO EN PARCIALIDADES O DIFERIDO")
                 Pestana(f, "tabCreditoLocal")
                 Elegir(f, "cboPeriodosDeTiempo", "QUINCENA(S)")
                 Ctl(Of NumericUpDown)(f, "nudNumeroDePagos").Value = 3
+                Pestana(f, "tabMonedaNacional")
+                Escribir(f, "txtImporteMN", "1200")
                 Pulsar(f, "btnRegistrar")
             End Sub)
         Imprimir("btnNada")

@@ -32,13 +32,22 @@ Public Class elneTor
         Assert.Equal("Retenido", Ctl(Of ComboBox)(uc, "cmbTipoDeImpuesto").Text)
         Assert.Equal("10.5", Ctl(Of TextBox)(uc, "txtPorcentaje").Text)
 
+        ' Con el nombre de un impuesto del SAT toma su clave, y con otro nombre se queda sin ella.
         Pulsar(uc, "btnModificar")
         Escribir(uc, "cmbTipoDeImpuesto", "Trasladado")
+        Escribir(uc, "txtImpuesto", "IEPS")
         Escribir(uc, "txtPorcentaje", "16")
         Pulsar(uc, "btnAceptar")
         Assert.Equal("El registro [" & Numero & "] se actualizo correctamente.", Mensajes.Last())
         Assert.Equal("T", ValorDe("Select [Tipo de impuesto] from AVI015IMP where Llave = @p0", Numero))
         Assert.Equal(16.0, ValorDe("Select Porcentaje from AVI015IMP where Llave = @p0", Numero))
+        Assert.Equal("003", ValorDe("Select ClaveImpuesto from AVI015IMP where Llave = @p0", Numero))
+        Escribir(uc, "txtNumero", CStr(Numero))
+        Pulsar(uc, "btnAceptar")
+        Pulsar(uc, "btnModificar")
+        Escribir(uc, "txtImpuesto", Nombre)
+        Pulsar(uc, "btnAceptar")
+        Assert.Null(ValorDe("Select ClaveImpuesto from AVI015IMP where Llave = @p0", Numero))
 
         Escribir(uc, "txtNumero", CStr(Numero))
         Pulsar(uc, "btnAceptar")

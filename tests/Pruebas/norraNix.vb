@@ -55,6 +55,11 @@ Public Class norraNix
         Ctl(Of TabControl)(uc, "TabAlmacen").SelectedTab = Ctl(Of TabPage)(uc, "TabSAT")
         ElegirEnBuscar("General de Ley")
         Pulsar(uc, "btnBuscarRegimen")
+        ' Las carpetas de XML y LOGS que dan sus botones (proponen Mis documentos) llevan el separador al final, como la de PDF.
+        For Each Boton In {"btnBuscarRutaXML", "btnBuscarRutaLOGS"}
+            ElegirArchivo(Nothing)
+            Pulsar(uc, Boton)
+        Next
         ' El cliente genérico: su número y Enter traen su nombre.
         Dim txtCliente = Ctl(Of TextBox)(uc, "txtClienteGenerico")
         txtCliente.Text = CStr(Cliente)
@@ -73,6 +78,8 @@ Public Class norraNix
         Assert.True(Ctl(Of CheckBox)(uc, "chkManejarSistemaDePuntos").Checked)
         Assert.Equal("VENTA " & Nombre, Ctl(Of ComboBox)(uc, "cboCdMSalidaVentas").Text)
         Assert.Equal("PUBLICO " & Nombre, Ctl(Of TextBox)(uc, "txtNombreCteGenerico").Text)
+        Dim Documentos = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\"
+        Assert.Equal({Documentos, Documentos}, {"txtRutaXML", "txtRutaLOGS"}.Select(Function(n) Ctl(Of TextBox)(uc, n).Text))
     End Sub
 
     <Fact>
