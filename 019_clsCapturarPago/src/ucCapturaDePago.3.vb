@@ -380,8 +380,8 @@ Partial Public Class ucCapturaDePago
     End Sub
     Private Sub txtSaldoACredito_TextChanged(sender As Object, e As System.EventArgs) Handles txtSaldoACredito.TextChanged
         If Not Cargando Then
-            ' Con un periodo escogido, los pagos se vuelven a calcular sobre el nuevo saldo, como al escoger el periodo.
-            If cboPeriodosDeTiempo.SelectedIndex >= 0 Then cboPeriodosDeTiempo_SelectedIndexChanged(sender, e)
+            ' Con un periodo y abonos escogidos, los pagos se vuelven a calcular sobre el nuevo saldo, como al escoger el periodo.
+            If cboPeriodosDeTiempo.SelectedIndex >= 0 AndAlso nudNumeroDePagos.Value > 0 Then cboPeriodosDeTiempo_SelectedIndexChanged(sender, e)
         End If
     End Sub
     Private Sub nudNumeroDePagos_ValueChanged(sender As System.Object, e As System.EventArgs) Handles nudNumeroDePagos.ValueChanged
