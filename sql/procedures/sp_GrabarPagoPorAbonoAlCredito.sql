@@ -23,6 +23,7 @@ BEGIN
         SELECT 'NOK' AS Resultado, NumeroDeAbono AS Llave, 'No existe el abono del credito' AS `Codigo de error`;
     ELSE
         DELETE FROM AVI025DOC WHERE Almacen = vAlmacen AND Caja = vCaja AND Operacion = vOperacion AND Consecutivo = NumeroDeAbono;
+        DELETE FROM AVI025PME WHERE Almacen = vAlmacen AND Caja = vCaja AND Operacion = vOperacion AND Consecutivo = NumeroDeAbono;
         INSERT INTO AVI025PAG (Almacen, Caja, Operacion, Consecutivo, `Total a pagar`, `Total pagado`, `Cambio entregado`, `Fecha programada`,
                                Importe, `Importe en vales`, `Fecha del pago`, `Hora del pago`)
         VALUES (vAlmacen, vCaja, vOperacion, NumeroDeAbono, TotalAPagar, Importe + ImporteEnVales, GREATEST(Importe + ImporteEnVales - TotalAPagar, 0),

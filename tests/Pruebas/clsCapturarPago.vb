@@ -2,7 +2,7 @@
 ''' El diálogo de pago (019_clsCapturarPago ucCapturaDePago) con moneda extranjera y documentos: una venta de Ventas → Caja
 ''' pagada en parte con dos monedas (una hecha en Catálogos → Tipos de moneda), cada una en su renglón; el renglón de moneda
 ''' extranjera que se quita, la institución receptora que se escoge en el cobro de un abono (Cuentas por cobrar → Cobranza
-''' diaria) y se graba con el pago; y el precio en pesos de Catálogos → Listas de precios, que busca la moneda del producto
+''' diaria) y se graba con el pago, con las monedas del abono en su renglón cada una y en pesos en el pago; y el precio en pesos de Catálogos → Listas de precios, que busca la moneda del producto
 ''' por su clave.
 ''' </summary>
 Public Class PruebasCapturarPago
@@ -125,11 +125,15 @@ Public Class PruebasCapturarPago
     End Sub
 
     <Fact>
-    Public Sub LaInstitucionReceptoraSeEscogeYSeGrabaConElPagoDelAbono()
-        ' Un banco y la cuenta de la tienda en él; un cliente nuevo con una venta a crédito de un abono de 500.00.
+    Public Sub ElPagoDelAbonoGrabaLaInstitucionReceptoraYCadaMonedaEnSuRenglonYEnPesos()
+        ' Un banco y la cuenta de la tienda en él; un dólar y un euro; un cliente nuevo con una venta a crédito de un abono de 500.00.
         Dim Banco = CInt(ValorDe("SELECT COALESCE(MAX(Banco), 0) + 1 FROM AVI012BAN"))
         ValorDe("INSERT INTO AVI012BAN (Banco, Descripcion) VALUES (@p0, 'BANCO 019')", Banco)
         ValorDe("INSERT INTO AVI002CFI (Almacen, Banco, Cuenta) VALUES (@p0, @p1, '012180001234567891')", Almacen, CStr(Banco))
+        Dim Numero = CInt(ValorDe("SELECT MAX([Tipo de moneda]) + 1 FROM AVI011MON"))
+        Dim Dolar = "DOLAR " & Numero, Euro = "EURO " & Numero + 1
+        ValorDe("INSERT INTO AVI011MON ([Tipo de moneda], Descripcion, [Valor de cambio compra], [Valor de cambio]) VALUES " &
+                "(@p0, @p1, 18.5, 19), (@p0 + 1, @p2, 20, 21)", Numero, Dolar, Euro)
         Dim Nombre = "CXC " & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
         Dim Cliente = CInt(ValorDe("SELECT COALESCE(MAX(Cliente), 0) + 1 FROM AVI023CLI"))
         ValorDe("INSERT INTO AVI023CLI (Cliente, Nombre) VALUES (@p0, @p1)", Cliente, Nombre)
@@ -147,12 +151,14 @@ Public Class PruebasCapturarPago
         Ctl(Of DateTimePicker)(uc, "dtpFechaActual").Value = #1999-02-05#
         EnElDialogoDePago(New List(Of String),
             Sub(f)
+                AgregarMonedaExtranjera(f, Dolar, "2")
+                AgregarMonedaExtranjera(f, Euro, "2.5")
                 Pestana(f, "tabDocumentos")
                 Dim Formas = Ctl(Of ComboBox)(f, "cboFormaDePago")
                 Formas.SelectedIndex = Formas.Items.IndexOf("TRANSFERENCIA ELECTRONICA DE FONDOS")
                 Pulsar(f, "btnInstitucion")
                 Escribir(f, "txtNumeroDeDocumento", "TR-019")
-                Escribir(f, "txtValorDeDocumento", "500")
+                Escribir(f, "txtValorDeDocumento", "413")
                 Pulsar(f, "btnIr")
                 Pulsar(f, "btnRegistrar")
             End Sub)
@@ -166,7 +172,15 @@ Public Class PruebasCapturarPago
                                                            Almacen, Caja, Operacion)
         Assert.Equal({CStr(Banco), "012180001234567891", "TR-019", "MXN"},
                      {"InstitucionReceptora", "CtaBeneficiario", "Documento", "Moneda"}.Select(Function(c) CStr(Documento(c))))
-        Assert.Equal(500D, CDec(Documento("Valor")))
+        Assert.Equal(413D, CDec(Documento("Valor")))
+        ' El pago guarda en pesos lo que se dio en moneda extranjera, como la venta de la caja (así lo suma el corte de caja)...
+        Assert.Equal({87D, 500D, 500D}, {"Importe en moneda extranjera", "Total pagado", "Total a pagar"}.Select(
+                     Function(c) CDec(ValorDe("SELECT [" & c & "] FROM AVI025PAG WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 1",
+                                              Almacen, Caja, Operacion))))
+        ' ...y cada moneda en su renglón, que el complemento de pago lee con su tipo de cambio.
+        Dim Recibo = New evdeRia.clsFacturacion().DSDatosParaFacturar40PPD(Ajustes("BaseDeDatos"), Ajustes("Servidor"), Credito, 1)
+        Assert.Equal({"2.00 18.5000 37.00", "2.50 20.0000 50.00"}, Recibo.Tables("MonedasDePago").Rows.Cast(Of DataRow)().Select(
+                     Function(r) $"{CDec(r("Importe")):0.00} {CDec(r("TipoDeCambio")):0.0000} {CDec(r("ValorMXN")):0.00}"))
     End Sub
 
     <Fact>
