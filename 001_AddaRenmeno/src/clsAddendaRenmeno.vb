@@ -96,8 +96,9 @@ Public Class clsAddendaRenmeno
 
     Sub New()
         MyBase.New()
-        ' The dialog lives in the module-level frmAM, so each new instance replaces the form used
-        ' by any earlier one.
+        ' The dialog lives in the module-level frmAM, so each new instance disposes and replaces
+        ' the form used by any earlier one.
+        If frmAM IsNot Nothing Then frmAM.Dispose()
         frmAM = New frmAddaRenmeno
     End Sub
 
