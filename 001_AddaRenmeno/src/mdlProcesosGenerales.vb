@@ -113,8 +113,8 @@ Module mdlProcesosGenerales
                 If Not IsNothing(xDetImpRet(j)) Then
                     For k = 0 To UBound(xDetImpRet(j), 2)
                         If xPrincipal Then
-                            ' The first row seeds the grouped array. Later rows of the same type
-                            ' add their amount, e.g. amounts 10 and 6 give one entry of 16.
+                            ' The first row seeds the grouped array. Later rows of the same type and
+                            ' rate add their amount, e.g. amounts 10 and 6 give one entry of 16.
                             ReDim xRetencIID(4, 0)
 
                             xRetencIID(0, 0) = xDetImpRet(j)(0, k)
@@ -126,9 +126,9 @@ Module mdlProcesosGenerales
                         Else
                             jImp = -1
                             For l = 0 To UBound(xRetencIID, 2)
-                                ' Matching uses the type only, so one type at two rates merges
-                                ' under the rate seen first.
-                                If xRetencIID(0, l) = xDetImpRet(j)(0, k) Then
+                                ' Matching uses the type and the rate, so one type at two rates
+                                ' gives two entries.
+                                If xRetencIID(0, l) = xDetImpRet(j)(0, k) AndAlso xRetencIID(1, l) = xDetImpRet(j)(1, k) Then
                                     jImp = l
                                     Exit For
                                 End If
@@ -192,7 +192,7 @@ Module mdlProcesosGenerales
                         Else
                             jImp = -1
                             For l = 0 To UBound(xTrasladI, 2)
-                                If xTrasladI(0, l) = xDetImpTra(j)(0, k) Then
+                                If xTrasladI(0, l) = xDetImpTra(j)(0, k) AndAlso xTrasladI(1, l) = xDetImpTra(j)(1, k) Then
                                     jImp = l
                                     Exit For
                                 End If
