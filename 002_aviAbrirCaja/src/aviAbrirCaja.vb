@@ -16,7 +16,7 @@ Public Class aviAbrirCaja
     Dim mFecha As String
     ' DayOfWeek counts Sunday as 0; the +1 maps it onto "Domingo", the first entry of mDiasSemana.
     Dim iDOWeek As Int16 = Date.Now.DayOfWeek
-    mFecha = sGetimDia(Date.Now.Day, 5) & " de " + sGetimItemDeLista(mMeses, Date.Now.Month) & " de " & sGetimItemDeLista(mDiasSemana, iDOWeek + 1) & ", " & Date.Now.Year
+    mFecha = sGetimItemDeLista(mDiasSemana, iDOWeek + 1) & ", " & sGetimDia(Date.Now.Day, 5) & " de " & sGetimItemDeLista(mMeses, Date.Now.Month) & " de " & Date.Now.Year
     Me.lblHora.Text = Date.Now.ToString(" hh:mm:ss tt")
     Me.lblFecha.Text = mFecha.ToLower
     ' Each flag recolors once, then resets to 0, so later ticks keep the color until another
