@@ -6,7 +6,7 @@ Module mdlDefinicionesGlobales
     Public Const MascaraMoneda As String = "$###,###,###,##0.00"
     Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
     ''' <summary>
-    ''' hh is a 12-hour clock, so 15:04:05 shows as 03:04:05.
+    ''' HH is a 24-hour clock, so 15:04:05 shows as 15:04:05.
     ''' </summary>
-    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraHoraHMS As String = "HH:mm:ss"
 End Module
