@@ -48,6 +48,7 @@ Partial Public Class ucAlmacen
         ' ShowDialog is modal, so the reload runs only after the accounts dialog closes and shows
         ' any changes made there.
         CargarCuentasFinancieras()
+        oCuentas.Dispose()
     End Sub
 #End Region
 
@@ -117,7 +118,7 @@ Partial Public Class ucAlmacen
             .Filter = "KEY (*.key)|*.key|Todos los archivos (*.*)|*.*"
             .FilterIndex = 1
             .InitialDirectory = "C:\"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
             wRutaArchivo = .FileName.Trim
             ' InStrRev returns 0 when there is no dot. Only the presence of a dot is checked, not
             ' the extension itself.
@@ -223,7 +224,7 @@ Partial Public Class ucAlmacen
             .Filter = "CER (*.cer)|*.cer|Todos los archivos (*.*)|*.*"
             .FilterIndex = 1
             .InitialDirectory = "C:\"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
             wRutaArchivo = Mid(.FileName, 1, Len(Trim(.FileName)) - Len(Trim(.FileName)))
             Dim wPosicionLetra As Integer = InStrRev(.SafeFileName, ".", -1, CompareMethod.Text)
             ' Math.Max keeps the Mid length at zero or more when the name has no dot, because a
@@ -266,7 +267,7 @@ Partial Public Class ucAlmacen
             .Filter = "CER (*.cer)|*.cer|Todos los archivos (*.*)|*.*"
             .FilterIndex = 1
             .InitialDirectory = "C:\"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
             wRutaArchivo = .FileName.Trim
             Dim wPosicionLetra As Integer = InStrRev(.SafeFileName, ".", -1, CompareMethod.Text)
             txtNombreArchivoCer.Text = .SafeFileName.Trim & ".txt"
@@ -281,6 +282,8 @@ Partial Public Class ucAlmacen
         End With
 
         File.Copy(wRutaArchivo.Trim, txtRutaUtilerias.Text & wNombreCER, True)
+
+        If File.Exists(txtRutaUtilerias.Text.Trim & "GenArchivoCER.bat") Then Kill(txtRutaUtilerias.Text.Trim & "GenArchivoCER.bat")
 
         If Not File.Exists(txtRutaUtilerias.Text.Trim & "GenArchivoCER.bat") Then
             '---------------------------------------------------------------------------------
@@ -358,7 +361,7 @@ Partial Public Class ucAlmacen
             .Filter = "PFX (*.pfx)|*.pfx|Todos los archivos (*.*)|*.*"
             .FilterIndex = 1
             .InitialDirectory = "C:\"
-            .ShowDialog()
+            If .ShowDialog() <> DialogResult.OK Then Exit Sub
             wRutaArchivo = .FileName.Trim
 
             Dim wPosicionLetra As Integer = InStrRev(.SafeFileName, ".", -1, CompareMethod.Text)
