@@ -87,6 +87,7 @@ Partial Public Class ucAlmacen
             RFC = drClientes("RFC").ToString.Trim
             Resultado = True
         End If
+        drClientes.Close()
         Return Resultado
     End Function
 
