@@ -62,6 +62,7 @@ Public Class ucAutGruposYUsuarios
             .ShowDialog(Me)
 
         End With
+        oFrmGrupos.Dispose()
         LlenarListasDeGrupos()
 
     End Sub
@@ -104,6 +105,7 @@ Public Class ucAutGruposYUsuarios
                                     MsgBoxStyle.Exclamation, "ERROR AL ELIMINAR USUARIO")
                         End If
                     End If
+                    Dr.Close()
                 End If
                 LlenarListaDeUsuarios()
             End If
@@ -133,10 +135,12 @@ Public Class ucAutGruposYUsuarios
                 If Dr.HasRows Then
                     Dr.Read()
                     If Dr.Item("Resultado") = "OK" Then
+                        Dr.Close()
                         Dr = oMantUsuarios.BorrarUsuariosDeUnGrupo(pBaseDeDatos, pServidor, tbGrupo.Text)
                         If Dr.HasRows Then
                             Dr.Read()
                             If Dr.Item("Resultado") = "OK" Then
+                                Dr.Close()
                                 Dr = oMantGrupos.BorrarGrupo(pBaseDeDatos, pServidor, tbGrupo.Text)
                                 If Dr.HasRows Then
                                     Dr.Read()
@@ -164,6 +168,7 @@ Public Class ucAutGruposYUsuarios
                     MsgBox("Ocurrio un error al borrar las autorizaciones del grupo S/R. Notifique a su administrador de sistemas", _
                             MsgBoxStyle.Critical, "BORRAR AUTORIZACIONES DEL GRUPO")
                 End If
+                Dr.Close()
 
             End If
             LlenarListasDeGrupos()
@@ -246,10 +251,12 @@ Public Class ucAutGruposYUsuarios
                 fGrupos = fGrupos + 1
             Loop
         End If
+        Dr.Close()
     End Sub
 
     Private Sub lbGrupos_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbGrupos.SelectedIndexChanged
         ProgressBar1.Value = 0
+        tbUsuario.Text = "0"
         LlenarListaDeUsuarios()
         ' This must follow LlenarListaDeUsuarios, which sets tbGrupo. The text is converted to
         ' Integer for the call.
@@ -279,6 +286,7 @@ Public Class ucAutGruposYUsuarios
                 fUsuarios = fUsuarios + 1
             Loop
         End If
+        Dr.Close()
 
 
     End Sub
@@ -338,6 +346,7 @@ Public Class ucAutGruposYUsuarios
             TreeView1.SelectedNode = TreeView1.Nodes(0)
             TreeView1.HideSelection = False
         End If
+        Dr.Close()
 
         TreeView1.Visible = True
     End Sub
@@ -404,6 +413,7 @@ Public Class ucAutGruposYUsuarios
         ' DoEvents runs inside the save loop, so clicks are still processed. Disabling the lists
         ' keeps the selected group, and so tbGrupo, fixed while rows are written.
         HabilitarControles(False)
+        btnAplicarCambios.Enabled = False
 
         For Each tnNodo In TreeView1.Nodes
             RegrabarAutorizacionesDelArbol(tnNodo)
@@ -432,6 +442,7 @@ Public Class ucAutGruposYUsuarios
                     MsgBox("Ocurrio un error al registrar las autorizaciones del grupo: " & lbGrupos.Text & " Llave: " & NodoHijo.Tag & " Notifique a su administrador de sistemas.", MsgBoxStyle.Exclamation, "ERROR AL REGISTRAR AUTORIZACIONES")
                 End If
             End If
+            Dr.Close()
 
             ' Depth first: each node is written before its own children.
             RegrabarAutorizacionesDelArbol(NodoHijo)
@@ -486,6 +497,7 @@ Public Class ucAutGruposYUsuarios
                 LlenarListaDeUsuarios()
 
             End If
+            Dr.Close()
         End If
 
     End Sub
