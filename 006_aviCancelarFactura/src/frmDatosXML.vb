@@ -109,8 +109,8 @@ Public Class frmDatosXML
             RAF_PDF = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas PDF").ToString.Trim
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas XML").ToString.Trim
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivos log").ToString.Trim
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")), Nothing, CType(dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey"), Byte()))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")), Nothing, CType(dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer"), Byte()))
             NombreKey = dsInformacion.Tables("Almacen").Rows(0).Item("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0).Item("NombreCer").ToString.Trim
         Else
@@ -327,11 +327,11 @@ Public Class frmDatosXML
             Return 7
         End If
 
-        If IsDBNull(binarioKey) Then 'validar si se ha generado la informacion del SAT
+        If binarioKey Is Nothing Then 'validar si se ha generado la informacion del SAT
             Return 3
         End If
 
-        If IsDBNull(binarioCer) Then 'validar si se ha generado la informacion del SAT
+        If binarioCer Is Nothing Then 'validar si se ha generado la informacion del SAT
             Return 4
         End If
 
@@ -479,6 +479,9 @@ Public Class frmDatosXML
 
                 End Try
             End If
+        Else
+            CodError = Codigo
+            MsgError = "La cancelacion ha fallado. " & Mensaje
         End If
 
         ' Empty when the response carries no Fecha attribute.
