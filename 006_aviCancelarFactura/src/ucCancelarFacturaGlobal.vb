@@ -140,6 +140,8 @@ Public Class ucCancelarFacturaGlobal
             MsgBox("Debe seleccionar un mes Decimal periodicidad", MsgBoxStyle.Exclamation, "SELECCIONE EL MES DEL PERIODO")
             cboMeses.Select()
             cboMeses.Focus()
+            dgvFacturas.Visible = True
+            Exit Sub
         End If
 
         Año = Format(dtpAño.Value, "yyyy")
@@ -241,6 +243,7 @@ Public Class ucCancelarFacturaGlobal
                 cboAlmacenes.AddItem(mcdReader.Item("Nombre") & ";" & mcdReader.Item("Almacen"))
             Loop
         End If
+        mcdReader.Close()
         cboAlmacenes.Text = NombreDelAlmacen
     End Sub
 
@@ -350,7 +353,7 @@ Public Class ucCancelarFacturaGlobal
                     ' "1234.50".
                     vFacturasACancelar(ele_Total, UBound(vFacturasACancelar, 2)) = Replace(fila.Cells(8).Value.ToString.Trim, ",", "")
                     vFacturasACancelar(ele_ClaveDeCancelacion, UBound(vFacturasACancelar, 2)) = ClaveCancelacion
-                    vFacturasACancelar(ele_FolioSustitucion, UBound(vFacturasACancelar, 2)) = ""
+                    vFacturasACancelar(ele_FolioSustitucion, UBound(vFacturasACancelar, 2)) = UUIDSustitucion
                 End If
             Next
             '------------------------------------------------------------------------------------------------
@@ -383,6 +386,7 @@ Public Class ucCancelarFacturaGlobal
                             MsgBox("Error al cancelar factura emitida. Notifique a su administrador de sistemas")
                         End If
                     End If
+                    mcdReader.Close()
                 Else
                     MsgBox("Error al cancelar factura. Codigo[" + ErrNumero.Trim + "]. Mensaje:[" + ErrDescripcion + "].")
                 End If
