@@ -207,6 +207,7 @@ Public Class ucCuentasPorCobrar
             Catch ex As Exception
                 txtCliente.Text = ""
                 txtNombre.Text = ""
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "CLIENTE")
             End Try
         End With
 
@@ -227,7 +228,7 @@ Public Class ucCuentasPorCobrar
     ''' <remarks></remarks>
     Private Sub dgvCreditosPagados_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvCreditosPagados.CellClick
         ' Only clicks on a data column are handled.
-        If Not e.ColumnIndex < 0 Then
+        If Not e.ColumnIndex < 0 AndAlso Not e.RowIndex < 0 Then
             If dgvCreditosPagados.Columns(e.ColumnIndex).Name = "CPCancelar" Then
                 Dim iAlmacen As Integer = 0
                 Dim iCaja As Integer = 0
@@ -313,9 +314,9 @@ Public Class ucCuentasPorCobrar
                 Dim iCaja As Integer = 0
                 Dim dblOperacion As Long = 0
 
-                If IsNumeric(dgvCreditosPagados.Item(5, e.RowIndex).Value) Then iAlmacen = dgvCreditosPagados.Item(5, e.RowIndex).Value
-                If IsNumeric(dgvCreditosPagados.Item(6, e.RowIndex).Value) Then iCaja = dgvCreditosPagados.Item(6, e.RowIndex).Value
-                If IsNumeric(dgvCreditosPagados.Item(7, e.RowIndex).Value) Then dblOperacion = dgvCreditosPagados.Item(7, e.RowIndex).Value
+                If IsNumeric(dgvCreditosPagados.Item(cp_Almacen, e.RowIndex).Value) Then iAlmacen = dgvCreditosPagados.Item(cp_Almacen, e.RowIndex).Value
+                If IsNumeric(dgvCreditosPagados.Item(cp_Caja, e.RowIndex).Value) Then iCaja = dgvCreditosPagados.Item(cp_Caja, e.RowIndex).Value
+                If IsNumeric(dgvCreditosPagados.Item(cp_Operacion, e.RowIndex).Value) Then dblOperacion = dgvCreditosPagados.Item(cp_Operacion, e.RowIndex).Value
 
                 For i As Integer = 0 To Me.dgvCreditosPagados.Rows(e.RowIndex).Cells.Count - 1
                     Me.dgvCreditosPagados.Item(i, e.RowIndex).Style.BackColor = Color.Red
@@ -372,6 +373,7 @@ Public Class ucCuentasPorCobrar
                     ' non-numeric value keeps the previous setting.
                     If IsNumeric(rsCaja.Item("Imprimir ticket")) Then ImprimirTicket = IIf(rsCaja.Item("Imprimir ticket") = 1, "T", "N")
                 End If
+                rsCaja.Close()
 
                 Dim oFormulario As New frmAbonosYProductos
                 oFormulario.WindowState = FormWindowState.Maximized
@@ -414,6 +416,7 @@ Public Class ucCuentasPorCobrar
                     ' their totals, so payments captured in the dialog show up at once.
                     btnAceptar_Click(sender, e)
                 End With
+                oFormulario.Dispose()
 
             ElseIf dgvCreditosPorPagar.Columns(e.ColumnIndex).Name = "FPPConsultar" Then
 
@@ -460,6 +463,7 @@ Public Class ucCuentasPorCobrar
 
                     btnAceptar_Click(sender, e)
                 End With
+                oFormulario.Dispose()
 
             ElseIf dgvCreditosPorPagar.Columns(e.ColumnIndex).Name = "CPPCancelar" Then
                 For i As Integer = 0 To Me.dgvCreditosPorPagar.Rows(e.RowIndex).Cells.Count - 1
@@ -885,6 +889,7 @@ Public Class ucCuentasPorCobrar
         Else
             MsgBox("No se ha encontrado el registro del proveedor especificado.", MsgBoxStyle.Exclamation, "PROVEEDOR")
         End If
+        rsRegistro.Close()
 
         BuscarNombreDelCliente = sResultado
     End Function
