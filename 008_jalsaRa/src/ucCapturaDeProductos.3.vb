@@ -129,7 +129,7 @@ Partial Public Class ucCapturaDeProductos
         vRenglon(1) = tbCNoIdentificacion.Text.Trim
         vRenglon(2) = tbCDescripcion.Text.Trim
         vRenglon(3) = tbCCantidad.Text
-        vRenglon(4) = cboCClaveDeUnidad.SelectedValue.ToString.Trim
+        vRenglon(4) = Convert.ToString(cboCClaveDeUnidad.SelectedValue).Trim
         vRenglon(5) = cboCClaveDeUnidad.Text.Trim 'Es necesario para poder crear la información necesaria a la cuenta por pagar
         vRenglon(6) = tbCPUnitario.Text
         vRenglon(7) = 0
@@ -216,8 +216,8 @@ Partial Public Class ucCapturaDeProductos
 
     Private Sub dgvProductos_CellClick(ByVal sender As System.Object, ByVal e As DataGridViewCellEventArgs) Handles dgvProductos.CellClick
 
-        ' Clicks on column 0 are ignored.
-        If e.ColumnIndex > 0 Then
+        ' Clicks on column 0 and on the header row are ignored.
+        If e.ColumnIndex > 0 AndAlso e.RowIndex >= 0 Then
             If dgvProductos.Columns(e.ColumnIndex).Name = "Borrar" Then
 
 
