@@ -15,6 +15,7 @@ Partial Public Class ucCapturaDeProductos
                 ' again for non-integer cells. Otherwise it would stay attached from an earlier
                 ' integer cell.
                 If dgvProductos.CurrentCell.ValueType Is GetType(Integer) Then
+                    RemoveHandler tb.KeyPress, AddressOf OnlyNumbers_KeyPress
                     AddHandler tb.KeyPress, AddressOf OnlyNumbers_KeyPress
                 Else
                     RemoveHandler tb.KeyPress, AddressOf OnlyNumbers_KeyPress
@@ -559,6 +560,7 @@ Partial Public Class ucCapturaDeProductos
         If DatosLeidos.HasRows Then
             MoverInformacionDeImpuestosAEstructura(DatosLeidos)
         End If
+        DatosLeidos.Close()
     End Sub
 
     ''' <summary>
@@ -621,6 +623,7 @@ Partial Public Class ucCapturaDeProductos
                        & "Notifique a su administrador de sistemas.", MsgBoxStyle.OkOnly + MsgBoxStyle.Exclamation, "ERROR EN RENTAVO")
             End If
         End If
+        DatosLeidos.Close()
     End Sub
 
     Private Sub BorrarRegistrosDeCalendarioDePagos()
