@@ -195,6 +195,7 @@ Partial Public Class ucCapturaDeProductos
             dgvImpuestosR(7, 0).Value = ""
             dgvImpuestosR(8, 0).Value = ""
             txtTotImpRet.Text = Format(0, "###,###,###,##0.00")
+            rsData.Close()
         End If
 
         dgvImpuestosT.Rows.Clear()
@@ -216,6 +217,7 @@ Partial Public Class ucCapturaDeProductos
             dgvImpuestosT(7, 0).Value = ""
             dgvImpuestosT(8, 0).Value = ""
             txtTotImpTra.Text = Format(0, "###,###,###,##0.00")
+            rsData.Close()
         End If
 
     End Sub
