@@ -606,7 +606,10 @@ Partial Public Class ucCapturaDeProductos
         dgvProductos.Rows.Clear()
 
         'Se procesa el XML para obtener la información
-        ProcesarXMLxManual(Archivo, Comprobante, Relacionados, Relacionado, Emisor, Receptor, Concepto, ConImpT, ConImpR, ConIA, ConCP, ConCC, ConPT, ConPTIA, Impuestos, ImpR, ImpT, Complemento, Addenda)
+        If Not ProcesarXMLxManual(Archivo, Comprobante, Relacionados, Relacionado, Emisor, Receptor, Concepto, ConImpT, ConImpR, ConIA, ConCP, ConCC, ConPT, ConPTIA, Impuestos, ImpR, ImpT, Complemento, Addenda) Then
+            Me.Cursor = Cursors.Default
+            Exit Sub
+        End If
 
         ' CargandoGrid stays True only while the XML rows are added.
         CargandoGrid = True

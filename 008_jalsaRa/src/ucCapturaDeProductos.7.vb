@@ -8,7 +8,7 @@ Partial Public Class ucCapturaDeProductos
 
     ''' <summary>
     ''' Streams the CFDI file once and fills the ByRef structures and the capture text boxes.
-    ''' Returns False only when the file does not exist.
+    ''' Returns False when the file does not exist or cannot be read completely.
     ''' </summary>
     Private Function ProcesarXMLxManual(ByVal Archivo As String,
                                         ByRef Comprobante As mdlCFDI3_3.Comprobante3_3,
@@ -77,7 +77,7 @@ Partial Public Class ucCapturaDeProductos
             Dim sCurrentNodeName As String = ""
 
             ' Any exception while reading ends the loop. Values gathered up to that point are
-            ' still copied out, and the function still returns True.
+            ' still copied out, and the function returns False.
             Try
                 While reader.Read()
                     Select Case reader.NodeType
@@ -130,8 +130,7 @@ Partial Public Class ucCapturaDeProductos
 
                             If reader.HasAttributes Then
                                 ' MoveToNextAttribute leaves the reader on an attribute. The next
-                                ' Read continues with the element's content, so no MoveToElement
-                                ' is needed.
+                                ' Read continues with the element's content either way.
                                 Do While reader.MoveToNextAttribute() ' Read the attributes.
 
                                     System.Diagnostics.Debug.Print(" {0}='{1}'", reader.Name, reader.Value)
@@ -295,6 +294,13 @@ Partial Public Class ucCapturaDeProductos
 
                             End If
 
+                            reader.MoveToElement()
+                            If sCurrentNodeName = "cfdi:Concepto" AndAlso reader.IsEmptyElement Then
+                                ReDim Preserve ItemsXConceptos(8, UBound(ItemsXConceptos, 2) + 1)
+                                ReDim Preserve ItemsXImpTconceptos(4, UBound(ItemsXImpTconceptos, 2) + 1)
+                                ReDim Preserve ItemsXIMpRconceptos(4, UBound(ItemsXIMpRconceptos, 2) + 1)
+                            End If
+
                             System.Diagnostics.Debug.Print(">")
                         Case XmlNodeType.Text ' The node is Text. 
                             System.Diagnostics.Debug.Print(reader.Value)
@@ -303,8 +309,8 @@ Partial Public Class ucCapturaDeProductos
                             System.Diagnostics.Debug.Print("</" & reader.Name)
 
                             ' An empty element written as <cfdi:Concepto ... /> raises no
-                            ' EndElement. It does not advance the column, so the next concept's
-                            ' values land in the same one. The three arrays grow together so that
+                            ' EndElement, so its column is advanced when the element is read.
+                            ' The three arrays grow together so that
                             ' column h refers to the same concept in each.
                             If reader.Name = "cfdi:Concepto" Then
                                 ReDim Preserve ItemsXConceptos(8, UBound(ItemsXConceptos, 2) + 1)
@@ -324,7 +330,8 @@ Partial Public Class ucCapturaDeProductos
                     End Select
                 End While
             Catch ex As Exception
-
+                MsgBox("El archivo [" & Archivo.Trim & "] no se pudo leer completo. " & ex.Message, MsgBoxStyle.Critical, "ERROR AL LEER EL ARCHIVO")
+                Continuar = False
             End Try
 
             reader.Dispose()
