@@ -105,7 +105,7 @@ Public Class frmLevantarPDFyXMLSP
 
         If Len(NombrePDF.ToString.Trim) > 0 Then
             FST = Nothing
-            FST = New System.IO.FileStream(ArchivoPDF.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            FST = New System.IO.FileStream(ArchivoPDF.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
 
             ' ReDim takes the upper bound, so a 2,048-byte file gives bytesPDF(2047), which holds
             ' 2,048 elements.
@@ -116,7 +116,7 @@ Public Class frmLevantarPDFyXMLSP
 
         If Len(NombreXML.ToString.Trim) > 0 Then
             FST = Nothing
-            FST = New System.IO.FileStream(ArchivoXML.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            FST = New System.IO.FileStream(ArchivoXML.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
 
             ReDim bytesXML(FST.Length - 1)
             FST.Read(bytesXML, 0, bytesXML.Length)
@@ -125,7 +125,7 @@ Public Class frmLevantarPDFyXMLSP
 
         If Len(NombreCXML.ToString.Trim) > 0 Then
             FST = Nothing
-            FST = New System.IO.FileStream(ArchivoCXML.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            FST = New System.IO.FileStream(ArchivoCXML.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
 
             ReDim bytesCXML(FST.Length - 1)
             FST.Read(bytesCXML, 0, bytesCXML.Length)
@@ -135,6 +135,9 @@ Public Class frmLevantarPDFyXMLSP
         ' The BackgroundWorker catches any exception from here or from the reads, and
         ' RunWorkerCompleted shows its message.
         Resultado = MantCFDI.GrabarPDFyXML33(BaseDeDatos, Servidor, Almacen, Caja, Operacion, Consecutivo, NombrePDF, bytesPDF, NombreXML, bytesXML, NombreCXML, bytesCXML, RegistroError)
+        If Not Resultado Then
+            Throw New System.Exception(RegistroError)
+        End If
 
         ' This is the only progress report, so the bar jumps from 0 to 100 after saving. It needs
         ' WorkerReportsProgress set to True, as the designer does.
