@@ -5,9 +5,9 @@ Module mdlDefinicionesGlobales
     Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
     Public Const MascaraFechaAMDD As String = "yyyy/MM/dd"
     ''' <summary>
-    ''' hh is the 12-hour clock with no AM/PM, so 14:05:09 and 02:05:09 both format as 02:05:09.
+    ''' HH is the 24-hour clock, so 14:05:09 and 02:05:09 format as distinct times.
     ''' </summary>
-    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraHoraHMS As String = "HH:mm:ss"
     Public Const MascaraPuntos As String = "###,###,###,##0.00"
 
     ''' <summary>
