@@ -26,6 +26,6 @@ Module mdlDefinicionesGlobales
     ''' <summary>
     ''' Máscara de texto para la hora
     ''' </summary>
-    Public Const MascaraHoraHMS = "hh:mm:ss"
+    Public Const MascaraHoraHMS = "HH:mm:ss"
 
 End Module
