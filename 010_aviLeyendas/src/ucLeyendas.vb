@@ -50,7 +50,7 @@ Public Class ucLeyendas
         ' A successful lookup leaves the mode at EnEspera. Modificar or Borrar then set the next
         ' mode.
         If ProcesoDeOperacion = EnEspera Then
-            If txtNumero.Text > 0 Then
+            If Val(txtNumero.Text) > 0 Then
                 rsLeyendas = oMantLeyendas.ConsultaDatosLeyendas(pBaseDeDatos, pServidor, txtNumero.Text)
                 If rsLeyendas.HasRows = True Then
                     MoverDatosRsAFormulario(rsLeyendas)
@@ -58,8 +58,9 @@ Public Class ucLeyendas
                     btnModificar.Focus()
                 Else
                     MsgBox("El registro no existe.", vbExclamation + vbOKOnly, "REGISTRO NO ENCONTRADO")
-                    txtNumero_GotFocus(sender, e) 'Mando llamar al proceso
+                    txtNumero.Focus()
                 End If
+                rsLeyendas.Close()
             Else
                 MsgBox("Debe digitar un código de documento", vbOKOnly + vbExclamation, "CÓDIGO DE DOCUMENTO")
                 txtNumero.Focus()
@@ -67,8 +68,9 @@ Public Class ucLeyendas
             Exit Sub
             
         ElseIf ProcesoDeOperacion = AgregandoRegistro Then
-            ' If validation or saving fails, the mode and layout stay as they are, so the user can
-            ' correct the data and press Aceptar again.
+            ' If validation or saving fails, the layout stays as it is, so the user can correct the
+            ' data and press Aceptar again. Once the header is saved, GrabarRegistro switches the
+            ' mode to ModificandoRegistro so a retry updates that header.
             Validado = ValidarInformacionIntroducida()
             If Validado Then
                 Grabado = GrabarRegistro()
@@ -171,6 +173,7 @@ Public Class ucLeyendas
                 ProcesoDeOperacion = EnEspera
                 btnModificar.Focus()
             End If
+            rsLeyendas.Close()
         End If
     End Sub
 
@@ -232,6 +235,7 @@ Public Class ucLeyendas
                 txtDescripcion.Text = ""
                 txtNumero.Focus()
             End If
+            rsLey.Close()
         Else
             ControlesInicioOperacion()
             ProcesoDeOperacion = EnEspera
@@ -448,12 +452,15 @@ Public Class ucLeyendas
             If rs.Item("Resultado") = "OK" Then
 
                 llave = rs.Item("Llave")
+                txtNumero.Text = llave
+                ProcesoDeOperacion = ModificandoRegistro
 
                 ' Starts at 1 to skip the header row. With three lines, Rows.Count is 4 and i runs
                 ' 1 to 3.
                 For i = 1 To fgDescripciones.Rows.Count - 1
                     renglon = fgDescripciones.Item(i, gr_Descripcion)
-                    rs = oMantLeyendas.ActualizarDatosLeyenda(pBaseDeDatos, pServidor, llave, 0, renglon.Trim)
+                    rs.Close()
+                    rs = oMantLeyendas.ActualizarDatosLeyenda(pBaseDeDatos, pServidor, llave, 0, Trim(renglon))
                     If rs.HasRows Then
                         rs.Read()
                         If rs.Item("Resultado") = "NOK" Then
@@ -475,6 +482,7 @@ Public Class ucLeyendas
             MsgBox("Ha ocurrido un error al grabar el documento. Notifique a su administrador del sistema.", vbCritical + vbOKOnly, "ERROR AL REGISTRAR DOCUMENTO")
             regGrabado = False
         End If
+        rs.Close()
 
 
         Return regGrabado
@@ -502,7 +510,8 @@ Public Class ucLeyendas
 
                 For i = 1 To fgDescripciones.Rows.Count - 1
                     renglon = fgDescripciones.Item(i, gr_Descripcion)
-                    rs = oMantLeyendas.ActualizarDatosLeyenda(pBaseDeDatos, pServidor, txtNumero.Text, 0, renglon.ToString.Trim)
+                    rs.Close()
+                    rs = oMantLeyendas.ActualizarDatosLeyenda(pBaseDeDatos, pServidor, txtNumero.Text, 0, Trim(renglon))
                     If rs.HasRows Then
                         rs.Read()
                         If rs.Item("Resultado") = "NOK" Then
@@ -524,6 +533,7 @@ Public Class ucLeyendas
             MsgBox("Ha ocurrido un error al actualizar el documento. Notifique a su administrador del sistema.", vbCritical + vbOKOnly, "ERROR AL REGISTRAR DOCUMENTO")
             regGrabado = False
         End If
+        rs.Close()
         Return regGrabado
     End Function
 
@@ -547,6 +557,7 @@ Public Class ucLeyendas
             value = 1
         End If
 
+        reg.Close()
         Return value
 
     End Function
