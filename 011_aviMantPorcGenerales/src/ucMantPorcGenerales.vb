@@ -35,7 +35,7 @@ Partial Public Class ucMantPorcGenerales
         If ProcesoDeOperacion = EnEspera Then
             ' Option Strict is off, so the text is converted to a number for this test. Zero means
             ' no list has been chosen.
-            If txtListaDePrecios.Text > 0 Then
+            If IsNumeric(txtListaDePrecios.Text) AndAlso txtListaDePrecios.Text > 0 Then
                 rsLDP = oMantPG.ConsultaDatosPorcGenerales(pBaseDeDatos, pServidor, txtListaDePrecios.Text)
                 If rsLDP.HasRows Then
                     Call MoverDatosRsAFormulario(rsLDP)
@@ -44,8 +44,9 @@ Partial Public Class ucMantPorcGenerales
                 Else
                     MsgBox("El registro no existe.", vbExclamation + vbOKOnly, "REGISTRO NO ENCONTRADO")
                     ' This repaints the number box yellow without moving focus.
-                    Call txtListaDePrecios_GotFocus(sender, e)
+                    Call txtListaDePrecios_GotFocus(txtListaDePrecios, e)
                 End If
+                rsLDP.Close()
             Else
                 MsgBox("Debe digitar un código de documento", vbExclamation + vbOKOnly, "CÓDIGO DE DOCUMENTO")
                 txtListaDePrecios.Focus()
@@ -156,6 +157,7 @@ Partial Public Class ucMantPorcGenerales
                 ProcesoDeOperacion = EnEspera
                 btnModificar.Focus()
             End If
+            rsLDP.Close()
         End If
 
     End Sub
@@ -217,6 +219,7 @@ Partial Public Class ucMantPorcGenerales
                 txtListaDePrecios.Focus()
 
             End If
+            rsDatos.Close()
         Else
             Call ControlesInicioOperacion()
             ProcesoDeOperacion = EnEspera
@@ -493,6 +496,7 @@ Partial Public Class ucMantPorcGenerales
         End If
 
 
+        rsNuevoDoc.Close()
         Return bContinua
 
     End Function
@@ -529,6 +533,7 @@ Partial Public Class ucMantPorcGenerales
         End If
 
 
+        rsNuevoDoc.Close()
         Return bContinua
     End Function
     ''' <summary>
@@ -551,6 +556,7 @@ Partial Public Class ucMantPorcGenerales
         Else
             lRes = 1
         End If
+        rsBorrado.Close()
         Return lRes
     End Function
     ''' <summary>
