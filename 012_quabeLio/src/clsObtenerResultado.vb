@@ -36,6 +36,10 @@ Public Class clsObtenerResultado
             ImageManipulation.SaveJPGWithCompressionSetting(DestinationImage, Application.StartupPath & "\temp.jpg", Compresion)
         Catch err As Exception
             MessageBox.Show(err.Message, " Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            oGraphic.Dispose()
+            DestinationImage.Dispose()
+            DetalleDestino = ""
+            Return pImage
         End Try
 
         pImage.SizeMode = PictureBoxSizeMode.CenterImage
@@ -66,6 +70,7 @@ Public Class clsObtenerResultado
         DetalleDestino += " - Alto=" & DestinationImage.Height & " px"
         DetalleDestino += vbNewLine & "(" & ArchivoRedimensionada.Length & " bytes)"
         oGraphic.Dispose()
+        DestinationImage.Dispose()
         Return pImage
 
     End Function

@@ -454,9 +454,13 @@ Partial Public Class ucMantProductos33
         ofd.FileName = ""
         If ofd.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
         Dim Detalle As String = ""
+        Dim Optimizada As Image
         Using Original As New Bitmap(ofd.FileName)
-            pbFotografia.Image = New clsObtenerResultado().OptimizarImagen(Original, 75, 640, 480, False, Detalle).Image
+            Optimizada = New clsObtenerResultado().OptimizarImagen(Original, 75, 640, 480, False, Detalle).Image
         End Using
+        ' Sin imagen no se grabó temp.jpg (OptimizarImagen ya dio el mensaje): queda la fotografía anterior.
+        If Optimizada Is Nothing Then Exit Sub
+        pbFotografia.Image = Optimizada
         pFotografia = File.ReadAllBytes(Path.Combine(Application.StartupPath, "temp.jpg"))
         TTip.SetToolTip(pbFotografia, Detalle)
     End Sub
