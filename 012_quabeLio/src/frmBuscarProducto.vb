@@ -9,6 +9,10 @@ Public Class frmBuscarProducto
         Hide()
     End Sub
 
+    Private Sub frmBuscarProducto_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Me.KeyPreview = True
+    End Sub
+
     Private Sub frmBuscarProducto_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
         Dim TeclaPresionada As Int16 = Asc(e.KeyChar)
         ' Esc arrives as character 27, matching ConsoleKey.Escape. CerrarPorEscape is never reset
