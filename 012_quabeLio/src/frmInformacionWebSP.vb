@@ -249,7 +249,7 @@ Public Class frmInformacionWebSP
                 '
                 'Copiar al FTP
                 '
-                If System.IO.File.Exists(vNombreImagenNuevo) = False Then
+                If Not String.Equals(vNombreImagen, vNombreImagenNuevo, StringComparison.OrdinalIgnoreCase) Then
                     Try
                         System.IO.File.Copy(vNombreImagen, vNombreImagenNuevo, True)
                         ' This array is the one held in pArrNImagenes, so the caller's entry now
@@ -270,8 +270,9 @@ Public Class frmInformacionWebSP
                         GrabarInformacionWebSP = 0
                     End Try
                 Else
-                    ' When a file with the new name already exists locally, it is uploaded as it
-                    ' is, with nothing copied or deleted.
+                    ' When the chosen picture already has the new name, it is uploaded as it is,
+                    ' with nothing copied or deleted.
+                    vNombreServidor = Producto.Trim & (b + 1).ToString.Trim & ".jpg"
                     GrabarInformacionWebSP = -1
                 End If
                 ' The function result doubles as the status of the current image: -1 when the
@@ -286,12 +287,14 @@ Public Class frmInformacionWebSP
                         ' then refer to followings:
                         ftpWebRequest.Credentials = New System.Net.NetworkCredential(pUsuarioFTPWeb, pPasswordFTPWeb)
                         Dim fileContents As Byte() = IO.File.ReadAllBytes(vNombreImagenNuevo)
-                        Dim writeStream As IO.Stream = ftpWebRequest.GetRequestStream()
-                        ' Write the data on the Stream object
-                        writeStream.Write(fileContents, 0, fileContents.Length)
-                        ' Close it and release the object
-                        writeStream.Close()
-                        writeStream.Dispose()
+                        Using writeStream As IO.Stream = ftpWebRequest.GetRequestStream()
+                            ' Write the data on the Stream object
+                            writeStream.Write(fileContents, 0, fileContents.Length)
+                            ' Close it and release the object
+                            writeStream.Close()
+                            writeStream.Dispose()
+                        End Using
+                        ftpWebRequest.GetResponse().Close()
                     Catch ex As Exception
                         GrabarInformacionWebSP = 0
                     End Try
@@ -337,13 +340,16 @@ Public Class frmInformacionWebSP
                 ' then refer to followings:
                 ftpWebRequest.Credentials = New System.Net.NetworkCredential(pUsuarioFTPWeb, pPasswordFTPWeb)
                 Dim fileContents As Byte() = IO.File.ReadAllBytes(pInstructivoPDF)
-                Dim writeStream As IO.Stream = ftpWebRequest.GetRequestStream()
-                ' Write the data on the Stream object
-                writeStream.Write(fileContents, 0, fileContents.Length)
-                ' Close it and release the object
-                writeStream.Close()
-                writeStream.Dispose()
+                Using writeStream As IO.Stream = ftpWebRequest.GetRequestStream()
+                    ' Write the data on the Stream object
+                    writeStream.Write(fileContents, 0, fileContents.Length)
+                    ' Close it and release the object
+                    writeStream.Close()
+                    writeStream.Dispose()
+                End Using
+                ftpWebRequest.GetResponse().Close()
             Catch ex As Exception
+                MsgBox("Ha ocurrido un error al enviar el instructivo del producto" & vbNewLine & ex.Message, MsgBoxStyle.Information, "INSTRUCTIVO NO PUBLICADO")
             End Try
         End If
         '
@@ -374,13 +380,16 @@ Public Class frmInformacionWebSP
                 ' then refer to followings:
                 ftpWebRequest.Credentials = New System.Net.NetworkCredential(pUsuarioFTPWeb, pPasswordFTPWeb)
                 Dim fileContents As Byte() = IO.File.ReadAllBytes(pInformacionTecnicaPDF)
-                Dim writeStream As IO.Stream = ftpWebRequest.GetRequestStream()
-                ' Write the data on the Stream object
-                writeStream.Write(fileContents, 0, fileContents.Length)
-                ' Close it and release the object
-                writeStream.Close()
-                writeStream.Dispose()
+                Using writeStream As IO.Stream = ftpWebRequest.GetRequestStream()
+                    ' Write the data on the Stream object
+                    writeStream.Write(fileContents, 0, fileContents.Length)
+                    ' Close it and release the object
+                    writeStream.Close()
+                    writeStream.Dispose()
+                End Using
+                ftpWebRequest.GetResponse().Close()
             Catch ex As Exception
+                MsgBox("Ha ocurrido un error al enviar la informacion tecnica del producto" & vbNewLine & ex.Message, MsgBoxStyle.Information, "INFORMACION TECNICA NO PUBLICADA")
             End Try
         End If
         '
