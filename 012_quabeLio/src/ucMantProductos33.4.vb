@@ -640,13 +640,14 @@ Partial Public Class ucMantProductos33
                     Dim imgAux As New Bitmap(img.Width, img.Height)
                     Dim g As Graphics = Graphics.FromImage(imgAux)
                     g.DrawImage(img, 0, 0, imgAux.Width, imgAux.Height)
-                    ' The full path is the image key. A file that fails to load is skipped and
-                    ' only printed to the debug output.
+                    ' The full path is the image key. A file that fails to load gets the no-image
+                    ' placeholder and is printed to the debug output.
                     ilImagenes.Images.Add(archivo, imgAux)
                     g.Dispose()
                     img.Dispose()
                 Catch ex As Exception
                     Debug.Print(ex.Message)
+                    ilImagenes.Images.Add(archivo, My.Resources.sinimagen)
                 End Try
             Next
             lvImagenes.LargeImageList = ilImagenes
@@ -693,9 +694,9 @@ Partial Public Class ucMantProductos33
                     ArrTdMC(ind) = rsData.Item("Valor de cambio compra")
                     ReDim Preserve ArrTdMV(ind)
                     ArrTdMV(ind) = rsData.Item("Valor de cambio")
+                    ' ind advances only on rows added above.
+                    ind = ind + 1
                 End If
-                ' ind advances on every row read, including rows skipped above.
-                ind = ind + 1
             Loop
         End If
     End Sub
@@ -741,8 +742,8 @@ Partial Public Class ucMantProductos33
                     'Redimensionar el arreglo para guardar el porcentaje de variación asociado al tipo de moneda
                     ReDim Preserve ArrTdMPV(ind)
                     ArrTdMPV(ind) = rsData.Item("PorcentajeVariacion")
+                    ind = ind + 1
                 End If
-                ind = ind + 1
             Loop
         End If
     End Sub
