@@ -45,8 +45,8 @@ ByRef ArrTdMV() As Decimal, ByRef ArrTdMDec() As Integer, ByRef ArrTdMPV As Obje
 
                     ReDim Preserve ArrTdMPV(A)
                     ArrTdMPV(A) = row("PorcentajeVariacion")
+                    A += 1
                 End If
-                A += 1
             Next
         End If
 
@@ -231,7 +231,7 @@ Format(dsProductos.Tables("Productos").Rows(0).Item("Precio unitario"), "$###,##
                 With dgvSeriesRegistradas
                     ' B + 1 is the one-based row number shown in the first column. Each flag is
                     ' shown as "Si" or "No".
-                    Arr = {B + 1, IIf(IsDBNull(row("Serie").ToString), "", row("Serie")), IIf(row("Vendido"), "Si", "No"), _
+                    Arr = {B + 1, IIf(IsDBNull(row("Serie")), "", row("Serie").ToString), IIf(row("Vendido"), "Si", "No"), _
                                     IIf(row("Devuelto"), "Si", "No"), IIf(row("Cancelado"), "Si", "No"), row("Registro")}
                     .Rows.Add(Arr)
                     B += 1
@@ -263,6 +263,7 @@ Format(dsProductos.Tables("Productos").Rows(0).Item("Precio unitario"), "$###,##
                         RsDatosP.Read()
                         .Item(1, B).Value = Trim(RsDatosP.Item("Descripcion"))
                     End If
+                    RsDatosP.Close()
 
                     ' The quantity is shown with three decimals and thousands separators. For
                     ' example, 1234.5 gives "1,234.500".
@@ -305,7 +306,7 @@ Format(dsProductos.Tables("Productos").Rows(0).Item("Precio unitario"), "$###,##
                     Dim strRutaArchivoI As String = ""
                     Dim bytesArchivoI() As Byte = Nothing
                     Dim bytesArchivoIo() As Byte = Nothing
-                    If Not IsNothing(row("Fotografia")) Then
+                    If Not IsDBNull(row("Fotografia")) Then
                         ' Each image is keyed by its row counter as text, matching its position in
                         ' the list.
                         ilImagenes.Images.Add(CStr(B), mdlProcesosGenerales.oProcGenerales.Bytes2Image(row("Fotografia")))
@@ -323,6 +324,9 @@ Format(dsProductos.Tables("Productos").Rows(0).Item("Precio unitario"), "$###,##
                         fsI.Flush()
                         fsI.Close()
                         msI.Close()
+                    Else
+                        ' A row without a photo keeps its place in the list with the no-image picture.
+                        ilImagenes.Images.Add(CStr(B), My.Resources.sinimagen)
                     End If
 
                     Dim Item As New ListViewItem
