@@ -283,8 +283,9 @@ Partial Public Class ucMantProductos33
             rsNombreDelProducto.Read()
             strNombreDelProducto = rsNombreDelProducto!Descripcion
 
-            rsNombreDelProducto.Close()
         End If
+
+        rsNombreDelProducto.Close()
 
         Return strNombreDelProducto
     End Function
