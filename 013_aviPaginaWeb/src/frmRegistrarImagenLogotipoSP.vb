@@ -128,9 +128,9 @@ Public Class frmRegistrarImagenLogotipoSP
         ' "C:\img\logotipo.jpg".
         ArchivoNombreIMG = ArchivoNombreLargo.Replace(ArchivoNombrecorto.Trim, "logotipo.jpg")
 
-        ' If logotipo.jpg already exists locally, the existing file is uploaded and the chosen
-        ' file is left in place.
-        If Not File.Exists(ArchivoNombreIMG) Then
+        ' If the chosen file is already logotipo.jpg, nothing is copied and it is uploaded as it
+        ' is.
+        If Not String.Equals(ArchivoNombreLargo, ArchivoNombreIMG, StringComparison.OrdinalIgnoreCase) Then
             Try
                 ' Copy followed by delete acts as a rename that overwrites any existing target.
                 File.Copy(ArchivoNombreLargo, ArchivoNombreIMG, True)
@@ -155,9 +155,13 @@ Public Class frmRegistrarImagenLogotipoSP
                 ArchivoRequest.Credentials = New System.Net.NetworkCredential(pUsuarioFTPWeb, pPasswordFTPWeb)
                 Dim ArchivoContenido() As Byte = System.IO.File.ReadAllBytes(ArchivoNombreIMG)
                 Dim ArchivoStream As System.IO.Stream = ArchivoRequest.GetRequestStream()
-                ArchivoStream.Write(ArchivoContenido, 0, ArchivoContenido.Length)
-                ArchivoStream.Close()
-                ArchivoStream.Dispose()
+                Try
+                    ArchivoStream.Write(ArchivoContenido, 0, ArchivoContenido.Length)
+                Finally
+                    ArchivoStream.Close()
+                    ArchivoStream.Dispose()
+                End Try
+                ArchivoRequest.GetResponse().Close()
             Catch ex As Exception
                 Resultado = 0
             End Try

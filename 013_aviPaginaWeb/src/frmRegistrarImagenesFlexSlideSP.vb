@@ -135,9 +135,9 @@ Public Class frmRegistrarImagenesFlexSlideSP
                 mNombreImagenArchivo = mRutaCompletaImagenOriginal.Replace(mRutaCompletaImagenOriginal.Substring(0, mRutaCompletaImagenOriginal.LastIndexOf("\") + 1), "")
                 'Establecer la ruta completa de la Imagen Original a modificar
                 mRutaCompletaImagen = mRutaCompletaImagenOriginal.Replace(mNombreImagenArchivo.Trim, "FS" + (ij + 1).ToString.Trim + ".jpg")
-                ' For index 0 the target is "C:\img\FS1.jpg". If that file already exists, nothing
-                ' is copied and the existing file is uploaded as it is.
-                If Not File.Exists(mRutaCompletaImagen) Then
+                ' For index 0 the target is "C:\img\FS1.jpg". If the chosen picture is already that
+                ' file, nothing is copied and the file is uploaded as it is.
+                If Not String.Equals(mRutaCompletaImagenOriginal, mRutaCompletaImagen, StringComparison.OrdinalIgnoreCase) Then
                     Try
                         'Borrar la imagen Original
                         File.Copy(mRutaCompletaImagenOriginal, mRutaCompletaImagen, True)
@@ -171,10 +171,15 @@ Public Class frmRegistrarImagenesFlexSlideSP
                         MyFTPW.Credentials = (New System.Net.NetworkCredential(pUsuarioFTPWeb, pPasswordFTPWeb))
                         Dim bFile() As Byte = File.ReadAllBytes(mRutaCompletaImagen)
                         Dim Strm As Stream = MyFTPW.GetRequestStream()
-                        Strm.Write(bFile, 0, bFile.Length)
-                        'close
-                        Strm.Close()
-                        Strm.Dispose()
+                        Try
+                            Strm.Write(bFile, 0, bFile.Length)
+                        Finally
+                            'close
+                            Strm.Close()
+                            Strm.Dispose()
+                        End Try
+                        Dim MyResp As FtpWebResponse = CType(MyFTPW.GetResponse(), FtpWebResponse)
+                        MyResp.Close()
                     Catch ex As Exception
                         mError = 0
                     End Try
