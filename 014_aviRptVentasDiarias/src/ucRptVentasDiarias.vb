@@ -66,7 +66,7 @@ Public Class ucRptVentasDiarias
 
     Private Sub btnGenerar_Click(sender As Object, e As EventArgs) Handles btnGenerar.Click
         Dim Reader As SqlClient.SqlDataReader
-        Dim ruta As Object = Nothing
+        Dim ruta As Object = ""
         Dim Cont As Integer = 0
         Dim DescripcionError As String = ""
         Dim rutaAbsoluta As String = ""
@@ -124,6 +124,7 @@ Public Class ucRptVentasDiarias
             Prefijo = Reader.Item("Prefijo").ToString.Trim
             ruta = Reader.Item("Ruta de reportes").ToString.Trim
         End If
+        Reader.Close()
 
         ' A store-specific layout is tried first, then the shared one. For example, Prefijo "A"
         ' looks for "Arpt028rvd.rpt" before "rpt028rvd.rpt" in the same folder.
@@ -163,7 +164,12 @@ Public Class ucRptVentasDiarias
             ' Reordering subreports in the layout would bind the wrong table.
             Rpt.Subreports(0).SetDataSource(dsVtas.Tables.Item("Encabezado"))
             Rpt.SetDataSource(dsVtas.Tables.Item("Reporte"))
+            Dim RptAnterior As CrystalDecisions.CrystalReports.Engine.ReportDocument = TryCast(CrystalReportViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
             CrystalReportViewer1.ReportSource = Rpt
+            If RptAnterior IsNot Nothing Then
+                RptAnterior.Close()
+                RptAnterior.Dispose()
+            End If
             CrystalReportViewer1.Show()
             CrystalReportViewer1.Visible = True
         Else
@@ -235,6 +241,7 @@ Public Class ucRptVentasDiarias
         If Reader.HasRows Then
             Reader.Read()
             PermitirSeleccionarAlmacen = Reader.Item("Permitir seleccionar almacen")
+            Reader.Close()
 
             Reader = oMantAlmacenes.ConsultaDatosAlmacen(pBaseDeDatos, pServidor, Almacen)
             If Reader.HasRows Then
@@ -259,6 +266,8 @@ Public Class ucRptVentasDiarias
             Else
                 cmbAlmacenes.Enabled = False
             End If
+        Else
+            Reader.Close()
         End If
 
 

@@ -35,6 +35,16 @@ Namespace CrystalDecisions.CrystalReports.Engine
             _Datos = dataSet
         End Sub
 
+        ''' <summary>Lets go of the data it was handed, and its subreports' (014 closes the report it replaces).</summary>
+        Public Sub Close()
+            _Datos = Nothing
+            mSubreportes.Clear()
+        End Sub
+
+        Public Sub Dispose()
+            Close()
+        End Sub
+
         ''' <summary>
         ''' Writes the report to fileName. With no template to lay it out, the PDF lists the report's name
         ''' and every table it was handed, a line per row.
