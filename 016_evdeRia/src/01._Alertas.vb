@@ -24,8 +24,8 @@ Public Class clsMantAlertas
         ' Passed as a typed Int parameter rather than built into SQL text.
         cmConsultaDetalle.Parameters.Add("@Categoria", SqlDbType.Int).Value = Categoria
         AbrirConexion(cnConsultaDetalle)
-        ' The connection stays open for the reader, and nothing here closes it, so the caller must
-        ' close both.
-        ConsultaDatosAlertas = cmConsultaDetalle.ExecuteReader
+        ' The connection stays open for the reader and is closed when the caller closes the
+        ' reader.
+        ConsultaDatosAlertas = cmConsultaDetalle.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
