@@ -3,8 +3,8 @@ Imports System.Data.SqlClient
 Public Class clsConsAutorizaciones
 
     ''' <summary>
-    ''' Returns an open reader. This method never closes the connection it opens, so the caller must
-    ''' close the reader and its connection.
+    ''' Returns an open reader. This method never closes the connection it opens; the caller must
+    ''' close the reader, which also closes its connection.
     ''' </summary>
     Public Function ConsultaAutorizacionesPorGrupo(BdD As String, Srvr As String, Grupo As Integer) As SqlDataReader
     
@@ -30,7 +30,7 @@ Public Class clsConsAutorizaciones
         'Abrimos la conexion
         AbrirConexion(ConexMod)
 
-        ConsAutorizaciones = CmdoMod.ExecuteReader()
+        ConsAutorizaciones = CmdoMod.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return ConsAutorizaciones
     End Function
