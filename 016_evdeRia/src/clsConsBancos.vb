@@ -29,7 +29,7 @@ Public Class clsConsBancos
         'Abrimos la conexion
         AbrirConexion(ConexMod)
 
-        ConsBancos = CmdoMod.ExecuteReader()
+        ConsBancos = CmdoMod.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return ConsBancos
     End Function
@@ -59,7 +59,7 @@ Public Class clsConsBancos
         'Abrimos la conexion
         AbrirConexion(ConexMod)
 
-        ConsBancos = CmdoMod.ExecuteReader()
+        ConsBancos = CmdoMod.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return ConsBancos
     End Function
