@@ -34,7 +34,7 @@ Public Class clsConsCajas
 
         ' ExecuteReader needs the connection opened by AbrirConexion just above. Moving this
         ' before that call makes it fail.
-        ConsCajas = CmdoMod.ExecuteReader()
+        ConsCajas = CmdoMod.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return ConsCajas
     End Function
@@ -66,7 +66,7 @@ Public Class clsConsCajas
         'Abrimos la conexion
         AbrirConexion(ConexMod)
 
-        ConsCajas = CmdoMod.ExecuteReader()
+        ConsCajas = CmdoMod.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return ConsCajas
     End Function
@@ -98,7 +98,7 @@ Public Class clsConsCajas
         'Abrimos la conexion
         AbrirConexion(ConexMod)
 
-        ConsCajas = CmdoMod.ExecuteReader()
+        ConsCajas = CmdoMod.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return ConsCajas
     End Function
@@ -130,7 +130,7 @@ Public Class clsConsCajas
         'Abrimos la conexion
         AbrirConexion(ConexMod)
 
-        ConsCajas = CmdoMod.ExecuteReader()
+        ConsCajas = CmdoMod.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return ConsCajas
     End Function
@@ -163,7 +163,7 @@ Public Class clsConsCajas
         'Abrimos la conexion
         AbrirConexion(ConexMod)
 
-        ConsCajas = CmdoMod.ExecuteReader()
+        ConsCajas = CmdoMod.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return ConsCajas
     End Function
@@ -199,7 +199,7 @@ Public Class clsConsCajas
         'Abrimos la conexion
         AbrirConexion(ConexMod)
 
-        ConsCajas = CmdoMod.ExecuteReader()
+        ConsCajas = CmdoMod.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return ConsCajas
     End Function
