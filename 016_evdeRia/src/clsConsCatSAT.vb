@@ -235,7 +235,7 @@ Public Class clsConsCatSAT
 
 
     ''' <summary>
-    ''' Returns an open reader. The caller must close the reader and its connection.
+    ''' Returns an open reader. The caller must close the reader, which also closes its connection.
     ''' </summary>
     Public Function ObtenerPaises(BdD As String, Srvr As String) As SqlDataReader
         Dim ConsPais As SqlDataReader
@@ -258,7 +258,7 @@ Public Class clsConsCatSAT
         'Abrimos la conexion
         AbrirConexion(ConexMod)
 
-        ConsPais = CmdoMod.ExecuteReader()
+        ConsPais = CmdoMod.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return ConsPais
 
