@@ -40,7 +40,12 @@ Public Class clsConsClientes
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros 
-        Return cmd.ExecuteReader()
+        Try
+            Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cn.Close()
+            Throw
+        End Try
     End Function
 
     ''' <summary>
@@ -76,7 +81,7 @@ Public Class clsConsClientes
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros 
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -117,7 +122,7 @@ Public Class clsConsClientes
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros 
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
