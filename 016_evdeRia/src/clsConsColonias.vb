@@ -40,7 +40,7 @@ Public Class clsConsColonias
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -76,7 +76,7 @@ Public Class clsConsColonias
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -118,6 +118,6 @@ Public Class clsConsColonias
         AbrirConexion(Conn)
 
         '      Extraer un conjunto de registros
-        Return Cmd.ExecuteReader()
+        Return Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
