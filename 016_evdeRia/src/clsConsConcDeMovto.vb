@@ -40,7 +40,7 @@ Public Class clsConsConcDeMovto
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Function ConsultaConceptosPorNombre(ByVal BdD As String,
@@ -73,7 +73,7 @@ Public Class clsConsConcDeMovto
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Function ConsultaConceptosPorTipoDeMovimiento(ByVal BdD As String,
@@ -112,7 +112,7 @@ Public Class clsConsConcDeMovto
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -157,6 +157,11 @@ Public Class clsConsConcDeMovto
         AbrirConexion(miConn)
 
         '      Extraer un conjunto de registros
-        Return miCmd.ExecuteReader()
+        Try
+            Return miCmd.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            miConn.Close()
+            Throw
+        End Try
     End Function
 End Class
