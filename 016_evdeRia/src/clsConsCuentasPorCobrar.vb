@@ -48,7 +48,7 @@ Public Class clsConsCuentasPorCobrar
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros 
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Function ConsultaCuentasPorCobrarXACOP(ByVal BdD As String,
@@ -93,7 +93,7 @@ Public Class clsConsCuentasPorCobrar
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros 
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Function DSComprobanteP(ByVal BDD As String,
