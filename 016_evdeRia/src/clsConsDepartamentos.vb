@@ -39,7 +39,7 @@ Public Class clsConsDepartamentos
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -75,7 +75,7 @@ Public Class clsConsDepartamentos
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
