@@ -39,7 +39,7 @@ Public Class clsConsEditoriales
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Function ConsultaEditorialesPorNombre(ByVal BdD As String,
@@ -74,7 +74,7 @@ Public Class clsConsEditoriales
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
