@@ -48,7 +48,7 @@ Public Class clsConsEnvios
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros 
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Function ConsultaEnviosPorAlmacenDestinoNumerico(ByVal BdD As String,
@@ -85,7 +85,7 @@ Public Class clsConsEnvios
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros 
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -128,7 +128,7 @@ Public Class clsConsEnvios
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros 
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Function ConsultaEnviosPorAlmacenProveedorNumerico(ByVal BdD As String,
@@ -165,7 +165,7 @@ Public Class clsConsEnvios
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros 
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
