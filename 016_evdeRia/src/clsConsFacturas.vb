@@ -49,7 +49,7 @@ Public Class clsConsFacturas
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros 
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -93,6 +93,6 @@ Public Class clsConsFacturas
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros 
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
