@@ -40,7 +40,7 @@ Public Class clsConsFamilias
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -76,7 +76,7 @@ Public Class clsConsFamilias
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -118,7 +118,7 @@ Public Class clsConsFamilias
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -160,6 +160,6 @@ Public Class clsConsFamilias
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros
-        Return cmd.ExecuteReader()
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
