@@ -17,7 +17,7 @@ Public Class clsConsFechaHora
         Dim cmd As New SqlCommand
 
         '      Objeto que se usará para recuperar los datos
-        Dim registro As SqlDataReader
+        Dim registro As SqlDataReader = Nothing
 
         '      Definición y asignación de variables 
         Dim FechaYHora As Date = Nothing
@@ -42,16 +42,21 @@ Public Class clsConsFechaHora
         '      Abrir la conexión con la base de datos 
         AbrirConexion(cn)
 
-        '      Extraer un conjunto de registros 
-        registro = cmd.ExecuteReader()
+        Try
+            '      Extraer un conjunto de registros 
+            registro = cmd.ExecuteReader()
 
-        If registro.HasRows Then
-            registro.Read()
-            ' Only the first row is read, and CDate fails if the column holds DBNull.
-            FechaYHora = CDate(registro!FechaYHora)
-        Else
-            FechaYHora = Nothing
-        End If
-        Return FechaYHora
+            If registro.HasRows Then
+                registro.Read()
+                ' Only the first row is read, and CDate fails if the column holds DBNull.
+                FechaYHora = CDate(registro!FechaYHora)
+            Else
+                FechaYHora = Nothing
+            End If
+            Return FechaYHora
+        Finally
+            If registro IsNot Nothing Then registro.Close()
+            cn.Close()
+        End Try
     End Function
 End Class
