@@ -38,7 +38,7 @@ Public Class clsConsGrupos
         AbrirConexion(Conn)
 
         '      Extraer un conjunto de registros
-        Return Cmd.ExecuteReader()
+        Return Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -75,6 +75,6 @@ Public Class clsConsGrupos
         AbrirConexion(Conn)
 
         '      Extraer un conjunto de registros
-        Return Cmd.ExecuteReader()
+        Return Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
