@@ -25,7 +25,7 @@ Public Class clsConsInventarios
         ' The connection must be open before ExecuteReader and stay open while the reader is read.
         AbrirConexion(CnxOrg)
 
-        Return cmdOrg.ExecuteReader()
+        Return cmdOrg.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -50,7 +50,7 @@ Public Class clsConsInventarios
 
         AbrirConexion(CnxOrg)
 
-        Return cmdOrg.ExecuteReader()
+        Return cmdOrg.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function ConsultaDatosInventarioParaAplicar(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Long, ByVal Inventario As Long, ByVal Anaquel As String) As SqlDataReader
@@ -75,7 +75,7 @@ Public Class clsConsInventarios
 
         AbrirConexion(CnxOrg)
 
-        Return cmdOrg.ExecuteReader()
+        Return cmdOrg.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -100,7 +100,7 @@ Public Class clsConsInventarios
 
         AbrirConexion(CnxOrg)
 
-        Return cmdOrg.ExecuteReader()
+        Return cmdOrg.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -124,7 +124,7 @@ Public Class clsConsInventarios
 
         AbrirConexion(CnxOrg)
 
-        Return cmdOrg.ExecuteReader()
+        Return cmdOrg.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -149,7 +149,7 @@ Public Class clsConsInventarios
 
         AbrirConexion(CnxOrg)
 
-        Return cmdOrg.ExecuteReader()
+        Return cmdOrg.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -176,7 +176,7 @@ Public Class clsConsInventarios
 
         AbrirConexion(CnxOrg)
 
-        Return cmdOrg.ExecuteReader()
+        Return cmdOrg.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -200,7 +200,7 @@ Public Class clsConsInventarios
 
         AbrirConexion(CnxOrg)
 
-        Return cmdOrg.ExecuteReader()
+        Return cmdOrg.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -226,7 +226,7 @@ Public Class clsConsInventarios
 
         AbrirConexion(CnxOrg)
 
-        Return cmdOrg.ExecuteReader()
+        Return cmdOrg.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -250,7 +250,7 @@ Public Class clsConsInventarios
 
         AbrirConexion(CnxOrg)
 
-        Return cmdOrg.ExecuteReader()
+        Return cmdOrg.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -275,7 +275,7 @@ Public Class clsConsInventarios
 
         AbrirConexion(CnxOrg)
 
-        Return cmdOrg.ExecuteReader()
+        Return cmdOrg.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -304,7 +304,7 @@ Public Class clsConsInventarios
 
         AbrirConexion(Cnx01)
 
-        Return cmd01.ExecuteReader
+        Return cmd01.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
