@@ -21,7 +21,7 @@ Public Class clsConsModelo
 
         AbrirConexion(CnxL)
 
-        Return cmdL.ExecuteReader()
+        Return cmdL.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -43,7 +43,7 @@ Public Class clsConsModelo
 
         AbrirConexion(CnxL)
 
-        Return cmdL.ExecuteReader()
+        Return cmdL.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
