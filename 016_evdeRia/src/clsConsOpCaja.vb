@@ -34,9 +34,14 @@ Public Class clsConsOpCaja
         ' ExecuteReader needs an open connection, so this must stay between the parameter setup
         ' and ExecuteReader.
         AbrirConexion(oConn)
-        ' Nothing here closes the reader or the connection. That is left to whoever receives the
-        ' returned reader.
-        odtr = ocmm.ExecuteReader()
+        ' Nothing here closes the reader. That is left to whoever receives the returned reader,
+        ' and closing it also closes the connection.
+        Try
+            odtr = ocmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            oConn.Close()
+            Throw
+        End Try
 
         ConsultaVentasPorAlmacenNormales = odtr
 
@@ -62,7 +67,7 @@ Public Class clsConsOpCaja
         'Almacen
         ocmm.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         AbrirConexion(oConn)
-        odtr = ocmm.ExecuteReader()
+        odtr = ocmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         ConsultaVentasPorAlmacenCancelados = odtr
 
@@ -102,7 +107,7 @@ Public Class clsConsOpCaja
         'FechaHasta
         ocmm.Parameters.Add("@FechaHasta", SqlDbType.NVarChar, 10).Value = FechaHasta
         AbrirConexion(oConn)
-        odtr = ocmm.ExecuteReader()
+        odtr = ocmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         ConsultaVentasPorAlmacenYCajaNormales = odtr
 
@@ -139,7 +144,7 @@ Public Class clsConsOpCaja
         'FechaHasta
         ocmm.Parameters.Add("@FechaHasta", SqlDbType.NVarChar, 10).Value = FechaHasta
         AbrirConexion(oConn)
-        odtr = ocmm.ExecuteReader()
+        odtr = ocmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         ConsultaVentasPorAlmacenYCajaCancelados = odtr
 
@@ -175,7 +180,7 @@ Public Class clsConsOpCaja
         'FechaHasta
         ocmm.Parameters.Add("@FechaHasta", SqlDbType.NVarChar, 10).Value = FechaHasta
         AbrirConexion(oConn)
-        odtr = ocmm.ExecuteReader()
+        odtr = ocmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         ConsultaVentasPorAlmacenYCajaSinFactura = odtr
 
@@ -210,7 +215,7 @@ Public Class clsConsOpCaja
         'FechaHasta
         ocmm.Parameters.Add("@FechaHasta", SqlDbType.NVarChar, 10).Value = FechaHasta
         AbrirConexion(oConn)
-        odtr = ocmm.ExecuteReader()
+        odtr = ocmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         ConsultaVentasPorAlmacenYFechaNormales = odtr
 
@@ -241,7 +246,7 @@ Public Class clsConsOpCaja
         'FechaHasta
         ocmm.Parameters.Add("@FechaHasta", SqlDbType.NVarChar, 10).Value = FechaHasta
         AbrirConexion(oConn)
-        odtr = ocmm.ExecuteReader()
+        odtr = ocmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         ConsultaVentasPorAlmacenYFechaCancelados = odtr
 
@@ -276,7 +281,7 @@ Public Class clsConsOpCaja
         'Operacion
         ocmm.Parameters.Add("@Operacion", SqlDbType.Int).Value = Operacion
         AbrirConexion(oConn)
-        odtr = ocmm.ExecuteReader()
+        odtr = ocmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         ConsultaVentasPorAlmacenYVenta = odtr
 
@@ -307,7 +312,7 @@ Public Class clsConsOpCaja
         'Cliente
         ocmm.Parameters.Add("@Cliente", SqlDbType.Int).Value = Cliente
         AbrirConexion(oConn)
-        odtr = ocmm.ExecuteReader()
+        odtr = ocmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         ConsultaVentasPorCliente = odtr
 
@@ -337,7 +342,7 @@ Public Class clsConsOpCaja
         ocmm.Parameters.Add("@Operacion", SqlDbType.Int).Value = Operacion
         ocmm.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConn)
-        odtr = ocmm.ExecuteReader()
+        odtr = ocmm.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaMetodoDePago = odtr
     End Function
 
