@@ -17,7 +17,7 @@ Public Class clsConsPerTiempo
         PrepararConexion(oConn)
         PrepararComandoPA(oConn, ocmm, "sp_PeriodosDeTiempoPorNumero")
         AbrirConexion(oConn)
-        odtr = ocmm.ExecuteReader()
+        odtr = ocmm.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
 
         ConsultaPeriodosDeTiempoPorNumero = odtr
 
@@ -37,7 +37,7 @@ Public Class clsConsPerTiempo
         PrepararConexion(oConn)
         PrepararComandoPA(oConn, ocmm, "sp_PeriodosDeTiempoPorNombre")
         AbrirConexion(oConn)
-        odtr = ocmm.ExecuteReader()
+        odtr = ocmm.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
 
         ConsultaPeriodosDeTiempoPorNombre = odtr
 
