@@ -17,7 +17,7 @@ Public Class clsConsPresentacion
         PrepararConexion(oConn)
         PrepararComandoPA(oConn, ocmm, "sp_PresentacionesPorNumero")
         AbrirConexion(oConn)
-        odtr = ocmm.ExecuteReader()
+        odtr = ocmm.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
 
         ConsultaPresentacionesPorNumero = odtr
 
@@ -37,7 +37,7 @@ Public Class clsConsPresentacion
         PrepararConexion(oConn)
         PrepararComandoPA(oConn, ocmm, "sp_PresentacionesPorNombre")
         AbrirConexion(oConn)
-        odtr = ocmm.ExecuteReader()
+        odtr = ocmm.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
 
         ConsultaPresentacionesPorNombre = odtr
 
