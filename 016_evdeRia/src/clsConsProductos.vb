@@ -35,7 +35,12 @@ Public Class clsConsProductos
         ' The connection is opened only after the parameters are in place. It stays open after
         ' this method returns, for as long as the reader is in use.
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        Try
+            mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            myConnection.Close()
+            Throw
+        End Try
         ConsultaProductosPorAlmacenYNumero = mydatareader
 
     End Function
@@ -63,7 +68,7 @@ Public Class clsConsProductos
 
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaProductosPorAlmacenYNombre = mydatareader
 
     End Function
@@ -92,7 +97,7 @@ Public Class clsConsProductos
         myCommand.Parameters.Add("@Proveedor", SqlDbType.Int).Value = Proveedor
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaProductosConStockMinimo = mydatareader
 
     End Function
@@ -128,7 +133,12 @@ Public Class clsConsProductos
         myCommand.Parameters.Add("@Descripcion", SqlDbType.NVarChar, 60).Value = Descripcion
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        Try
+            mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            myConnection.Close()
+            Throw
+        End Try
         ConsultaProductosConStockMinimoAMDFP = mydatareader
 
     End Function
@@ -155,7 +165,7 @@ Public Class clsConsProductos
         myCommand.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ProductosParaTraspasosConStockMinimo = mydatareader
 
     End Function
@@ -190,7 +200,7 @@ Public Class clsConsProductos
         myCommand.Parameters.Add("@ProductoHasta", SqlDbType.NVarChar, 50).Value = ProductoHasta
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsProducPorAlmDeptoFamYProduc = mydatareader
 
     End Function
@@ -219,7 +229,7 @@ Public Class clsConsProductos
 
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaProductosPorDepartamentoYFamiliaSC = mydatareader
 
     End Function
@@ -248,7 +258,7 @@ Public Class clsConsProductos
 
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaProductosPorAlmacenYNumeroSC = mydatareader
 
     End Function
@@ -273,7 +283,7 @@ Public Class clsConsProductos
         myCommand.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaProductosPorAlmacenYNombreSC = mydatareader
 
     End Function
@@ -303,7 +313,7 @@ Public Class clsConsProductos
         myCommand.Parameters.Add("@FechaHasta", SqlDbType.NVarChar, 10).Value = FechaHasta
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaPreciosModificadosDeProductosPorAlmacen = mydatareader
 
     End Function
@@ -327,7 +337,7 @@ Public Class clsConsProductos
         myCommand.Parameters.Add("@CadenaDeBusqueda", SqlDbType.NVarChar, 58).Value = CadenaDeBusqueda
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaProductosPorAlmacenProductoYPVSC = mydatareader
 
     End Function
@@ -354,7 +364,12 @@ Public Class clsConsProductos
         myCommand.Parameters.Add("@CadenaDeBusqueda", SqlDbType.NChar, 58).Value = CadenaDeBusqueda
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        Try
+            mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            myConnection.Close()
+            Throw
+        End Try
         ConsultaProductosPorProdDescYCodBarSC = mydatareader
 
     End Function
