@@ -22,7 +22,7 @@ Public Class clsConsProvXProd
         PrepararComandoPA(myConnection, myCommand, "sp_ProveedoresPorProducto")
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaProvXProd = mydatareader
     End Function
 
@@ -45,7 +45,7 @@ Public Class clsConsProvXProd
         PrepararComandoPA(myConnection, myCommand, "sp_ProductosPorProveedor")
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaProdXProv = mydatareader
     End Function
 
@@ -70,7 +70,7 @@ Public Class clsConsProvXProd
         myCommand.Parameters.Add("@Proveedor", SqlDbType.Int).Value = Proveedor
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsProductosDeUnProveedor = mydatareader
 
     End Function
@@ -97,7 +97,7 @@ Public Class clsConsProvXProd
         myCommand.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsProveedoresDeUnProducto = mydatareader
 
     End Function
