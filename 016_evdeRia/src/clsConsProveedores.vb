@@ -19,7 +19,7 @@ Public Class clsConsProveedores
 		PrepararComandoPA(myConnection, myCommand, "sp_ProveedoresPorNumero")
 
 		AbrirConexion(myConnection)
-		mydatareader = myCommand.ExecuteReader()
+		mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
 		ConsultaProveedoresPorNumero = mydatareader
 
 	End Function
@@ -38,7 +38,7 @@ Public Class clsConsProveedores
 		PrepararComandoPA(myConnection, myCommand, "sp_ProveedoresPorNombre")
 
 		AbrirConexion(myConnection)
-		mydatareader = myCommand.ExecuteReader()
+		mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
 		ConsultaProveedoresPorNombre = mydatareader
 
 	End Function
