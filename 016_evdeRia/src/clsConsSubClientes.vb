@@ -22,7 +22,7 @@ Public Class clsConsSubClientes
 		PrepararComandoPA(myConnection, myCommand, "sp_SubClientesPorNumero")
 
 		AbrirConexion(myConnection)
-		mydatareader = myCommand.ExecuteReader()
+		mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaSubClientesPorNumero = mydatareader
 
     End Function
@@ -45,7 +45,7 @@ Public Class clsConsSubClientes
         PrepararComandoPA(myConnection, myCommand, "sp_SubClientesPorNombre")
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaSubClientesPorNombre = mydatareader
 
     End Function
@@ -71,7 +71,7 @@ Public Class clsConsSubClientes
         myCommand.Parameters.Add("@Cliente", SqlDbType.Int).Value = Cliente
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaSubClientesPorCliente = mydatareader
 
     End Function
