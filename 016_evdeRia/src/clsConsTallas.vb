@@ -19,7 +19,7 @@ Public Class clsConsTallas
 		PrepararComandoPA(myConnection, myCommand, "sp_TallasPorNumero")
 
 		AbrirConexion(myConnection)
-		mydatareader = myCommand.ExecuteReader()
+		mydatareader = myCommand.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
 		ConsultaTallasPorNumero = mydatareader
 
 	End Function
@@ -38,7 +38,7 @@ Public Class clsConsTallas
         PrepararComandoPA(myConnection, myCommand, "sp_TallasPorNombre")
 
         AbrirConexion(myConnection)
-        mydatareader = myCommand.ExecuteReader()
+        mydatareader = myCommand.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
         ConsultaTallasPorNombre = mydatareader
 
     End Function
