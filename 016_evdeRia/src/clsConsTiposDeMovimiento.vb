@@ -27,8 +27,8 @@ Public Class clsConsTiposDeMovimiento
         PrepararComandoPA(Conexion, Comando, "sp_TipoDeMovimientoPorNumero")
         AbrirConexion(Conexion)
 
-        ' No CommandBehavior is passed, so closing the reader does not close the connection.
-        Return Comando.ExecuteReader
+        ' CloseConnection is passed, so closing the reader also closes the connection.
+        Return Comando.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
     End Function
 #Region "Descripción General"
     'Funcion/Procedimiento:     ConsultaTipoDeMovimientoPorNombre
@@ -50,7 +50,7 @@ Public Class clsConsTiposDeMovimiento
         PrepararComandoPA(Conexion, Comando, "sp_TipoDeMovimientoPorNombre")
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
 
     End Function
 
