@@ -25,7 +25,7 @@ Public Class clsConsTpoCadenaPago
         AbrirConexion(Conexion)
 
         ' The caller owns the returned reader and must close it.
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
     End Function
 #Region "Descripción General"
     'Funcion/Procedimiento:     ConsultaTCPPorNombre
@@ -46,7 +46,7 @@ Public Class clsConsTpoCadenaPago
         PrepararComandoPA(Conexion, Comando, "sp_TipoCadenaPagoPorNombre")
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(System.Data.CommandBehavior.CloseConnection)
     End Function
 
 End Class
