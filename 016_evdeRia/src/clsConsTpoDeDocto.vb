@@ -21,7 +21,7 @@ Public Class clsConsTpoDeDocto
         PrepararComandoPA(Conexion, Comando, "sp_TipoDeDocumentoPorNumero")
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 #Region "Descripción General"
     'Funcion/Procedimiento:     ConsultaDocumentosPorNombre
@@ -42,7 +42,7 @@ Public Class clsConsTpoDeDocto
         PrepararComandoPA(Conexion, Comando, "sp_TipoDeDocumentoPorNombre")
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 #Region "Descripción General"
     'Funcion/Procedimiento:     ConsultaDocumentosPorTDD
@@ -69,8 +69,7 @@ Public Class clsConsTpoDeDocto
 
         AbrirConexion(Conexion)
 
-        ' The caller closes this reader. The connection is closed only through the connection
-        ' itself.
-        Return Comando.ExecuteReader
+        ' The caller closes this reader. Closing the reader also closes the connection.
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
