@@ -23,7 +23,7 @@ Public Class clsConsTpoDeMoneda
         PrepararComandoPA(Conexion, Comando, "sp_TiposDeMonedaPorNumero")
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 #Region "Descripción General"
     'Funcion/Procedimiento:     ConsultaTiposDeMonedaPorNombre
@@ -44,7 +44,7 @@ Public Class clsConsTpoDeMoneda
         PrepararComandoPA(Conexion, Comando, "sp_TiposDeMonedaPorNombre")
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 #Region "Descripción General"
     'Funcion/Procedimiento:     DSConsultaTiposDeMonedaPorDescripcion
@@ -110,7 +110,7 @@ Public Class clsConsTpoDeMoneda
 
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 #Region "Descripción General"
     'Funcion/Procedimiento:     ConsultaDatosTipoDeCambio
@@ -138,6 +138,6 @@ Public Class clsConsTpoDeMoneda
 
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
