@@ -21,7 +21,7 @@ Public Class clsConsUniDeMedida
         PrepararComandoPA(Conexion, Comando, "sp_UnidadDeMedidaPorNombre")
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 #Region "Descripción General"
     'Funcion/Procedimiento:     ConsultaUnidadDeMedidaPorNumero
@@ -42,7 +42,7 @@ Public Class clsConsUniDeMedida
         PrepararComandoPA(Conexion, Comando, "sp_UnidadDeMedidaPorNumero")
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 #Region "Descripción General"
