@@ -27,7 +27,7 @@ Public Class clsConsUsuarios
 
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 #Region "Descripción General"
     'Funcion/Procedimiento:     ConsultaUsuario
@@ -56,7 +56,7 @@ Public Class clsConsUsuarios
 
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 #Region "Descripción General"
     'Funcion/Procedimiento:     DatosUsuarios
@@ -80,6 +80,6 @@ Public Class clsConsUsuarios
         PrepararComandoPA(Conexion, Comando, "sp_DatosUsuarios")
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
