@@ -27,6 +27,6 @@ Public Class clsConsValesDeCaja
 
         AbrirConexion(Conexion)
 
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
