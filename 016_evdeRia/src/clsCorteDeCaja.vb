@@ -35,9 +35,9 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        ' ExecuteReader gets no CommandBehavior, so closing the returned reader does not close cnn
-        ' by itself. The reader must be closed before anything else uses that connection.
-        Return cmd.ExecuteReader
+        ' ExecuteReader runs with CommandBehavior.CloseConnection, so closing the returned reader
+        ' also closes cnn. The reader must be closed before anything else uses that connection.
+        Return EjecutarLector(cmd)
     End Function
 
     Public Function CorteDeCajaFondoDeCaja(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
@@ -56,7 +56,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -76,7 +76,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     Public Function CorteDeCajaMovimientosDiarios(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
@@ -95,7 +95,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -117,7 +117,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -140,7 +140,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     Public Function CorteDeCajaNDCPorSobrante(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
@@ -159,7 +159,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     Public Function CorteDeCajaValesDeCaja(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
@@ -178,7 +178,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -202,7 +202,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     Public Function CorteDeCajaAbonosACreditos(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
@@ -221,7 +221,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -246,7 +246,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     Public Function CorteDeCajaAcumuladoNotasDeCredito(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Object, Aplicadas As Integer) As SqlDataReader
@@ -264,7 +264,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     Public Function CorteDeCajaNotasDeCreditoPorSobrante(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Object, Aplicadas As Integer) As SqlDataReader
@@ -282,7 +282,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     Public Function CorteDeCajaDetalleDeDocumentos(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
@@ -301,7 +301,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     Public Function CorteDeCajaTicketsCancelados(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, HoraDesde As Object, HoraHasta As Object) As SqlDataReader
@@ -320,7 +320,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -364,7 +364,7 @@ Public Class clsCorteDeCaja
         cmd.Parameters.Add("@HoraDeCierre", SqlDbType.NVarChar, 8).Value = HoraDeCierre
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -405,7 +405,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -443,7 +443,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -470,7 +470,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     Public Function InsertaRegistrosEn28V07(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, Institucion As Object, Documento As Integer, Valor As Decimal, Cliente As Integer, Nombre As Object, Operacion As Integer, Consecutivo As Decimal) As SqlDataReader
@@ -498,7 +498,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     Public Function InsertaRegistrosEn28V08(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Fecha As Object, Operacion As Object, Consecutivo As Object) As SqlDataReader
@@ -519,7 +519,7 @@ Public Class clsCorteDeCaja
 
         AbrirConexion(cnn)
 
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -542,7 +542,16 @@ Public Class clsCorteDeCaja
         ' The procedure starts inside ExecuteReader even though nothing is read back. Errors
         ' raised after its first result set reach the caller only when the reader is advanced or
         ' closed, and the same holds for the insert functions.
-        Return cmd.ExecuteReader
+        Return EjecutarLector(cmd)
+    End Function
+
+    Private Function EjecutarLector(cmd As SqlCommand) As SqlDataReader
+        Try
+            Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cmd.Connection.Close()
+            Throw
+        End Try
     End Function
 #End Region
     ''' <summary>
