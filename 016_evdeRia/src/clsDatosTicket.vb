@@ -27,7 +27,7 @@ Public Class clsDatosTicket
         ' ExecuteReader needs an open connection, so this must come after the command is built and
         ' before the reader is requested.
         AbrirConexion(DtsConexion)
-        Return DtsComando.ExecuteReader
+        Return DtsComando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function DatosTicketCajero(ByVal BdD As String, ByVal Srvr As String, _
@@ -52,7 +52,7 @@ Public Class clsDatosTicket
         ' would not fit an Int parameter.
         DtsComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(DtsConexion)
-        Return DtsComando.ExecuteReader
+        Return DtsComando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function DatosTicketVendedor(ByVal BdD As String, ByVal Srvr As String, _
@@ -74,7 +74,7 @@ Public Class clsDatosTicket
         DtsComando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         DtsComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(DtsConexion)
-        Return DtsComando.ExecuteReader
+        Return DtsComando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function DatosTicketProductos(ByVal BdD As String, ByVal Srvr As String, _
@@ -96,7 +96,7 @@ Public Class clsDatosTicket
         DtsComando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         DtsComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(DtsConexion)
-        Return DtsComando.ExecuteReader
+        Return DtsComando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -118,7 +118,7 @@ Public Class clsDatosTicket
         DtsComando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         DtsComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(DtsConexion)
-        Return DtsComando.ExecuteReader
+        Return DtsComando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -142,7 +142,7 @@ Public Class clsDatosTicket
         DtsComando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         DtsComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(DtsConexion)
-        Return DtsComando.ExecuteReader
+        Return DtsComando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -164,7 +164,7 @@ Public Class clsDatosTicket
         DtsComando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         DtsComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(DtsConexion)
-        Return DtsComando.ExecuteReader
+        Return DtsComando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function DatosTicketCliente(ByVal BdD As String, ByVal Srvr As String, _
@@ -185,7 +185,7 @@ Public Class clsDatosTicket
         DtsComando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         DtsComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(DtsConexion)
-        Return DtsComando.ExecuteReader
+        Return DtsComando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -208,7 +208,7 @@ Public Class clsDatosTicket
         DtsComando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         DtsComando.Parameters.Add("@Leyenda", SqlDbType.Int).Value = Leyenda
         AbrirConexion(DtsConexion)
-        Return DtsComando.ExecuteReader
+        Return DtsComando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 End Class
