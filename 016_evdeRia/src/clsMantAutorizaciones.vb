@@ -20,7 +20,7 @@ Public Class clsMantAutorizaciones
         CMD.Parameters.Add("@Opcion", SqlDbType.Int).Value = Opcion
         CMD.Parameters.Add("@Autorizado", SqlDbType.Int).Value = Autorizado
         AbrirConexion(CN)
-        Return CMD.ExecuteReader
+        Return CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function RegrabarAutorizaciones(ByVal BdD As String, ByVal Srvr As String, ByVal Grupo As Integer, ByVal Opcion As Integer, ByVal Autorizado As Integer) As SqlClient.SqlDataReader
@@ -35,7 +35,7 @@ Public Class clsMantAutorizaciones
         CMD.Parameters.Add("@Opcion", SqlDbType.Int).Value = Opcion
         CMD.Parameters.Add("@Autorizado", SqlDbType.Int).Value = Autorizado
         AbrirConexion(CN)
-        Return CMD.ExecuteReader
+        Return CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -51,6 +51,6 @@ Public Class clsMantAutorizaciones
 
         CMD.Parameters.Add("@Grupo", SqlDbType.Int).Value = Grupo
         AbrirConexion(CN)
-        Return CMD.ExecuteReader
+        Return CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
