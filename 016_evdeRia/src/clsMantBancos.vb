@@ -2,8 +2,8 @@ Imports System.Data.SqlClient
 
 ''' <summary>
 ''' Bank records go to SQL Server through stored procedures. Every method opens its own connection
-''' and returns the live reader. No CommandBehavior is passed, so closing the reader does not close
-''' the connection.
+''' and returns the live reader. CommandBehavior.CloseConnection is passed, so closing the reader
+''' also closes the connection.
 ''' </summary>
 Public Class clsMantBancos
 
@@ -21,7 +21,7 @@ Public Class clsMantBancos
         ' up as "123". The code goes as text here but as Int in the save, update and delete calls.
         CMD.Parameters.Add("@Banco", SqlDbType.NVarChar, 3).Value = Banco
         AbrirConexion(CN)
-        Return CMD.ExecuteReader
+        Return CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -36,7 +36,7 @@ Public Class clsMantBancos
         PrepararComandoPA(CN, CMD, "sp_EmisorDeNotasDeCredito")
 
         AbrirConexion(CN)
-        Return CMD.ExecuteReader
+        Return CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -98,7 +98,12 @@ Public Class clsMantBancos
         CMD.Parameters.Add("@FechaDeActualizacion", SqlDbType.NChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(CN)
-        Return CMD.ExecuteReader
+        Try
+            Return CMD.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            CN.Close()
+            Throw
+        End Try
     End Function
 
     ''' <summary>
@@ -154,7 +159,7 @@ Public Class clsMantBancos
         CMD.Parameters.Add("@FechaDeActualizacion", SqlDbType.NChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(CN)
-        Return CMD.ExecuteReader
+        Return CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -173,7 +178,7 @@ Public Class clsMantBancos
         CMD.Parameters.Add("@Banco", SqlDbType.Int).Value = Banco
 
         AbrirConexion(CN)
-        Return CMD.ExecuteReader
+        Return CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class

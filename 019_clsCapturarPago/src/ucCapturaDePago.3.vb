@@ -305,6 +305,7 @@ Partial Public Class ucCapturaDePago
                             cboCuentaEmisora.Enabled = False
                             txtValorDeDocumento.Enabled = True
                         End If
+                        drDatosDeBanco.Close()
                     Else
                         cboCuentaEmisora.Enabled = False
                         txtValorDeDocumento.Enabled = True

@@ -49,6 +49,7 @@ Public Class ucBancos
                     ControlesEnOperacion()
                     btnModificar.Focus()
                 End If
+                rsCodigo.Close()
             Else
                 MsgBox("Debe digitar un código de banco", MsgBoxStyle.Exclamation, "CODIGO DE BANCO")
                 tbBanco.Focus()
@@ -492,6 +493,7 @@ Public Class ucBancos
                 ErrorGrabacion = 1
             End If
         End If
+        rsGrabacion.Close()
 
         GrabarRegistro = ErrorGrabacion
     End Function
@@ -512,6 +514,7 @@ Public Class ucBancos
                                                 tbContacto1.Text.Trim, tbContacto2.Text.Trim, _
                                                 tbContacto3.Text.Trim, tbContacto4.Text.Trim, _
                                                 tbEMail.Text.Trim, tbPaginaWeb.Text, pNombreDeUsuario.Trim, Format(Now(), "yyyy-MM-dd"))
+        rsGrabacion.Close()
 
         RegrabarRegistro = ErrorGrabacion
     End Function
@@ -521,6 +524,7 @@ Public Class ucBancos
         Dim ErrorGrabacion As Integer = 0
 
         rsGrabacion = oMantBancos.BorrarDatosBanco(BaseDeDatos, Servidor, tbBanco.Text)
+        rsGrabacion.Close()
         BorrarRegistro = ErrorGrabacion
     End Function
 
