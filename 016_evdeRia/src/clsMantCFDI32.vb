@@ -35,9 +35,9 @@ Public Class clsMantCFDI32
         ' parameters therefore never leaves a connection open.
         AbrirConexion(oConexion)
         ' The reader goes back to the caller unread, and the caller owns it. ExecuteReader is
-        ' called without CommandBehavior.CloseConnection, so closing the reader does not close the
+        ' called with CommandBehavior.CloseConnection, so closing the reader also closes the
         ' connection behind it.
-        oDatosComprobante32 = oComando.ExecuteReader
+        oDatosComprobante32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosComprobante32
 
 
@@ -60,11 +60,11 @@ Public Class clsMantCFDI32
         ' Folio is a Long but is sent as a 32-bit Int. A value above 2,147,483,647 fails when the
         ' command runs.
         oComando.Parameters.Add("@Folio", SqlDbType.Int).Value = Folio
-        ' Serie is untyped and declared Int. Whatever the caller passes has to convert to an
-        ' integer when the command runs.
-        oComando.Parameters.Add("@Serie", SqlDbType.Int).Value = Serie
+        ' Serie is untyped and declared NVarChar. Whatever the caller passes is sent as text
+        ' when the command runs.
+        oComando.Parameters.Add("@Serie", SqlDbType.NVarChar).Value = Serie
         AbrirConexion(oConexion)
-        oDatosComprobante32 = oComando.ExecuteReader
+        oDatosComprobante32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosComprobante32
 
 
@@ -88,7 +88,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         oComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(oConexion)
-        oDatosConceptos32 = oComando.ExecuteReader
+        oDatosConceptos32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosConceptos32
 
 
@@ -113,7 +113,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         oComando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConexion)
-        oDatosConcepto32 = oComando.ExecuteReader
+        oDatosConcepto32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosConcepto32
 
 
@@ -138,7 +138,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         oComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(oConexion)
-        oDatosInformacionAduanera32 = oComando.ExecuteReader
+        oDatosInformacionAduanera32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosInformacionAduanera32
 
 
@@ -160,7 +160,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         oComando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConexion)
-        oDatosInformacionAduanera32 = oComando.ExecuteReader
+        oDatosInformacionAduanera32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosInformacionAduanera32
 
 
@@ -174,7 +174,7 @@ Public Class clsMantCFDI32
         BaseDeDatos = BdD
         Server = Srvr
         PrepararConexion(oConexion)
-        PrepararComandoPA(oConexion, oComando, "sp_ConsultaDatosInformacionAduanera32XACOS")
+        PrepararComandoPA(oConexion, oComando, "sp_ConsultaDatosInformacionAduanera32XACOSS")
 
 
         oComando.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
@@ -183,7 +183,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         oComando.Parameters.Add("@SecuenciaIA", SqlDbType.Int).Value = SecuenciaIA
         AbrirConexion(oConexion)
-        oDatosInformacionAduanera32 = oComando.ExecuteReader
+        oDatosInformacionAduanera32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosInformacionAduanera32
 
 
@@ -210,7 +210,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         oComando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConexion)
-        oDatosPartes32 = oComando.ExecuteReader
+        oDatosPartes32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosPartes32
 
 
@@ -234,7 +234,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         oComando.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         AbrirConexion(oConexion)
-        oDatosParte32 = oComando.ExecuteReader
+        oDatosParte32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosParte32
 
 
@@ -262,7 +262,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         oComando.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         AbrirConexion(oConexion)
-        oDatosPInformacionAduanera32 = oComando.ExecuteReader
+        oDatosPInformacionAduanera32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosPInformacionAduanera32
     End Function
     Public Function ConsultaDatoInformacionAduaneraP32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
@@ -285,7 +285,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         oComando.Parameters.Add("@SecuenciaIA", SqlDbType.Int).Value = SecuenciaIA
         AbrirConexion(oConexion)
-        oDatoInformacionAduanera32 = oComando.ExecuteReader
+        oDatoInformacionAduanera32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatoInformacionAduanera32
 
 
@@ -312,7 +312,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         oComando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConexion)
-        oDatosImpuestos32 = oComando.ExecuteReader
+        oDatosImpuestos32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosImpuestos32
     End Function
     Public Function ConsultaDatoImpuestosTR32(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long,
@@ -334,7 +334,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         oComando.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
         AbrirConexion(oConexion)
-        oDatoImpuestos32 = oComando.ExecuteReader
+        oDatoImpuestos32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatoImpuestos32
 
     End Function
@@ -358,7 +358,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         oComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(oConexion)
-        oDatosComplemento32 = oComando.ExecuteReader
+        oDatosComplemento32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosComplemento32
 
 
@@ -381,7 +381,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         oComando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConexion)
-        oDatoComplemento32 = oComando.ExecuteReader
+        oDatoComplemento32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatoComplemento32
     End Function
     ''' <summary>
@@ -403,7 +403,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         oComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(oConexion)
-        oDatosAdendas = oComando.ExecuteReader
+        oDatosAdendas = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosAdendas
 
 
@@ -426,7 +426,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         oComando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConexion)
-        oDatoAdendas = oComando.ExecuteReader
+        oDatoAdendas = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatoAdendas
 
     End Function
@@ -451,7 +451,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         oComando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConexion)
-        oDatoXML32 = oComando.ExecuteReader
+        oDatoXML32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatoXML32
     End Function
     '--------------------------
@@ -476,7 +476,7 @@ Public Class clsMantCFDI32
         ' pass through ValidaNulosCampoA, so a Nothing string leaves the parameter unsent.
         oComando.Parameters.Add("@TipoDeFactura", SqlDbType.NVarChar, 1).Value = TipoDeFactura
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -511,7 +511,7 @@ Public Class clsMantCFDI32
         ' each flag as it stands, because their effect is decided inside ValidaNulosCampoA.
         oComando.Parameters.Add("@cuentaPredial", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(cuentaPredial, False)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -543,7 +543,7 @@ Public Class clsMantCFDI32
 
 
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -576,7 +576,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@PValorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PValorUnitario, False)
         oComando.Parameters.Add("@PImporte", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PImporte, False)
         AbrirConexion(oConexion)
-        oDatosParte32 = oComando.ExecuteReader
+        oDatosParte32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosParte32
 
     End Function
@@ -604,7 +604,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@IAFecha", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(IAFecha, True)
         oComando.Parameters.Add("@IAAduana", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(IAAduana, True)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -638,7 +638,7 @@ Public Class clsMantCFDI32
         ' keeps the same pairing.
         oComando.Parameters.Add("@importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(importe, True)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oRS
 
@@ -667,7 +667,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Adenda", SqlDbType.NVarChar, 4000).Value = oProcGenerales.ValidaNulosCampoA(Adenda, True)
 
         AbrirConexion(oConexion)
-        oDatosAdenda = oComando.ExecuteReader
+        oDatosAdenda = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosAdenda
     End Function
     ''XML------------------
@@ -690,7 +690,7 @@ Public Class clsMantCFDI32
         ' parameter unsent, so it is not stored as NULL.
         oComando.Parameters.Add("@XML", SqlDbType.Image).Value = XML
         AbrirConexion(oConexion)
-        oDatosXML = oComando.ExecuteReader
+        oDatosXML = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosXML
 
     End Function
@@ -731,7 +731,9 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@XMLCancelacion", SqlDbType.Image).Value = IIf(IsNothing(XMLCancelacion), DBNull.Value, XMLCancelacion)
 
         AbrirConexion(oConexion)
-        oDatoFacturaPDF = oComando.ExecuteReader
+        oDatoFacturaPDF = oComando.ExecuteReader(CommandBehavior.CloseConnection)
+        If oDatoFacturaPDF.Read() Then Resultado = (oDatoFacturaPDF("Resultado") = "OK")
+        oDatoFacturaPDF.Close()
         Return Resultado
 
     End Function
@@ -760,8 +762,8 @@ Public Class clsMantCFDI32
         ' single-row methods, leaves no connection open afterwards.
         Using CN As New SqlClient.SqlConnection(oConexion.ConnectionString)
             Dim TT As SqlClient.SqlTransaction
-            TT = CN.BeginTransaction()
             AbrirConexion(CN)
+            TT = CN.BeginTransaction()
             Try
                 Dim CM As New SqlClient.SqlCommand
                 '-----Sp de sp_GrabarFacturas32
@@ -776,7 +778,8 @@ Public Class clsMantCFDI32
                 CM.Parameters.AddWithValue("@Operacion", Operacion)
                 CM.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 CM.Parameters.AddWithValue("@TipoDeFactura", TipoDeFactura)
-                CM.ExecuteReader()
+                CM.Transaction = TT
+                CM.ExecuteNonQuery()
                 CM.Dispose()
                 '''''Conceptos-------------------------------------------------
                 CM = New SqlClient.SqlCommand()
@@ -796,7 +799,8 @@ Public Class clsMantCFDI32
                 CM.Parameters.AddWithValue("@valorUnitario", oProcGenerales.ValidaNulosCampoN(cValorUnitario, False))
                 CM.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(cImporte, False))
                 CM.Parameters.AddWithValue("@cuentaPredial", oProcGenerales.ValidaNulosCampoA(cCuentaPredial, False))
-                CM.ExecuteReader()
+                CM.Transaction = TT
+                CM.ExecuteNonQuery()
                 CM.Dispose()
                 ''''---------------------------------------------
                 CM = New SqlClient.SqlCommand
@@ -811,7 +815,8 @@ Public Class clsMantCFDI32
                 CM.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(IANumero, True))
                 CM.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(IAFecha, True))
                 CM.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(IAAduana, True))
-                CM.ExecuteReader()
+                CM.Transaction = TT
+                CM.ExecuteNonQuery()
                 CM.Dispose()
                 'Partes--------------------------
                 CM = New SqlClient.SqlCommand
@@ -827,7 +832,8 @@ Public Class clsMantCFDI32
                 CM.Parameters.AddWithValue("@PDescripcion", oProcGenerales.ValidaNulosCampoA(PDescripcion, True))
                 CM.Parameters.AddWithValue("@PValorUnitario", oProcGenerales.ValidaNulosCampoN(PValorUnitario, False))
                 CM.Parameters.AddWithValue("@PImporte", oProcGenerales.ValidaNulosCampoN(PImporte, False))
-                CM.ExecuteReader()
+                CM.Transaction = TT
+                CM.ExecuteNonQuery()
                 CM.Dispose()
                 'partes informacionaduanera--------------------------
                 CM = New SqlClient.SqlCommand
@@ -844,7 +850,8 @@ Public Class clsMantCFDI32
                 CM.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(PIANumero, True))
                 CM.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(PIAFecha, True))
                 CM.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(PIAAduana, True))
-                CM.ExecuteReader()
+                CM.Transaction = TT
+                CM.ExecuteNonQuery()
                 CM.Dispose()
 
                 'Impuestos--------------------------
@@ -862,7 +869,8 @@ Public Class clsMantCFDI32
                 CM.Parameters.AddWithValue("@impuesto", oProcGenerales.ValidaNulosCampoA(iImpuesto, True))
                 CM.Parameters.AddWithValue("@tasa", oProcGenerales.ValidaNulosCampoN(iTasa, False))
                 CM.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(iImporte, True))
-                CM.ExecuteReader()
+                CM.Transaction = TT
+                CM.ExecuteNonQuery()
                 CM.Dispose()
                 '''''Adenda-----------------------------
                 CM = New SqlClient.SqlCommand
@@ -872,7 +880,8 @@ Public Class clsMantCFDI32
                 CM.Parameters.AddWithValue("@Operacion", Operacion)
                 CM.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 CM.Parameters.AddWithValue("@Adenda", oProcGenerales.ValidaNulosCampoA(Adenda, True))
-                CM.ExecuteReader()
+                CM.Transaction = TT
+                CM.ExecuteNonQuery()
                 CM.Dispose()
                 '''-----XML--------
                 CM = New SqlClient.SqlCommand
@@ -886,11 +895,13 @@ Public Class clsMantCFDI32
                 ' fails for lack of it, instead of storing NULL. A Byte() value is typed VarBinary
                 ' here, not Image.
                 CM.Parameters.AddWithValue("@XML", XML)
-                CM.ExecuteReader()
+                CM.Transaction = TT
+                CM.ExecuteNonQuery()
                 CM.Dispose()
+                TT.Commit()
 
             Catch ex As Exception
-
+                Throw
             End Try
 
 
@@ -955,7 +966,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@MontoFolioFiscalOrig", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(MontoFolioFiscalOrig, False)
         oComando.Parameters.Add("@Observaciones", SqlDbType.NVarChar, 254).Value = oProcGenerales.ValidaNulosCampoA(Observaciones, True)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -997,7 +1008,7 @@ Public Class clsMantCFDI32
         ' Phone numbers keep 15 characters, and longer ones are cut.
         oComando.Parameters.Add("@EmisorDF_telefono", SqlDbType.NVarChar, 15).Value = oProcGenerales.ValidaNulosCampoA(Telefono, True)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -1033,7 +1044,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@EmisorEX_pais", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(pais, True)
         oComando.Parameters.Add("@EmisorEX_codigoPostal", SqlDbType.NVarChar, 5).Value = oProcGenerales.ValidaNulosCampoA(CodigoPostal, True)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -1076,7 +1087,7 @@ Public Class clsMantCFDI32
         ' dropped without any error.
         oComando.Parameters.Add("@Regimen", SqlDbType.NVarChar, 4000).Value = oProcGenerales.ValidaNulosCampoA(Regimen, True)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -1114,7 +1125,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Receptor_codigoPostal", SqlDbType.NVarChar, 5).Value = oProcGenerales.ValidaNulosCampoA(CodigoPostal, True)
         oComando.Parameters.Add("@Receptor_telefono", SqlDbType.NVarChar, 15).Value = oProcGenerales.ValidaNulosCampoA(Telefono, True)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -1139,7 +1150,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@totalImpuestosRetenidos", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(totalImpuestosRetenidos, False)
         oComando.Parameters.Add("@totalImpuestosTrasladados", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(totalImpuestosTrasladados, False)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -1176,7 +1187,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@CodigoQR", SqlDbType.Image).Value = CodigoQR
         oComando.Parameters.Add("@CadenaOriginal", SqlDbType.NVarChar).Value = oProcGenerales.ValidaNulosCampoA(CadenaOriginal, False)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -1211,7 +1222,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@IR_importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(IR_Importe, False)
         oComando.Parameters.Add("@IT_importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(IT_Importe, False)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -1240,7 +1251,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@IAFecha", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(IAFecha, True)
         oComando.Parameters.Add("@IAAduana", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(IAAduana, True)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -1271,7 +1282,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@PValorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PValorUnitario, False)
         oComando.Parameters.Add("@PImporte", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PImporte, False)
         AbrirConexion(oConexion)
-        oDatosParte32 = oComando.ExecuteReader
+        oDatosParte32 = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosParte32
 
     End Function
@@ -1301,7 +1312,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@IAFecha", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(IAFecha, True)
         oComando.Parameters.Add("@IAAduana", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(IAAduana, True)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -1332,7 +1343,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@tasa", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(tasa, False)
         oComando.Parameters.Add("@importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(importe, True)
         AbrirConexion(oConexion)
-        oRS = oComando.ExecuteReader
+        oRS = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oRS
 
     End Function
@@ -1356,7 +1367,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         oComando.Parameters.Add("@Adenda", SqlDbType.NVarChar, 4000).Value = oProcGenerales.ValidaNulosCampoA(Adenda, True)
         AbrirConexion(oConexion)
-        oDatosAdenda = oComando.ExecuteReader
+        oDatosAdenda = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosAdenda
 
     End Function
@@ -1380,7 +1391,7 @@ Public Class clsMantCFDI32
         oComando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         oComando.Parameters.Add("@XML", SqlDbType.Image).Value = XML
         AbrirConexion(oConexion)
-        oDatosXML = oComando.ExecuteReader
+        oDatosXML = oComando.ExecuteReader(CommandBehavior.CloseConnection)
         Return oDatosXML
 
     End Function
