@@ -41,10 +41,9 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(conexion)
-        ' The reader is returned open and the caller owns both the reader and its connection.
-        ' ExecuteReader runs with the default command behavior, so closing the reader alone
-        ' does not close the connection. Nothing in this method closes either one.
-        Return comando.ExecuteReader
+        ' The reader is returned open and the caller owns it. ExecuteReader runs with
+        ' CommandBehavior.CloseConnection, so closing the reader also closes the connection.
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Looks up the header by folio and series instead of by the four key values.
@@ -62,11 +61,11 @@ Public Class clsMantCFDI33
         ' Folio is a Long but goes out as Int, so it must fit in Int32. A value of 2147483648
         ' or more fails when the command runs.
         cmd.Parameters.Add("@Folio", SqlDbType.Int).Value = Folio
-        ' Serie has no declared type and goes out as Int. It must convert to an integer, and a
-        ' non-numeric string fails when the command runs.
-        cmd.Parameters.Add("@Serie", SqlDbType.Int).Value = Serie
+        ' Serie has no declared type and goes out as NVarChar, so an alphabetic series is sent
+        ' as text.
+        cmd.Parameters.Add("@Serie", SqlDbType.NVarChar, 25).Value = Serie
         AbrirConexion(conxFS)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads every concept of the operation. No Consecutivo is sent, so the result is not
@@ -86,7 +85,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads one concept, narrowed by Consecutivo.
@@ -106,7 +105,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaDatosInformacionAduanera33XACO(ByVal BdD As String, ByVal Srvr As String, _
                           ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long) As SqlDataReader
@@ -122,7 +121,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaDatosInformacionAduanera33XACOS(ByVal BdD As String, ByVal Srvr As String, _
                    ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer) As SqlDataReader
@@ -139,7 +138,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaDatosInformacionAduanera33XACOSS(ByVal BdD As String, ByVal Srvr As String, _
            ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal SecuenciaIA As Integer) As SqlDataReader
@@ -150,14 +149,14 @@ Public Class clsMantCFDI33
         BaseDeDatos = BdD
         Server = Srvr
         PrepararConexion(conexion)
-        PrepararComandoPA(conexion, comando, "sp_ConsultaDatosInformacionAduanera33XACOS")
+        PrepararComandoPA(conexion, comando, "sp_ConsultaDatosInformacionAduanera33XACOSS")
         comando.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         comando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         comando.Parameters.Add("@SecuenciaIA", SqlDbType.Int).Value = SecuenciaIA
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads the parts that belong to one concept.
@@ -177,7 +176,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads a single part, chosen by SecuenciaP within the concept.
@@ -198,7 +197,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         comando.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads the customs entries of one part.
@@ -219,7 +218,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         comando.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads one customs entry of one part. The key runs Consecutivo, then SecuenciaP, then
@@ -242,7 +241,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         comando.Parameters.Add("@SecuenciaIA", SqlDbType.Int).Value = SecuenciaIA
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaDatosImpuestosTR33(ByVal BdD As String, ByVal Srvr As String, _
                          ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer) As SqlDataReader
@@ -259,7 +258,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads one tax line, chosen by Secuencia within the comprobante.
@@ -280,7 +279,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         comando.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads every complement row of the operation, with no Consecutivo.
@@ -299,7 +298,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaDatoComplemento33(ByVal BdD As String, ByVal Srvr As String, _
                       ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer) As SqlDataReader
@@ -316,7 +315,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads every adenda of the operation, with no Consecutivo.
@@ -335,7 +334,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaDatoAdendas33(ByVal BdD As String, ByVal Srvr As String, _
                       ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer) As SqlDataReader
@@ -352,7 +351,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads the stored XML of one comprobante.
@@ -372,7 +371,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 #End Region
@@ -396,7 +395,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Writes one concept. Text fields go through ValidaNulosCampoA and amounts through
@@ -435,7 +434,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Descuento", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(Descuento, False)
         comando.Parameters.Add("@CuentaPredial", SqlDbType.NVarChar, 150).Value = oProcGenerales.ValidaNulosCampoA(CuentaPredial, False)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' The function has no As clause, so its result is typed Object. Callers get the
@@ -461,7 +460,7 @@ Public Class clsMantCFDI33
         ' A 36-character UUID fits within the declared 50.
         comando.Parameters.Add("@UUID", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(UUID, True)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Writes the stamp complement for one comprobante.
@@ -500,7 +499,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@CodigoQR", SqlDbType.Image).Value = CodigoQR
         comando.Parameters.Add("@CadenaOriginal", SqlDbType.NVarChar).Value = oProcGenerales.ValidaNulosCampoA(CadenaOriginal, False)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Writes one customs entry for a concept through sp_GrabarDatosIAXConcepto33. Secuencia
@@ -524,7 +523,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
         comando.Parameters.Add("@IANumero", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(IANumeroDePedimento, True)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Writes one part of a concept. Unlike a concept, a part carries no ClaveUnidad, Descuento
@@ -556,7 +555,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@ValorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PValorUnitario, False)
         comando.Parameters.Add("@Importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PImporte, False)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Writes the pedimento number for one part through sp_GrabarDatosIAXParte33.
@@ -579,7 +578,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
         comando.Parameters.Add("@NumeroDePedimento", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(PIANumeroDePedimento, True)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Writes one tax line for the concept chosen by Secuencia.
@@ -614,7 +613,7 @@ Public Class clsMantCFDI33
         ' Porcentaje is an Integer, so it holds whole percentages only.
         comando.Parameters.Add("@Porcentaje", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Porcentaje, False)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function GrabarDatosAdenda33(ByVal BdD As String, ByVal Srvr As String, _
                              ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, _
@@ -634,7 +633,7 @@ Public Class clsMantCFDI33
         ' The adenda is cut at 4000 characters.
         comando.Parameters.Add("@Adenda", SqlDbType.NVarChar, 4000).Value = oProcGenerales.ValidaNulosCampoA(Adenda, True)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function GrabarDatosXML33(ByVal BdD As String, ByVal Srvr As String, _
                                 ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, _
@@ -655,7 +654,7 @@ Public Class clsMantCFDI33
         ' XML leaves @XML unsupplied instead of sending NULL.
         comando.Parameters.Add("@XML", SqlDbType.Image).Value = XML
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Stores the PDF, XML and cancellation XML of one invoice. Returns True only when the
@@ -704,6 +703,8 @@ Public Class clsMantCFDI33
                 MsgError = drAux("Codigo de error")
             End If
         End If
+        drAux.Close()
+        conx.Close()
         Return bRespuesta
     End Function
     ''' <summary>
@@ -745,6 +746,8 @@ Public Class clsMantCFDI33
                 MsgError = drAux("Codigo de error")
             End If
         End If
+        drAux.Close()
+        conx.Close()
         Return bRespuesta
     End Function
 #End Region
@@ -778,8 +781,8 @@ Public Class clsMantCFDI33
         ' End Using disposes cnt, which also closes it, whether or not the steps inside
         ' succeed.
         Using cnt As New SqlConnection(cn.ConnectionString)
-            Dim tran As SqlTransaction = cnt.BeginTransaction
             AbrirConexion(cnt)
+            Dim tran As SqlTransaction = cnt.BeginTransaction
             Try
                 'insertando encabezado
                 Dim cmdEncabezado As New SqlCommand
@@ -787,23 +790,25 @@ Public Class clsMantCFDI33
                 ' calls elsewhere. Operacion becomes BigInt, and strings become NVarChar sized
                 ' to their own length.
                 PrepararComandoPA(cnt, cmdEncabezado, "sp_GrabarDatosComprobante33")
+                cmdEncabezado.Transaction = tran
                 cmdEncabezado.Parameters.AddWithValue("@Almacen", Almacen)
                 cmdEncabezado.Parameters.AddWithValue("@Caja", Caja)
                 cmdEncabezado.Parameters.AddWithValue("@Operacion", Operacion)
                 cmdEncabezado.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 cmdEncabezado.Parameters.AddWithValue("@TipoDeFactura", TipoDeFactura)
-                cmdEncabezado.ExecuteReader() 'Inserta el Encabezado.
+                cmdEncabezado.ExecuteNonQuery() 'Inserta el Encabezado.
                 cmdEncabezado.Dispose()
 
                 ' The variable is reused for each step, and the previous command is disposed
                 ' before a new one is created.
                 cmdEncabezado = New SqlCommand
                 PrepararComandoPA(cnt, cmdEncabezado, "sp_GrabarDatosConceptos33")
+                cmdEncabezado.Transaction = tran
                 cmdEncabezado.Parameters.AddWithValue("@Almacen", Almacen)
                 cmdEncabezado.Parameters.AddWithValue("@Caja", Caja)
                 cmdEncabezado.Parameters.AddWithValue("@Operacion", Operacion)
                 cmdEncabezado.Parameters.AddWithValue("@Consecutivo", Consecutivo)
-                cmdEncabezado.Parameters.AddWithValue("@TipoDeFactura", cSecuencia)
+                cmdEncabezado.Parameters.AddWithValue("@Secuencia", cSecuencia)
                 cmdEncabezado.Parameters.AddWithValue("@cantidad", oProcGenerales.ValidaNulosCampoN(cCantidad, False))
                 cmdEncabezado.Parameters.AddWithValue("@unidad", oProcGenerales.ValidaNulosCampoA(cUnidad, True))
                 cmdEncabezado.Parameters.AddWithValue("@noIdentificacion", oProcGenerales.ValidaNulosCampoA(cNoIdentificacion, True))
@@ -811,11 +816,12 @@ Public Class clsMantCFDI33
                 cmdEncabezado.Parameters.AddWithValue("@valorUnitario", oProcGenerales.ValidaNulosCampoN(cValorUnitario, False))
                 cmdEncabezado.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(cImporte, False))
                 cmdEncabezado.Parameters.AddWithValue("@cuentaPredial", oProcGenerales.ValidaNulosCampoA(cCuentaPredial, False))
-                cmdEncabezado.ExecuteReader() 'Inserta los conceptos.
+                cmdEncabezado.ExecuteNonQuery() 'Inserta los conceptos.
                 cmdEncabezado.Dispose()
 
                 cmdEncabezado = New SqlCommand
                 PrepararComandoPA(cnt, cmdEncabezado, "sp_GrabarDatosInformacionAduanera33")
+                cmdEncabezado.Transaction = tran
                 cmdEncabezado.Parameters.AddWithValue("@Almacen", Almacen)
                 cmdEncabezado.Parameters.AddWithValue("@Caja", Caja)
                 cmdEncabezado.Parameters.AddWithValue("@Operacion", Operacion)
@@ -824,11 +830,12 @@ Public Class clsMantCFDI33
                 cmdEncabezado.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(IANumero, True))
                 cmdEncabezado.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(IAFecha, True))
                 cmdEncabezado.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(IAAduana, True))
-                cmdEncabezado.ExecuteReader() 'Inserta las informaciones aduaneras del concepto
+                cmdEncabezado.ExecuteNonQuery() 'Inserta las informaciones aduaneras del concepto
                 cmdEncabezado.Dispose()
 
                 cmdEncabezado = New SqlCommand
                 PrepararComandoPA(cnt, cmdEncabezado, "sp_GrabarDatosParte33")
+                cmdEncabezado.Transaction = tran
                 cmdEncabezado.Parameters.AddWithValue("@Almacen", Almacen)
                 cmdEncabezado.Parameters.AddWithValue("@Caja", Caja)
                 cmdEncabezado.Parameters.AddWithValue("@Operacion", Operacion)
@@ -840,11 +847,12 @@ Public Class clsMantCFDI33
                 cmdEncabezado.Parameters.AddWithValue("@PDescripcion", oProcGenerales.ValidaNulosCampoA(PDescripcion, True))
                 cmdEncabezado.Parameters.AddWithValue("@PValorUnitario", oProcGenerales.ValidaNulosCampoN(PValorUnitario, False))
                 cmdEncabezado.Parameters.AddWithValue("@PImporte", oProcGenerales.ValidaNulosCampoN(PImporte, False))
-                cmdEncabezado.ExecuteReader() 'Inserta las partes.
+                cmdEncabezado.ExecuteNonQuery() 'Inserta las partes.
                 cmdEncabezado.Dispose()
 
                 cmdEncabezado = New SqlCommand
                 PrepararComandoPA(cnt, cmdEncabezado, "sp_GrabarDatosPInformacionAduanera33")
+                cmdEncabezado.Transaction = tran
                 cmdEncabezado.Parameters.AddWithValue("@Almacen", Almacen)
                 cmdEncabezado.Parameters.AddWithValue("@Caja", Caja)
                 cmdEncabezado.Parameters.AddWithValue("@Operacion", Operacion)
@@ -854,11 +862,12 @@ Public Class clsMantCFDI33
                 cmdEncabezado.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(PIANumero, True))
                 cmdEncabezado.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(PIAFecha, True))
                 cmdEncabezado.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(PIAAduana, True))
-                cmdEncabezado.ExecuteReader() 'Inserta las informaciones aduaneras de Partes
+                cmdEncabezado.ExecuteNonQuery() 'Inserta las informaciones aduaneras de Partes
                 cmdEncabezado.Dispose()
 
                 cmdEncabezado = New SqlCommand
                 PrepararComandoPA(cnt, cmdEncabezado, "sp_GrabarDatosImpuestosRT33")
+                cmdEncabezado.Transaction = tran
                 cmdEncabezado.Parameters.AddWithValue("@Almacen", Almacen)
                 cmdEncabezado.Parameters.AddWithValue("@Caja", Caja)
                 cmdEncabezado.Parameters.AddWithValue("@Operacion", Operacion)
@@ -869,30 +878,33 @@ Public Class clsMantCFDI33
                 cmdEncabezado.Parameters.AddWithValue("@impuesto", oProcGenerales.ValidaNulosCampoA(iImpuesto, True))
                 cmdEncabezado.Parameters.AddWithValue("@tasa", oProcGenerales.ValidaNulosCampoN(iTasa, False))
                 cmdEncabezado.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(iImporte, True))
-                cmdEncabezado.ExecuteReader() 'Inserta los impuestos.
+                cmdEncabezado.ExecuteNonQuery() 'Inserta los impuestos.
                 cmdEncabezado.Dispose()
 
                 cmdEncabezado = New SqlCommand
                 PrepararComandoPA(cnt, cmdEncabezado, "sp_GrabarDatosAdenda33")
+                cmdEncabezado.Transaction = tran
                 cmdEncabezado.Parameters.AddWithValue("@Almacen", Almacen)
                 cmdEncabezado.Parameters.AddWithValue("@Caja", Caja)
                 cmdEncabezado.Parameters.AddWithValue("@Operacion", Operacion)
                 cmdEncabezado.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 cmdEncabezado.Parameters.AddWithValue("@Adenda", oProcGenerales.ValidaNulosCampoA(Adenda, True))
-                cmdEncabezado.ExecuteReader() 'Inserta la adenda
+                cmdEncabezado.ExecuteNonQuery() 'Inserta la adenda
                 cmdEncabezado.Dispose()
 
                 cmdEncabezado = New SqlCommand
                 PrepararComandoPA(cnt, cmdEncabezado, "sp_GrabarDatosXML33")
+                cmdEncabezado.Transaction = tran
                 cmdEncabezado.Parameters.AddWithValue("@Almacen", Almacen)
                 cmdEncabezado.Parameters.AddWithValue("@Caja", Caja)
                 cmdEncabezado.Parameters.AddWithValue("@Operacion", Operacion)
                 cmdEncabezado.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 cmdEncabezado.Parameters.AddWithValue("@XML", XML)
-                cmdEncabezado.ExecuteReader() 'Inserta el XML
+                cmdEncabezado.ExecuteNonQuery() 'Inserta el XML
                 cmdEncabezado.Dispose()
+                tran.Commit()
             Catch ex As Exception
-
+                Throw
             End Try
         End Using
         Return ds
@@ -949,7 +961,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@TotalImpuestosRetenidos", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(TotalDeImpuestosRetenidos, False)
         comando.Parameters.Add("@TotalImpuestosTrasladados", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(TotalDeImpuestosTrasladados, False)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Overwrites the issuer data of one comprobante.
@@ -976,7 +988,7 @@ Public Class clsMantCFDI33
         ' throws on DBNull.Value.
         comando.Parameters.Add("@Emisor_RegimenFiscal", SqlDbType.NVarChar, 3).Value = oProcGenerales.ValidaNulosCampoA(CStr(RegimenFiscal), True)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Overwrites the receiver data of one comprobante.
@@ -1004,7 +1016,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Receptor_NumRegIdTrib", SqlDbType.NVarChar, 40).Value = oProcGenerales.ValidaNulosCampoA(NumRegIdTrib, True)
         comando.Parameters.Add("@Receptor_UsoCFDI", SqlDbType.NVarChar, 3).Value = oProcGenerales.ValidaNulosCampoA(UsoCFDI, True)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Overwrites only the two tax totals of one comprobante.
@@ -1027,7 +1039,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@totalImpuestosRetenidos", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(totalImpuestosRetenidos, False)
         comando.Parameters.Add("@totalImpuestosTrasladados", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(totalImpuestosTrasladados, False)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Overwrites the stamp complement. CodigoQR has no declared type here and is bound to
@@ -1062,7 +1074,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@CodigoQR", SqlDbType.Image).Value = CodigoQR
         comando.Parameters.Add("@CadenaOriginal", SqlDbType.NVarChar).Value = oProcGenerales.ValidaNulosCampoA(CadenaOriginal, False)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Overwrites the concept data. The row is chosen by the four key values only, because no
@@ -1088,16 +1100,15 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@cantidad", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(cantidad, False)
         comando.Parameters.Add("@unidad", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(unidad, True)
         comando.Parameters.Add("@noIdentificacion", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(noIdentificacion, True)
-        ' Descripcion is cut at 500 characters here, while GrabarDatosConcepto33 keeps up to
-        ' 1000.
-        comando.Parameters.Add("@descripcion", SqlDbType.NVarChar, 500).Value = oProcGenerales.ValidaNulosCampoA(descripcion, True)
+        ' Descripcion is cut at 1000 characters here, as in GrabarDatosConcepto33.
+        comando.Parameters.Add("@descripcion", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(descripcion, True)
         comando.Parameters.Add("@valorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(valorUnitario, False)
         comando.Parameters.Add("@importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(Importe, False)
         comando.Parameters.Add("@cuentaPredial", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(cuentaPredial, True)
         comando.Parameters.Add("@IR_importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(IR_Importe, False)
         comando.Parameters.Add("@IT_importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(IT_Importe, False)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Overwrites one customs entry, chosen by SecuenciaIA.
@@ -1125,7 +1136,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@IAFecha", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(IAFecha, True)
         comando.Parameters.Add("@IAAduana", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(IAAduana, True)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Overwrites one part, chosen by SecuenciaP.
@@ -1154,7 +1165,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@PValorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PValorUnitario, False)
         comando.Parameters.Add("@PImporte", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PImporte, False)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Overwrites one customs entry of one part. The key runs SecuenciaP, then SecuenciaIA.
@@ -1182,7 +1193,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@IAFecha", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(IAFecha, True)
         comando.Parameters.Add("@IAAduana", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(IAAduana, True)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Overwrites one tax line, chosen by Secuencia and SecuenciaRT. Unlike
@@ -1212,7 +1223,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@tasa", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(tasa, False)
         comando.Parameters.Add("@importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(importe, True)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Overwrites the adenda, which is cut at 4000 characters.
@@ -1234,7 +1245,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         comando.Parameters.Add("@Adenda", SqlDbType.NVarChar, 4000).Value = oProcGenerales.ValidaNulosCampoA(Adenda, True)
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function RegrabarDatosXML33(ByVal BdD As String, ByVal Srvr As String, _
                                 ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, _
@@ -1253,7 +1264,7 @@ Public Class clsMantCFDI33
         comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         comando.Parameters.Add("@XML", SqlDbType.Image).Value = XML
         AbrirConexion(conexion)
-        Return comando.ExecuteReader
+        Return comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 #End Region
 
