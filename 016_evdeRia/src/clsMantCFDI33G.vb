@@ -41,7 +41,7 @@ Public Class clsMantCFDI33G
         AbrirConexion(Conexion)
         ' The reader comes back positioned before the first row, and the caller reads and closes
         ' it. When the procedure returns no rows, the first Read returns False.
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -64,10 +64,10 @@ Public Class clsMantCFDI33G
 
         'Parametros (Si el SP no tiene parametros, comente la siguiente linea, de lo contrario modifiquela de acuerdo a los parametros del SP)
         Comando.Parameters.Add("@Folio", SqlDbType.Int).Value = Folio
-        Comando.Parameters.Add("@Serie", SqlDbType.Int).Value = Serie
+        Comando.Parameters.Add("@Serie", SqlDbType.NVarChar, 25).Value = Serie
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -96,7 +96,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -125,7 +125,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -153,7 +153,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -182,7 +182,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaDatosInformacionAduanera33XACOSS(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, SecuenciaIA As Integer) As SqlDataReader
@@ -197,7 +197,7 @@ Public Class clsMantCFDI33G
 
         'Preparar Conexion y Comando
         PrepararConexion(Conexion)
-        PrepararComandoPA(Conexion, Comando, "sp_ConsultaDatosInformacionAduanera33XACOS")
+        PrepararComandoPA(Conexion, Comando, "sp_ConsultaDatosInformacionAduanera33XACOSS")
 
         'Parametros (Si el SP no tiene parametros, comente la siguiente linea, de lo contrario modifiquela de acuerdo a los parametros del SP)
         Comando.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
@@ -208,7 +208,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -237,7 +237,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -266,7 +266,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -296,7 +296,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -326,7 +326,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -356,7 +356,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaDatoImpuestosTR33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, Caja As Integer, Operacion As Long, ByVal Consecutivo As Integer, Secuencia As Integer) As SqlDataReader
@@ -382,7 +382,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -410,7 +410,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaDatoComplemento33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer) As SqlDataReader
@@ -435,7 +435,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -463,7 +463,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaDatoAdendas33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer) As SqlDataReader
@@ -488,7 +488,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -516,7 +516,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -542,7 +542,7 @@ Public Class clsMantCFDI33G
         Comando.Parameters.Add("@Folio", SqlDbType.Int).Value = Folio
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -588,7 +588,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -620,7 +620,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -665,7 +665,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Writes one related document of a payment, keyed by Cliente, NumeroDePago, Credito and
@@ -710,7 +710,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -742,7 +742,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -781,7 +781,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -841,7 +841,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function GrabarDatosIAPorParte33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer,
@@ -867,7 +867,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -908,7 +908,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -939,7 +939,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -969,7 +969,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1012,7 +1012,9 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Comando.ExecuteReader()
+        Dim Respuesta As SqlDataReader = Comando.ExecuteReader(CommandBehavior.CloseConnection)
+        If Respuesta.Read() Then RealizoOperacion = (Respuesta("Resultado") = "OK")
+        Respuesta.Close()
         Return RealizoOperacion
     End Function
 
@@ -1047,8 +1049,8 @@ Public Class clsMantCFDI33G
         ' --- Transacción ---
         Using Conexion As New SqlConnection(Conex.ConnectionString)
 
-            Dim sqltran As SqlTransaction = Conexion.BeginTransaction
             AbrirConexion(Conexion)
+            Dim sqltran As SqlTransaction = Conexion.BeginTransaction
 
             Try
                 ' Datos generales
@@ -1064,7 +1066,8 @@ Public Class clsMantCFDI33G
                 Comando.Parameters.AddWithValue("@Operacion", Operacion)
                 Comando.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 Comando.Parameters.AddWithValue("@TipoDeFactura", TipoDeFactura)
-                Comando.ExecuteReader()
+                Comando.Transaction = sqltran
+                Comando.ExecuteNonQuery()
                 Comando.Dispose()
 
                 Comando = New SqlCommand
@@ -1073,7 +1076,7 @@ Public Class clsMantCFDI33G
                 Comando.Parameters.AddWithValue("@Caja", Caja)
                 Comando.Parameters.AddWithValue("@Operacion", Operacion)
                 Comando.Parameters.AddWithValue("@Consecutivo", Consecutivo)
-                Comando.Parameters.AddWithValue("@TipoDeFactura", cSecuencia)
+                Comando.Parameters.AddWithValue("@Secuencia", cSecuencia)
                 Comando.Parameters.AddWithValue("@cantidad", oProcGenerales.ValidaNulosCampoN(cCantidad, False))
                 Comando.Parameters.AddWithValue("@unidad", oProcGenerales.ValidaNulosCampoA(cUnidad, True))
                 Comando.Parameters.AddWithValue("@noIdentificacion", oProcGenerales.ValidaNulosCampoA(cNoIdentificacion, True))
@@ -1081,7 +1084,8 @@ Public Class clsMantCFDI33G
                 Comando.Parameters.AddWithValue("@valorUnitario", oProcGenerales.ValidaNulosCampoN(cValorUnitario, False))
                 Comando.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(cImporte, False))
                 Comando.Parameters.AddWithValue("@cuentaPredial", oProcGenerales.ValidaNulosCampoA(cCuentaPredial, False))
-                Comando.ExecuteReader()
+                Comando.Transaction = sqltran
+                Comando.ExecuteNonQuery()
                 Comando.Dispose()
 
                 Comando = New SqlCommand
@@ -1094,7 +1098,8 @@ Public Class clsMantCFDI33G
                 Comando.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(IANumero, True))
                 Comando.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(IAFecha, True))
                 Comando.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(IAAduana, True))
-                Comando.ExecuteReader()
+                Comando.Transaction = sqltran
+                Comando.ExecuteNonQuery()
                 Comando.Dispose()
 
                 Comando = New SqlCommand
@@ -1110,7 +1115,8 @@ Public Class clsMantCFDI33G
                 Comando.Parameters.AddWithValue("@PDescripcion", oProcGenerales.ValidaNulosCampoA(PDescripcion, True))
                 Comando.Parameters.AddWithValue("@PValorUnitario", oProcGenerales.ValidaNulosCampoN(PValorUnitario, False))
                 Comando.Parameters.AddWithValue("@PImporte", oProcGenerales.ValidaNulosCampoN(PImporte, False))
-                Comando.ExecuteReader()
+                Comando.Transaction = sqltran
+                Comando.ExecuteNonQuery()
                 Comando.Dispose()
 
                 Comando = New SqlCommand
@@ -1124,7 +1130,8 @@ Public Class clsMantCFDI33G
                 Comando.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(PIANumero, True))
                 Comando.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(PIAFecha, True))
                 Comando.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(PIAAduana, True))
-                Comando.ExecuteReader()
+                Comando.Transaction = sqltran
+                Comando.ExecuteNonQuery()
                 Comando.Dispose()
 
                 Comando = New SqlCommand
@@ -1139,7 +1146,8 @@ Public Class clsMantCFDI33G
                 Comando.Parameters.AddWithValue("@impuesto", oProcGenerales.ValidaNulosCampoA(iImpuesto, True))
                 Comando.Parameters.AddWithValue("@tasa", oProcGenerales.ValidaNulosCampoN(iTasa, False))
                 Comando.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(iImporte, True))
-                Comando.ExecuteReader()
+                Comando.Transaction = sqltran
+                Comando.ExecuteNonQuery()
                 Comando.Dispose()
 
                 Comando = New SqlCommand
@@ -1149,7 +1157,8 @@ Public Class clsMantCFDI33G
                 Comando.Parameters.AddWithValue("@Operacion", Operacion)
                 Comando.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 Comando.Parameters.AddWithValue("@Adenda", oProcGenerales.ValidaNulosCampoA(Adenda, True))
-                Comando.ExecuteReader()
+                Comando.Transaction = sqltran
+                Comando.ExecuteNonQuery()
                 Comando.Dispose()
 
                 Comando = New SqlCommand
@@ -1161,11 +1170,15 @@ Public Class clsMantCFDI33G
                 ' XML is untyped, so its SQL type follows whatever is passed: a byte array goes as
                 ' varbinary, a String as nvarchar. A Nothing value leaves @XML unsent.
                 Comando.Parameters.AddWithValue("@XML", XML)
-                Comando.ExecuteReader()
+                Comando.Transaction = sqltran
+                Comando.ExecuteNonQuery()
                 Comando.Dispose()
+
+                sqltran.Commit()
 
             Catch ex As Exception
                 ' en caso de ocurrir un error, la transacción no se completa
+                Throw
             End Try
         End Using
         Return Data
@@ -1224,7 +1237,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1257,7 +1270,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Rewrites the receiver for one Serie and Folio.
@@ -1290,7 +1303,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1320,7 +1333,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1357,7 +1370,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1385,9 +1398,9 @@ Public Class clsMantCFDI33G
         Comando.Parameters.Add("@cantidad", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(cantidad, False)
         Comando.Parameters.Add("@unidad", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(unidad, True)
         Comando.Parameters.Add("@noIdentificacion", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(noIdentificacion, True)
-        ' @descripcion takes 500 characters here, while GrabarDatosConcepto33G sends up to 1000
-        ' and the part methods up to 4000.
-        Comando.Parameters.Add("@descripcion", SqlDbType.NVarChar, 500).Value = oProcGenerales.ValidaNulosCampoA(descripcion, True)
+        ' @descripcion takes 1000 characters here, as GrabarDatosConcepto33G sends, and the part
+        ' methods up to 4000.
+        Comando.Parameters.Add("@descripcion", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(descripcion, True)
         Comando.Parameters.Add("@valorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(valorUnitario, False)
         Comando.Parameters.Add("@importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(Importe, False)
         ' @cuentaPredial takes 256 characters here against 150 in GrabarDatosConcepto33G.
@@ -1397,7 +1410,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1430,7 +1443,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1465,7 +1478,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Rewrites one customs entry of a part, keyed by SecuenciaP and SecuenciaIA.
@@ -1501,7 +1514,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1536,7 +1549,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1565,7 +1578,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1594,7 +1607,7 @@ Public Class clsMantCFDI33G
 
         'ejecutar el comando  (SP)
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
