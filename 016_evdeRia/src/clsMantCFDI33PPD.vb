@@ -32,10 +32,10 @@ Public Class clsMantCFDI33PPD
         ' The connection opens only after every parameter is in place, right before execution, so
         ' a failure while building the command never leaves it open.
         AbrirConexion(CnGeneral)
-        ' ExecuteReader is called without CommandBehavior.CloseConnection, so closing the returned
-        ' reader does not by itself close CnGeneral. The caller owns the open reader and must
+        ' ExecuteReader is called with CommandBehavior.CloseConnection, so closing the returned
+        ' reader also closes CnGeneral. The caller owns the open reader and must
         ' finish reading before the data is gone.
-        ConsultaDatosComprobante33ACOC = CmGeneral.ExecuteReader
+        ConsultaDatosComprobante33ACOC = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
    
@@ -53,9 +53,9 @@ Public Class clsMantCFDI33PPD
         ' Folio is a Long but travels as Int, so a folio above 2,147,483,647 fails when the
         ' command executes.
         CmGeneral.Parameters.Add("@Folio", SqlDbType.Int).Value = Folio
-        CmGeneral.Parameters.Add("@Serie", SqlDbType.Int).Value = Serie
+        CmGeneral.Parameters.Add("@Serie", SqlDbType.NVarChar, 25).Value = Serie
         AbrirConexion(CnGeneral)
-        ConsultaDatosComprobante33FS = CmGeneral.ExecuteReader
+        ConsultaDatosComprobante33FS = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads every concept of the operation; no Consecutivo is sent, so the rows of all its
@@ -72,7 +72,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         CmGeneral.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(CnGeneral)
-        ConsultaDatosConceptos33 = CmGeneral.ExecuteReader
+        ConsultaDatosConceptos33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Same as ConsultaDatosConceptos33, narrowed to one invoice by Consecutivo.
@@ -89,7 +89,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(CnGeneral)
-        ConsultaDatosConcepto33 = CmGeneral.ExecuteReader
+        ConsultaDatosConcepto33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -106,7 +106,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         CmGeneral.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(CnGeneral)
-        ConsultaDatosInformacionAduanera33XACO = CmGeneral.ExecuteReader
+        ConsultaDatosInformacionAduanera33XACO = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -124,7 +124,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(CnGeneral)
-        ConsultaDatosInformacionAduanera33XACOS = CmGeneral.ExecuteReader
+        ConsultaDatosInformacionAduanera33XACOS = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Customs-information lookup narrowed by Consecutivo and SecuenciaIA.
@@ -135,14 +135,14 @@ Public Class clsMantCFDI33PPD
         BaseDeDatos = BdD
         Server = Srvr
         PrepararConexion(CnGeneral)
-        PrepararComandoPA(CnGeneral, CmGeneral, "sp_ConsultaDatosInformacionAduanera33XACOS")
+        PrepararComandoPA(CnGeneral, CmGeneral, "sp_ConsultaDatosInformacionAduanera33XACOSS")
         CmGeneral.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         CmGeneral.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         CmGeneral.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         CmGeneral.Parameters.Add("@SecuenciaIA", SqlDbType.Int).Value = SecuenciaIA
         AbrirConexion(CnGeneral)
-        ConsultaDatosInformacionAduanera33XACOSS = CmGeneral.ExecuteReader
+        ConsultaDatosInformacionAduanera33XACOSS = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads the parts (Parte) belonging to the concepts of one invoice.
@@ -159,7 +159,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(CnGeneral)
-        ConsultaDatosConceptosParte33 = CmGeneral.ExecuteReader
+        ConsultaDatosConceptosParte33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads a single part, chosen by SecuenciaP within the invoice.
@@ -177,7 +177,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         CmGeneral.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         AbrirConexion(CnGeneral)
-        ConsultaDatosConceptoParte33 = CmGeneral.ExecuteReader
+        ConsultaDatosConceptoParte33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -196,7 +196,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         CmGeneral.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         AbrirConexion(CnGeneral)
-        ConsultaDatosInformacionAduaneraP33 = CmGeneral.ExecuteReader
+        ConsultaDatosInformacionAduaneraP33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -216,7 +216,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         CmGeneral.Parameters.Add("@SecuenciaIA", SqlDbType.Int).Value = SecuenciaIA
         AbrirConexion(CnGeneral)
-        ConsultaDatoInformacionAduaneraP33 = CmGeneral.ExecuteReader
+        ConsultaDatoInformacionAduaneraP33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads the tax rows of one invoice.
@@ -233,7 +233,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(CnGeneral)
-        ConsultaDatosImpuestosTR33 = CmGeneral.ExecuteReader
+        ConsultaDatosImpuestosTR33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads a single tax row chosen by Secuencia.
@@ -251,7 +251,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         CmGeneral.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
         AbrirConexion(CnGeneral)
-        ConsultaDatoImpuestosTR33 = CmGeneral.ExecuteReader
+        ConsultaDatoImpuestosTR33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads the complement rows of the whole operation, with no Consecutivo filter.
@@ -268,7 +268,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
 
         AbrirConexion(CnGeneral)
-        ConsultaDatosComplemento33 = CmGeneral.ExecuteReader
+        ConsultaDatosComplemento33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads the complement of one invoice.
@@ -285,7 +285,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(CnGeneral)
-        ConsultaDatoComplemento33 = CmGeneral.ExecuteReader
+        ConsultaDatoComplemento33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads the addenda of the whole operation.
@@ -301,7 +301,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         CmGeneral.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(CnGeneral)
-        ConsultaDatosAdendas33 = CmGeneral.ExecuteReader
+        ConsultaDatosAdendas33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -319,7 +319,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(CnGeneral)
-        ConsultaDatoAdendas33 = CmGeneral.ExecuteReader
+        ConsultaDatoAdendas33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -337,7 +337,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(CnGeneral)
-        ConsultaDatoXML33 = CmGeneral.ExecuteReader
+        ConsultaDatoXML33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -354,7 +354,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Credito", SqlDbType.Int).Value = Credito
         CmGeneral.Parameters.Add("@NumeroDeAbono", SqlDbType.Int).Value = NumeroDeAbono
         AbrirConexion(CnGeneral)
-        GrabarDatosComprobante33PPD = CmGeneral.ExecuteReader
+        GrabarDatosComprobante33PPD = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -389,7 +389,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Descuento", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(Descuento, False)
         CmGeneral.Parameters.Add("@CuentaPredial", SqlDbType.NVarChar, 150).Value = oProcGenerales.ValidaNulosCampoA(CuentaPredial, False)
         AbrirConexion(CnGeneral)
-        GrabarDatosConcepto33PPD = CmGeneral.ExecuteReader
+        GrabarDatosConcepto33PPD = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -413,7 +413,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@UUID", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(UUID, True)
 
         AbrirConexion(CnGeneral)
-        GrabarUUIDRelacionados33PPD = CmGeneral.ExecuteReader
+        GrabarUUIDRelacionados33PPD = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -448,7 +448,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@CodigoQR", SqlDbType.Image).Value = CodigoQR
         CmGeneral.Parameters.Add("@CadenaOriginal", SqlDbType.NVarChar).Value = oProcGenerales.ValidaNulosCampoA(CadenaOriginal, False)
         AbrirConexion(CnGeneral)
-        GrabarDatosComplementoTFD33 = CmGeneral.ExecuteReader
+        GrabarDatosComplementoTFD33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -484,7 +484,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@ImporteDeAbono", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(ImpPagado, True)
         CmGeneral.Parameters.Add("@SaldoInsoluto", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(ImpSaldoInsoluto, True)
         AbrirConexion(CnGeneral)
-        GrabarDatosDoctoRelacionado33PPD = CmGeneral.ExecuteReader
+        GrabarDatosDoctoRelacionado33PPD = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function GrabarDatosInformacionAduanera33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer, ByVal IANumeroDePedimento As Object) As SqlClient.SqlDataReader
@@ -499,7 +499,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
         CmGeneral.Parameters.Add("@IANumero", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(IANumeroDePedimento, True)
         AbrirConexion(CnGeneral)
-        GrabarDatosInformacionAduanera33PPD = CmGeneral.ExecuteReader
+        GrabarDatosInformacionAduanera33PPD = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -526,7 +526,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PImporte, False)
 
         AbrirConexion(CnGeneral)
-        GrabarDatosParte33PPD = CmGeneral.ExecuteReader
+        GrabarDatosParte33PPD = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -579,7 +579,7 @@ Public Class clsMantCFDI33PPD
         ' The payment seal is cut at 1000 characters by Size.
         CmGeneral.Parameters.Add("@SelloPago", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(SelloPago, False)
         AbrirConexion(CnGeneral)
-        GrabarDatosComplementoPago33PPD = CmGeneral.ExecuteReader
+        GrabarDatosComplementoPago33PPD = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function GrabarDatosIAPorParte33PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer, ByVal Secuencia As Integer, ByVal PIANumeroDePedimento As Object) As SqlClient.SqlDataReader
@@ -594,7 +594,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
         CmGeneral.Parameters.Add("@NumeroDePedimento", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(PIANumeroDePedimento, True)
         AbrirConexion(CnGeneral)
-        GrabarDatosIAPorParte33PPD = CmGeneral.ExecuteReader
+        GrabarDatosIAPorParte33PPD = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -622,7 +622,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@ClaveImpuesto", SqlDbType.NVarChar, 3).Value = ClaveImpuesto
         CmGeneral.Parameters.Add("@Porcentaje", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Porcentaje, False)
         AbrirConexion(CnGeneral)
-        GrabarDatosImpuestosRT33PPD = CmGeneral.ExecuteReader
+        GrabarDatosImpuestosRT33PPD = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -642,7 +642,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         CmGeneral.Parameters.Add("@Adenda", SqlDbType.NVarChar, 4000).Value = oProcGenerales.ValidaNulosCampoA(Adenda, True)
         AbrirConexion(CnGeneral)
-        GrabarDatosAdenda33 = CmGeneral.ExecuteReader
+        GrabarDatosAdenda33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -661,7 +661,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         CmGeneral.Parameters.Add("@XML", SqlDbType.Image).Value = XML
         AbrirConexion(CnGeneral)
-        GrabarDatosXML33 = CmGeneral.ExecuteReader
+        GrabarDatosXML33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -695,7 +695,9 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@NombreXMLC", SqlDbType.NVarChar, 255).Value = oProcGenerales.ValidaNulosCampoA(NombreXMLC, True)
         CmGeneral.Parameters.Add("@XMLCancelacion", SqlDbType.Image).Value = IIf(IsNothing(XMLCancelacion), DBNull.Value, XMLCancelacion)
         AbrirConexion(CnGeneral)
-        CmGeneral.ExecuteReader()
+        Dim rsResultado As SqlClient.SqlDataReader = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
+        If rsResultado.Read() Then resultado = (rsResultado("Resultado") = "OK")
+        rsResultado.Close()
 
         Return resultado
 
@@ -767,8 +769,8 @@ Public Class clsMantCFDI33PPD
         'Creamos la conexion transaccional
         Using cnTransaccionalGF As New SqlClient.SqlConnection(CnGeneral.ConnectionString)
 
-            trsGrabarFactura = cnTransaccionalGF.BeginTransaction
             AbrirConexion(cnTransaccionalGF)
+            trsGrabarFactura = cnTransaccionalGF.BeginTransaction
 
             Try
                 Dim CmGeneral As New SqlClient.SqlCommand
@@ -783,7 +785,8 @@ Public Class clsMantCFDI33PPD
                 CmGeneral.Parameters.AddWithValue("@Operacion", Operacion)
                 CmGeneral.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 CmGeneral.Parameters.AddWithValue("@TipoDeFactura", TipoDeFactura)
-                CmGeneral.ExecuteReader()
+                CmGeneral.Transaction = trsGrabarFactura
+                CmGeneral.ExecuteNonQuery()
                 ' Each command is disposed before the next one is built; only the variable is
                 ' reused.
                 CmGeneral.Dispose()
@@ -795,7 +798,7 @@ Public Class clsMantCFDI33PPD
                 CmGeneral.Parameters.AddWithValue("@Caja", Caja)
                 CmGeneral.Parameters.AddWithValue("@Operacion", Operacion)
                 CmGeneral.Parameters.AddWithValue("@Consecutivo", Consecutivo)
-                CmGeneral.Parameters.AddWithValue("@TipoDeFactura", cSecuencia)
+                CmGeneral.Parameters.AddWithValue("@Secuencia", cSecuencia)
                 CmGeneral.Parameters.AddWithValue("@cantidad", oProcGenerales.ValidaNulosCampoN(cCantidad, False))
                 CmGeneral.Parameters.AddWithValue("@unidad", oProcGenerales.ValidaNulosCampoA(cUnidad, True))
                 CmGeneral.Parameters.AddWithValue("@noIdentificacion", oProcGenerales.ValidaNulosCampoA(cNoIdentificacion, True))
@@ -803,7 +806,8 @@ Public Class clsMantCFDI33PPD
                 CmGeneral.Parameters.AddWithValue("@valorUnitario", oProcGenerales.ValidaNulosCampoN(cValorUnitario, False))
                 CmGeneral.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(cImporte, False))
                 CmGeneral.Parameters.AddWithValue("@cuentaPredial", oProcGenerales.ValidaNulosCampoA(cCuentaPredial, False))
-                CmGeneral.ExecuteReader()
+                CmGeneral.Transaction = trsGrabarFactura
+                CmGeneral.ExecuteNonQuery()
                 CmGeneral.Dispose()
 
                 CmGeneral = New SqlClient.SqlCommand
@@ -816,7 +820,8 @@ Public Class clsMantCFDI33PPD
                 CmGeneral.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(IANumero, True))
                 CmGeneral.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(IAFecha, True))
                 CmGeneral.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(IAAduana, True))
-                CmGeneral.ExecuteReader()
+                CmGeneral.Transaction = trsGrabarFactura
+                CmGeneral.ExecuteNonQuery()
                 CmGeneral.Dispose()
 
 
@@ -833,7 +838,8 @@ Public Class clsMantCFDI33PPD
                 CmGeneral.Parameters.AddWithValue("@PDescripcion", oProcGenerales.ValidaNulosCampoA(PDescripcion, True))
                 CmGeneral.Parameters.AddWithValue("@PValorUnitario", oProcGenerales.ValidaNulosCampoN(PValorUnitario, False))
                 CmGeneral.Parameters.AddWithValue("@PImporte", oProcGenerales.ValidaNulosCampoN(PImporte, False))
-                CmGeneral.ExecuteReader()
+                CmGeneral.Transaction = trsGrabarFactura
+                CmGeneral.ExecuteNonQuery()
                 CmGeneral.Dispose()
 
 
@@ -850,7 +856,8 @@ Public Class clsMantCFDI33PPD
                 CmGeneral.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(PIANumero, True))
                 CmGeneral.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(PIAFecha, True))
                 CmGeneral.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(PIAAduana, True))
-                CmGeneral.ExecuteReader()
+                CmGeneral.Transaction = trsGrabarFactura
+                CmGeneral.ExecuteNonQuery()
                 CmGeneral.Dispose()
 
 
@@ -866,7 +873,8 @@ Public Class clsMantCFDI33PPD
                 CmGeneral.Parameters.AddWithValue("@impuesto", oProcGenerales.ValidaNulosCampoA(iImpuesto, True))
                 CmGeneral.Parameters.AddWithValue("@tasa", oProcGenerales.ValidaNulosCampoN(iTasa, False))
                 CmGeneral.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(iImporte, True))
-                CmGeneral.ExecuteReader()
+                CmGeneral.Transaction = trsGrabarFactura
+                CmGeneral.ExecuteNonQuery()
                 CmGeneral.Dispose()
 
                 CmGeneral = New SqlClient.SqlCommand
@@ -876,7 +884,8 @@ Public Class clsMantCFDI33PPD
                 CmGeneral.Parameters.AddWithValue("@Operacion", Operacion)
                 CmGeneral.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 CmGeneral.Parameters.AddWithValue("@Adenda", oProcGenerales.ValidaNulosCampoA(Adenda, True))
-                CmGeneral.ExecuteReader()
+                CmGeneral.Transaction = trsGrabarFactura
+                CmGeneral.ExecuteNonQuery()
                 CmGeneral.Dispose()
 
                 CmGeneral = New SqlClient.SqlCommand
@@ -886,11 +895,14 @@ Public Class clsMantCFDI33PPD
                 CmGeneral.Parameters.AddWithValue("@Operacion", Operacion)
                 CmGeneral.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 CmGeneral.Parameters.AddWithValue("@XML", XML)
-                CmGeneral.ExecuteReader()
+                CmGeneral.Transaction = trsGrabarFactura
+                CmGeneral.ExecuteNonQuery()
                 CmGeneral.Dispose()
+                trsGrabarFactura.Commit()
             Catch ex As Exception
                 Dim srr = ex
-
+                trsGrabarFactura.Rollback()
+                Throw
             End Try
 
         End Using
@@ -940,7 +952,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@TotalImpuestosRetenidos", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(TotalDeImpuestosRetenidos, False)
         CmGeneral.Parameters.Add("@TotalImpuestosTrasladados", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(TotalDeImpuestosTrasladados, False)
         AbrirConexion(CnGeneral)
-        RegrabarDatosComprobante33PPD = CmGeneral.ExecuteReader
+        RegrabarDatosComprobante33PPD = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -964,7 +976,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Emisor_RegimenFiscal", SqlDbType.NVarChar, 3).Value = oProcGenerales.ValidaNulosCampoA(CStr(RegimenFiscal), True)
 
         AbrirConexion(CnGeneral)
-        RegrabarDatosEmisor33PPD = CmGeneral.ExecuteReader
+        RegrabarDatosEmisor33PPD = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -990,7 +1002,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Receptor_UsoCFDI", SqlDbType.NVarChar, 3).Value = oProcGenerales.ValidaNulosCampoA(UsoCFDI, True)
 
         AbrirConexion(CnGeneral)
-        RegrabarDatosReceptor33PPD = CmGeneral.ExecuteReader
+        RegrabarDatosReceptor33PPD = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1010,7 +1022,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@totalImpuestosRetenidos", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(totalImpuestosRetenidos, False)
         CmGeneral.Parameters.Add("@totalImpuestosTrasladados", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(totalImpuestosTrasladados, False)
         AbrirConexion(CnGeneral)
-        RegrabarDatosTotalImpuestos33 = CmGeneral.ExecuteReader
+        RegrabarDatosTotalImpuestos33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1039,7 +1051,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@CodigoQR", SqlDbType.Image).Value = CodigoQR
         CmGeneral.Parameters.Add("@CadenaOriginal", SqlDbType.NVarChar).Value = oProcGenerales.ValidaNulosCampoA(CadenaOriginal, False)
         AbrirConexion(CnGeneral)
-        RegrabarDatosComplementoTFD33PPD = CmGeneral.ExecuteReader
+        RegrabarDatosComplementoTFD33PPD = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1060,8 +1072,8 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@cantidad", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(cantidad, False)
         CmGeneral.Parameters.Add("@unidad", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(unidad, True)
         CmGeneral.Parameters.Add("@noIdentificacion", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(noIdentificacion, True)
-        ' The description is cut at 500 characters here.
-        CmGeneral.Parameters.Add("@descripcion", SqlDbType.NVarChar, 500).Value = oProcGenerales.ValidaNulosCampoA(descripcion, True)
+        ' The description is cut at 1000 characters here.
+        CmGeneral.Parameters.Add("@descripcion", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(descripcion, True)
         CmGeneral.Parameters.Add("@valorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(valorUnitario, False)
         CmGeneral.Parameters.Add("@importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(Importe, False)
         CmGeneral.Parameters.Add("@cuentaPredial", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(cuentaPredial, True)
@@ -1069,7 +1081,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@IT_importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(IT_Importe, False)
 
         AbrirConexion(CnGeneral)
-        RegrabarDatosConceptos33 = CmGeneral.ExecuteReader
+        RegrabarDatosConceptos33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Rewrites the customs entry SecuenciaIA of one invoice: number, date and customs office.
@@ -1091,7 +1103,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@IAFecha", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(IAFecha, True)
         CmGeneral.Parameters.Add("@IAAduana", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(IAAduana, True)
         AbrirConexion(CnGeneral)
-        RegrabarDatosInformacionAduanera33 = CmGeneral.ExecuteReader
+        RegrabarDatosInformacionAduanera33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1116,7 +1128,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@PValorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PValorUnitario, False)
         CmGeneral.Parameters.Add("@PImporte", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PImporte, False)
         AbrirConexion(CnGeneral)
-        RegrabarDatosParte33 = CmGeneral.ExecuteReader
+        RegrabarDatosParte33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Rewrites customs entry SecuenciaIA of part SecuenciaP.
@@ -1146,7 +1158,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@IAFecha", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(IAFecha, True)
         CmGeneral.Parameters.Add("@IAAduana", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(IAAduana, True)
         AbrirConexion(CnGeneral)
-        RegrabarDatosPInformacionAduanera33 = CmGeneral.ExecuteReader
+        RegrabarDatosPInformacionAduanera33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Rewrites tax row SecuenciaRT under concept Secuencia of one invoice.
@@ -1170,7 +1182,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@tasa", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(tasa, False)
         CmGeneral.Parameters.Add("@importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(importe, True)
         AbrirConexion(CnGeneral)
-        RegrabarDatosImpuestosRT33 = CmGeneral.ExecuteReader
+        RegrabarDatosImpuestosRT33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Rewrites the addenda of one invoice; text past 4000 characters is cut.
@@ -1188,7 +1200,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         CmGeneral.Parameters.Add("@Adenda", SqlDbType.NVarChar, 4000).Value = oProcGenerales.ValidaNulosCampoA(Adenda, True)
         AbrirConexion(CnGeneral)
-        RegrabarDatosAdenda33 = CmGeneral.ExecuteReader
+        RegrabarDatosAdenda33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1207,7 +1219,7 @@ Public Class clsMantCFDI33PPD
         CmGeneral.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         CmGeneral.Parameters.Add("@XML", SqlDbType.Image).Value = XML
         AbrirConexion(CnGeneral)
-        RegrabarDatosXML33 = CmGeneral.ExecuteReader
+        RegrabarDatosXML33 = CmGeneral.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
