@@ -46,7 +46,7 @@ Public Class clsMantCFDI40
         ' still open, and the caller owns it and must close it. No other reference to the command
         ' or connection is kept here.
         AbrirConexion(cnnxML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ' Assigning to the function name sets the value returned when the function ends.
         ConsultaDatosComprobante40ACOC = rstXML
 
@@ -68,10 +68,10 @@ Public Class clsMantCFDI40
         PrepararComandoPA(cnnXML, cmdXML, "sp_DatosComprobante40FS")
 
         cmdXML.Parameters.Add("@Folio", SqlDbType.Int).Value = Folio
-        cmdXML.Parameters.Add("@Serie", SqlDbType.Int).Value = Serie
+        cmdXML.Parameters.Add("@Serie", SqlDbType.NVarChar).Value = Serie
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosComprobante40FS = rstXML
     End Function
 
@@ -97,7 +97,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosConceptos40 = rstXML
 
     End Function
@@ -124,7 +124,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosConcepto40 = rstXML
 
     End Function
@@ -150,7 +150,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosInformacionAduanera40XACO = rstXML
 
     End Function
@@ -177,7 +177,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosInformacionAduanera40XACOS = rstXML
 
     End Function
@@ -194,7 +194,7 @@ Public Class clsMantCFDI40
         Server = Srvr
 
         PrepararConexion(cnnXML)
-        PrepararComandoPA(cnnXML, cmdXML, "sp_ConsultaDatosInformacionAduanera40XACOS")
+        PrepararComandoPA(cnnXML, cmdXML, "sp_ConsultaDatosInformacionAduanera40XACOSS")
 
         cmdXML.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         cmdXML.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
@@ -203,7 +203,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@SecuenciaIA", SqlDbType.Int).Value = SecuenciaIA
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosInformacionAduanera40XACOSS = rstXML
 
     End Function
@@ -231,7 +231,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosConceptosParte40 = rstXML
 
     End Function
@@ -259,7 +259,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosConceptoParte40 = rstXML
 
     End Function
@@ -287,7 +287,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosInformacionAduaneraP40 = rstXML
 
     End Function
@@ -317,7 +317,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@SecuenciaIA", SqlDbType.Int).Value = SecuenciaIA
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatoInformacionAduaneraP40 = rstXML
 
     End Function
@@ -345,7 +345,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosImpuestosTR40 = rstXML
 
     End Function
@@ -373,7 +373,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatoImpuestosTR40 = rstXML
 
     End Function
@@ -399,7 +399,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosComplemento40 = rstXML
     End Function
 
@@ -425,7 +425,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatoComplemento40 = rstXML
 
     End Function
@@ -451,7 +451,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosAdendas40 = rstXML
 
     End Function
@@ -475,7 +475,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatoAdendas40 = rstXML
 
     End Function
@@ -502,7 +502,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatoXML40 = rstXML
 
     End Function
@@ -533,7 +533,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarDatosComprobante40 = rstXML
 
     End Function
@@ -575,7 +575,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@ObjetoImp", SqlDbType.NVarChar, 2).Value = oProcGenerales.ValidaNulosCampoA(ObjetoImp, True)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarDatosConcepto40 = rstXML
     End Function
 
@@ -605,7 +605,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Año", SqlDbType.NVarChar, 4).Value = oProcGenerales.ValidaNulosCampoA(Año, True)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarInformacionGlobal40 = rstXML
     End Function
 
@@ -637,7 +637,7 @@ Public Class clsMantCFDI40
 
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarUUIDRelacionados40 = rstXML
     End Function
 
@@ -684,7 +684,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@CadenaOriginal", SqlDbType.NVarChar).Value = oProcGenerales.ValidaNulosCampoA(CadenaOriginal, False)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarDatosComplementoTFD40 = rstXML
     End Function
 
@@ -717,7 +717,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@DomicilioFiscalACuentaTerceros", SqlDbType.NVarChar, 5).Value = oProcGenerales.ValidaNulosCampoA(DomicilioFiscalACuentaTerceros, True)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarDatosACuentaTerceros40 = rstXML
     End Function
 
@@ -742,7 +742,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@IANumero", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(IANumeroDePedimento, True)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarDatosInformacionAduanera40 = rstXML
     End Function
 
@@ -771,7 +771,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@CuentaPredial", SqlDbType.NVarChar, 150).Value = oProcGenerales.ValidaNulosCampoA(CuentaPredial, True)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarDatosCuentaPredial40 = rstXML
     End Function
     ''' <summary>
@@ -805,7 +805,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PImporte, False)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarDatosParte40 = rstXML
     End Function
 
@@ -830,7 +830,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@NumeroDePedimento", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(PIANumeroDePedimento, True)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarDatosIAPorParte40 = rstXML
     End Function
 
@@ -870,7 +870,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Porcentaje", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Porcentaje, False)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarDatosImpuestosRT40 = rstXML
     End Function
 
@@ -898,7 +898,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Adenda", SqlDbType.NVarChar, 4000).Value = oProcGenerales.ValidaNulosCampoA(Adenda, True)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarDatosAdenda40 = rstXML
     End Function
 
@@ -929,7 +929,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@XML", SqlDbType.Image).Value = XML
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarDatosXML40 = rstXML
     End Function
 
@@ -983,6 +983,8 @@ Public Class clsMantCFDI40
             End If
         End If
 
+        rstRespuesta.Close()
+        cnnGraba.Close()
         GrabarNDCPDFyXML40 = bRespuesta
 
     End Function
@@ -1032,6 +1034,8 @@ Public Class clsMantCFDI40
             End If
         End If
 
+        rstRespuesta.Close()
+        cnnGraba.Close()
         GrabarPDFyXML40 = bRespuesta
 
     End Function
@@ -1076,6 +1080,8 @@ Public Class clsMantCFDI40
             End If
         End If
 
+        rstRespuesta.Close()
+        cnnGraba.Close()
         GrabarPDFyXML40PPD = bRespuesta
 
     End Function
@@ -1125,6 +1131,8 @@ Public Class clsMantCFDI40
             End If
         End If
 
+        rstRespuesta.Close()
+        cnnGraba.Close()
         GrabarPDFyXML40G = bRespuesta
 
     End Function
@@ -1159,19 +1167,20 @@ Public Class clsMantCFDI40
         ' serves to receive that string. The Using block disposes conn on every way out, including
         ' after an exception.
         Using conn As New SqlConnection(con.ConnectionString)
-            Dim tran As SqlTransaction = conn.BeginTransaction()
             AbrirConexion(conn)
+            Dim tran As SqlTransaction = conn.BeginTransaction()
 
             Try
                 'sp_GrabarDatosComprobante40
                 Dim cmd As New SqlCommand
                 PrepararComandoPA(conn, cmd, "sp_GrabarDatosComprobante40")
+                cmd.Transaction = tran
                 cmd.Parameters.AddWithValue("@Almacen", Almacen)
                 cmd.Parameters.AddWithValue("@Caja", Caja)
                 cmd.Parameters.AddWithValue("@Operacion", Operacion)
                 cmd.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 cmd.Parameters.AddWithValue("@TipoDeFactura", TipoDeFactura)
-                cmd.ExecuteReader()
+                cmd.ExecuteNonQuery()
                 ' Each step disposes its command and builds a new one, so parameters added for one
                 ' procedure never carry over into the next.
                 cmd.Dispose()
@@ -1179,11 +1188,12 @@ Public Class clsMantCFDI40
                 'sp_GrabarDatosConceptos40
                 cmd = New SqlCommand
                 PrepararComandoPA(conn, cmd, "sp_GrabarDatosConceptos40")
+                cmd.Transaction = tran
                 cmd.Parameters.AddWithValue("@Almacen", Almacen)
                 cmd.Parameters.AddWithValue("@Caja", Caja)
                 cmd.Parameters.AddWithValue("@Operacion", Operacion)
                 cmd.Parameters.AddWithValue("@Consecutivo", Consecutivo)
-                cmd.Parameters.AddWithValue("@TipoDeFactura", cSecuencia)
+                cmd.Parameters.AddWithValue("@Secuencia", cSecuencia)
                 ' The c-prefixed arguments feed this concept step. The IA, P and PIA prefixes feed
                 ' the concept customs, part and part customs steps below, and the i prefix feeds
                 ' the tax step.
@@ -1194,13 +1204,14 @@ Public Class clsMantCFDI40
                 cmd.Parameters.AddWithValue("@valorUnitario", oProcGenerales.ValidaNulosCampoN(cValorUnitario, False))
                 cmd.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(cImporte, False))
                 cmd.Parameters.AddWithValue("@cuentaPredial", oProcGenerales.ValidaNulosCampoA(cCuentaPredial, False))
-                cmd.ExecuteReader()
+                cmd.ExecuteNonQuery()
                 cmd.Dispose()
 
                 'sp_GrabarDatosInformacionAduanera40
                 '(Se debe Repetir tantas veces como complentos aduaneros existan dentro del Concepto.)
                 cmd = New SqlCommand
                 PrepararComandoPA(conn, cmd, "sp_GrabarDatosInformacionAduanera40")
+                cmd.Transaction = tran
                 cmd.Parameters.AddWithValue("@Almacen", Almacen)
                 cmd.Parameters.AddWithValue("@Caja", Caja)
                 cmd.Parameters.AddWithValue("@Operacion", Operacion)
@@ -1211,13 +1222,14 @@ Public Class clsMantCFDI40
                 cmd.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(IANumero, True))
                 cmd.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(IAFecha, True))
                 cmd.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(IAAduana, True))
-                cmd.ExecuteReader()
+                cmd.ExecuteNonQuery()
                 cmd.Dispose()
 
                 'sp_GrabarDatosParte40
                 '(Se debe Repetir tantas veces como partes existan dentro del Concepto original.)
                 cmd = New SqlCommand
                 PrepararComandoPA(conn, cmd, "sp_GrabarDatosParte40")
+                cmd.Transaction = tran
                 cmd.Parameters.AddWithValue("@Almacen", Almacen)
                 cmd.Parameters.AddWithValue("@Caja", Caja)
                 cmd.Parameters.AddWithValue("@Operacion", Operacion)
@@ -1229,13 +1241,14 @@ Public Class clsMantCFDI40
                 cmd.Parameters.AddWithValue("@PDescripcion", oProcGenerales.ValidaNulosCampoA(PDescripcion, True))
                 cmd.Parameters.AddWithValue("@PValorUnitario", oProcGenerales.ValidaNulosCampoN(PValorUnitario, False))
                 cmd.Parameters.AddWithValue("@PImporte", oProcGenerales.ValidaNulosCampoN(PImporte, False))
-                cmd.ExecuteReader()
+                cmd.ExecuteNonQuery()
                 cmd.Dispose()
 
                 'sp_GrabarDatosPInformacionAduanera40
                 '(Se debe Repetir tantas veces como partes existan dentro del Concepto original y cada complemento aduanero dentro de las Partes Correspondientes.)
                 cmd = New SqlCommand
                 PrepararComandoPA(conn, cmd, "sp_GrabarDatosPInformacionAduanera40")
+                cmd.Transaction = tran
                 cmd.Parameters.AddWithValue("@Almacen", Almacen)
                 cmd.Parameters.AddWithValue("@Caja", Caja)
                 cmd.Parameters.AddWithValue("@Operacion", Operacion)
@@ -1248,7 +1261,7 @@ Public Class clsMantCFDI40
                 cmd.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(PIANumero, True))
                 cmd.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(PIAFecha, True))
                 cmd.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(PIAAduana, True))
-                cmd.ExecuteReader()
+                cmd.ExecuteNonQuery()
                 cmd.Dispose()
 
                 'sp_GrabarDatosImpuestosRT40
@@ -1256,6 +1269,7 @@ Public Class clsMantCFDI40
                 '(Se debe repetir tantas veces tengamos impuestos retenidos y trasladados
                 cmd = New SqlCommand
                 PrepararComandoPA(conn, cmd, "sp_GrabarDatosImpuestosRT40")
+                cmd.Transaction = tran
                 cmd.Parameters.AddWithValue("@Almacen", Almacen)
                 cmd.Parameters.AddWithValue("@Caja", Caja)
                 cmd.Parameters.AddWithValue("@Operacion", Operacion)
@@ -1269,35 +1283,40 @@ Public Class clsMantCFDI40
                 ' flag is chosen per field, so when adding a field, copy the flag from the field
                 ' it matches.
                 cmd.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(iImporte, True))
-                cmd.ExecuteReader()
+                cmd.ExecuteNonQuery()
                 cmd.Dispose()
 
                 'sp_GrabarDatosAdenda40
                 'Dependiendo del usuario y el cliente se usara una adenda diferente
                 cmd = New SqlCommand
                 PrepararComandoPA(conn, cmd, "sp_GrabarDatosAdenda40")
+                cmd.Transaction = tran
                 cmd.Parameters.AddWithValue("@Almacen", Almacen)
                 cmd.Parameters.AddWithValue("@Caja", Caja)
                 cmd.Parameters.AddWithValue("@Operacion", Operacion)
                 cmd.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 cmd.Parameters.AddWithValue("@Adenda", oProcGenerales.ValidaNulosCampoA(Adenda, True))
-                cmd.ExecuteReader()
+                cmd.ExecuteNonQuery()
                 cmd.Dispose()
 
                 'sp_GrabarDatosXML40
                 'Es el Documento XML generado y timbrado para ser almacendo y siempre estar disponible.
                 cmd = New SqlCommand
                 PrepararComandoPA(conn, cmd, "sp_GrabarDatosXML40")
+                cmd.Transaction = tran
                 cmd.Parameters.AddWithValue("@Almacen", Almacen)
                 cmd.Parameters.AddWithValue("@Caja", Caja)
                 cmd.Parameters.AddWithValue("@Operacion", Operacion)
                 cmd.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 cmd.Parameters.AddWithValue("@XML", XML)
-                cmd.ExecuteReader()
+                cmd.ExecuteNonQuery()
                 cmd.Dispose()
 
-            Catch ex As Exception
+                tran.Commit()
 
+            Catch ex As Exception
+                tran.Rollback()
+                Throw
             End Try
 
         End Using
@@ -1364,7 +1383,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@TotalImpuestosTrasladados", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(TotalDeImpuestosTrasladados, False)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarDatosComprobante40 = rstXML
 
     End Function
@@ -1401,7 +1420,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Emisor_FacAtrAdquiriente", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(CStr(FacAtrAdquiriente), True)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarDatosEmisor40 = rstXML
 
     End Function
@@ -1443,7 +1462,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Receptor_UsoCFDI", SqlDbType.NVarChar, 3).Value = oProcGenerales.ValidaNulosCampoA(UsoCFDI, True)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarDatosReceptor40 = rstXML
 
     End Function
@@ -1472,7 +1491,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@totalImpuestosTrasladados", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(totalImpuestosTrasladados, False)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarDatosTotalImpuestos40 = rstXML
 
     End Function
@@ -1512,7 +1531,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@CadenaOriginal", SqlDbType.NVarChar).Value = oProcGenerales.ValidaNulosCampoA(CadenaOriginal, False)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarDatosComplementoTFD40 = rstXML
 
     End Function
@@ -1543,10 +1562,9 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@cantidad", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(cantidad, False)
         cmdXML.Parameters.Add("@unidad", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(unidad, True)
         cmdXML.Parameters.Add("@noIdentificacion", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(noIdentificacion, True)
-        ' The description is cut to 500 characters here, while GrabarDatosConcepto40 accepts up to
-        ' 1000. A 700-character description written in full by the first save keeps only its first
-        ' 500 characters after this re-save.
-        cmdXML.Parameters.Add("@descripcion", SqlDbType.NVarChar, 500).Value = oProcGenerales.ValidaNulosCampoA(descripcion, True)
+        ' The description is cut to 1000 characters here, the same limit GrabarDatosConcepto40
+        ' uses, so a description written in full by the first save is kept whole by this re-save.
+        cmdXML.Parameters.Add("@descripcion", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(descripcion, True)
         cmdXML.Parameters.Add("@valorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(valorUnitario, False)
         cmdXML.Parameters.Add("@importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(Importe, False)
         cmdXML.Parameters.Add("@cuentaPredial", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(cuentaPredial, True)
@@ -1555,7 +1573,7 @@ Public Class clsMantCFDI40
 
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarDatosConceptos40 = rstXML
     End Function
 
@@ -1587,7 +1605,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@IAAduana", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(IAAduana, True)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarDatosInformacionAduanera40 = rstXML
     End Function
 
@@ -1617,7 +1635,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@PImporte", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PImporte, False)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarDatosParte40 = rstXML
     End Function
 
@@ -1650,7 +1668,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@IAAduana", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(IAAduana, True)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarDatosPInformacionAduanera40 = rstXML
     End Function
 
@@ -1683,7 +1701,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(importe, True)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarDatosImpuestosRT40 = rstXML
     End Function
 
@@ -1711,7 +1729,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@Adenda", SqlDbType.NVarChar, 4000).Value = oProcGenerales.ValidaNulosCampoA(Adenda, True)
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarDatosAdenda40 = rstXML
     End Function
 
@@ -1738,7 +1756,7 @@ Public Class clsMantCFDI40
         cmdXML.Parameters.Add("@XML", SqlDbType.Image).Value = XML
 
         AbrirConexion(cnnXML)
-        rstXML = cmdXML.ExecuteReader()
+        rstXML = cmdXML.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarDatosXML40 = rstXML
     End Function
 
