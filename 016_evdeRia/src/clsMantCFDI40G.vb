@@ -38,7 +38,7 @@ Public Class clsMantCFDI40G
         AbrirConexion(oConn)
         ' The reader is handed back still attached to the open connection, and rows arrive as the
         ' caller advances it. The caller has to read it to the end and close it.
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Looks up a comprobante by Folio and Serie instead of the Almacen, Caja, Operacion key. Serie
@@ -55,9 +55,9 @@ Public Class clsMantCFDI40G
         PrepararConexion(oConn)
         PrepararComandoPA(oConn, oCmd, "sp_DatosComprobante40FS")
         oCmd.Parameters.Add("@Folio", SqlDbType.Int).Value = Folio
-        oCmd.Parameters.Add("@Serie", SqlDbType.Int).Value = Serie
+        oCmd.Parameters.Add("@Serie", SqlDbType.NVarChar, 25).Value = Serie
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Takes no Consecutivo, unlike ConsultaDatosConcepto40 below, which adds it to the key.
@@ -76,7 +76,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         oCmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaDatosConcepto40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
@@ -93,7 +93,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         oCmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Same key as ConsultaDatosConceptos40: Almacen, Caja and Operacion, without Consecutivo.
@@ -113,7 +113,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
 
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Narrows the customs lookup by adding Consecutivo to the key.
@@ -134,7 +134,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
 
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaDatosInformacionAduanera40XACOSS(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, SecuenciaIA As Int32) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
@@ -145,10 +145,7 @@ Public Class clsMantCFDI40G
         BaseDeDatos = BdD
         Server = Srvr
         PrepararConexion(oConn)
-        ' This calls the same procedure as ConsultaDatosInformacionAduanera40XACOS but adds
-        ' @SecuenciaIA. Both calls can only succeed if the procedure declares @SecuenciaIA with a
-        ' default value.
-        PrepararComandoPA(oConn, oCmd, "sp_ConsultaDatosInformacionAduanera40XACOS")
+        PrepararComandoPA(oConn, oCmd, "sp_ConsultaDatosInformacionAduanera40XACOSS")
         oCmd.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         oCmd.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         oCmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
@@ -156,7 +153,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@SecuenciaIA", SqlDbType.Int).Value = SecuenciaIA
 
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Returns the parts of one concept, selected by Consecutivo.
@@ -176,7 +173,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         oCmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Adds SecuenciaP to the key to pick a single part.
@@ -198,7 +195,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         oCmd.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Customs data for one part, keyed down to SecuenciaP.
@@ -219,7 +216,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         oCmd.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Adds SecuenciaIA on top of SecuenciaP to pick one customs entry of one part.
@@ -241,7 +238,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         oCmd.Parameters.Add("@SecuenciaIA", SqlDbType.Int).Value = SecuenciaIA
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Tax rows of one comprobante, selected by Consecutivo.
@@ -261,7 +258,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         oCmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Adds Secuencia to the key to pick a single tax row.
@@ -282,7 +279,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         oCmd.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Without Consecutivo; ConsultaDatoComplemento40 below adds it.
@@ -301,7 +298,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         oCmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaDatoComplemento40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
@@ -318,7 +315,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         oCmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Without Consecutivo; ConsultaDatoAdendas40 below adds it.
@@ -337,7 +334,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         oCmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaDatoAdendas40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
@@ -354,7 +351,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         oCmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Takes the full four-part key, including Consecutivo.
@@ -374,7 +371,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         oCmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -398,7 +395,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Folio", SqlDbType.Int).Value = Folio
 
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -436,7 +433,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Cantidad", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(Cantidad, False)
         oCmd.Parameters.Add("@ClaveUnidad", SqlDbType.NVarChar, 5).Value = oProcGenerales.ValidaNulosCampoA(ClaveUnidad, True)
         oCmd.Parameters.Add("@Unidad", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(Unidad, True)
-        ' Descripcion is sent as up to 1000 characters here, 500 in RegrabarDatosConceptos40 and
+        ' Descripcion is sent as up to 1000 characters here and in RegrabarDatosConceptos40, and
         ' 4000 for parts.
         oCmd.Parameters.Add("@Descripcion", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(Descripcion, True)
         oCmd.Parameters.Add("@ValorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(ValorUnitario, False)
@@ -452,7 +449,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@DomicilioFiscalACuentaTerceros", SqlDbType.NVarChar, 5).Value = oProcGenerales.ValidaNulosCampoA(DomicilioFiscalACuentaTerceros, False)
 
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -477,7 +474,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@UUID", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(UUID, True)
 
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -516,7 +513,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@CodigoQR", SqlDbType.Image).Value = CodigoQR
         oCmd.Parameters.Add("@CadenaOriginal", SqlDbType.NVarChar).Value = oProcGenerales.ValidaNulosCampoA(CadenaOriginal, False)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function GrabarDatosDoctoRelacionado40PPD(BdD As String, Srvr As String, Cliente As Integer, NumeroDePago As Integer, Credito As Integer, NumeroDeAbono As Integer, IdDocumento As Object, Serie As Object, Folio As Object,
@@ -548,7 +545,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@ImporteDeAbono", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(ImpPagado, True)
         oCmd.Parameters.Add("@SaldoInsoluto", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(ImpSaldoInsoluto, True)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function GrabarDatosInformacionAduanera40PPD(BdD As String, Srvr As String, Credito As Integer, NumeroDeAbono As Integer, Secuencia As Integer, IANumeroDePedimento As Object) As SqlClient.SqlDataReader
@@ -566,7 +563,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
         oCmd.Parameters.Add("@IANumero", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(IANumeroDePedimento, True)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Part rows for a payment are keyed by Credito, NumeroDeAbono and Secuencia. Descripcion here
@@ -597,7 +594,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PImporte, False)
 
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -645,7 +642,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@CadPago", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(CadPago, True)
         oCmd.Parameters.Add("@SelloPago", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(SelloPago, False)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -665,7 +662,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@NumeroDePedimento", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(PIANumeroDePedimento, True)
 
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Tax rows are keyed by Serie, Folio and Secuencia. TipoDeImpuesto is a single character.
@@ -699,7 +696,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Porcentaje", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Porcentaje, False)
 
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' The adenda travels as NVarChar(4000), so text past 4000 characters is cut off when sent.
@@ -720,7 +717,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         oCmd.Parameters.Add("@Adenda", SqlDbType.NVarChar, 4000).Value = oProcGenerales.ValidaNulosCampoA(Adenda, True)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function GrabarDatosXML40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, XML As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
@@ -740,7 +737,7 @@ Public Class clsMantCFDI40G
         ' value, so the procedure's default applies.
         oCmd.Parameters.Add("@XML", SqlDbType.Image).Value = XML
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Writes the PDF, the XML and the cancellation XML with their file names in one call, keyed by
@@ -778,7 +775,9 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@XMLCancelacion", SqlDbType.Image).Value = IIf(IsNothing(XMLCancelacion), DBNull.Value, XMLCancelacion)
 
         AbrirConexion(oConn)
-        oCmd.ExecuteReader()
+        Dim oDR As SqlClient.SqlDataReader = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
+        If oDR.Read() Then bRes = (oDR("Resultado") = "OK")
+        oDR.Close()
 
         Return bRes
     End Function
@@ -807,8 +806,8 @@ Public Class clsMantCFDI40G
         ' cnTrans. The Using block disposes cnTrans on every way out, including when a step
         ' throws.
         Using cnTrans As SqlClient.SqlConnection = New SqlClient.SqlConnection(oConn.ConnectionString)
-            oTrans = cnTrans.BeginTransaction
             AbrirConexion(cnTrans)
+            oTrans = cnTrans.BeginTransaction
             Try
                 oCmd = New SqlClient.SqlCommand
                 ' The steps run in a fixed order on cnTrans: header, concepts, customs data per
@@ -825,7 +824,9 @@ Public Class clsMantCFDI40G
                 oCmd.Parameters.AddWithValue("@Operacion", Operacion)
                 oCmd.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 oCmd.Parameters.AddWithValue("@TipoDeFactura", TipoDeFactura)
+                oCmd.Transaction = oTrans
                 oDR = oCmd.ExecuteReader
+                oDR.Close()
                 oCmd.Dispose()
 
                 'Conceptos
@@ -837,7 +838,7 @@ Public Class clsMantCFDI40G
                 oCmd.Parameters.AddWithValue("@Caja", Caja)
                 oCmd.Parameters.AddWithValue("@Operacion", Operacion)
                 oCmd.Parameters.AddWithValue("@Consecutivo", Consecutivo)
-                oCmd.Parameters.AddWithValue("@TipoDeFactura", cSecuencia)
+                oCmd.Parameters.AddWithValue("@Secuencia", cSecuencia)
                 oCmd.Parameters.AddWithValue("@cantidad", oProcGenerales.ValidaNulosCampoN(cCantidad, False))
                 oCmd.Parameters.AddWithValue("@unidad", oProcGenerales.ValidaNulosCampoA(cUnidad, True))
                 oCmd.Parameters.AddWithValue("@noIdentificacion", oProcGenerales.ValidaNulosCampoA(cNoIdentificacion, True))
@@ -845,7 +846,9 @@ Public Class clsMantCFDI40G
                 oCmd.Parameters.AddWithValue("@valorUnitario", oProcGenerales.ValidaNulosCampoN(cValorUnitario, False))
                 oCmd.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(cImporte, False))
                 oCmd.Parameters.AddWithValue("@cuentaPredial", oProcGenerales.ValidaNulosCampoA(cCuentaPredial, False))
+                oCmd.Transaction = oTrans
                 oDR = oCmd.ExecuteReader
+                oDR.Close()
                 oCmd.Dispose()
 
                 'Información Aduanera XConcepto
@@ -861,7 +864,9 @@ Public Class clsMantCFDI40G
                 oCmd.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(IANumero, True))
                 oCmd.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(IAFecha, True))
                 oCmd.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(IAAduana, True))
+                oCmd.Transaction = oTrans
                 oDR = oCmd.ExecuteReader
+                oDR.Close()
                 oCmd.Dispose()
 
                 'Partes
@@ -878,7 +883,9 @@ Public Class clsMantCFDI40G
                 oCmd.Parameters.AddWithValue("@PDescripcion", oProcGenerales.ValidaNulosCampoA(PDescripcion, True))          'nvarchar
                 oCmd.Parameters.AddWithValue("@PValorUnitario", oProcGenerales.ValidaNulosCampoN(PValorUnitario, False))          'decimal
                 oCmd.Parameters.AddWithValue("@PImporte", oProcGenerales.ValidaNulosCampoN(PImporte, False))          'decimal
+                oCmd.Transaction = oTrans
                 oDR = oCmd.ExecuteReader
+                oDR.Close()
                 oCmd.Dispose()
 
                 'Información Aduanera XParte
@@ -895,7 +902,9 @@ Public Class clsMantCFDI40G
                 oCmd.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(PIANumero, True))
                 oCmd.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(PIAFecha, True))
                 oCmd.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(PIAAduana, True))
+                oCmd.Transaction = oTrans
                 oDR = oCmd.ExecuteReader
+                oDR.Close()
                 oCmd.Dispose()
 
                 'Impuestos
@@ -913,7 +922,9 @@ Public Class clsMantCFDI40G
                 oCmd.Parameters.AddWithValue("@impuesto", oProcGenerales.ValidaNulosCampoA(iImpuesto, True))
                 oCmd.Parameters.AddWithValue("@tasa", oProcGenerales.ValidaNulosCampoN(iTasa, False))
                 oCmd.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(iImporte, True))
+                oCmd.Transaction = oTrans
                 oDR = oCmd.ExecuteReader
+                oDR.Close()
                 oCmd.Dispose()
 
                 'Adenda
@@ -924,7 +935,9 @@ Public Class clsMantCFDI40G
                 oCmd.Parameters.AddWithValue("@Operacion", Operacion)
                 oCmd.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 oCmd.Parameters.AddWithValue("@Adenda", oProcGenerales.ValidaNulosCampoA(Adenda, True))
+                oCmd.Transaction = oTrans
                 oDR = oCmd.ExecuteReader
+                oDR.Close()
                 oCmd.Dispose()
 
                 'XML
@@ -937,10 +950,15 @@ Public Class clsMantCFDI40G
                 ' If XML is Nothing, the parameter has no value. The procedure then uses its
                 ' declared default, or the call fails if it has none.
                 oCmd.Parameters.AddWithValue("@XML", XML)
+                oCmd.Transaction = oTrans
                 oDR = oCmd.ExecuteReader
+                oDR.Close()
                 oCmd.Dispose()
+                oTrans.Commit()
 
             Catch ex As Exception
+                oTrans.Rollback()
+                Throw
             End Try
         End Using
         Return oDS
@@ -994,7 +1012,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@TotalImpuestosRetenidos", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(TotalDeImpuestosRetenidos, False)
         oCmd.Parameters.Add("@TotalImpuestosTrasladados", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(TotalDeImpuestosTrasladados, False)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1015,7 +1033,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Folio", SqlDbType.NVarChar, 40).Value = Folio
         oCmd.Parameters.Add("@Emisor_numero", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Numero, True)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function RegrabarDatosReceptor40G(BdD As String, Srvr As String, Serie As Object, Folio As Object, Numero As Integer, Rfc As Object, Nombre As Object, CodigoPostal As Object, RegimenFiscal As Object, UsoCFDI As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
@@ -1038,7 +1056,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@Receptor_RegimenFiscal", SqlDbType.NVarChar, 3).Value = oProcGenerales.ValidaNulosCampoA(RegimenFiscal, True)
         oCmd.Parameters.Add("@Receptor_UsoCFDI", SqlDbType.NVarChar, 4).Value = oProcGenerales.ValidaNulosCampoA(UsoCFDI, True)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1062,7 +1080,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@totalImpuestosRetenidos", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(totalImpuestosRetenidos, False)
         oCmd.Parameters.Add("@totalImpuestosTrasladados", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(totalImpuestosTrasladados, False)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1095,10 +1113,10 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@CodigoQR", SqlDbType.Image).Value = CodigoQR
         oCmd.Parameters.Add("@CadenaOriginal", SqlDbType.NVarChar).Value = oProcGenerales.ValidaNulosCampoA(CadenaOriginal, False)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
-    ''' Descripcion is capped at 500 characters here, against 1000 in GrabarDatosConcepto40G. The
+    ''' Descripcion is capped at 1000 characters here, as in GrabarDatosConcepto40G. The
     ''' retained and transferred tax amounts, IR_importe and IT_importe, are sent with the concept.
     ''' </summary>
     Public Function RegrabarDatosConceptos40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32,
@@ -1121,15 +1139,15 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@cantidad", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(cantidad, False)
         oCmd.Parameters.Add("@unidad", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(unidad, True)
         oCmd.Parameters.Add("@noIdentificacion", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(noIdentificacion, True)
-        ' Text past 500 characters is cut off when sent.
-        oCmd.Parameters.Add("@descripcion", SqlDbType.NVarChar, 500).Value = oProcGenerales.ValidaNulosCampoA(descripcion, True)
+        ' Text past 1000 characters is cut off when sent.
+        oCmd.Parameters.Add("@descripcion", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(descripcion, True)
         oCmd.Parameters.Add("@valorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(valorUnitario, False)
         oCmd.Parameters.Add("@importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(Importe, False)
         oCmd.Parameters.Add("@cuentaPredial", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(cuentaPredial, True)
         oCmd.Parameters.Add("@IR_importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(IR_Importe, False)
         oCmd.Parameters.Add("@IT_importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(IT_Importe, False)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Keyed by the four-part key plus SecuenciaIA.
@@ -1155,7 +1173,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@IAFecha", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(IAFecha, True)
         oCmd.Parameters.Add("@IAAduana", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(IAAduana, True)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Parts are keyed by the four-part key plus SecuenciaP. PDescripcion takes up to 4000
@@ -1184,7 +1202,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@PValorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PValorUnitario, False)
         oCmd.Parameters.Add("@PImporte", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PImporte, False)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Customs data of a part is keyed by both SecuenciaP and SecuenciaIA.
@@ -1211,7 +1229,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@IAFecha", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(IAFecha, True)
         oCmd.Parameters.Add("@IAAduana", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(IAAduana, True)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' A tax row is keyed by the four-part key plus Secuencia and SecuenciaRT.
@@ -1241,7 +1259,7 @@ Public Class clsMantCFDI40G
         oCmd.Parameters.Add("@tasa", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(tasa, False)
         oCmd.Parameters.Add("@importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(importe, True)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function RegrabarDatosAdenda40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, Adenda As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
@@ -1260,7 +1278,7 @@ Public Class clsMantCFDI40G
         ' Text past 4000 characters is cut off when sent.
         oCmd.Parameters.Add("@Adenda", SqlDbType.NVarChar, 4000).Value = oProcGenerales.ValidaNulosCampoA(Adenda, True)
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function RegrabarDatosXML40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32, XML As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
@@ -1280,6 +1298,6 @@ Public Class clsMantCFDI40G
         ' value, so the procedure's default applies.
         oCmd.Parameters.Add("@XML", SqlDbType.Image).Value = XML
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
