@@ -6,8 +6,7 @@ Imports clsProcGenerales
 ''' <summary>
 ''' Data access for CFDI 4.0 invoices and PPD payment complements. Each method sends its arguments
 ''' to one stored procedure over a connection of its own. Most methods return the open
-''' SqlDataReader. The caller owns that reader and the connection behind it, and nothing here closes
-''' either.
+''' SqlDataReader. The caller owns that reader, and closing it also closes the connection behind it.
 ''' </summary>
 Public Class clsMantCFDI40PPD
 
@@ -44,9 +43,9 @@ Public Class clsMantCFDI40PPD
         ' command runs.
         AbrirConexion(CnAcc)
 
-        ' No CommandBehavior is passed, so closing the reader leaves the connection open. The
-        ' caller has to close or dispose both.
-        Return cmAcc.ExecuteReader()
+        ' CommandBehavior.CloseConnection is passed, so closing the reader also closes the
+        ' connection.
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -71,12 +70,11 @@ Public Class clsMantCFDI40PPD
         ' Folio is a Long but goes out as Int. A value above 2,147,483,647 fails its conversion
         ' when ExecuteReader runs.
         cmAcc.Parameters.Add("@Folio", SqlDbType.Int).Value = Folio
-        ' Serie has no type and is sent as Int, so it must hold something convertible to an
-        ' integer, or the command fails when it runs.
-        cmAcc.Parameters.Add("@Serie", SqlDbType.Int).Value = Serie
+        ' Serie has no type and is sent as text, the way it is stored elsewhere.
+        cmAcc.Parameters.Add("@Serie", SqlDbType.NVarChar, 25).Value = Serie
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -101,7 +99,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -122,7 +120,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -146,7 +144,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -168,7 +166,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -187,10 +185,7 @@ Public Class clsMantCFDI40PPD
         BaseDeDatos = BdD
         Server = Srvr
         PrepararConexion(cnAcc)
-        ' This is the same procedure that ConsultaDatosInformacionAduanera40XACOS calls, with
-        ' @SecuenciaIA added. The procedure therefore has to declare @SecuenciaIA, with a default
-        ' so that the shorter call still works.
-        PrepararComandoPA(cnAcc, cmAcc, "sp_ConsultaDatosInformacionAduanera40XACOS")
+        PrepararComandoPA(cnAcc, cmAcc, "sp_ConsultaDatosInformacionAduanera40XACOSS")
         cmAcc.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         cmAcc.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         cmAcc.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
@@ -198,7 +193,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@SecuenciaIA", SqlDbType.Int).Value = SecuenciaIA
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -223,7 +218,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -250,7 +245,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -277,7 +272,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@SecuenciaP", SqlDbType.Int).Value = SecuenciaP
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -306,7 +301,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@SecuenciaIA", SqlDbType.Int).Value = SecuenciaIA
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -335,7 +330,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -361,7 +356,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -385,7 +380,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -407,7 +402,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -430,7 +425,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -451,7 +446,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -475,7 +470,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -501,7 +496,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@NumeroDeAbono", SqlDbType.Int).Value = NumeroDeAbono
         AbrirConexion(CnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -531,7 +526,7 @@ Public Class clsMantCFDI40PPD
         ' so 0.1 is not stored exactly.
         cmAcc.Parameters.Add("@Cantidad", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(Cantidad, False)
         cmAcc.Parameters.Add("@ClaveUnidad", SqlDbType.NVarChar, 5).Value = oProcGenerales.ValidaNulosCampoA(ClaveUnidad, True)
-        ' Descripcion is cut at 1000 characters here. RegrabarDatosConceptos40 cuts at 500 and the
+        ' Descripcion is cut at 1000 characters here and in RegrabarDatosConceptos40, and the
         ' part methods at 4000.
         cmAcc.Parameters.Add("@Descripcion", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(Descripcion, True)
         cmAcc.Parameters.Add("@ValorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(ValorUnitario, False)
@@ -540,7 +535,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@ObjetoImp", SqlDbType.NVarChar, 2).Value = oProcGenerales.ValidaNulosCampoA(ObjetoImp, False)
         AbrirConexion(CnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -566,7 +561,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@UUID", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(UUID, True)
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -608,7 +603,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@CadenaOriginal", SqlDbType.NVarChar).Value = oProcGenerales.ValidaNulosCampoA(CadenaOriginal, False)
         AbrirConexion(CnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -650,7 +645,7 @@ Public Class clsMantCFDI40PPD
 
         AbrirConexion(CnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -687,7 +682,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Porcentaje", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Porcentaje, False)
         AbrirConexion(CnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -724,7 +719,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Porcentaje", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Porcentaje, False)
         AbrirConexion(CnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -762,7 +757,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Porcentaje", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Porcentaje, False)
         AbrirConexion(CnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -785,7 +780,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@IANumero", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(IANumeroDePedimento, True)
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -821,7 +816,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PImporte, False)
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -863,7 +858,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@MontoTotalPagos", SqlDbType.Float).Value = MontoTotalPagos
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -913,7 +908,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@SelloPago", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(SelloPago, False)
         AbrirConexion(CnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -934,7 +929,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@NumeroDePedimento", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(PIANumeroDePedimento, True)
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -959,7 +954,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Adenda", SqlDbType.NVarChar, 4000).Value = oProcGenerales.ValidaNulosCampoA(Adenda, True)
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -986,7 +981,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@XML", SqlDbType.Image).Value = XML
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1024,7 +1019,9 @@ Public Class clsMantCFDI40PPD
         CmApc.Parameters.Add("@XMLCancelacion", SqlDbType.Image).Value = IIf(IsNothing(XMLCancelacion), DBNull.Value, XMLCancelacion)
         AbrirConexion(cnAcc)
 
-        CmApc.ExecuteReader()
+        Dim rsApc As SqlDataReader = CmApc.ExecuteReader(CommandBehavior.CloseConnection)
+        If rsApc.Read() Then Resultado = (rsApc("Resultado") = "OK")
+        rsApc.Close()
 
         Return Resultado
 
@@ -1056,11 +1053,10 @@ Public Class clsMantCFDI40PPD
         PrepararConexion(cnAcc)
         'Iniciar la transacion
         Using cnTrans As New SqlClient.SqlConnection(cnAcc.ConnectionString)
-            Dim Transaccion As SqlClient.SqlTransaction = cnTrans.BeginTransaction
-
             ' Every step's command is prepared against this one connection.
             Dim Conexion As SqlClient.SqlConnection = cnTrans
             AbrirConexion(Conexion)
+            Dim Transaccion As SqlClient.SqlTransaction = cnTrans.BeginTransaction
             Try
                 '1. Guardar Datos del Comprobante
                 Dim cmTrans As New SqlClient.SqlCommand
@@ -1068,6 +1064,7 @@ Public Class clsMantCFDI40PPD
                 ' same connection, even if it replaced its argument the step before.
                 Conexion = cnTrans
                 PrepararComandoPA(Conexion, cmTrans, "sp_GrabarDatosComprobante40")
+                cmTrans.Transaction = Transaccion
                 ' AddWithValue takes the SQL type from the .NET value: Integer becomes Int, Long
                 ' becomes BigInt and String becomes NVarChar sized to the text.
                 cmTrans.Parameters.AddWithValue("@Almacen", Almacen)
@@ -1075,17 +1072,18 @@ Public Class clsMantCFDI40PPD
                 cmTrans.Parameters.AddWithValue("@Operacion", Operacion)
                 cmTrans.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 cmTrans.Parameters.AddWithValue("@TipoDeFactura", TipoDeFactura)
-                cmTrans.ExecuteReader()
+                cmTrans.ExecuteReader().Close()
                 cmTrans.Dispose()
                 '2. Guardar conceptos
                 cmTrans = New SqlClient.SqlCommand
                 Conexion = cnTrans
                 PrepararComandoPA(Conexion, cmTrans, "sp_GrabarDatosConceptos40")
+                cmTrans.Transaction = Transaccion
                 cmTrans.Parameters.AddWithValue("@Almacen", Almacen)
                 cmTrans.Parameters.AddWithValue("@Caja", Caja)
                 cmTrans.Parameters.AddWithValue("@Operacion", Operacion)
                 cmTrans.Parameters.AddWithValue("@Consecutivo", Consecutivo)
-                cmTrans.Parameters.AddWithValue("@TipoDeFactura", cSecuencia)
+                cmTrans.Parameters.AddWithValue("@Secuencia", cSecuencia)
                 ' Decimals become SQL Decimal here, not Float as in the other methods, so amounts
                 ' keep their exact digits.
                 cmTrans.Parameters.AddWithValue("@cantidad", oProcGenerales.ValidaNulosCampoN(cCantidad, False))
@@ -1095,12 +1093,13 @@ Public Class clsMantCFDI40PPD
                 cmTrans.Parameters.AddWithValue("@valorUnitario", oProcGenerales.ValidaNulosCampoN(cValorUnitario, False))
                 cmTrans.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(cImporte, False))
                 cmTrans.Parameters.AddWithValue("@cuentaPredial", oProcGenerales.ValidaNulosCampoA(cCuentaPredial, False))
-                cmTrans.ExecuteReader()
+                cmTrans.ExecuteReader().Close()
                 cmTrans.Dispose()
                 '3. Guardar informacionAduanera_a_Concepto
                 cmTrans = New SqlClient.SqlCommand
                 Conexion = cnTrans
                 PrepararComandoPA(Conexion, cmTrans, "sp_GrabarDatosInformacionAduanera40")
+                cmTrans.Transaction = Transaccion
                 cmTrans.Parameters.AddWithValue("@Almacen", Almacen)
                 cmTrans.Parameters.AddWithValue("@Caja", Caja)
                 cmTrans.Parameters.AddWithValue("@Operacion", Operacion)
@@ -1111,7 +1110,7 @@ Public Class clsMantCFDI40PPD
                 cmTrans.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(IANumero, True))
                 cmTrans.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(IAFecha, True))
                 cmTrans.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(IAAduana, True))
-                cmTrans.ExecuteReader()
+                cmTrans.ExecuteReader().Close()
                 cmTrans.Dispose()
 
 
@@ -1119,6 +1118,7 @@ Public Class clsMantCFDI40PPD
                 cmTrans = New SqlClient.SqlCommand
                 Conexion = cnTrans
                 PrepararComandoPA(Conexion, cmTrans, "sp_GrabarDatosParte40")
+                cmTrans.Transaction = Transaccion
                 cmTrans.Parameters.AddWithValue("@Almacen", Almacen)
                 cmTrans.Parameters.AddWithValue("@Caja", Caja)
                 cmTrans.Parameters.AddWithValue("@Operacion", Operacion)
@@ -1130,13 +1130,14 @@ Public Class clsMantCFDI40PPD
                 cmTrans.Parameters.AddWithValue("@PDescripcion", oProcGenerales.ValidaNulosCampoA(PDescripcion, True))
                 cmTrans.Parameters.AddWithValue("@PValorUnitario", oProcGenerales.ValidaNulosCampoN(PValorUnitario, False))
                 cmTrans.Parameters.AddWithValue("@PImporte", oProcGenerales.ValidaNulosCampoN(PImporte, False))
-                cmTrans.ExecuteReader()
+                cmTrans.ExecuteReader().Close()
                 cmTrans.Dispose()
 
                 '5. Guardar parte_Informacion_aduanera
                 cmTrans = New SqlClient.SqlCommand
                 Conexion = cnTrans
                 PrepararComandoPA(Conexion, cmTrans, "sp_GrabarDatosPInformacionAduanera40")
+                cmTrans.Transaction = Transaccion
                 cmTrans.Parameters.AddWithValue("@Almacen", Almacen)
                 cmTrans.Parameters.AddWithValue("@Caja", Caja)
                 cmTrans.Parameters.AddWithValue("@Operacion", Operacion)
@@ -1148,13 +1149,14 @@ Public Class clsMantCFDI40PPD
                 cmTrans.Parameters.AddWithValue("@IANumero", oProcGenerales.ValidaNulosCampoA(PIANumero, True))
                 cmTrans.Parameters.AddWithValue("@IAFecha", oProcGenerales.ValidaNulosCampoA(PIAFecha, True))
                 cmTrans.Parameters.AddWithValue("@IAAduana", oProcGenerales.ValidaNulosCampoA(PIAAduana, True))
-                cmTrans.ExecuteReader()
+                cmTrans.ExecuteReader().Close()
                 cmTrans.Dispose()
 
                 '6. Guardar impuestosRT
                 cmTrans = New SqlClient.SqlCommand
                 Conexion = cnTrans
                 PrepararComandoPA(Conexion, cmTrans, "sp_GrabarDatosImpuestosRT40")
+                cmTrans.Transaction = Transaccion
                 cmTrans.Parameters.AddWithValue("@Almacen", Almacen)
                 cmTrans.Parameters.AddWithValue("@Caja", Caja)
                 cmTrans.Parameters.AddWithValue("@Operacion", Operacion)
@@ -1167,7 +1169,7 @@ Public Class clsMantCFDI40PPD
                 cmTrans.Parameters.AddWithValue("@impuesto", oProcGenerales.ValidaNulosCampoA(iImpuesto, True))
                 cmTrans.Parameters.AddWithValue("@tasa", oProcGenerales.ValidaNulosCampoN(iTasa, False))
                 cmTrans.Parameters.AddWithValue("@importe", oProcGenerales.ValidaNulosCampoN(iImporte, True))
-                cmTrans.ExecuteReader()
+                cmTrans.ExecuteReader().Close()
                 cmTrans.Dispose()
 
 
@@ -1175,18 +1177,20 @@ Public Class clsMantCFDI40PPD
                 cmTrans = New SqlClient.SqlCommand
                 Conexion = cnTrans
                 PrepararComandoPA(Conexion, cmTrans, "sp_GrabarDatosAdenda40")
+                cmTrans.Transaction = Transaccion
                 cmTrans.Parameters.AddWithValue("@Almacen", Almacen)
                 cmTrans.Parameters.AddWithValue("@Caja", Caja)
                 cmTrans.Parameters.AddWithValue("@Operacion", Operacion)
                 cmTrans.Parameters.AddWithValue("@Consecutivo", Consecutivo)
                 cmTrans.Parameters.AddWithValue("@Adenda", oProcGenerales.ValidaNulosCampoA(Adenda, True))
-                cmTrans.ExecuteReader()
+                cmTrans.ExecuteReader().Close()
                 cmTrans.Dispose()
 
                 '9. Guardar XML
                 cmTrans = New SqlClient.SqlCommand
                 Conexion = cnTrans
                 PrepararComandoPA(Conexion, cmTrans, "sp_GrabarDatosXML40")
+                cmTrans.Transaction = Transaccion
                 cmTrans.Parameters.AddWithValue("@Almacen", Almacen)
                 cmTrans.Parameters.AddWithValue("@Caja", Caja)
                 cmTrans.Parameters.AddWithValue("@Operacion", Operacion)
@@ -1194,11 +1198,13 @@ Public Class clsMantCFDI40PPD
                 ' XML has no declared type. AddWithValue infers the SQL type from whatever the
                 ' caller passes.
                 cmTrans.Parameters.AddWithValue("@XML", XML)
-                cmTrans.ExecuteReader()
+                cmTrans.ExecuteReader().Close()
                 cmTrans.Dispose()
+                Transaccion.Commit()
 
 
             Catch ex As Exception
+                Throw
 
             End Try
         End Using
@@ -1250,7 +1256,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Confirmacion", SqlDbType.NVarChar, 5).Value = oProcGenerales.ValidaNulosCampoA(Confirmacion, True)
         AbrirConexion(CnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1281,7 +1287,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Emisor_RegimenFiscal", SqlDbType.NVarChar, 3).Value = oProcGenerales.ValidaNulosCampoA(CStr(RegimenFiscal), True)
         AbrirConexion(CnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1312,7 +1318,7 @@ Public Class clsMantCFDI40PPD
 
         AbrirConexion(CnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1339,7 +1345,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@totalImpuestosTrasladados", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(totalImpuestosTrasladados, False)
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1376,7 +1382,7 @@ Public Class clsMantCFDI40PPD
 
         AbrirConexion(CnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1403,8 +1409,8 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@cantidad", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(cantidad, False)
         cmAcc.Parameters.Add("@unidad", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(unidad, True)
         cmAcc.Parameters.Add("@noIdentificacion", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(noIdentificacion, True)
-        ' Descriptions are cut at 500 characters here, though GrabarDatosConcepto40PPD takes 1000.
-        cmAcc.Parameters.Add("@descripcion", SqlDbType.NVarChar, 500).Value = oProcGenerales.ValidaNulosCampoA(descripcion, True)
+        ' Descriptions are cut at 1000 characters here, as GrabarDatosConcepto40PPD does.
+        cmAcc.Parameters.Add("@descripcion", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(descripcion, True)
         cmAcc.Parameters.Add("@valorUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(valorUnitario, False)
         cmAcc.Parameters.Add("@importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(Importe, False)
         cmAcc.Parameters.Add("@cuentaPredial", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(cuentaPredial, True)
@@ -1413,7 +1419,7 @@ Public Class clsMantCFDI40PPD
 
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1444,7 +1450,7 @@ Public Class clsMantCFDI40PPD
 
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1477,7 +1483,7 @@ Public Class clsMantCFDI40PPD
 
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1509,7 +1515,7 @@ Public Class clsMantCFDI40PPD
 
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1542,7 +1548,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@importe", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(importe, True)
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1569,7 +1575,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@Adenda", SqlDbType.NVarChar, 4000).Value = oProcGenerales.ValidaNulosCampoA(Adenda, True)
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1594,7 +1600,7 @@ Public Class clsMantCFDI40PPD
         cmAcc.Parameters.Add("@XML", SqlDbType.Image).Value = XML
         AbrirConexion(cnAcc)
 
-        Return cmAcc.ExecuteReader()
+        Return cmAcc.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
