@@ -36,7 +36,12 @@ Public Class clsMantCXC
         AbrirConexion(cnn)
         ' The connection opened here is not closed in this method. It stays open while the caller
         ' holds the returned reader.
-        Return cmm.ExecuteReader
+        Try
+            Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cnn.Close()
+            Throw
+        End Try
     End Function
     Public Function CrearRegistro(ByVal BdD As String, ByVal Srvr As String, _
                                              ByVal Cliente As Integer, _
@@ -69,7 +74,7 @@ Public Class clsMantCXC
         cmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function GrabaCuentasPorCobrar(ByVal BdD As String, ByVal Srvr As String, _
@@ -119,7 +124,7 @@ Public Class clsMantCXC
         cmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function GrabarCobros(ByVal BdD As String, ByVal Srvr As String, _
                                             ByVal Credito As Integer, _
@@ -173,7 +178,7 @@ Public Class clsMantCXC
         cmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function RegrabarCobroRealizado(ByVal BdD As String, ByVal Srvr As String, _
                                            ByVal Almacen As Integer, _
@@ -219,7 +224,7 @@ Public Class clsMantCXC
         cmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaCuentasPorCobrar(ByVal BdD As String, ByVal Srvr As String, _
@@ -243,7 +248,7 @@ Public Class clsMantCXC
         cmm.Parameters.Add("@TipoDeRegistro", SqlDbType.NChar, 1).Value = TipoDeRegistro
 
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaCobros(ByVal BdD As String, ByVal Srvr As String, _
                                              ByVal Almacen As Integer, _
@@ -266,7 +271,7 @@ Public Class clsMantCXC
         cmm.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
 
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' The date range is passed as text. How FechaDesde and FechaHasta are compared is decided by
@@ -293,7 +298,7 @@ Public Class clsMantCXC
         cmm.Parameters.Add("@FechaHasta", SqlDbType.NVarChar, 10).Value = FechaHasta
 
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function RegrabarCobros(ByVal BdD As String, ByVal Srvr As String, _
@@ -336,7 +341,7 @@ Public Class clsMantCXC
         cmm.Parameters.Add("@Usuario", SqlDbType.NVarChar, 15).Value = Usuario
         cmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -364,7 +369,7 @@ Public Class clsMantCXC
         cmm.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         cmm.Parameters.Add("@NumeroDePago", SqlDbType.Int).Value = NumeroDePago
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaAbonosXCredito(ByVal BdD As String, ByVal Srvr As String, _
@@ -382,7 +387,7 @@ Public Class clsMantCXC
         PrepararComandoPA(cnn, cmm, "sp_ConsultaPagosXCredito")
         cmm.Parameters.Add("@Credito", SqlDbType.Int).Value = Credito
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaAbonoXCreditoYNumeroDeAbono(ByVal BdD As String, ByVal Srvr As String, _
@@ -402,7 +407,7 @@ Public Class clsMantCXC
         cmm.Parameters.Add("@Credito", SqlDbType.Int).Value = Credito
         cmm.Parameters.Add("@NumeroDeAbono", SqlDbType.Int).Value = NumeroDeAbono
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaComplementoDePagoXCredito(ByVal BdD As String, ByVal Srvr As String, _
@@ -420,7 +425,7 @@ Public Class clsMantCXC
         PrepararComandoPA(cnn, cmm, "sp_ConsultaComplementoPagosXCredito")
         cmm.Parameters.Add("@Credito", SqlDbType.Int).Value = Credito
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaCuentasPorCobrarXACOP(ByVal BdD As String, ByVal Srvr As String, _
@@ -446,7 +451,7 @@ Public Class clsMantCXC
         cmm.Parameters.Add("@Pago", SqlDbType.Int).Value = Pago
 
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function SaldoEnCreditosPorCliente(ByVal BdD As String, ByVal Srvr As String, _
@@ -466,7 +471,7 @@ Public Class clsMantCXC
         cmm.Parameters.Add("@Cliente", SqlDbType.Int).Value = Cliente
 
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -496,7 +501,7 @@ Public Class clsMantCXC
         cmm.Parameters.Add("@LetraDeFactura", SqlDbType.NChar, 25).Value = oProcGenerales.ValidaNulosCampoA(LetraDeFactura, True)
         cmm.Parameters.Add("@Factura", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(NumeroDeFactura, True)
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>

@@ -465,6 +465,7 @@ Public Class clsFactura33PPD
                                 MsgBox("No se pudo registrar el numero de factura en el registro de cobros")
                             End If
                         End If
+                        rsResultado.Close()
                     End If
                 Else
                     If TipoDeProceso Then MsgBox(CodError & " " & MsgError)

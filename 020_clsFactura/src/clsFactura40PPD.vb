@@ -682,6 +682,7 @@ Public Class clsFactura40PPD
                         End If
 
                     End If
+                    rsRCP.Close()
 
                 End If
 

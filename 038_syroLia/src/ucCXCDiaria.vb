@@ -534,6 +534,7 @@ Public Class ucCXCDiaria
                                     MsgBox("Ocurrio un error al actualizar saldo anterior en cada cobro. Notifique a su administrador de sistemas.", MsgBoxStyle.Critical, "ERROR EN AJUSTE DE ABONOS")
                                 End If
                             End If
+                            DR.Close()
                         End If
                     End If
 
@@ -666,6 +667,7 @@ Public Class ucCXCDiaria
                 End If
             Loop
         End If
+        DR.Close()
 
         Return NumeroDeAbonoAPagar
     End Function
