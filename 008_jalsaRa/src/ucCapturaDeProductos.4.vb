@@ -627,7 +627,7 @@ Partial Public Class ucCapturaDeProductos
     End Sub
 
     Private Sub BorrarRegistrosDeCalendarioDePagos()
-        oMantCXP.BorrarCalendarioDePagosParaProveedor(pBaseDeDatos, pServidor, pProveedor, pCuenta)
+        oMantCXP.BorrarCalendarioDePagosParaProveedor(pBaseDeDatos, pServidor, pProveedor, pCuenta).Close()
     End Sub
 
 #Region "Cálculos"

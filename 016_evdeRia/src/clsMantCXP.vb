@@ -41,7 +41,7 @@ Public Class clsMantCXP
         CMD.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
 
         Call AbrirConexion(CNNSQL)
-        CrearRegistro = CMD.ExecuteReader
+        CrearRegistro = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' The order, note, invoice, invoice letter, invoice date and start date arguments are typed
@@ -85,7 +85,12 @@ Public Class clsMantCXP
             CMD.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
 
             Call AbrirConexion(CNNSQL)
-            ActualizarCXP = CMD.ExecuteReader
+            Try
+                ActualizarCXP = CMD.ExecuteReader(CommandBehavior.CloseConnection)
+            Catch
+                CNNSQL.Close()
+                Throw
+            End Try
         End With
     End Function
     ''' <summary>
@@ -139,7 +144,7 @@ Public Class clsMantCXP
             CMD.Parameters.Add("@MetodoDeImpacto", SqlDbType.Int).Value = MetodoDeImpacto
 
             Call AbrirConexion(CNNSQL)
-            ActualizarDetalleCXP = CMD.ExecuteReader
+            ActualizarDetalleCXP = CMD.ExecuteReader(CommandBehavior.CloseConnection)
         End With
     End Function
     ''' <summary>
@@ -168,7 +173,7 @@ Public Class clsMantCXP
         CMD.Parameters.Add("@MetodoDeImpacto", SqlDbType.Int).Value = MetodoDeImpacto
 
         Call AbrirConexion(CNNSQL)
-        ActualizarExistenciaCXP = CMD.ExecuteReader
+        ActualizarExistenciaCXP = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Tasa, Importe and Base are Decimals sent as Float, while Porcentaje is a whole Integer.
@@ -207,7 +212,7 @@ Public Class clsMantCXP
         CMD.Parameters.Add("@Porcentaje", SqlDbType.Int).Value = Porcentaje
         Call AbrirConexion(CNNSQL)
 
-        RegistrarImpuestosCXP = CMD.ExecuteReader
+        RegistrarImpuestosCXP = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Estatus is passed through as an integer. Which values cancel and which reactivate is decided
@@ -239,7 +244,7 @@ Public Class clsMantCXP
 
         Call AbrirConexion(CNNSQL)
 
-        CancelarReactivarCuentaCXP = CMD.ExecuteReader
+        CancelarReactivarCuentaCXP = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaCuentaPorPagar(ByVal BdD As String, ByVal Srvr As String, ByVal Proveedor As Integer, ByVal Cuenta As Integer) As SqlClient.SqlDataReader
 
@@ -263,7 +268,7 @@ Public Class clsMantCXP
 
         Call AbrirConexion(CNNSQL)
 
-        ConsultaCuentaPorPagar = CMD.ExecuteReader
+        ConsultaCuentaPorPagar = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaProductosPorCuenta(ByVal BdD As String, ByVal Srvr As String, ByVal Proveedor As Integer, ByVal Cuenta As Integer) As SqlClient.SqlDataReader
 
@@ -287,7 +292,7 @@ Public Class clsMantCXP
 
         Call AbrirConexion(CNNSQL)
 
-        ConsultaProductosPorCuenta = CMD.ExecuteReader
+        ConsultaProductosPorCuenta = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaImpuestosPorCuenta(ByVal BdD As String, ByVal Srvr As String, ByVal Proveedor As Integer, ByVal Cuenta As Integer) As SqlClient.SqlDataReader
 
@@ -311,7 +316,7 @@ Public Class clsMantCXP
 
         Call AbrirConexion(CNNSQL)
 
-        ConsultaImpuestosPorCuenta = CMD.ExecuteReader
+        ConsultaImpuestosPorCuenta = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaCuentasPorPagar(ByVal BdD As String, ByVal Srvr As String, ByVal Proveedor As Integer, ByVal TipoDeRegistro As String) As SqlClient.SqlDataReader
 
@@ -335,7 +340,7 @@ Public Class clsMantCXP
 
         Call AbrirConexion(CNNSQL)
 
-        ConsultaCuentasPorPagar = CMD.ExecuteReader
+        ConsultaCuentasPorPagar = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Sends only Proveedor and Cuenta. Nothing in this method checks the account's state before
@@ -363,7 +368,7 @@ Public Class clsMantCXP
 
         Call AbrirConexion(CNNSQL)
 
-        BorrarCuentaCXP = CMD.ExecuteReader
+        BorrarCuentaCXP = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ObtenerInformacionDatosGenerales(ByVal BdD As String, ByVal Srvr As String, ByVal Proveedor As Integer, ByVal Cuenta As Integer) As SqlClient.SqlDataReader
 
@@ -387,7 +392,7 @@ Public Class clsMantCXP
 
         Call AbrirConexion(CNNSQL)
 
-        ObtenerInformacionDatosGenerales = CMD.ExecuteReader
+        ObtenerInformacionDatosGenerales = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ObtenerInformacionDeProductosCXP(ByVal BdD As String, ByVal Srvr As String, ByVal Proveedor As Integer, ByVal Cuenta As Integer) As SqlClient.SqlDataReader
 
@@ -411,7 +416,7 @@ Public Class clsMantCXP
 
         Call AbrirConexion(CNNSQL)
 
-        ObtenerInformacionDeProductosCXP = CMD.ExecuteReader
+        ObtenerInformacionDeProductosCXP = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' The procedure receives only Proveedor and Cuenta; no note number is passed.
@@ -438,7 +443,7 @@ Public Class clsMantCXP
 
         Call AbrirConexion(CNNSQL)
 
-        ObtenerInformacionDeImpuestosPorNotaCXP = CMD.ExecuteReader
+        ObtenerInformacionDeImpuestosPorNotaCXP = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ObtenerInformacionDePagosCXP(ByVal BdD As String, ByVal Srvr As String, ByVal Proveedor As Integer, ByVal Cuenta As Integer) As SqlClient.SqlDataReader
 
@@ -462,7 +467,7 @@ Public Class clsMantCXP
 
         Call AbrirConexion(CNNSQL)
 
-        ObtenerInformacionDePagosCXP = CMD.ExecuteReader
+        ObtenerInformacionDePagosCXP = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' NumeroDePago selects the payment within the account. The Object arguments go through the
@@ -504,7 +509,12 @@ Public Class clsMantCXP
         CMD.Parameters.Add("@Usuario", SqlDbType.NVarChar, 15).Value = Usuario
         CMD.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
         Call AbrirConexion(CNNSQL)
-        RegrabarCalendarioDePagosParaProveedor = CMD.ExecuteReader
+        Try
+            RegrabarCalendarioDePagosParaProveedor = CMD.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            CNNSQL.Close()
+            Throw
+        End Try
     End Function
     ''' <summary>
     ''' Takes the same arguments as RegrabarCalendarioDePagosParaProveedor, minus FechaProgramada
@@ -539,7 +549,7 @@ Public Class clsMantCXP
         CMD.Parameters.Add("@Usuario", SqlDbType.NVarChar, 15).Value = Usuario
         CMD.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
         Call AbrirConexion(CNNSQL)
-        RegrabarPagoRealizado = CMD.ExecuteReader
+        RegrabarPagoRealizado = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Unlike the two rewrite methods, no NumeroDePago is passed here. The procedure receives only
@@ -567,7 +577,7 @@ Public Class clsMantCXP
 
         Call AbrirConexion(CNNSQL)
 
-        BorrarCalendarioDePagosParaProveedor = CMD.ExecuteReader
+        BorrarCalendarioDePagosParaProveedor = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Fills one DataSet with two tables for FechaDeProceso: "Resumen" from sp_ObtieneCXPRetActFut
@@ -645,7 +655,7 @@ Public Class clsMantCXP
 
         Call AbrirConexion(CNNSQL)
 
-        ConsultaPagosXCuenta = CMD.ExecuteReader
+        ConsultaPagosXCuenta = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ' CXP: relaccion de adeudos por FECHA
     Public Function ConsultaAdeudosRHF(BDD As String, SVR As String, Fecha As String) As DataSet
@@ -710,6 +720,6 @@ Public Class clsMantCXP
         '-------------------------------------------------------------------------------------------
         Call AbrirConexion(CNNSQL)
         ' As elsewhere, the caller owns the returned reader and has to close it.
-        RestaurarPagoDeUnaCuentaDeUnProveedor = CMD.ExecuteReader
+        RestaurarPagoDeUnaCuentaDeUnProveedor = CMD.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class

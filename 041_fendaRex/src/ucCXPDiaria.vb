@@ -415,6 +415,7 @@ Public Class ucCXPDiaria
                 End If
             Loop
         End If
+        drlPagosXcuenta.Close()
         Return Resultado
     End Function
 
