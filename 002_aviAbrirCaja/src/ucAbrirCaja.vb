@@ -70,7 +70,9 @@ Public Class ucAbrirCaja
         Me.rsCaja.Read()
         Me.txtCaja.Text = Format(pCaja, "000")
         Me.txtDescripcion.Text = "Caja numero: " & Format(pCaja, "000")
+        Me.rsCaja.Close()
       Else
+        Me.rsCaja.Close()
         MsgBox("No se encontro la caja, verifique", MsgBoxStyle.OkOnly, "CAJA NO ENCONTRADA")
         Exit Sub
       End If
@@ -182,6 +184,7 @@ Public Class ucAbrirCaja
       Else
         MsgBox("Ocurrió un error al abrir la caja", MsgBoxStyle.Information, "LA CAJA NO HA SIDO ABIERTA")
       End If
+      rsTabla.Close()
     End If
   End Sub
 
@@ -227,6 +230,7 @@ Public Class ucAbrirCaja
       Else
         MsgBox("Ocurrió un error al modificar el fondo de caja", MsgBoxStyle.Information, "EL FONDO DE CAJA NO HA SIDO MODIFICADO")
       End If
+      rsTabla.Close()
     End If
   End Sub
 

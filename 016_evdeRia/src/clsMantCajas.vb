@@ -38,7 +38,7 @@ Public Class clsMantCajas
 
         ' The returned reader belongs to the caller, and this method keeps no reference to it, to
         ' cnn or to cmmd. Rows can only be read while cnn stays open.
-        ConsultaDatosCaja = cmmd.ExecuteReader
+        ConsultaDatosCaja = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -96,7 +96,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        GrabarDatosCaja = cmmd.ExecuteReader
+        GrabarDatosCaja = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -146,7 +146,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        RegrabarDatosCaja = cmmd.ExecuteReader
+        RegrabarDatosCaja = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -199,7 +199,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        AbrirCaja = cmmd.ExecuteReader
+        AbrirCaja = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -229,7 +229,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        CerrarCaja = cmmd.ExecuteReader
+        CerrarCaja = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -256,7 +256,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        ReabrirCaja = cmmd.ExecuteReader
+        ReabrirCaja = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -298,7 +298,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        ModificarFondoDeCaja = cmmd.ExecuteReader
+        ModificarFondoDeCaja = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -322,7 +322,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        BorrarCaja = cmmd.ExecuteReader
+        BorrarCaja = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -350,7 +350,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        DatosNumeroVentasNormales = cmmd.ExecuteReader
+        DatosNumeroVentasNormales = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -377,7 +377,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        DatosNumeroVentasCanceladas = cmmd.ExecuteReader
+        DatosNumeroVentasCanceladas = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -402,7 +402,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        VentaInicial = cmmd.ExecuteReader
+        VentaInicial = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -427,7 +427,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        VentaFinal = cmmd.ExecuteReader
+        VentaFinal = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -450,7 +450,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        DatosVentasGrabadas = cmmd.ExecuteReader
+        DatosVentasGrabadas = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -473,7 +473,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        DatosVentasExcentas = cmmd.ExecuteReader
+        DatosVentasExcentas = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -500,7 +500,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        VentasCanceladas = cmmd.ExecuteReader
+        VentasCanceladas = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -523,7 +523,7 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        DatosDesgloceConsolidado = cmmd.ExecuteReader
+        DatosDesgloceConsolidado = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -550,6 +550,6 @@ Public Class clsMantCajas
 
         AbrirConexion(cnn)
 
-        DatosSumasConsolidado = cmmd.ExecuteReader
+        DatosSumasConsolidado = cmmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class

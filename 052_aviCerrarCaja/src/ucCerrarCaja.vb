@@ -63,6 +63,7 @@ Public Class ucCerrarCaja
             Else
                 MsgBox("No se encontro la caja, verifique", MsgBoxStyle.OkOnly, "CAJA NO ENCONTRADA")
             End If
+            rsCaja.Close()
         Else
         End If
 
@@ -119,6 +120,7 @@ Public Class ucCerrarCaja
                     Else
                         MsgBox("Ocurrió un error al cerrar la caja", MsgBoxStyle.Information, "LA CAJA NO HA SIDO CERRADA")
                     End If
+                    rs.Close()
 
                 End If
             End If
