@@ -21,7 +21,7 @@ Public Class clsMantCajeros
         AbrirConexion(Conexion)
         ' The reader needs the connection to stay open while rows are read, so nothing in this
         ' method closes it.
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function UsuariosAsignadosAUnaCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer) As SqlClient.SqlDataReader
         Dim Conexion As New SqlClient.SqlConnection
@@ -35,7 +35,7 @@ Public Class clsMantCajeros
         Comando.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         Comando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function UsuariosParaAsignarAUnaCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer) As SqlClient.SqlDataReader
         Dim Conexion As New SqlClient.SqlConnection
@@ -49,7 +49,7 @@ Public Class clsMantCajeros
         Comando.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         Comando.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function AsignarCajeroACaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Grupo As Integer, ByVal Usuario As Integer) As SqlClient.SqlDataReader
         Dim Conexion As New SqlClient.SqlConnection
@@ -67,7 +67,7 @@ Public Class clsMantCajeros
         AbrirConexion(Conexion)
         ' This call changes data but still returns a reader. The caller must close the reader even
         ' when there are no rows to read.
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function DesasignarCajeroDeCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Grupo As Integer, ByVal Usuario As Integer) As SqlClient.SqlDataReader
         Dim Conexion As New SqlClient.SqlConnection
@@ -83,7 +83,7 @@ Public Class clsMantCajeros
         Comando.Parameters.Add("@Grupo", SqlDbType.Int).Value = Grupo
         Comando.Parameters.Add("@Usuario", SqlDbType.Int).Value = Usuario
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function CajeroAsignadoAUnaCaja(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Grupo As Integer, ByVal Usuario As Integer) As SqlClient.SqlDataReader
         Dim Conexion As New SqlClient.SqlConnection
@@ -101,6 +101,6 @@ Public Class clsMantCajeros
         AbrirConexion(Conexion)
         ' Whether the cashier is assigned is up to the caller to read from the rows returned. No
         ' rows are checked or mapped here.
-        Return Comando.ExecuteReader
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
