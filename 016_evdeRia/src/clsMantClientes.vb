@@ -97,10 +97,10 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@Cliente", SqlDbType.Int).Value = Cliente
 
         Call AbrirConexion(Cn)
-        ' ExecuteReader is called without CommandBehavior.CloseConnection and Cn is not closed
-        ' here. Closing the returned reader therefore does not close Cn. Every reader-returning
-        ' method in this class follows the same pattern.
-        ConsultaDatosClientes = Cmd.ExecuteReader
+        ' ExecuteReader is called with CommandBehavior.CloseConnection, so closing the returned
+        ' reader also closes Cn. Every other reader-returning method in this class but
+        ' RegistrarPeriodoDePrueba follows the same pattern.
+        ConsultaDatosClientes = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ClientePorRFC(ByVal BdD As String, _
@@ -122,7 +122,7 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@RFC", SqlDbType.NVarChar, 15).Value = RFC
 
         Call AbrirConexion(Cn)
-        ClientePorRFC = Cmd.ExecuteReader
+        ClientePorRFC = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -147,7 +147,7 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@CadenaDeBusqueda", SqlDbType.Char, 100).Value = oProcGenerales.ValidaNulosCampoA(Nombre, True)
 
         Call AbrirConexion(Cn)
-        ClientesSeleccionPorNombre = Cmd.ExecuteReader
+        ClientesSeleccionPorNombre = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -273,7 +273,7 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(FechaDeActualizacion, True)
 
         Call AbrirConexion(Cn)
-        GrabarCliente = Cmd.ExecuteReader
+        GrabarCliente = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function RegrabarDatosCliente(ByVal BdD As String, _
@@ -362,7 +362,7 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(FechaDeActualizacion, True)
 
         Call AbrirConexion(Cn)
-        RegrabarDatosCliente = Cmd.ExecuteReader
+        RegrabarDatosCliente = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -395,7 +395,7 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@ExtensionDeLaFoto", SqlDbType.NVarChar, 4).Value = oProcGenerales.ValidaNulosCampoA(ExtensionDeLaFoto, True)
 
         Call AbrirConexion(Cn)
-        RegrabarFotografia = Cmd.ExecuteReader
+        RegrabarFotografia = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function RegrabarBitacora(ByVal BdD As String, _
@@ -420,7 +420,7 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@Bitacora", SqlDbType.Text).Value = Bitacora
 
         Call AbrirConexion(Cn)
-        RegrabarBitacora = Cmd.ExecuteReader
+        RegrabarBitacora = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function BorrarCliente(ByVal BdD As String, _
@@ -442,7 +442,7 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@Cliente", SqlDbType.Int).Value = Cliente
 
         Call AbrirConexion(Cn)
-        BorrarCliente = Cmd.ExecuteReader
+        BorrarCliente = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -466,7 +466,7 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@Cliente", SqlDbType.Int).Value = Cliente
 
         Call AbrirConexion(Cn)
-        ActualizarClienteHost = Cmd.ExecuteReader
+        ActualizarClienteHost = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -500,7 +500,7 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@TipoDeMovimiento", SqlDbType.Char, 1).Value = TipoDeMovimiento
 
         Call AbrirConexion(Cn)
-        ActualizaPuntosAcumulados = Cmd.ExecuteReader
+        ActualizaPuntosAcumulados = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ActualizaUsoCFDIxCliente(ByVal BdD As String, _
@@ -525,7 +525,7 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@UsoCFDI", SqlDbType.Char, 4).Value = UsoCFDI
 
         Call AbrirConexion(Cn)
-        ActualizaUsoCFDIxCliente = Cmd.ExecuteReader
+        ActualizaUsoCFDIxCliente = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function TelefonosDeClientes(ByVal BdD As String, _
@@ -544,7 +544,7 @@ Public Class clsMantClientes
         Call PrepararComandoPA(Cn, Cmd, "sp_TelefonosDeClientes")
 
         Call AbrirConexion(Cn)
-        TelefonosDeClientes = Cmd.ExecuteReader
+        TelefonosDeClientes = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -568,7 +568,7 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@Registro", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Registro, True)
 
         Call AbrirConexion(Cn)
-        BorrarCuentaFinanciera = Cmd.ExecuteReader
+        BorrarCuentaFinanciera = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -591,7 +591,7 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@Cliente", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Cliente, True)
 
         Call AbrirConexion(Cn)
-        ConsultaCuentasFinancieras = Cmd.ExecuteReader
+        ConsultaCuentasFinancieras = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaCuentasFinancierasXBanco(ByVal BdD As String, _
@@ -614,7 +614,7 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@Banco", SqlDbType.NChar, 3).Value = oProcGenerales.ValidaNulosCampoA(Banco, True)
 
         Call AbrirConexion(Cn)
-        ConsultaCuentasFinancierasXBanco = Cmd.ExecuteReader
+        ConsultaCuentasFinancierasXBanco = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -645,6 +645,6 @@ Public Class clsMantClientes
         Cmd.Parameters.Add("@Cuenta", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(Cuenta, True)
 
         Call AbrirConexion(Cn)
-        GrabarCuentaFinanciera = Cmd.ExecuteReader
+        GrabarCuentaFinanciera = Cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class

@@ -525,6 +525,7 @@ Partial Public Class ucCaja
                 MsgBox("Ocurrio un error al actualizar el uso del CFDI en la base de datos. Notifique al encargado del sistema.", 16, "ERROR AL ACTUALIZAR USO DEL CFDI EN LA BASE DE DATOS")
             End If
         End If
+        Resultado.Close()
 
     End Sub
 

@@ -384,6 +384,7 @@ Public Class ucCXCDiaria
                             ' empty.
                             MsgBox("El cliente no ha sido localizado", MsgBoxStyle.Critical, "CLIENTE NO LOCALIZADO [CXCDIARIA]")
                         End If
+                        DR.Close()
 
                         ExisteCliente = ObtenerInformacionDeAbono(Credito, FechaDeCobro, VersionCFDIDeLaFactura, Almacen, Caja, Operacion, ImporteDeAbono)
 
@@ -688,6 +689,7 @@ Public Class ucCXCDiaria
                 MsgBox("Ocurrio un error al actualizar el uso del CFDI en la base de datos. Notifique al encargado del sistema.", MsgBoxStyle.Critical, "ERROR AL ACTUALIZAR USO DEL CFDI EN LA BASE DE DATOS")
             End If
         End If
+        DR.Close()
     End Sub
 
     ''' <summary>

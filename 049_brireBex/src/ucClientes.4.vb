@@ -304,6 +304,7 @@ Partial Public Class ucClientes
             ' the photo save, because both use txtCliente.Text as the key.
             txtCliente.Text = drDataReader("Cliente")
             MsgBox("El registro se grabo con el numero " & txtCliente.Text, MsgBoxStyle.Information, "REGISTRO GRABADO")
+            drDataReader.Close()
 
             For I As Integer = 0 To dgvAddendas.Rows.Count - 1
                 If dgvAddendas.Item(0, I).Value = True Then
@@ -564,6 +565,7 @@ Partial Public Class ucClientes
                                 ' 6 means no customer has this RFC.
                                 Resultado = 6
                             End If
+                            drDataReader.Close()
                         End If
                     End If
                 End If

@@ -183,6 +183,7 @@ Partial Public Class ucClientes
                 MsgBox("Ha ocurrido un error al intentar borrar el registro del cliente. Notifique al encargado del sistema.", vbExclamation, "REGISTRO NO ELIMINADO")
                 btnBorrar.Focus()
             End If
+            rsGen.Close()
         Else
             btnBorrar.Focus()
         End If
@@ -209,6 +210,7 @@ Partial Public Class ucClientes
                     MsgBox("El registro no existe.", vbExclamation, "REGISTRO NO ENCONTRADO")
                     txtCliente.Focus()
                 End If
+                rsGen.Close()
             End If
         Else
             ControlesInicioOperacion()
@@ -333,6 +335,7 @@ Partial Public Class ucClientes
                 MsgBox("Ha ocurrido un error al borrar la cuenta financiera del cliente. Notifique a su Administrador de sistemas.", vbExclamation, "ERROR AL BORRAR CUENTA FINANCIERA")
             End If
         End If
+        rsGen.Close()
     End Sub
 
     Private Sub CargarCuentasFinancieras()
@@ -362,6 +365,7 @@ Partial Public Class ucClientes
                     i += 1
                 End While
             End If
+            rsGen.Close()
             dgvCuentasBancarias.AutoResizeColumns()
         End If
     End Sub
