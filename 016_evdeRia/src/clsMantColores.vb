@@ -27,9 +27,9 @@ Public Class clsMantColores
         End With
 
         AbrirConexion(oConsultaDatosColores)
-        ' No CommandBehavior is passed, so closing the returned reader does not close the
+        ' CloseConnection is passed, so closing the returned reader also closes the
         ' connection.
-        Return oComConsultaDatosColores.ExecuteReader
+        Return oComConsultaDatosColores.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function GrabarDatosColor(ByVal BdD As String, ByVal Srvr As String, _
                                   ByVal Descripcion As String, ByVal ColorAbreviado As Object, _
@@ -57,7 +57,12 @@ Public Class clsMantColores
         End With
 
         AbrirConexion(oGrabarDatosColor)
-        Return oComGrabarDatosColor.ExecuteReader
+        Try
+            Return oComGrabarDatosColor.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            oGrabarDatosColor.Close()
+            Throw
+        End Try
 
     End Function
     Public Function RegrabarDatosColor(ByVal BdD As String, _
@@ -88,7 +93,12 @@ Public Class clsMantColores
         End With
 
         AbrirConexion(oRegrabarDatosColor)
-        Return oComRegrabarDatosColor.ExecuteReader
+        Try
+            Return oComRegrabarDatosColor.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            oRegrabarDatosColor.Close()
+            Throw
+        End Try
 
     End Function
     Public Function BorrarDatosColor(ByVal BdD As String, ByVal Srvr As String, _
@@ -110,6 +120,11 @@ Public Class clsMantColores
         End With
 
         AbrirConexion(oBorrarDatosColor)
-        Return oComBorrarDatosColor.ExecuteReader
+        Try
+            Return oComBorrarDatosColor.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            oBorrarDatosColor.Close()
+            Throw
+        End Try
     End Function
 End Class

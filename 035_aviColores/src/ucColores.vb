@@ -137,6 +137,7 @@ Public Class ucColores
         Else
             BorrarRegistro = 1
         End If
+        rsResultado.Close()
 
     End Function
 
@@ -164,6 +165,7 @@ Public Class ucColores
         Else
             MsgBox("Ha ocurrido un error al grabar el documento. Notifique a su administrador del sistema.", vbCritical, "ERROR AL REGISTRAR DOCUMENTO")
         End If
+        rsResultado.Close()
     End Function
     ''' <summary>
     ''' Returns 1 on success and 0 otherwise, which btnAceptarClick tests with &gt; 0.
@@ -184,6 +186,7 @@ Public Class ucColores
         Else
             MsgBox("Ha ocurrido un error al actualizar el documento. Notifique a su administrador del sistema.", vbCritical, "ERROR AL REGISTRAR DOCUMENTO")
         End If
+        rsResultado.Close()
 
     End Function
 
@@ -224,6 +227,7 @@ Public Class ucColores
                     MsgBox("El registro no existe.", vbExclamation, "REGISTRO NO ENCONTRADO")
                     txtNumero.Focus()
                 End If
+                rsColores.Close()
             Else
                 MsgBox("Debe digitar un código de documento", vbExclamation, "CÓDIGO DE DOCUMENTO")
                 txtNumero.Focus()
@@ -336,6 +340,7 @@ Public Class ucColores
                 txtDescripcion.Text = ""
                 txtNumero.Focus()
             End If
+            rsTemp.Close()
         Else
             ControlesInicioOperacion()
             pProcesoDeOperacion = EnEspera
