@@ -63,8 +63,9 @@ Public Class PruebasAutGruposYUsuarios
 
     <Fact>
     Public Sub AgregaModificaYBorraUnUsuario()
-        Dim Descripcion = Nombre("Grupo "), Perfil = Nombre("u")
+        Dim Descripcion = Nombre("Grupo "), Perfil = Nombre("u"), OtroGrupo = Nombre("Grupo ")
         Dim Grupo = NuevoGrupo(Descripcion)
+        NuevoGrupo(OtroGrupo)
         Dim uc = Abrir()
         Elegir(uc, "lbGrupos", Descripcion)
         Pulsar(uc, "btnEliminarUsuario")
@@ -92,6 +93,17 @@ Public Class PruebasAutGruposYUsuarios
         Pulsar(uc, "btnModificarUsuario")
         Assert.Equal("Juan Perez", Leido)
         Assert.Equal("Juan Perez Lopez", ValorDe("SELECT Nombre FROM AVI004USU WHERE Usuario = @p0", Usuario))
+
+        ' Elegido otro grupo y ningún usuario, Modificar no abre el usuario del grupo anterior ni lo pasa al otro.
+        Elegir(uc, "lbGrupos", OtroGrupo)
+        CuandoSeAbra(Of aviAutGruposYUsuarios.frmUsuarios)(
+            Sub(f)
+                Escribir(f, "tbUsuario", Perfil)
+                Pulsar(f, "btnAceptar")
+            End Sub)
+        Pulsar(uc, "btnModificarUsuario")
+        Assert.Equal(Grupo, CInt(ValorDe("SELECT Grupo FROM AVI004USU WHERE Usuario = @p0", Usuario)))
+        Elegir(uc, "lbGrupos", Descripcion)
 
         Mensajes.Clear()
         Elegir(uc, "lbUsuarios", Perfil)
@@ -173,6 +185,13 @@ Public Class PruebasAutGruposYUsuarios
         Marcar(uc, "Abrir caja")
         Pulsar(uc, "btnAplicarCambios")
         Assert.Equal("200,202,203", Autorizadas())
+
+        ' Cada nodo se graba con una conexión que vuelve al pool: grabar el árbol otra vez no deja conexiones abiertas.
+        Dim Conexiones = Function() CLng(ValorDe("SELECT COUNT(*) FROM information_schema.PROCESSLIST"))
+        Dim Antes = Conexiones()
+        Marcar(uc, "Abrir caja")
+        Pulsar(uc, "btnAplicarCambios")
+        Assert.InRange(Conexiones() - Antes, -100L, 5L)
     End Sub
 
     <Fact>
