@@ -75,7 +75,12 @@ Public Class aviLeyendas
     <Fact>
     Public Sub LaConsultaAvisaSiNoExisteYCargaUnaLeyendaSinRenglones()
         Dim Numero = NuevaLeyenda("Sin renglones")
-        Dim uc = Consultar(Numero + 1)
+        Dim uc = AbrirDesdeElMenu("Catálogos", "Leyendas")
+        Escribir(uc, "txtNumero", "")
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal({"Debe digitar un código de documento"}, Mensajes)
+
+        uc = Consultar(Numero + 1)
         Assert.Equal({"El registro no existe."}, Mensajes)
         Assert.True(Ctl(Of TextBox)(uc, "txtNumero").Enabled)
 

@@ -57,13 +57,15 @@ Public Class aviMantPorcGenerales
     Public Sub RechazaListaCeroInexistenteYDescripcionVacia()
         Dim uc = AbrirDesdeElMenu("Catálogos", "Porcentajes de listas de precios")
         Pulsar(uc, "btnAceptar")
+        Escribir(uc, "txtListaDePrecios", "")
+        Pulsar(uc, "btnAceptar")
         Escribir(uc, "txtListaDePrecios", "999999999")
         Pulsar(uc, "btnAceptar")
         Pulsar(uc, "btnNuevo")
         Pulsar(uc, "btnAceptar")
         Escribir(uc, "txtDescripcion", "   ")
         Pulsar(uc, "btnAceptar")
-        Assert.Equal({"Debe digitar un código de documento", "El registro no existe.", "Debe especificar un documento",
+        Assert.Equal({"Debe digitar un código de documento", "Debe digitar un código de documento", "El registro no existe.", "Debe especificar un documento",
                       "Ha ocurrido un error al grabar el documento. Notifique a su administrador del sistema."}, Mensajes)
     End Sub
 End Class
