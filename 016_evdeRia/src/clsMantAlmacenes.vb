@@ -29,7 +29,7 @@ Public Class clsMantAlmacenes
         ' The reader is returned while its connection is still open. The caller owns the reader
         ' and must read it and close it, because this method keeps no other handle on the
         ' connection. This applies to every method here that returns a SqlDataReader.
-        oDataReader = oComm.ExecuteReader()
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -54,7 +54,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader()
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -107,7 +107,7 @@ Public Class clsMantAlmacenes
         PrepararComandoPA(oConn, oComm, "sp_ConsecutivoAlmacen")
 
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader()
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -245,7 +245,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -272,7 +272,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -299,7 +299,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -330,7 +330,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -361,7 +361,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -392,7 +392,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -425,7 +425,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -527,7 +527,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -589,7 +589,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -653,7 +653,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -701,7 +701,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -745,7 +745,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -783,7 +783,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -825,7 +825,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -879,7 +879,7 @@ Public Class clsMantAlmacenes
         oComm.Parameters.Add("@DecimalesEnCapturaDeFacturas", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(DecimalesEnCapturaDeFacturas, False)
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -939,7 +939,7 @@ Public Class clsMantAlmacenes
         oComm.Parameters.Add("@ClienteGenerico", SqlDbType.Int).Value = ClienteGenerico
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -962,7 +962,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -982,7 +982,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -1006,7 +1006,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -1036,7 +1036,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -1063,7 +1063,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -1094,7 +1094,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
@@ -1127,7 +1127,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
-        oDataReader = oComm.ExecuteReader
+        oDataReader = oComm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return oDataReader
     End Function
