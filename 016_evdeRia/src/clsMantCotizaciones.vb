@@ -32,8 +32,8 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        ' No CommandBehavior is passed, so closing this reader leaves the connection open.
-        Return oRs.ExecuteReader
+        ' CloseConnection is passed, so closing this reader also closes the connection.
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaCotizacionesPorAlmacenCancelados(ByVal BdD As String, ByVal Srvr As String, _
                                                            ByVal Almacen As Long) As SqlDataReader
@@ -57,7 +57,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaCotizacionesPorAlmacenYFechaNormales(ByVal BdD As String, ByVal Srvr As String, _
                                                            ByVal Almacen As Long, ByVal FechaDesde As String, _
@@ -86,7 +86,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaCotizacionesPorAlmacenYFechaCancelados(ByVal BdD As String, ByVal Srvr As String, _
                                                            ByVal Almacen As Long, ByVal FechaDesde As String, _
@@ -113,7 +113,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function DatosCotizacion(ByVal BdD As String, ByVal Srvr As String, _
                                     ByVal Almacen As Long, ByVal Operacion As Long) As SqlDataReader
@@ -137,7 +137,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -217,7 +217,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -245,7 +245,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -336,7 +336,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -390,7 +390,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function RegrabarClienteDeCotizacion(ByVal BdD As String, ByVal Srvr As String, _
@@ -428,7 +428,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function RegrabarVendedorDeCotizacion(ByVal BdD As String, ByVal Srvr As String, _
@@ -461,7 +461,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function RegrabarObservacionesCotizacion(ByVal BdD As String, ByVal Srvr As String, _
                                            ByVal Almacen As Integer, ByVal Operacion As Long, _
@@ -490,7 +490,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Deletes by Almacen and Operacion only. What happens to the lines and taxes of the quotation
@@ -520,7 +520,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' A single line is identified by Producto together with Secuencia, within the quotation given
@@ -557,7 +557,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function DatosDeVentaDeCotizacion(ByVal BdD As String, ByVal Srvr As String, _
                                ByVal Almacen As Integer, ByVal Operacion As Long) As SqlDataReader
@@ -583,7 +583,7 @@ Public Class clsMantCotizaciones
 
         AbrirConexion(oCons)
 
-        Return oRs.ExecuteReader
+        Return oRs.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
