@@ -26,7 +26,7 @@ Public Class clsMantDepartamentos
         oCmm.Parameters.Add("@Departamento", SqlDbType.Int).Value = Departamento
 
         AbrirConexion(oCnn)
-        ConsultaDatosDepartamento = oCmm.ExecuteReader
+        ConsultaDatosDepartamento = oCmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function GrabarDatosDepartamento(ByVal BdD As String, ByVal Srvr As String, ByVal Descripcion As String, ByVal Observaciones As String, ByVal UsuarioAGrabar As String, ByVal FechaDeAcualizacion As String) As SqlClient.SqlDataReader
@@ -49,7 +49,7 @@ Public Class clsMantDepartamentos
         oCmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.Char, 10).Value = FechaDeAcualizacion
 
         AbrirConexion(oCnn)
-        GrabarDatosDepartamento = oCmm.ExecuteReader
+        GrabarDatosDepartamento = oCmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function RegrabarDatosDepartamento(ByVal BdD As String, ByVal Srvr As String, ByVal Departamento As Integer, ByVal Descripcion As String, ByVal Observaciones As String, ByVal UsuarioAGrabar As String, ByVal FechaDeAcualizacion As String) As SqlClient.SqlDataReader
@@ -69,7 +69,7 @@ Public Class clsMantDepartamentos
         oCmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.Char, 10).Value = FechaDeAcualizacion
 
         AbrirConexion(oCnn)
-        RegrabarDatosDepartamento = oCmm.ExecuteReader
+        RegrabarDatosDepartamento = oCmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function BorrarDatosDepartamento(ByVal BdD As String, ByVal Srvr As String, ByVal Departamento As Integer) As SqlClient.SqlDataReader
@@ -85,7 +85,7 @@ Public Class clsMantDepartamentos
         oCmm.Parameters.Add("@Departamento", SqlDbType.Int).Value = Departamento
 
         AbrirConexion(oCnn)
-        BorrarDatosDepartamento = oCmm.ExecuteReader
+        BorrarDatosDepartamento = oCmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
