@@ -24,7 +24,7 @@ Public Class clsMantEmpresas
         oCmm.Parameters.Add("@Empresa", SqlDbType.Int).Value = Empresa
 
         AbrirConexion(oCnn)
-        ConsultaDatosEmpresa = oCmm.ExecuteReader
+        ConsultaDatosEmpresa = oCmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function RegrabarDatosEmpresa(ByVal BdD As String, ByVal Srvr As String, ByVal Empresa As Integer, ByVal Descripcion As String, ByVal UsuarioARegrabar As String, ByVal FechaDeActualizacion As String) As SqlClient.SqlDataReader
@@ -47,7 +47,7 @@ Public Class clsMantEmpresas
         oCmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(FechaDeActualizacion, True)
 
         AbrirConexion(oCnn)
-        RegrabarDatosEmpresa = oCmm.ExecuteReader
+        RegrabarDatosEmpresa = oCmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function BorrarDatosEmpresa(ByVal BdD As String, ByVal Srvr As String, ByVal Empresa As Integer) As SqlClient.SqlDataReader
@@ -63,7 +63,7 @@ Public Class clsMantEmpresas
         oCmm.Parameters.Add("@Empresa", SqlDbType.Int).Value = Empresa
 
         AbrirConexion(oCnn)
-        BorrarDatosEmpresa = oCmm.ExecuteReader
+        BorrarDatosEmpresa = oCmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function GrabarDatosEmpresa(ByVal BdD As String, ByVal Srvr As String, ByVal Descripcion As String, ByVal UsuarioARegrabar As String, ByVal FechaDeActualizacion As String) As SqlClient.SqlDataReader
@@ -82,7 +82,7 @@ Public Class clsMantEmpresas
         oCmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(FechaDeActualizacion, True)
 
         AbrirConexion(oCnn)
-        GrabarDatosEmpresa = oCmm.ExecuteReader
+        GrabarDatosEmpresa = oCmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -101,7 +101,7 @@ Public Class clsMantEmpresas
         PrepararComandoPA(oCnn, oCmm, "sp_EmpresasPorNumero")
 
         AbrirConexion(oCnn)
-        ConsultaEmpresasPorNumero = oCmm.ExecuteReader
+        ConsultaEmpresasPorNumero = oCmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaEmpresasPorNombre(ByVal BdD As String, ByVal Srvr As String) As SqlClient.SqlDataReader
@@ -116,7 +116,7 @@ Public Class clsMantEmpresas
         PrepararComandoPA(oCnn, oCmm, "sp_EmpresasPorNombre")
 
         AbrirConexion(oCnn)
-        ConsultaEmpresasPorNombre = oCmm.ExecuteReader
+        ConsultaEmpresasPorNombre = oCmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
