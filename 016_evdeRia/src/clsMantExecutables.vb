@@ -22,7 +22,7 @@ Public Class clsMantExecutables
         cmm.Parameters.Add("@Executable", SqlDbType.NVarChar, 30).Value = Executable
 
         AbrirConexion(cnn)
-        DatosExecutables = cmm.ExecuteReader
+        DatosExecutables = cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
