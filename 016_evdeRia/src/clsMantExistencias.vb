@@ -31,7 +31,7 @@ Public Class clsMantExistencias
         cmm.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
 
         AbrirConexion(cnn)
-        ConsultaDatosExistencias = cmm.ExecuteReader
+        ConsultaDatosExistencias = cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaDatosExistencia(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Producto As String) As SqlClient.SqlDataReader
@@ -50,7 +50,7 @@ Public Class clsMantExistencias
         cmm.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
 
         AbrirConexion(cnn)
-        ConsultaDatosExistencia = cmm.ExecuteReader
+        ConsultaDatosExistencia = cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function GrabarDatosExistencia(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Producto As String, ByVal Anaquel As String, ByVal StockMinimo As Decimal, ByVal StockMaximo As Decimal, ByVal Existencia As Decimal, ByVal UsuarioAGrabar As String, ByVal FechaDeActualizacion As String) As SqlClient.SqlDataReader
@@ -84,7 +84,7 @@ Public Class clsMantExistencias
 
 
         AbrirConexion(cnn)
-        GrabarDatosExistencia = cmm.ExecuteReader
+        GrabarDatosExistencia = cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function RegrabarDatosExistencia(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Producto As String, ByVal Anaquel As String, ByVal StockMinimo As Decimal, ByVal StockMaximo As Decimal, ByVal Existencia As Decimal, ByVal UsuarioAGrabar As String, ByVal FechaDeActualizacion As String) As SqlClient.SqlDataReader
@@ -109,7 +109,7 @@ Public Class clsMantExistencias
         cmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(cnn)
-        RegrabarDatosExistencia = cmm.ExecuteReader
+        RegrabarDatosExistencia = cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -135,7 +135,7 @@ Public Class clsMantExistencias
         cmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(cnn)
-        RegrabarExistencia = cmm.ExecuteReader
+        RegrabarExistencia = cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -161,7 +161,7 @@ Public Class clsMantExistencias
         cmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(cnn)
-        ActualizarExistenciaPorInventario = cmm.ExecuteReader
+        ActualizarExistenciaPorInventario = cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
