@@ -32,7 +32,7 @@ Public Class clsMantFacturas
         ' The connection is opened only after every parameter is bound. It stays open while the
         ' caller reads.
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Cancels a single issued invoice, identified by store, register, operation and consecutive
@@ -64,7 +64,7 @@ Public Class clsMantFacturas
         Comando.Parameters.Add("@MotivoDeCancelacion", SqlDbType.NVarChar, 150).Value = MotivoDeCancelacion
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Takes the same keys and cancellation data as CancelarFacturaEmitida. Only the stored
@@ -92,7 +92,7 @@ Public Class clsMantFacturas
         Comando.Parameters.Add("@MotivoDeCancelacion", SqlDbType.NVarChar, 150).Value = MotivoDeCancelacion
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' A global invoice is identified by Serie and Folio rather than by register, operation and
@@ -120,7 +120,7 @@ Public Class clsMantFacturas
         Comando.Parameters.Add("@MotivoDeCancelacion", SqlDbType.NVarChar, 150).Value = MotivoDeCancelacion
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -148,7 +148,7 @@ Public Class clsMantFacturas
         Comando.Parameters.Add("@MotivoDeCancelacion", SqlDbType.NVarChar, 150).Value = MotivoDeCancelacion
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Cancels the instalment payment itself. No acknowledgement date, key or reason is sent.
@@ -169,7 +169,7 @@ Public Class clsMantFacturas
         Comando.Parameters.Add("@NumeroDeAbono", SqlDbType.Int).Value = NumeroDeAbono
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
