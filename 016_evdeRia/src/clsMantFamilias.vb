@@ -22,7 +22,7 @@ Public Class clsMantFamilias
         Comando.Parameters.Add("@Familia", SqlDbType.Int).Value = Familia
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -51,7 +51,7 @@ Public Class clsMantFamilias
         Comando.Parameters.Add("@FechaDeActualizacion", SqlDbType.Char, 10).Value = FechaDeAcualizacion
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function RegrabarDatosFamilia(ByVal BdD As String, ByVal Srvr As String, ByVal Departamento As Integer, ByVal Familia As Integer, ByVal Descripcion As String, ByVal Observaciones As Object, ByVal UsuarioAGrabar As String, ByVal FechaDeAcualizacion As String) As SqlDataReader
@@ -74,7 +74,7 @@ Public Class clsMantFamilias
         Comando.Parameters.Add("@FechaDeActualizacion", SqlDbType.Char, 10).Value = FechaDeAcualizacion
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -100,7 +100,7 @@ Public Class clsMantFamilias
 
         AbrirConexion(Conexion)
         Try
-            RegistrosAfectador = Comando.ExecuteReader()
+            RegistrosAfectador = Comando.ExecuteReader(CommandBehavior.CloseConnection)
         Catch Ex As Exception
         End Try
         Return RegistrosAfectador
