@@ -22,7 +22,7 @@ Public Class clsMantFormasDePago
         PrepararComandoPA(Conexion, Comando, "sp_DatosFormasDePagoPorDescripcion")
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function ConsultaFormasDePagoPorNumero(ByVal BdD As String, ByVal Srvr As String) As SqlDataReader
@@ -38,7 +38,7 @@ Public Class clsMantFormasDePago
         PrepararComandoPA(Conexion, Comando, "sp_DatosFormasDePagoPorNumero")
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -59,7 +59,7 @@ Public Class clsMantFormasDePago
         Comando.Parameters.Add("@FormaDePago", SqlDbType.Int).Value = FormaDePago
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 End Class
