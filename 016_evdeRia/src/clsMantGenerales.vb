@@ -19,7 +19,7 @@ Public Class clsMantGenerales
         PrepararComandoPA(Conexion, Comando, "sp_ConsultaDatosGenerales")
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function RegrabarGenerales(ByVal BdD As String, ByVal Srvr As String, ByVal UtilizarMargenDeUtilidad As Boolean, ByVal SeleccionarAlmacen As Boolean, ByVal ServidorDeCorreoSMTP As Object, ByVal UsuarioDeCorreoSMTP As Object, ByVal PasswordDeCorreoSMTP As Object, ByVal PuertoDeCorreoSMTP As Object) As SqlDataReader
@@ -46,7 +46,7 @@ Public Class clsMantGenerales
         Comando.Parameters.Add("@PuertoDeCorreoSMTP", SqlDbType.NVarChar, 255).Value = oProcGenerales.ValidaNulosCampoA(PuertoDeCorreoSMTP, True)
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 End Class
