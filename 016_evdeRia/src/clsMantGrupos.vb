@@ -20,7 +20,7 @@ Public Class clsMantGrupos
         Comando.Parameters.Add("@Grupo", SqlDbType.Int).Value = Grupo
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function GrabarGrupo(ByVal BdD As String, ByVal Srvr As String, ByVal Descripcion As String) As SqlDataReader
@@ -40,7 +40,7 @@ Public Class clsMantGrupos
         Comando.Parameters.Add("@Descripcion", SqlDbType.Char, 60).Value = Descripcion
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Updates the description of an existing group under the same Char(60) rule as GrabarGrupo.
@@ -61,7 +61,7 @@ Public Class clsMantGrupos
         Comando.Parameters.Add("@Descripcion", SqlDbType.Char, 60).Value = Descripcion
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Copies the permissions of GrupoOrigen onto GrupoNuevo.
@@ -83,7 +83,7 @@ Public Class clsMantGrupos
         Comando.Parameters.Add("@GrupoOrigen", SqlDbType.Int).Value = GrupoOrigen
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Deletes one group by number. Unlike BorrarFamilias, errors from the procedure reach the
@@ -104,7 +104,7 @@ Public Class clsMantGrupos
         Comando.Parameters.Add("@Grupo", SqlDbType.Int).Value = Grupo
 
         AbrirConexion(Conexion)
-        Return Comando.ExecuteReader()
+        Return Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 End Class
