@@ -20,7 +20,7 @@ Public Class clsMantImportaDsdExcel
         cmd.Parameters.Add("@Marca", SqlDbType.Int).Value = Marca
         cmd.Parameters.Add("@Proveedor", SqlDbType.Int).Value = Proveedor
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' With no return type this returns Object; callers must cast it to SqlDataReader.
@@ -36,7 +36,7 @@ Public Class clsMantImportaDsdExcel
         cmd.Parameters.Add("@Marca", SqlDbType.Int).Value = Marca
         cmd.Parameters.Add("@Proveedor", SqlDbType.Int).Value = Proveedor
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' The update runs when ExecuteReader executes. The return value is an Object holding the
@@ -72,7 +72,7 @@ Public Class clsMantImportaDsdExcel
         cmd.Parameters.Add("@RangoNH", SqlDbType.NVarChar, 10).Value = RangoNH
 
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -92,7 +92,7 @@ Public Class clsMantImportaDsdExcel
         cmd.Parameters.Add("@Utilidad", SqlDbType.Float).Value = Utilidad
 
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
