@@ -13,7 +13,7 @@ Public Class clsMantImpresoras
         Cmm.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         AbrirConexion(cnn)
-        Return Cmm.ExecuteReader
+        Return Cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -33,7 +33,7 @@ Public Class clsMantImpresoras
         Cmm.Parameters.Add("@NombreImpresora", SqlDbType.NVarChar, 255).Value = oProcGenerales.ValidaNulosCampoA(NombreImpresora, True)
         Cmm.Parameters.Add("@RutaImpresora", SqlDbType.NVarChar, 255).Value = oProcGenerales.ValidaNulosCampoA(RutaImpresora, True)
         AbrirConexion(cnn)
-        Return Cmm.ExecuteReader
+        Return Cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
