@@ -16,7 +16,7 @@ Public Class clsMantImpuestos
         'define parámetros
         cmd.Parameters.Add("@TipoDeImpuesto", SqlDbType.Char, 1).Value = TipoDeImpuesto
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaDatosImpuesto(ByVal BdD As String, ByVal Srvr As String, ByVal Llave As Integer) As SqlClient.SqlDataReader
@@ -30,7 +30,7 @@ Public Class clsMantImpuestos
         'define parámetros
         cmd.Parameters.Add("@Llave", SqlDbType.Int).Value = Llave
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -58,7 +58,7 @@ Public Class clsMantImpuestos
         cmd.Parameters.Add("@Usuario", SqlDbType.Char, 15).Value = Usuario
         cmd.Parameters.Add("@FechaDeActualizacion", SqlDbType.Char, 10).Value = FechaDeActualizacion
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -83,7 +83,7 @@ Public Class clsMantImpuestos
         cmd.Parameters.Add("@Usuario", SqlDbType.Char, 15).Value = Usuario
         cmd.Parameters.Add("@FechaDeActualizacion", SqlDbType.Char, 10).Value = FechaDeActualizacion
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -102,7 +102,7 @@ Public Class clsMantImpuestos
         'define parámetros
         cmd.Parameters.Add("@Llave", SqlDbType.Int).Value = Llave
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -129,7 +129,7 @@ Public Class clsMantImpuestos
         cmd.Parameters.Add("@ImpuestoCalculado", SqlDbType.Float).Value = ImpuestoCalculado
         cmd.Parameters.Add("@ImpuestoFijo", SqlDbType.Float).Value = ImpuestoFijo
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -159,7 +159,7 @@ Public Class clsMantImpuestos
         cmd.Parameters.Add("@ImpuestoCalculado", SqlDbType.Float).Value = ImpuestoCalculado
         cmd.Parameters.Add("@ImpuestoFijo", SqlDbType.Float).Value = ImpuestoFijo
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaImpuestosPorProducto(ByVal BdD As String, ByVal Srvr As String, ByVal Producto As String) As SqlClient.SqlDataReader
@@ -173,7 +173,7 @@ Public Class clsMantImpuestos
         'define parámetros
         cmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaImpuestosPorProductoYLista(ByVal BdD As String, ByVal Srvr As String, ByVal Producto As String, ByVal Lista As Integer) As SqlClient.SqlDataReader
         Dim cnn As SqlClient.SqlConnection = New SqlClient.SqlConnection
@@ -187,7 +187,7 @@ Public Class clsMantImpuestos
         cmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         cmd.Parameters.Add("@Lista", SqlDbType.Int).Value = Lista
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaImpuestosPorProdListaTDI(ByVal BdD As String, ByVal Srvr As String, ByVal Producto As String, ByVal Lista As Integer, ByVal TipoDeImpuesto As String) As SqlClient.SqlDataReader
@@ -205,7 +205,7 @@ Public Class clsMantImpuestos
         ' first character reaches the procedure.
         cmd.Parameters.Add("@TipoDeImpuesto", SqlDbType.NVarChar, 1).Value = TipoDeImpuesto
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaImpuestosPorProdListaTDIeImpuesto(ByVal BdD As String, ByVal Srvr As String, ByVal Producto As String, ByVal Lista As Integer, ByVal TipoDeImpuesto As String, ByVal Impuesto As String) As SqlClient.SqlDataReader
         Dim cnn As SqlClient.SqlConnection = New SqlClient.SqlConnection
@@ -221,6 +221,6 @@ Public Class clsMantImpuestos
         cmd.Parameters.Add("@TipoDeImpuesto", SqlDbType.NVarChar, 1).Value = TipoDeImpuesto
         cmd.Parameters.Add("@Impuesto", SqlDbType.NVarChar, 50).Value = Impuesto
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
