@@ -27,7 +27,7 @@ Public Class clsMantInventarios
 
         AbrirConexion(oConn)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -72,7 +72,7 @@ Public Class clsMantInventarios
 
         AbrirConexion(oConn)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -105,7 +105,7 @@ Public Class clsMantInventarios
 
         AbrirConexion(oConn)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -134,7 +134,7 @@ Public Class clsMantInventarios
 
         AbrirConexion(oConn)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function GrabarConteo2(ByVal BdD As String, ByVal Srvr As String,
@@ -160,7 +160,7 @@ Public Class clsMantInventarios
 
         AbrirConexion(oConn)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -191,7 +191,7 @@ Public Class clsMantInventarios
 
         AbrirConexion(oConn)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -220,7 +220,7 @@ Public Class clsMantInventarios
 
         AbrirConexion(oConn)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -250,7 +250,7 @@ Public Class clsMantInventarios
 
         AbrirConexion(oConn)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -272,7 +272,7 @@ Public Class clsMantInventarios
 
         AbrirConexion(oConn)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -298,7 +298,7 @@ Public Class clsMantInventarios
         oCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
 
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -319,7 +319,7 @@ Public Class clsMantInventarios
         oCmd.Parameters.Add("@Producto", SqlDbType.Char, 50).Value = Producto
 
         AbrirConexion(oConn)
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
