@@ -10,8 +10,8 @@ Imports System.Data.SqlClient
 Public Class clsMantKardex
     ''' <summary>
     ''' Returns the entry for one warehouse, product and consecutive number. The caller owns the
-    ''' reader and its connection. ExecuteReader is called without CommandBehavior.CloseConnection,
-    ''' so closing the reader leaves the connection open.
+    ''' reader. ExecuteReader is called with CommandBehavior.CloseConnection, so closing the reader
+    ''' also closes the connection.
     ''' </summary>
     Public Function ConsultaDatosKardexPorProductoYConsecutivo(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Producto As String, ByVal Consecutivo As Integer) As SqlDataReader
         Dim _Conexion As New SqlConnection
@@ -34,7 +34,7 @@ Public Class clsMantKardex
         _Comando.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         _Comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader
+        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -54,7 +54,7 @@ Public Class clsMantKardex
         _Comando.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         _Comando.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader
+        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -107,7 +107,7 @@ Public Class clsMantKardex
         _Comando.Parameters.Add("@CajaV", SqlDbType.Int).Value = CajaV
         _Comando.Parameters.Add("@OperacionV", SqlDbType.Int).Value = OperacionV
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader
+        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -130,7 +130,7 @@ Public Class clsMantKardex
         _Comando.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         _Comando.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader
+        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -178,7 +178,7 @@ Public Class clsMantKardex
         _Comando.Parameters.Add("@CajaV", SqlDbType.Int).Value = CajaV
         _Comando.Parameters.Add("@OperacionV", SqlDbType.Int).Value = OperacionV
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader
+        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -215,7 +215,7 @@ Public Class clsMantKardex
         _Comando.Parameters.Add("@CajaV", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(CajaV, True)
         _Comando.Parameters.Add("@OperacionV", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(OperacionV, True)
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader
+        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -246,7 +246,7 @@ Public Class clsMantKardex
         _Comando.Parameters.Add("@ValorTotal", SqlDbType.Float).Value = ValorTotal
         _Comando.Parameters.Add("@TipoDeMovimiento", SqlDbType.Char, 1).Value = TipoDeMovimiento
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader
+        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -271,7 +271,7 @@ Public Class clsMantKardex
         _Comando.Parameters.Add("@TipoDeRegistro", SqlDbType.NVarChar, 2).Value = TipoDeRegistro
         _Comando.Parameters.Add("@TipoDeMovimiento", SqlDbType.Char, 1).Value = TipoDeMovimiento
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader
+        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 End Class
