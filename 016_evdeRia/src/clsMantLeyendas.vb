@@ -4,7 +4,7 @@ Option Explicit On
 Imports System.Data.SqlClient
 ''' <summary>
 ''' Each method runs one stored procedure and returns its reader with the connection still open. The
-''' caller must close both.
+''' caller must close the reader, which closes the connection too.
 ''' </summary>
 Public Class clsMantLeyendas
     Public Function ConsultaDatosLeyendas(ByVal BdD As String, ByVal Srvr As String, ByVal Leyenda As Integer) As SqlDataReader
@@ -20,7 +20,7 @@ Public Class clsMantLeyendas
         PrepararComandoPA(_Conexion, _Comando, "sp_DatosLeyenda")
         _Comando.Parameters.Add("@Leyenda", SqlDbType.Int).Value = Leyenda
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader
+        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -44,7 +44,7 @@ Public Class clsMantLeyendas
         _Comando.Parameters.Add("@Usuario", SqlDbType.NChar, 15).Value = UsuarioAGrabar
         _Comando.Parameters.Add("@FechaDeActualizacion", SqlDbType.NChar, 10).Value = FechaDeActualizacion
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader
+        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -67,7 +67,7 @@ Public Class clsMantLeyendas
         _Comando.Parameters.Add("@Usuario", SqlDbType.NChar, 15).Value = UsuarioAGrabar
         _Comando.Parameters.Add("@FechaDeActualizacion", SqlDbType.NChar, 10).Value = FechaDeActualizacion
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader
+        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function ActualizarDatosLeyenda(ByVal BdD As String, ByVal Srvr As String, ByVal Leyenda As Integer, ByVal Renglon As Integer, ByVal Descripcion As Object) As SqlDataReader
@@ -88,7 +88,7 @@ Public Class clsMantLeyendas
         ' Renglon are sent.
         _Comando.Parameters.Add("@Descripcion", SqlDbType.NChar, 40).Value = Descripcion
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader
+        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -108,6 +108,6 @@ Public Class clsMantLeyendas
         PrepararComandoPA(_Conexion, _Comando, "sp_BorrarLeyenda")
         _Comando.Parameters.Add("@Leyenda", SqlDbType.Int).Value = Leyenda
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader
+        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
