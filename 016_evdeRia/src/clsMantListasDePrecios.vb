@@ -40,8 +40,8 @@ Public Class clsMantListasDePrecios
 
         AbrirConexion(cnn)
 
-        ' No CommandBehavior is given, so closing the reader does not close cnn.
-        Return cmm.ExecuteReader
+        ' CloseConnection is given, so closing the reader also closes cnn.
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -66,7 +66,7 @@ Public Class clsMantListasDePrecios
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaListasDePreciosPorProductoYLista(ByVal BdD As String, ByVal Srvr As String, ByVal Producto As String, ByVal ListaDePrecios As Integer) As SqlDataReader
@@ -88,7 +88,7 @@ Public Class clsMantListasDePrecios
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' 'CONSULTA UNA SOLA LISTA DE PRECIOS DEFINIDA CON EL NUMERO DE LISTA,
@@ -113,7 +113,7 @@ Public Class clsMantListasDePrecios
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaListasDePreciosCaracteristicasGenerales(ByVal BdD As String, ByVal Srvr As String) As SqlDataReader
         Dim cnn As New SqlConnection
@@ -131,7 +131,7 @@ Public Class clsMantListasDePrecios
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function AgregarListaDePreciosBase(ByVal BdD As String, ByVal Srvr As String, ByVal Porcentaje As Decimal, ByVal Signo As String, ByVal MostrarComoOpcionDePrecio As Boolean, ByVal CantidadDeProducto As Decimal) As SqlDataReader
         Dim cnn As New SqlConnection
@@ -157,7 +157,7 @@ Public Class clsMantListasDePrecios
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function GrabarProductoYListaDePrecios(ByVal BdD As String, ByVal Srvr As String, ByVal Producto As String, ByVal Lista As Integer) As SqlDataReader
         Dim cnn As New SqlConnection
@@ -178,7 +178,7 @@ Public Class clsMantListasDePrecios
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' '2 NOV 09. SE AGREGA CONTROL DE: @HastaAgotarExistencias, MOTIVO: ALTERNATIVA PARA CONTROL DE EXISTENCIAS
@@ -220,7 +220,7 @@ Public Class clsMantListasDePrecios
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function RegrabarPrecioEnLDP(ByVal BdD As String, ByVal Srvr As String, ByVal Producto As String,
                                         ByVal Lista As Integer, ByVal DiferenciaEnRelacionAListaBase As Decimal,
@@ -272,7 +272,7 @@ Public Class clsMantListasDePrecios
 
             AbrirConexion(cnn)
 
-            RegrabarPrecioEnLDP = cmm.ExecuteReader
+            RegrabarPrecioEnLDP = cmm.ExecuteReader(CommandBehavior.CloseConnection)
         End If
     End Function
     Public Function BorrarListaDePrecios(ByVal BdD As String, ByVal Srvr As String, ByVal Lista As Integer) As SqlDataReader
@@ -293,6 +293,6 @@ Public Class clsMantListasDePrecios
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
