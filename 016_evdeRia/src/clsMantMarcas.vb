@@ -25,7 +25,7 @@ Public Class clsMantMarcas
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -52,7 +52,7 @@ Public Class clsMantMarcas
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function RegrabarDatosMarca(ByVal BdD As String, ByVal Srvr As String, ByVal Marca As Integer, ByVal Descripcion As String, ByVal UsuarioAGrabar As String, ByVal FechaDeActualizacion As String) As SqlDataReader
@@ -75,7 +75,7 @@ Public Class clsMantMarcas
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function BorrarDatosMarca(ByVal BdD As String, ByVal Srvr As String, ByVal Marca As Integer) As SqlDataReader
@@ -95,7 +95,7 @@ Public Class clsMantMarcas
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 End Class
