@@ -27,7 +27,7 @@ Public Class clsMantMembretes
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function GrabarMembrete(ByVal BdD As String, ByVal Srvr As String, ByVal Descripcion As String, _
@@ -53,7 +53,7 @@ Public Class clsMantMembretes
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function RegrabarMembrete(ByVal BdD As String, ByVal Srvr As String, ByVal Membrete As Integer, ByVal Descripcion As String, _
@@ -78,7 +78,7 @@ Public Class clsMantMembretes
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -105,7 +105,7 @@ Public Class clsMantMembretes
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -129,7 +129,7 @@ Public Class clsMantMembretes
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 End Class
