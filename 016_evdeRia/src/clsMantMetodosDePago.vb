@@ -19,7 +19,7 @@ Public Class clsMantMetodosDePago
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function ConsultaMetodosDePagoPorNumero(ByVal BdD As String, ByVal Srvr As String) As SqlDataReader
@@ -40,7 +40,7 @@ Public Class clsMantMetodosDePago
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function ConsultaDatosMetodoDePago(ByVal BdD As String, ByVal Srvr As String, ByVal MetodoDePago As String) As SqlDataReader
@@ -61,7 +61,7 @@ Public Class clsMantMetodosDePago
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 End Class
