@@ -34,7 +34,7 @@ Public Class clsMantNDC40
 
         ' The reader comes back open on this command's connection. The caller owns it and must
         ' read and close it.
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -76,7 +76,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -103,7 +103,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -131,7 +131,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -170,7 +170,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -217,7 +217,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -252,7 +252,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -282,7 +282,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -311,7 +311,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -348,7 +348,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -379,7 +379,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -420,7 +420,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function GrabarDatosAdenda40(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, _
@@ -445,7 +445,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function GrabarDatosXML40(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, _
@@ -471,7 +471,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -532,6 +532,8 @@ Public Class clsMantNDC40
                 MsgError = CStr(dr("Codigo de error"))
             End If
         End If
+        dr.Close()
+        oCnx.Close()
 
         Return blnResultado
     End Function
@@ -576,6 +578,8 @@ Public Class clsMantNDC40
                 MsgError = CStr(dr("Codigo de error"))
             End If
         End If
+        dr.Close()
+        oCnx.Close()
 
         Return blnResultado
     End Function
@@ -631,7 +635,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function RegrabarDatosEmisorNDC40(ByVal BdD As String, ByVal Srvr As String, NotaDeCredito As Integer, Numero As Integer, rfc As Object, nombre As Object, RegimenFiscal As Object, FacAtrAdquiriente As Object) As SqlDataReader
@@ -656,7 +660,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -691,7 +695,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -718,7 +722,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -754,7 +758,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function RegrabarDatosConceptos40(ByVal BdD As String, ByVal Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer,
@@ -789,7 +793,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -821,7 +825,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -855,7 +859,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -887,7 +891,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -919,7 +923,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -945,7 +949,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function RegrabarDatosXML40(ByVal BdD As String, ByVal Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, XML As Object) As SqlDataReader
@@ -968,7 +972,7 @@ Public Class clsMantNDC40
 
         AbrirConexion(oCnx)
 
-        Return oCmd.ExecuteReader
+        Return oCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
