@@ -37,7 +37,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Same parameters and rules as ConsultarProductosPorCliente, but calls
@@ -63,7 +63,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Filters by Empresa instead of Cliente. Producto follows the same NChar(50) rules.
@@ -88,7 +88,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Takes no customer. Producto and the two 10-character dates are the only filters.
@@ -116,7 +116,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Saves the credit note header. The same NotaDeCredito number is later passed to
@@ -153,7 +153,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Saves the tax-invoice complement for a credit note already saved by GrabarDatosNotaDeCredito
@@ -222,7 +222,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Saves one line of a credit note. NotaDeCredito plus Consecutivo tell the lines apart, and
@@ -270,7 +270,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -299,7 +299,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Almacen comes before NotaDeCredito here, the reverse of the other methods. Both are Integer,
@@ -325,7 +325,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function DatosNotaDeCredito(ByVal BdD As String, ByVal Srvr As String, ByVal NotaDeCredito As Integer) As SqlDataReader
@@ -347,7 +347,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Updates the returned quantity for one sale line, identified by Almacen, Caja, Operacion,
@@ -380,7 +380,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ActualizarNumeroDeNDCOrigen(ByVal BdD As String, ByVal Srvr As String, ByVal NotaDeCredito As Int64, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Int64) As SqlDataReader
         Dim cn As New SqlConnection
@@ -405,7 +405,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -433,7 +433,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function DatosNotasDeCreditoPorDescripcion(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Object, ByVal Empresa As Object) As SqlDataReader
@@ -457,7 +457,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function DatosNDCNormalesNoAplicadas(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Object, ByVal Empresa As Object) As SqlDataReader
         Dim cn As New SqlConnection
@@ -480,7 +480,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function DatosNDCPorSobranteNoAplicadas(ByVal BdD As String, ByVal Srvr As String, ByVal Cliente As Object, ByVal Empresa As Object) As SqlDataReader
         Dim cn As New SqlConnection
@@ -503,7 +503,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function DatosNDCTotalesCantidadDeProducto(ByVal BdD As String, ByVal Srvr As String, ByVal NotaDeCredito As Integer) As SqlDataReader
         Dim cn As New SqlConnection
@@ -525,7 +525,7 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function DatosNDCTotales(ByVal BdD As String, ByVal Srvr As String, ByVal NotaDeCredito As Integer) As SqlDataReader
         Dim cn As New SqlConnection
@@ -547,6 +547,6 @@ Public Class clsMantNotasDeCredito
         AbrirConexion(cn)
 
         'Listo para crear el reader y regresarlo
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
