@@ -116,8 +116,8 @@ Public Class clsMantNumDeSerie
         AbrirConexion(oConn)
 
         ' No CerrarConexion here, because the reader needs its connection open while rows are
-        ' read. The caller has to close the reader and its connection.
-        drSerie = oCmd.ExecuteReader
+        ' read. The caller has to close the reader, which closes its connection.
+        drSerie = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         ObtenerNumerosDeSeriePorProveedorYProducto = drSerie
     End Function
@@ -142,7 +142,7 @@ Public Class clsMantNumDeSerie
 
         AbrirConexion(oConn)
 
-        drSerie = oCmd.ExecuteReader
+        drSerie = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         ObtenerNumeroDeSeriePorLlave = drSerie
     End Function
@@ -167,7 +167,7 @@ Public Class clsMantNumDeSerie
 
         AbrirConexion(oConn)
 
-        drSerie = oCmd.ExecuteReader
+        drSerie = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         ObtenerNumerosDeSeriePorProducto = drSerie
     End Function
@@ -192,7 +192,7 @@ Public Class clsMantNumDeSerie
 
         AbrirConexion(oConn)
 
-        drSerie = oCmd.ExecuteReader
+        drSerie = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         ObtenerNumerosDeSeriePorProductoActivos = drSerie
     End Function
@@ -217,7 +217,7 @@ Public Class clsMantNumDeSerie
 
         AbrirConexion(oConn)
 
-        drSerie = oCmd.ExecuteReader
+        drSerie = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         ObtenerNumerosDeSeriePorProductoC = drSerie
     End Function
@@ -242,7 +242,7 @@ Public Class clsMantNumDeSerie
 
         AbrirConexion(oConn)
 
-        drSerie = oCmd.ExecuteReader
+        drSerie = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         ObtenerNumerosDeSeriePorProductoSC = drSerie
     End Function
@@ -270,7 +270,7 @@ Public Class clsMantNumDeSerie
 
         AbrirConexion(oConn)
 
-        drSerie = oCmd.ExecuteReader
+        drSerie = oCmd.ExecuteReader(CommandBehavior.CloseConnection)
 
         ObtenerNumerosDeSeriePorPPFL = drSerie
     End Function
