@@ -33,7 +33,7 @@ Public Class clsMantOpCaja
         ' execution and reading.
         AbrirConexion(Cnn)
         ' The reader keeps Cnn open and busy. The caller owns the reader and must close it.
-        AsignaNumeroDeFactura33G = Cmm.ExecuteReader
+        AsignaNumeroDeFactura33G = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Same as AsignaNumeroDeFactura33G except for the procedure it runs.
@@ -51,7 +51,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Serie", SqlDbType.NVarChar, 25).Value = Serie
         Cmm.Parameters.Add("@Folio", SqlDbType.NVarChar, 40).Value = Folio
         AbrirConexion(Cnn)
-        AsignaNumeroDeFactura40G = Cmm.ExecuteReader
+        AsignaNumeroDeFactura40G = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Reads the movements of one cash register in one warehouse for a single date.
@@ -74,7 +74,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         AbrirConexion(Cnn)
-        DatosVentaMovimientosGlobal = Cmm.ExecuteReader
+        DatosVentaMovimientosGlobal = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -105,7 +105,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         AbrirConexion(Cnn)
-        DatosRevisionMovimientosGlobal = Cmm.ExecuteReader
+        DatosRevisionMovimientosGlobal = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -133,7 +133,7 @@ Public Class clsMantOpCaja
         ' only 2.
         Cmm.Parameters.Add("@FormaDePago", SqlDbType.NVarChar, 100).Value = FormaDePago
         AbrirConexion(Cnn)
-        MovimientosParaFacturaGlobal40 = Cmm.ExecuteReader
+        MovimientosParaFacturaGlobal40 = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -158,7 +158,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@FechaFinal", SqlDbType.NVarChar, 10).Value = FechaHasta
         Cmm.Parameters.Add("@FormaDePago", SqlDbType.NVarChar, 100).Value = FormaDePago
         AbrirConexion(Cnn)
-        MovimientosImpuestosFacturaGlobal40 = Cmm.ExecuteReader
+        MovimientosImpuestosFacturaGlobal40 = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -183,7 +183,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@FechaFinal", SqlDbType.NVarChar, 10).Value = FechaHasta
         Cmm.Parameters.Add("@FormaDePago", SqlDbType.NVarChar, 100).Value = FormaDePago
         AbrirConexion(Cnn)
-        AcumuladoImpuestosFacturaGlobal40 = Cmm.ExecuteReader
+        AcumuladoImpuestosFacturaGlobal40 = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -206,7 +206,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         AbrirConexion(Cnn)
-        DatosVentaGlobal = Cmm.ExecuteReader
+        DatosVentaGlobal = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -228,7 +228,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         AbrirConexion(Cnn)
-        DatosVentaDetalleGlobal = Cmm.ExecuteReader
+        DatosVentaDetalleGlobal = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -256,7 +256,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         AbrirConexion(Cnn)
-        DatosVentaImpuestosGlobal = Cmm.ExecuteReader
+        DatosVentaImpuestosGlobal = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function DatosVentaImpuestosDetalleGlobal(BdD As String, Srvr As String, SeleccionarPor As String,
@@ -279,7 +279,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         AbrirConexion(Cnn)
-        DatosVentaImpuestosDetalleGlobal = Cmm.ExecuteReader
+        DatosVentaImpuestosDetalleGlobal = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -302,7 +302,7 @@ Public Class clsMantOpCaja
         ' instead.
         Cmm.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         AbrirConexion(Cnn)
-        EliminarElProductoDeLaVenta = Cmm.ExecuteReader
+        EliminarElProductoDeLaVenta = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Takes the same three keys as BorrarVenta but runs a different procedure.
@@ -320,7 +320,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         Cmm.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(Cnn)
-        EliminarElRegistroDeVenta = Cmm.ExecuteReader
+        EliminarElRegistroDeVenta = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -351,7 +351,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Descuento", SqlDbType.Float).Value = Descuento
         Cmm.Parameters.Add("@Total", SqlDbType.Float).Value = Total
         AbrirConexion(Cnn)
-        GrabarMovimientosDeVentaFactura33G = Cmm.ExecuteReader
+        GrabarMovimientosDeVentaFactura33G = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -387,7 +387,7 @@ Public Class clsMantOpCaja
         ' DescripcionFDP is sent as @DescripcionFormaDePago and is capped at 50 characters.
         Cmm.Parameters.Add("@DescripcionFormaDePago", SqlDbType.NVarChar, 50).Value = DescripcionFDP
         AbrirConexion(Cnn)
-        GrabarMovimientosDeVentaFactura40G = Cmm.ExecuteReader
+        GrabarMovimientosDeVentaFactura40G = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -422,7 +422,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Importe", SqlDbType.Float).Value = Importe
         Cmm.Parameters.Add("@Base", SqlDbType.Float).Value = Base
         AbrirConexion(Cnn)
-        GrabarMovimientosDeImpuestosFactura33G = Cmm.ExecuteReader
+        GrabarMovimientosDeImpuestosFactura33G = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -454,7 +454,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Importe", SqlDbType.Float).Value = Importe
         Cmm.Parameters.Add("@Base", SqlDbType.Float).Value = Base
         AbrirConexion(Cnn)
-        GrabarMovimientosDeImpuestosFactura40G = Cmm.ExecuteReader
+        GrabarMovimientosDeImpuestosFactura40G = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -481,7 +481,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Porcentaje", SqlDbType.Float).Value = Porcentaje
         Cmm.Parameters.Add("@Importe", SqlDbType.Float).Value = Importe
         AbrirConexion(Cnn)
-        GrabarImpuestosDeVentaFactura33G = Cmm.ExecuteReader
+        GrabarImpuestosDeVentaFactura33G = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -506,7 +506,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Porcentaje", SqlDbType.Float).Value = Porcentaje
         Cmm.Parameters.Add("@Importe", SqlDbType.Float).Value = Importe
         AbrirConexion(Cnn)
-        GrabarImpuestosDeVentaFactura40G = Cmm.ExecuteReader
+        GrabarImpuestosDeVentaFactura40G = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -536,7 +536,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@NumeroDeFactura", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(NumeroDeFactura, True)
         Cmm.Parameters.Add("@LetraDeFactura", SqlDbType.NChar, 10).Value = oProcGenerales.ValidaNulosCampoA(LetraDeFactura, True)
         AbrirConexion(Cnn)
-        RegrabarVentaFacturadaGlobal = Cmm.ExecuteReader
+        RegrabarVentaFacturadaGlobal = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -570,7 +570,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Ope", SqlDbType.BigInt).Value = Ope
         Cmm.Parameters.Add("@UUID", SqlDbType.NVarChar, 50).Value = UUID
         AbrirConexion(Cnn)
-        UUIDsRelacionados = Cmm.ExecuteReader
+        UUIDsRelacionados = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -596,7 +596,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@PuntosPorVentaH", SqlDbType.Float).Value = PuntosPorVentaH
         Cmm.Parameters.Add("@TipoDeMovimiento", SqlDbType.NChar, 1).Value = TipoDeMovimiento
         AbrirConexion(Cnn)
-        ActualizaPuntosAcumulados = Cmm.ExecuteReader
+        ActualizaPuntosAcumulados = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -619,7 +619,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@PuntosPorVentaC", SqlDbType.Float).Value = PuntosPorVentaC
         Cmm.Parameters.Add("@PuntosPorVentaH", SqlDbType.Float).Value = PuntosPorVentaH
         AbrirConexion(Cnn)
-        ActualizaPuntosAcumuladosPorVenta = Cmm.ExecuteReader
+        ActualizaPuntosAcumuladosPorVenta = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     Public Function BorrarVenta(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long) As SqlClient.SqlDataReader
@@ -637,7 +637,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         Cmm.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(Cnn)
-        BorrarVenta = Cmm.ExecuteReader
+        BorrarVenta = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -663,7 +663,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Producto", SqlDbType.NChar, 50).Value = Producto
         Cmm.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
         AbrirConexion(Cnn)
-        BorrarVentaDetalle = Cmm.ExecuteReader
+        BorrarVentaDetalle = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -691,7 +691,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Usuario", SqlDbType.NChar, 15).Value = Usuario
         Cmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NChar, 10).Value = FechaDeActualizacion
         AbrirConexion(Cnn)
-        CancelarDescancelarVenta = Cmm.ExecuteReader
+        CancelarDescancelarVenta = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -711,7 +711,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         Cmm.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(Cnn)
-        DatosVenta = Cmm.ExecuteReader
+        DatosVenta = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -734,7 +734,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         Cmm.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(Cnn)
-        DatosVentaPorConsecutivo = Cmm.ExecuteReader
+        DatosVentaPorConsecutivo = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -756,7 +756,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Letra", SqlDbType.NChar, 10).Value = Letra
         Cmm.Parameters.Add("@Factura", SqlDbType.Int).Value = Factura
         AbrirConexion(Cnn)
-        DatosVentaPorFactura = Cmm.ExecuteReader
+        DatosVentaPorFactura = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -780,7 +780,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         Cmm.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(Cnn)
-        DatosVentaDetalle = Cmm.ExecuteReader
+        DatosVentaDetalle = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -805,7 +805,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         Cmm.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
         AbrirConexion(Cnn)
-        DatosVentaImpuestosDetalle = Cmm.ExecuteReader
+        DatosVentaImpuestosDetalle = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 #End Region
@@ -836,7 +836,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Cliente", SqlDbType.Int).Value = Cliente
         Cmm.Parameters.Add("@Facturadas", SqlDbType.Int).Value = Facturadas
         AbrirConexion(Cnn)
-        DatosVentasDiariasXFechaClienteFacturadas = Cmm.ExecuteReader
+        DatosVentasDiariasXFechaClienteFacturadas = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -867,7 +867,7 @@ Public Class clsMantOpCaja
         ' UsoCFDI is bound raw: Nothing leaves it unsent, and more than 5 characters are cut.
         Cmm.Parameters.Add("@UsoCFDI", SqlDbType.NVarChar, 5).Value = UsoCFDI
         AbrirConexion(Cnn)
-        DatosVentasDiariasXFechaClienteUsoFacturadas = Cmm.ExecuteReader
+        DatosVentasDiariasXFechaClienteUsoFacturadas = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -894,7 +894,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Cliente", SqlDbType.Int).Value = Cliente
         Cmm.Parameters.Add("@Facturadas", SqlDbType.Int).Value = Facturadas
         AbrirConexion(Cnn)
-        DatosVentasDiariasXFechaClienteFacturadasNV = Cmm.ExecuteReader
+        DatosVentasDiariasXFechaClienteFacturadasNV = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -916,7 +916,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Cliente", SqlDbType.Int).Value = Cliente
         Cmm.Parameters.Add("@Facturadas", SqlDbType.Int).Value = Facturadas
         AbrirConexion(Cnn)
-        DatosVentasDiariasXClienteFacturadas = Cmm.ExecuteReader
+        DatosVentasDiariasXClienteFacturadas = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -940,7 +940,7 @@ Public Class clsMantOpCaja
         ' Usuario is NChar(15), padded to 15 characters and cut beyond them.
         Cmm.Parameters.Add("@Usuario", SqlDbType.NChar, 15).Value = Usuario
         AbrirConexion(Cnn)
-        GrabarVenta = Cmm.ExecuteReader
+        GrabarVenta = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -997,7 +997,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@NumeroDeSerie", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(NumeroDeSerie, True)
         Cmm.Parameters.Add("@ValorEnPuntos", SqlDbType.Float).Value = ValorEnPuntos
         AbrirConexion(Cnn)
-        GrabarVentaDetalle = Cmm.ExecuteReader
+        GrabarVentaDetalle = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1033,7 +1033,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@ClaveImpuesto", SqlDbType.NVarChar, 3).Value = ClaveImpuesto
         Cmm.Parameters.Add("@Porcentaje", SqlDbType.Int).Value = Porcentaje
         AbrirConexion(Cnn)
-        GrabarDetalleDeImpuestosPorProducto = Cmm.ExecuteReader
+        GrabarDetalleDeImpuestosPorProducto = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1062,7 +1062,7 @@ Public Class clsMantOpCaja
         ' GrabarVenta.
         Cmm.Parameters.Add("@Usuario", SqlDbType.NChar, 15).Value = Usuario
         AbrirConexion(Cnn)
-        MoverCotizacionAVenta = Cmm.ExecuteReader
+        MoverCotizacionAVenta = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1080,7 +1080,7 @@ Public Class clsMantOpCaja
 
         Cmm.Parameters.Add("@Credito", SqlDbType.Int).Value = Credito
         AbrirConexion(Cnn)
-        ObtenerACOXCredito = Cmm.ExecuteReader
+        ObtenerACOXCredito = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1103,7 +1103,7 @@ Public Class clsMantOpCaja
         ' False, where the invoice fields use True.
         Cmm.Parameters.Add("@Observaciones", SqlDbType.NVarChar, 254).Value = oProcGenerales.ValidaNulosCampoA(Observaciones, False)
         AbrirConexion(Cnn)
-        RegrabarObservacionesVenta = Cmm.ExecuteReader
+        RegrabarObservacionesVenta = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1146,7 +1146,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@ImporteDeAnticipo", SqlDbType.Float).Value = ImporteDeAnticipo
         Cmm.Parameters.Add("@NumeroDePagos", SqlDbType.Int).Value = NumeroDePagos
         AbrirConexion(Cnn)
-        RegrabarClienteDeVenta = Cmm.ExecuteReader
+        RegrabarClienteDeVenta = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
 
     End Function
@@ -1174,7 +1174,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Meses", SqlDbType.NVarChar, 2).Value = oProcGenerales.ValidaNulosCampoA(Meses, False)
         Cmm.Parameters.Add("@Año", SqlDbType.NVarChar, 4).Value = oProcGenerales.ValidaNulosCampoA(Año, False)
         AbrirConexion(Cnn)
-        RegrabarEPMA = Cmm.ExecuteReader
+        RegrabarEPMA = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
 
     End Function
@@ -1203,7 +1203,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Vendedor", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Vendedor, False)
         Cmm.Parameters.Add("@PorcentajeDeComision", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PorcentajeDeComision, False)
         AbrirConexion(Cnn)
-        RegrabarVendedorDeVenta = Cmm.ExecuteReader
+        RegrabarVendedorDeVenta = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
 
     End Function
@@ -1229,7 +1229,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@LetraDeFactura", SqlDbType.NChar, 10).Value = oProcGenerales.ValidaNulosCampoA(LetraDeFactura, True)
         Cmm.Parameters.Add("@Version", SqlDbType.NChar, 3).Value = oProcGenerales.ValidaNulosCampoA(Version, True)
         AbrirConexion(Cnn)
-        RegrabarVentaFacturada = Cmm.ExecuteReader
+        RegrabarVentaFacturada = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1254,7 +1254,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Serie", SqlDbType.NChar, 10).Value = oProcGenerales.ValidaNulosCampoA(Serie, True)
         Cmm.Parameters.Add("@Folio", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Folio, True)
         AbrirConexion(Cnn)
-        RegrabarVentasFacturadas33G = Cmm.ExecuteReader
+        RegrabarVentasFacturadas33G = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1281,7 +1281,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@FechaDeFactura", SqlDbType.NChar, 50).Value = oProcGenerales.ValidaNulosCampoA(Fecha, True)
         Cmm.Parameters.Add("@VersionDeFactura", SqlDbType.NChar, 3).Value = oProcGenerales.ValidaNulosCampoA(Version, True)
         AbrirConexion(Cnn)
-        RegrabarVentasFacturadas40G = Cmm.ExecuteReader
+        RegrabarVentasFacturadas40G = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1304,7 +1304,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Cliente", SqlDbType.Int).Value = Cliente
         Cmm.Parameters.Add("@PuntosPorVentaC", SqlDbType.Float).Value = PuntosPorVentaC
         AbrirConexion(Cnn)
-        RestarPuntosAcumulados = Cmm.ExecuteReader
+        RestarPuntosAcumulados = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 
@@ -1348,7 +1348,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@HoraDelPago", SqlDbType.Char, 8).Value = HoraDelPago
 
         AbrirConexion(Cnn)
-        RegrabarPago = Cmm.ExecuteReader
+        RegrabarPago = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -1371,7 +1371,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         Cmm.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(Cnn)
-        ObtenerDomicilioDeEntrega = Cmm.ExecuteReader
+        ObtenerDomicilioDeEntrega = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -1406,7 +1406,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Recibe", SqlDbType.NVarChar, 254).Value = Recibe
         Cmm.Parameters.Add("@Observaciones", SqlDbType.NVarChar, 254).Value = Observaciones
         AbrirConexion(Cnn)
-        RegrabarDomicilioDeEntrega = Cmm.ExecuteReader
+        RegrabarDomicilioDeEntrega = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
     ''' <summary>
@@ -1428,7 +1428,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         Cmm.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
         AbrirConexion(Cnn)
-        BorrarDomicilioDeEntrega = Cmm.ExecuteReader
+        BorrarDomicilioDeEntrega = Cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 End Class
