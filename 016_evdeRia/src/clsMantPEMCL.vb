@@ -27,7 +27,7 @@ Public Class clsMantPEMCL
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -61,7 +61,7 @@ Public Class clsMantPEMCL
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -85,7 +85,7 @@ Public Class clsMantPEMCL
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -116,7 +116,7 @@ Public Class clsMantPEMCL
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -146,7 +146,7 @@ Public Class clsMantPEMCL
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -212,7 +212,7 @@ Public Class clsMantPEMCL
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -242,7 +242,7 @@ Public Class clsMantPEMCL
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -277,7 +277,7 @@ Public Class clsMantPEMCL
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -311,7 +311,7 @@ Public Class clsMantPEMCL
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -342,7 +342,7 @@ Public Class clsMantPEMCL
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -372,7 +372,7 @@ Public Class clsMantPEMCL
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
