@@ -30,7 +30,7 @@ Public Class clsMantParametrosGenerales
 
         ' CUARTO EJECUTAMOS EL COMANDO.
 
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
