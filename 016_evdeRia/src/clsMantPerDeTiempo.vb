@@ -30,7 +30,7 @@ Public Class clsMantPerDeTiempo
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -54,7 +54,7 @@ Public Class clsMantPerDeTiempo
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -93,7 +93,7 @@ Public Class clsMantPerDeTiempo
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -132,7 +132,7 @@ Public Class clsMantPerDeTiempo
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -159,7 +159,7 @@ Public Class clsMantPerDeTiempo
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
