@@ -30,7 +30,7 @@ Public Class clsMantPorcGenerales
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -53,7 +53,7 @@ Public Class clsMantPorcGenerales
         ' EJECUTAMOS EL COMANDO
 
         AbrirConexion(microConexion)
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -90,7 +90,7 @@ Public Class clsMantPorcGenerales
 
         ' CUARTO EJECUTAMOS EL COMANDO.
 
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -137,7 +137,7 @@ Public Class clsMantPorcGenerales
 
         ' CUARTO EJECUTAMOS EL COMANDO.
 
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -180,7 +180,7 @@ Public Class clsMantPorcGenerales
 
         ' CUARTO EJECUTAMOS EL COMANDO.
 
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
@@ -217,7 +217,7 @@ Public Class clsMantPorcGenerales
 
         ' CUARTO EJECUTAMOS EL COMANDO.
 
-        DataReaderTemporal = microComando.ExecuteReader
+        DataReaderTemporal = microComando.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return DataReaderTemporal
 
