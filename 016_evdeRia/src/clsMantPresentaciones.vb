@@ -28,7 +28,7 @@ Public Class clsMantPresentaciones
         ' ExecuteReader needs an open connection. The returned reader stays tied to it, so the
         ' results must be read while it is open.
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     ''' <summary>
     ''' Inserts a new presentation. No key is passed; only the data of the row is sent.
@@ -60,7 +60,7 @@ Public Class clsMantPresentaciones
         cmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function RegrabarDatosPresentacion(ByVal BdD As String, ByVal Srvr As String, ByVal Presentacion As Integer, ByVal Descripcion As String,
@@ -88,7 +88,7 @@ Public Class clsMantPresentaciones
         cmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -110,7 +110,7 @@ Public Class clsMantPresentaciones
         cmm.Parameters.Add("@Presentacion", SqlDbType.Int).Value = Presentacion
 
         AbrirConexion(cnn)
-        Return cmm.ExecuteReader
+        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
 
     End Function
 End Class
