@@ -42,9 +42,9 @@ Public Class clsMantProductos
         ' character 50 look identical to the procedure.
         objCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         AbrirConexion(objConn)
-        ' ExecuteReader is called without CommandBehavior, so closing the returned reader does not
-        ' by itself close objConn.
-        ConsultaDatosProducto = objCmd.ExecuteReader
+        ' ExecuteReader is called with CommandBehavior.CloseConnection, so closing the returned
+        ' reader also closes objConn.
+        ConsultaDatosProducto = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaDatosProductoXCDB(ByVal BdD As String, _
@@ -62,7 +62,7 @@ Public Class clsMantProductos
         PrepararComandoPA(objConn, objCmd, "sp_DatosProductoXCDB")
         objCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         AbrirConexion(objConn)
-        ConsultaDatosProductoXCDB = objCmd.ExecuteReader
+        ConsultaDatosProductoXCDB = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaProductosDeKit(ByVal BdD As String, _
@@ -84,7 +84,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         objCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         AbrirConexion(objConn)
-        ConsultaProductosDeKit = objCmd.ExecuteReader
+        ConsultaProductosDeKit = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function DatosProductoSinExistencia(ByVal BdD As String, _
@@ -102,7 +102,7 @@ Public Class clsMantProductos
         PrepararComandoPA(objConn, objCmd, "sp_DatosProductoSinExistencia")
         objCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         AbrirConexion(objConn)
-        DatosProductoSinExistencia = objCmd.ExecuteReader
+        DatosProductoSinExistencia = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -422,7 +422,7 @@ Public Class clsMantProductos
         PrepararComandoPA(objConn, objCmd, "sp_GrabarCodigoDeProducto")
         objCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         AbrirConexion(objConn)
-        GrabarCodigoDeProducto = objCmd.ExecuteReader
+        GrabarCodigoDeProducto = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -493,7 +493,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Descuento5", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(Descuento5, False)
         objCmd.Parameters.Add("@PrecioUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PrecioUnitario, False)
         AbrirConexion(objConn)
-        GrabarDatosProducto = objCmd.ExecuteReader
+        GrabarDatosProducto = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -535,7 +535,7 @@ Public Class clsMantProductos
         ' procedure gives that parameter a default.
         objCmd.Parameters.Add("@ProductoCancelado", SqlDbType.Bit).Value = ProductoCancelado
         AbrirConexion(objConn)
-        GrabarDatosProducto2 = objCmd.ExecuteReader
+        GrabarDatosProducto2 = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -584,7 +584,7 @@ Public Class clsMantProductos
         ' its first 10.
         objCmd.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
         AbrirConexion(objConn)
-        GrabarDatosProducto3 = objCmd.ExecuteReader
+        GrabarDatosProducto3 = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -613,7 +613,7 @@ Public Class clsMantProductos
         ' quantities keep double precision.
         objCmd.Parameters.Add("@CantidadDeProductos", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(Cantidad, False)
         AbrirConexion(objConn)
-        GrabarProductoDeKit = objCmd.ExecuteReader
+        GrabarProductoDeKit = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -681,7 +681,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Descuento5", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(Descuento5, False)
         objCmd.Parameters.Add("@PrecioUnitario", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(PrecioUnitario, False)
         AbrirConexion(objConn)
-        RegrabarDatosProducto = objCmd.ExecuteReader
+        RegrabarDatosProducto = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -710,7 +710,7 @@ Public Class clsMantProductos
         ' loses its last letter.
         objCmd.Parameters.Add("@ExtensionDeLaFoto", SqlDbType.NVarChar, 4).Value = oProcGenerales.ValidaNulosCampoA(ExtensionDeLaFoto, True)
         AbrirConexion(objConn)
-        RegrabarFotografia = objCmd.ExecuteReader
+        RegrabarFotografia = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -745,7 +745,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@MostrarPrecio", SqlDbType.Bit).Value = oProcGenerales.ValidaNulosCampoN(MostrarPrecio, True)
         objCmd.Parameters.Add("@TextoSiNoMostrarPrecio", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(TextoSiNoMostrarPrecio, True)
         AbrirConexion(objConn)
-        GrabarInformacionWeb = objCmd.ExecuteReader
+        GrabarInformacionWeb = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -772,7 +772,7 @@ Public Class clsMantProductos
         ' RegrabarImagenWeb.
         objCmd.Parameters.Add("@Nombre", SqlDbType.NVarChar, 60).Value = Nombre
         AbrirConexion(objConn)
-        GrabarImagenWeb = objCmd.ExecuteReader
+        GrabarImagenWeb = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function RegrabarImagenWeb(ByVal BdD As String, _
@@ -794,7 +794,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
         objCmd.Parameters.Add("@Nombre", SqlDbType.NVarChar, 60).Value = Nombre
         AbrirConexion(objConn)
-        RegrabarImagenWeb = objCmd.ExecuteReader
+        RegrabarImagenWeb = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -820,7 +820,7 @@ Public Class clsMantProductos
         ' Thumbnail follows the same rule as Fotografia: it must be a byte array or DBNull.Value.
         objCmd.Parameters.Add("@Thumbnail", SqlDbType.Image).Value = Thumbnail
         AbrirConexion(objConn)
-        RegrabarThumbnailWeb = objCmd.ExecuteReader
+        RegrabarThumbnailWeb = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -855,7 +855,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Producto4", SqlDbType.NVarChar, 50).Value = Producto4
         objCmd.Parameters.Add("@Usuario", SqlDbType.NVarChar, 15).Value = Usuario
         AbrirConexion(objConn)
-        RegistrarProductosEspecialesWeb = objCmd.ExecuteReader
+        RegistrarProductosEspecialesWeb = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1158,7 +1158,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@ProductoNuevo", SqlDbType.NVarChar, 50).Value = ProductoNuevo
         objCmd.Parameters.Add("@ProductoAnterior", SqlDbType.NVarChar, 50).Value = ProductoAnterior
         AbrirConexion(objConn)
-        CopiarPreciosDelProducto = objCmd.ExecuteReader
+        CopiarPreciosDelProducto = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1180,7 +1180,7 @@ Public Class clsMantProductos
         PrepararComandoPA(objConn, objCmd, "sp_EliminarProducto")
         objCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         AbrirConexion(objConn)
-        EliminarProducto = objCmd.ExecuteReader
+        EliminarProducto = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function BorrarProductos(ByVal BdD As String, _
@@ -1198,7 +1198,7 @@ Public Class clsMantProductos
         PrepararComandoPA(objConn, objCmd, "sp_BorrarProducto")
         objCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         AbrirConexion(objConn)
-        BorrarProductos = objCmd.ExecuteReader
+        BorrarProductos = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1221,7 +1221,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         objCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         AbrirConexion(objConn)
-        BorrarProductosDeKit = objCmd.ExecuteReader
+        BorrarProductosDeKit = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 
@@ -1264,7 +1264,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Usuario", SqlDbType.NVarChar, 15).Value = Usuario
         objCmd.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
         AbrirConexion(objConn)
-        ActualizarPrecioDeLista = objCmd.ExecuteReader
+        ActualizarPrecioDeLista = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1298,7 +1298,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Usuario", SqlDbType.NVarChar, 15).Value = Usuario
         objCmd.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
         AbrirConexion(objConn)
-        ActualizarCosto = objCmd.ExecuteReader
+        ActualizarCosto = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1340,7 +1340,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Usuario", SqlDbType.NVarChar, 15).Value = Usuario
         objCmd.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
         AbrirConexion(objConn)
-        ActualizarUtilidad = objCmd.ExecuteReader
+        ActualizarUtilidad = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1413,7 +1413,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Usuario", SqlDbType.NVarChar, 15).Value = Usuario
         objCmd.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
         AbrirConexion(objConn)
-        ActualizarDescuento = objCmd.ExecuteReader
+        ActualizarDescuento = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1440,7 +1440,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         objCmd.Parameters.Add("@IVA", SqlDbType.Float).Value = IVA
         AbrirConexion(objConn)
-        ActualizaPrecioMasIVA = objCmd.ExecuteReader
+        ActualizaPrecioMasIVA = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ActualizaPrecioMasAportacionExcenta(ByVal BdD As String, _
@@ -1462,7 +1462,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Familia", SqlDbType.Int).Value = Familia
         objCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         AbrirConexion(objConn)
-        ActualizaPrecioMasAportacionExcenta = objCmd.ExecuteReader
+        ActualizaPrecioMasAportacionExcenta = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1501,7 +1501,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Usuario", SqlDbType.NVarChar, 15).Value = Usuario
         objCmd.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
         AbrirConexion(objConn)
-        ActualizarPrecioDeVenta = objCmd.ExecuteReader
+        ActualizarPrecioDeVenta = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -1522,7 +1522,7 @@ Public Class clsMantProductos
         PrepararComandoPA(objConn, objCmd, "sp_ObtenerFotografia")
         objCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         AbrirConexion(objConn)
-        ObtenerFotografia = objCmd.ExecuteReader
+        ObtenerFotografia = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ActualizarFotografia(ByVal BdD As String, _
@@ -1545,7 +1545,7 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Fotografia", SqlDbType.Image).Value = oProcGenerales.ValidaNulosCampoN(Fotografia, True)
         objCmd.Parameters.Add("@ExtensionDeLaFoto", SqlDbType.NVarChar, 4).Value = oProcGenerales.ValidaNulosCampoA(ExtensionDeLaFoto, True)
         AbrirConexion(objConn)
-        ActualizarFotografia = objCmd.ExecuteReader
+        ActualizarFotografia = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
