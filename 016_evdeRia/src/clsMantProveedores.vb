@@ -29,7 +29,7 @@ Public Class clsMantProveedores
         AbrirConexion(cnnConsulta)
         ' The reader is returned still open, on a connection that is still open. The caller owns
         ' the reader and has to close it once it has read the results.
-        Return cmdConsulta.ExecuteReader
+        Return cmdConsulta.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ConsultaProveedoresPorNombre(ByVal BdD As String, ByVal Srvr As String) As SqlClient.SqlDataReader
@@ -44,7 +44,7 @@ Public Class clsMantProveedores
         PrepararConexion(cnnConsulta)
         PrepararComandoPA(cnnConsulta, cmdConsulta, "sp_ProveedoresPorNombre")
         AbrirConexion(cnnConsulta)
-        Return cmdConsulta.ExecuteReader
+        Return cmdConsulta.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
     Public Function ConsultaProveedoresPorEmpresa(ByVal BdD As String, ByVal Srvr As String, ByVal Empresa As String) As SqlClient.SqlDataReader
         Dim cnnConsulta As New SqlClient.SqlConnection
@@ -61,7 +61,7 @@ Public Class clsMantProveedores
         ' NVarChar(100). Text longer than 100 characters is cut in both cases.
         cmdConsulta.Parameters.Add("@Empresa", SqlDbType.NChar, 100).Value = Empresa
         AbrirConexion(cnnConsulta)
-        Return cmdConsulta.ExecuteReader
+        Return cmdConsulta.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -80,7 +80,7 @@ Public Class clsMantProveedores
         PrepararComandoPA(cnnConsulta, cmdConsulta, "sp_DatosProveedor")
         cmdConsulta.Parameters.Add("@Proveedor", SqlDbType.Int).Value = Proveedor
         AbrirConexion(cnnConsulta)
-        Return cmdConsulta.ExecuteReader
+        Return cmdConsulta.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ProveedorPorRFC(ByVal BdD As String, ByVal Srvr As String, ByVal RFC As String) As SqlClient.SqlDataReader
@@ -97,7 +97,7 @@ Public Class clsMantProveedores
         ' An RFC longer than 15 characters is cut to 15 before the lookup runs.
         cmdConsulta.Parameters.Add("@RFC", SqlDbType.NVarChar, 15).Value = RFC
         AbrirConexion(cnnConsulta)
-        Return cmdConsulta.ExecuteReader
+        Return cmdConsulta.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function ProveedoresSeleccionPorNombre(ByVal BdD As String, ByVal Srvr As String, ByVal Nombre As Object) As SqlClient.SqlDataReader
@@ -115,7 +115,7 @@ Public Class clsMantProveedores
         ' 100-character Char parameter.
         cmdConsulta.Parameters.Add("@CadenaDeBusqueda", SqlDbType.Char, 100).Value = oProcGenerales.ValidaNulosCampoA(Nombre, True)
         AbrirConexion(cnnConsulta)
-        Return cmdConsulta.ExecuteReader
+        Return cmdConsulta.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -185,7 +185,7 @@ Public Class clsMantProveedores
         cmdConsulta.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(FechaDeActualizacion, True)
 
         AbrirConexion(cnnConsulta)
-        Return cmdConsulta.ExecuteReader
+        Return cmdConsulta.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -244,7 +244,7 @@ Public Class clsMantProveedores
         cmdConsulta.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(FechaDeActualizacion, True)
 
         AbrirConexion(cnnConsulta)
-        Return cmdConsulta.ExecuteReader
+        Return cmdConsulta.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -271,7 +271,7 @@ Public Class clsMantProveedores
         cmdConsulta.Parameters.Add("@Bitacora", SqlDbType.Text).Value = Bitacora
 
         AbrirConexion(cnnConsulta)
-        Return cmdConsulta.ExecuteReader
+        Return cmdConsulta.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -293,7 +293,7 @@ Public Class clsMantProveedores
 
         cmdConsulta.Parameters.Add("@Proveedor", SqlDbType.Int).Value = Proveedor
         AbrirConexion(cnnConsulta)
-        Return cmdConsulta.ExecuteReader
+        Return cmdConsulta.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
 End Class
