@@ -37,7 +37,7 @@ Public Class clsMantTallas
         AVIRWTrnCmm.Parameters.Add("@Talla", SqlDbType.Int).Value = Talla
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
@@ -73,7 +73,7 @@ Public Class clsMantTallas
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
@@ -108,7 +108,7 @@ Public Class clsMantTallas
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
@@ -137,7 +137,7 @@ Public Class clsMantTallas
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
