@@ -33,7 +33,7 @@ Public Class clsMantTiposDeDocumento
         AVIRWTrnCmm.Parameters.Add("@Documento", SqlDbType.Int).Value = Documento
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
@@ -69,7 +69,7 @@ Public Class clsMantTiposDeDocumento
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
@@ -104,7 +104,7 @@ Public Class clsMantTiposDeDocumento
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
@@ -131,7 +131,7 @@ Public Class clsMantTiposDeDocumento
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
@@ -160,7 +160,7 @@ Public Class clsMantTiposDeDocumento
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
