@@ -35,7 +35,7 @@ Public Class clsMantTiposDeMovimiento
         AVIRWTrnCmm.Parameters.Add("@TipoDeMovimiento", SqlDbType.Int).Value = TipoDeMovimiento
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
@@ -74,7 +74,7 @@ Public Class clsMantTiposDeMovimiento
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
@@ -111,7 +111,7 @@ Public Class clsMantTiposDeMovimiento
         AVIRWTrnCmm.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(AVIRWTrnCnn)
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
     End Function
@@ -141,7 +141,7 @@ Public Class clsMantTiposDeMovimiento
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
@@ -170,7 +170,7 @@ Public Class clsMantTiposDeMovimiento
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
