@@ -35,7 +35,7 @@ Public Class clsMantTpoDeMoneda
         AVIRWTrnCmm.Parameters.Add("@TipoDeMoneda", SqlDbType.NVarChar, 3).Value = TipoDeMoneda
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
@@ -109,7 +109,7 @@ Public Class clsMantTpoDeMoneda
         AVIRWTrnCmm.Parameters.Add("@ValorSignificativo", SqlDbType.Bit).Value = ValorSignificativo
 
         AbrirConexion(AVIRWTrnCnn)
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
@@ -148,7 +148,7 @@ Public Class clsMantTpoDeMoneda
         AVIRWTrnCmm.Parameters.Add("@ValorDeVenta", SqlDbType.Float).Value = ValorDeVenta
 
         AbrirConexion(AVIRWTrnCnn)
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
@@ -216,7 +216,7 @@ Public Class clsMantTpoDeMoneda
         AVIRWTrnCmm.Parameters.Add("@ValorSignificativo", SqlDbType.Bit).Value = ValorSignificativo
 
         AbrirConexion(AVIRWTrnCnn)
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
     End Function
@@ -274,7 +274,7 @@ Public Class clsMantTpoDeMoneda
         AbrirConexion(AVIRWTrnCnn)
         ' The number arrives as rows of the reader. The caller must Read it before saving with it
         ' and close the reader when done.
-        Registros = AVIRWTrnCmm.ExecuteReader
+        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
 
         Return Registros
 
