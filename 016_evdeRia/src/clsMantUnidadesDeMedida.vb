@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Each method runs one stored procedure and returns its SqlDataReader still open. The caller reads
-''' and closes it. The connection opened here is never closed in this class, and ExecuteReader gets
-''' no CommandBehavior.
+''' and closes it. ExecuteReader gets CommandBehavior.CloseConnection, so closing the reader also
+''' closes the connection opened here.
 ''' </summary>
 Public Class clsMantUnidadesDeMedida
 
@@ -28,7 +28,7 @@ Public Class clsMantUnidadesDeMedida
         Comando_Sql.Parameters.Add("@UnidadDeMedida", SqlDbType.Int).Value = UnidadDeMedida
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosUnidadDeMedida = dr
     End Function
 
@@ -61,7 +61,7 @@ Public Class clsMantUnidadesDeMedida
         Comando_Sql.Parameters.Add("@FechaDeActualizacion", SqlDbType.VarChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarDatosUnidadDeMedida = dr
 
     End Function
@@ -90,7 +90,7 @@ Public Class clsMantUnidadesDeMedida
         Comando_Sql.Parameters.Add("@FechaDeActualizacion", SqlDbType.VarChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarDatosUnidadDeMedida = dr
 
     End Function
@@ -113,7 +113,7 @@ Public Class clsMantUnidadesDeMedida
         Comando_Sql.Parameters.Add("@UnidadDeMedida", SqlDbType.Int).Value = UnidadDeMedida
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         BorrarDatosUnidadDeMedida = dr
     End Function
 
