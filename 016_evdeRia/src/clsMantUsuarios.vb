@@ -22,7 +22,7 @@ Public Class clsMantUsuarios
         Comando_Sql.Parameters.Add("@Usuario", SqlDbType.Int).Value = UsuarioAConsultar
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         DatosUsuario = dr
     End Function
 
@@ -55,7 +55,7 @@ Public Class clsMantUsuarios
         Comando_Sql.Parameters.Add("@Ubicacion", SqlDbType.Char, 100).Value = Ubicacion
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarUsuario = dr
     End Function
 
@@ -83,7 +83,7 @@ Public Class clsMantUsuarios
         Comando_Sql.Parameters.Add("@Ubicacion", SqlDbType.Char, 100).Value = Ubicacion
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         RegrabarUsuario = dr
     End Function
 
@@ -106,7 +106,7 @@ Public Class clsMantUsuarios
         Comando_Sql.Parameters.Add("@Grupo", SqlDbType.Int).Value = Grupo
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         BorrarUsuario = dr
     End Function
 
@@ -128,7 +128,7 @@ Public Class clsMantUsuarios
         Comando_Sql.Parameters.Add("@Grupo", SqlDbType.Int).Value = Grupo
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         BorrarUsuariosDeUnGrupo = dr
     End Function
 
@@ -154,7 +154,7 @@ Public Class clsMantUsuarios
         Comando_Sql.Parameters.Add("@Grupo", SqlDbType.Int).Value = Grupo
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         ResetearContraseña = dr
 
     End Function
@@ -185,7 +185,7 @@ Public Class clsMantUsuarios
         Comando_Sql.Parameters.Add("@Password", SqlDbType.NVarChar, 4000).Value = Password
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         AsignarNuevaContraseña = dr
 
     End Function
