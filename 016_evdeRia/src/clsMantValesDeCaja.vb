@@ -29,7 +29,7 @@ Public Class clsMantValesDeCaja
         Comando_Sql.Parameters.Add("@ValeDeCaja", SqlDbType.Int).Value = ValeDeCaja
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         ConsultaDatosVDC = dr
     End Function
 
@@ -71,7 +71,7 @@ Public Class clsMantValesDeCaja
 
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         GrabarDatosValeDeCaja = dr
 
     End Function
@@ -96,7 +96,7 @@ Public Class clsMantValesDeCaja
         Comando_Sql.Parameters.Add("@ValeDeCaja", SqlDbType.Int).Value = ValeDeCaja
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader()
+        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
         CancelarValeDeCaja = dr
     End Function
 
