@@ -10,7 +10,7 @@ Public Class clsMantVendedores
         BaseDeDatos = BdD : Server = Srvr : PrepararConexion(cnn)
         PrepararComandoPA(cnn, cmd, "sp_VendedoresPorNombre")
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     ''' <summary>
@@ -26,6 +26,6 @@ Public Class clsMantVendedores
         PrepararComandoPA(cnn, cmd, "sp_DatosVendedor")
         cmd.Parameters.Add("@Vendedor", SqlDbType.Int).Value = Vendedor
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
