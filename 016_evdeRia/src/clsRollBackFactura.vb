@@ -13,7 +13,7 @@ Public Class clsRollBackFactura
         cmd.Parameters.Add("@Credito", SqlDbType.Int).Value = Credito
         cmd.Parameters.Add("@NumeroDeAbono", SqlDbType.Int).Value = NumeroDeAbono
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 
     Public Function RollBackFactura40PPD(ByVal BdD As String, ByVal Srvr As String, ByVal Credito As Integer, ByVal NumeroDeAbono As Integer) As SqlClient.SqlDataReader
@@ -26,6 +26,6 @@ Public Class clsRollBackFactura
         cmd.Parameters.Add("@Credito", SqlDbType.Int).Value = Credito
         cmd.Parameters.Add("@NumeroDeAbono", SqlDbType.Int).Value = NumeroDeAbono
         AbrirConexion(cnn)
-        Return cmd.ExecuteReader
+        Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
     End Function
 End Class
