@@ -22,7 +22,12 @@ Public Class clsMantExecutables
         cmm.Parameters.Add("@Executable", SqlDbType.NVarChar, 30).Value = Executable
 
         AbrirConexion(cnn)
-        DatosExecutables = cmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            DatosExecutables = cmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cnn.Close()
+            Throw
+        End Try
     End Function
 
 End Class
