@@ -102,6 +102,7 @@ Public Class clsMantFamilias
         Try
             RegistrosAfectador = Comando.ExecuteReader(CommandBehavior.CloseConnection)
         Catch Ex As Exception
+            Conexion.Close()
         End Try
         Return RegistrosAfectador
 
