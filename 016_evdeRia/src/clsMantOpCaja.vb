@@ -1339,6 +1339,7 @@ Public Class clsMantOpCaja
         Cmm.Parameters.Add("@ImporteEnMonedaExtranjera", SqlDbType.Float).Value = ImporteEnMonedaExtranjera
         Cmm.Parameters.Add("@ImporteEnDocumentos", SqlDbType.Float).Value = ImporteEnDocumentos
         Cmm.Parameters.Add("@ImporteEnDocumentosInternos", SqlDbType.Float).Value = ImporteEnDocumentosInternos
+        Cmm.Parameters.Add("@TotalPagado", SqlDbType.Float).Value = TotalPagado
         Cmm.Parameters.Add("@CambioEntregado", SqlDbType.Float).Value = CambioEntregado
         Cmm.Parameters.Add("@CambioEntregadoEnDocumentosInternos", SqlDbType.Float).Value = CambioEntregadoEnDocumentosInternos
         Cmm.Parameters.Add("@CajaDeRegistro", SqlDbType.Int).Value = CajaDeRegistro
