@@ -7,9 +7,9 @@ Module mdlDefinicionesGlobales
     Public Const MascaraMoneda As String = "$###,###,###,##0.00"
     Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
     ''' <summary>
-    ''' hh is the 12-hour clock with no AM/PM, so 13:05:00 displays as 01:05:00.
+    ''' HH is the 24-hour clock, so 13:05:00 displays as 13:05:00.
     ''' </summary>
-    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraHoraHMS As String = "HH:mm:ss"
     Public Const MascaraPuntos As String = "###,###,###,##0.00"
 
 End Module
