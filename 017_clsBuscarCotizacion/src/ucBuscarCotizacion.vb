@@ -104,13 +104,15 @@ Public Class ucBuscarCotizacion
                 lblCargando.Visible = True
                 Me.Refresh()
 
-                MiConsulta = oConsClientes.ConsultaClientesPorNombre(BaseDeDatos, Servidor)
-                oProcGenerales.LlenarCombo(cboCliente, ArrCliente, MiConsulta, "Cliente", "Nombre")
-                MiConsulta.Close()
-
-                cboCliente.Visible = True
-                lblCargando.Visible = False
-                Cursor = Cursors.Default
+                Try
+                    MiConsulta = oConsClientes.ConsultaClientesPorNombre(BaseDeDatos, Servidor)
+                    oProcGenerales.LlenarCombo(cboCliente, ArrCliente, MiConsulta, "Cliente", "Nombre")
+                    MiConsulta.Close()
+                Finally
+                    cboCliente.Visible = True
+                    lblCargando.Visible = False
+                    Cursor = Cursors.Default
+                End Try
             End If
         End If
 
@@ -165,7 +167,7 @@ Public Class ucBuscarCotizacion
         ' Bounds in Visual Basic are inclusive, so this holds gc_Columnas + 1 = 6 empty strings.
         ' AddItem only needs a blank row that the next lines fill.
         Dim Registro(gc_Columnas) As String
-        Dim MiConsulta As SqlDataReader
+        Dim MiConsulta As SqlDataReader = Nothing
         Dim cFiltroAdicional1 As String = ""
         Dim cFiltroAdicional2 As String = ""
         Dim MiVendedor As Integer = 0
@@ -233,10 +235,15 @@ Public Class ucBuscarCotizacion
                 End With
             Else
                 ' The grid is left with only its header row.
+                txtRegistro.Text = ""
                 MsgBox("No existen registros que cumplan el criterio de busqueda asignado.", MsgBoxStyle.Exclamation, "NO SE ENCONTRO INFORMACION")
             End If
         Catch
             MsgBox("No se pudieron obtener los registros. Error >" & Err.Description & "<", MsgBoxStyle.Exclamation, "ERROR DE LECTURA")
+        Finally
+            If MiConsulta IsNot Nothing AndAlso Not MiConsulta.IsClosed Then
+                MiConsulta.Close()
+            End If
         End Try
     End Sub
 
