@@ -67,11 +67,11 @@ Public Class frmDesgloseDeIVA
     End Sub
 
     Private Sub txtPrecioDeVenta_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtPrecioDeVenta.LostFocus, txtIVA.LostFocus, txtPorcentajeDeIVA.LostFocus, txtPrecioDesglosado.LostFocus
-        Call oProcGenerales.AplicaFormatoDeMoneda(sender, sender.text)
+        Call oProcGenerales.PintaFondoDelObjeto(sender, Color.White)
         Select Case sender.name
             Case "txtPorcentajeDeIVA"
             Case Else
-                Call oProcGenerales.PintaFondoDelObjeto(sender, Color.White)
+                Call oProcGenerales.AplicaFormatoDeMoneda(sender, sender.text)
         End Select
     End Sub
 
