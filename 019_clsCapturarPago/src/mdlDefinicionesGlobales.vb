@@ -10,7 +10,7 @@ Module mdlDefinicionesGlobales
     Public Const MascaraMoneda = "$###,###,###,##0.00"
     Public Const MascaraMonedaSS = "###,###,###,##0.00"
     Public Const MascaraFechaAMD = "yyyy-MM-dd"
-    Public Const MascaraHoraHMS = "hh:mm:ss"
+    Public Const MascaraHoraHMS = "HH:mm:ss"
     Public Const MascaraPuntos = "###,###,###,##0.00"
 
     '/* Indices de los TAB de Captura */
