@@ -270,6 +270,7 @@ Partial Public Class ucCapturaDePago
                 ' the value stays at 0.00.
                 txtValorDeCambio.Text = Format(Rs("Valor a la compra"), "###,##0.0000")
             End If
+            Rs.Close()
         End If
     End Sub
 
@@ -446,6 +447,7 @@ Partial Public Class ucCapturaDePago
         'LLENA EL COMBO DE TIPOS DE MONEDA PARA FORMAS DE MONEDA EXTRANJERA
         Rs = oConsTDM.ConsultaTiposDeMonedaPorNombre(pBaseDeDatos, pServidor)
         oProcGenerales.LlenarComboLlaveAlfabetica(cboTiposDeMoneda, ArrTDM, Rs, "Moneda", "Descripcion")
+        Rs.Close()
         ArrTDM = Nothing
 
         'LLENA EL COMBO QUE DETERMINA LOS TIPOS DE MONEDA PARA PAGAR EN DOCUMENTOS
@@ -553,7 +555,7 @@ Partial Public Class ucCapturaDePago
 
     Private Sub MostrarCombosPorRFCGenerico()
         ' The periodicity and month combos are shown and preset only for the two generic tax IDs.
-        If Replace(_taxId, "-", "") = "XAXX010101000" Or _taxId = "XEXX010101000" Then
+        If Replace(_taxId, "-", "") = "XAXX010101000" Or Replace(_taxId, "-", "") = "XEXX010101000" Then
             cboPeriodicidad.Visible = True
             cboPeriodicidad.Enabled = True
             cboPeriodicidad.SelectedIndex = 0
