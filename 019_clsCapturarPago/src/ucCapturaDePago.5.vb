@@ -261,6 +261,7 @@ Partial Public Class ucCapturaDePago
             Else
 
                 Dim reader As System.Xml.XmlTextReader = Nothing
+                Try
                 reader = New System.Xml.XmlTextReader(cCompletoName)
                 ' Without a resolver the reader does not fetch external DTDs or entities
                 ' referenced from the selected file.
@@ -347,6 +348,12 @@ Partial Public Class ucCapturaDePago
                             Debug.Print(">")
                     End Select
                 End While
+                Catch ex As System.Xml.XmlException
+                    MsgBox("El archivo seleccionado no es un archivo XML válido.", MsgBoxStyle.Critical, "TIPO DE ARCHIVO NO VALIDO")
+                    Exit Sub
+                Finally
+                    If reader IsNot Nothing Then reader.Close()
+                End Try
             End If
 
             Dim ofrmMuestraInformacion As New frmMuestraInformacion
@@ -354,39 +361,39 @@ Partial Public Class ucCapturaDePago
             With ofrmMuestraInformacion
                 ' All values read are shown in a modal dialog first. They are copied into the
                 ' payment controls only after it is closed and disposed.
-                .txtFecha.Text = FechaOperacion.ToString.Trim
-                .txtHora.Text = HoraOperacion.ToString.Trim
-                .txtSPEI.Text = ClaveSPEI.ToString.Trim
-                .txtCertificado.Text = CertPago.ToString.Trim
-                .txtCadena.Text = CadPago.ToString.Trim
-                .txtSello.Text = SelloPago.ToString.Trim
-                .txtEBanco.Text = EBanco.ToString.Trim
-                .txtECuenta.Text = ECuenta.ToString.Trim
-                .txtENombre.Text = ENombre.ToString.Trim
-                .txtERFC.Text = _payerTaxId.ToString.Trim
-                .txtETipoDeCuenta.Text = ETipoCuenta.ToString.Trim
-                .txtRBanco.Text = RBanco.ToString.Trim
-                .txtRCuenta.Text = RCuenta.ToString.Trim
-                .txtRNombre.Text = RNombre.ToString.Trim
-                .txtRRFC.Text = _receiverTaxId.ToString.Trim
-                .txtRTipoDeCuenta.Text = RTipoCuenta.ToString.Trim
-                .txtRConcepto.Text = RConcepto.ToString.Trim
-                .txtRMonto.Text = RMontoPago.ToString.Trim
-                .txtRIVA.Text = RIVA.ToString.Trim
+                .txtFecha.Text = String.Concat(FechaOperacion).Trim
+                .txtHora.Text = String.Concat(HoraOperacion).Trim
+                .txtSPEI.Text = String.Concat(ClaveSPEI).Trim
+                .txtCertificado.Text = String.Concat(CertPago).Trim
+                .txtCadena.Text = String.Concat(CadPago).Trim
+                .txtSello.Text = String.Concat(SelloPago).Trim
+                .txtEBanco.Text = String.Concat(EBanco).Trim
+                .txtECuenta.Text = String.Concat(ECuenta).Trim
+                .txtENombre.Text = String.Concat(ENombre).Trim
+                .txtERFC.Text = String.Concat(_payerTaxId).Trim
+                .txtETipoDeCuenta.Text = String.Concat(ETipoCuenta).Trim
+                .txtRBanco.Text = String.Concat(RBanco).Trim
+                .txtRCuenta.Text = String.Concat(RCuenta).Trim
+                .txtRNombre.Text = String.Concat(RNombre).Trim
+                .txtRRFC.Text = String.Concat(_receiverTaxId).Trim
+                .txtRTipoDeCuenta.Text = String.Concat(RTipoCuenta).Trim
+                .txtRConcepto.Text = String.Concat(RConcepto).Trim
+                .txtRMonto.Text = String.Concat(RMontoPago).Trim
+                .txtRIVA.Text = String.Concat(RIVA).Trim
                 .ShowDialog(Me)
                 .Dispose()
             End With
 
             '--Actualización de controles
 
-            cboInstEmisora.Text = EBanco.ToString.Trim
-            cboCuentaEmisora.Text = ECuenta.ToString.Trim
+            cboInstEmisora.Text = String.Concat(EBanco).Trim
+            cboCuentaEmisora.Text = String.Concat(ECuenta).Trim
             ' The document number is cleared. The document value is taken from the receipt's
             ' MontoPago.
             txtNumeroDeDocumento.Text = ""
-            cboInstReceptora.Text = RBanco.ToString.Trim
-            cboCuentaReceptora.Text = RCuenta.ToString.Trim
-            txtValorDeDocumento.Text = RMontoPago.ToString.Trim
+            cboInstReceptora.Text = String.Concat(RBanco).Trim
+            cboCuentaReceptora.Text = String.Concat(RCuenta).Trim
+            txtValorDeDocumento.Text = String.Concat(RMontoPago).Trim
             ' This marks the payment data as read from a receipt file.
             SPEI = True
         End If
