@@ -184,8 +184,8 @@ Public Class clsFactura
             RAF_PDF = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas PDF").ToString.Trim
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas XML").ToString.Trim
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivos log").ToString.Trim
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")
+            If IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")) Then binarioKey = Nothing Else binarioKey = dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")
+            If IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")) Then binarioCer = Nothing Else binarioCer = dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")
             NombreKey = dsInformacion.Tables("Almacen").Rows(0).Item("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0).Item("NombreCer").ToString.Trim
         Else
@@ -311,11 +311,15 @@ Public Class clsFactura
                 If IO.File.Exists(RAU & "cadenaoriginal_3_2.xslt") = False Then
                     CodError = "CO32.XSLT" : MsgError = "No existe el archivo cadena original xslt correspondiente. PROCESO CANCELADO"
                     If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
+                    iAv.Hide()
+                    iAv.Dispose()
                     Exit Sub
                 End If
                 If IO.File.Exists(RAU & "utilerias.xslt") = False Then
                     CodError = "UTILERIAS.XSLT" : MsgError = "No existe el archivo utilerias xslt correspondiente. PROCESO CANCELADO"
                     If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
+                    iAv.Hide()
+                    iAv.Dispose()
                     Exit Sub
                 End If
                 ' All three files checked here have to be in RAU. The XML is the one from the
@@ -323,6 +327,8 @@ Public Class clsFactura
                 If IO.File.Exists(RAU & "factura" & Comprobante.folio & ".xml") = False Then
                     CodError = "FACTURA.XML" : MsgError = "No existe el archivo de factura XML correspondiente. PROCESO CANCELADO"
                     If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
+                    iAv.Hide()
+                    iAv.Dispose()
                     Exit Sub
                 End If
                 Dim mTransform As Xml.Xsl.XslCompiledTransform = New Xml.Xsl.XslCompiledTransform()
@@ -358,12 +364,16 @@ Public Class clsFactura
                         CodError = "ERR:PEM" : MsgError = "No se genero el archivo (.pem). PROCESO CANCELADO"
                         If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
                         BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.folio)
+                        iAv.Hide()
+                        iAv.Dispose()
                         Exit Sub
                     End If
                 Catch ex As Exception
                     CodError = "ERR:PEM" : MsgError = "No se genero el archivo (.pem). PROCESO CANCELADO"
                     If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
                     BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.folio)
+                    iAv.Hide()
+                    iAv.Dispose()
                     Exit Sub
                 End Try
                 Dim llave As String = Nothing
@@ -383,6 +393,8 @@ Public Class clsFactura
                 If sello.Trim = "" Then
                     If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
                     BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.folio)
+                    iAv.Hide()
+                    iAv.Dispose()
                     Exit Sub
                 End If
                 If IO.File.Exists(RAU & NombreCer.Trim) Then IO.File.Delete(RAU & NombreCer.Trim)
@@ -397,12 +409,16 @@ Public Class clsFactura
                         CodError = "ERR:CER.TXT" : MsgError = "No se genero el archivo del certificado(.txt). PROCESO CANCELADO"
                         If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
                         BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.folio)
+                        iAv.Hide()
+                        iAv.Dispose()
                         Exit Sub
                     End If
                 Catch ex As Exception
                     CodError = "ERR:CER.TXT" : MsgError = "No se genero el archivo del certificado(.txt). PROCESO CANCELADO"
                     If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
                     BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.folio)
+                    iAv.Hide()
+                    iAv.Dispose()
                     Exit Sub
                 End Try
                 'Registramos el sello en el comprobante
@@ -471,6 +487,7 @@ Public Class clsFactura
                                 MsgBox("No se pudo registrar el numero de factura en la venta")
                             End If
                         End If
+                        rs2.Close()
                     End If
                 Else
                     If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
@@ -525,13 +542,20 @@ Public Class clsFactura
                 Complemento.CadenaOriginal &= Complemento.FechaTimbrado & "|"
                 Complemento.CadenaOriginal &= Complemento.SelloCFD & "|"
                 Complemento.CadenaOriginal &= Complemento.noCertificadoSAT & "||"
+                Dim bMovioXML As Boolean = True
                 Try
                     ' The final name is the emisor RFC, "_factura_", the first 10 characters of
                     ' fecha with dashes removed, "_", and then serie and folio. A fecha starting
                     ' "yyyy-MM-dd" with serie "A" and folio "15" gives
-                    ' RFC_factura_yyyyMMdd_A15.xml. Both moves share one Try, so if the first
-                    ' fails the second is skipped, and errors are ignored.
+                    ' RFC_factura_yyyyMMdd_A15.xml. A failed XML move is reported and that file is
+                    ' not stored below; a failed log move is ignored.
                     IO.File.Move(RAU & "factura" & Comprobante.folio & ".xml", RAF_XML & Emisor.rfc.Trim & "_factura_" & Replace(Mid(Comprobante.fecha.Trim, 1, 10), "-", "") & "_" & Comprobante.serie.Trim & Comprobante.folio.Trim & ".xml")
+                Catch ex As Exception
+                    bMovioXML = False
+                    CodError = "ERR:MOVER.XML" : MsgError = "No se pudo mover el archivo de factura XML a la ruta de facturas. " & ex.Message
+                    If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
+                End Try
+                Try
                     IO.File.Move(RAU & "logShellErr_CO" & Comprobante.folio & ".txt", RAF_LOG & "logShellErr_CO" & Emisor.rfc.Trim & "_factura_" & Replace(Mid(Comprobante.fecha.Trim, 1, 10), "-", "") & "_" & Comprobante.serie.Trim & Comprobante.folio.Trim & ".txt")
                 Catch ex As Exception
 
@@ -541,8 +565,8 @@ Public Class clsFactura
                 BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.folio)
                 iAv.GrabandoInformacion = True
                 ' Each save below only runs when the previous one returns a row with Resultado
-                ' "OK". The first empty or non-OK result silently skips every later save, yet the
-                ' run still goes on to store the XML and print. The reader is closed before rs is
+                ' "OK". The first empty or non-OK result skips every later save and sets CodError,
+                ' yet the run still goes on to store the XML and print. The reader is closed before rs is
                 ' reused.
                 rs = oMantCFDI32.GrabarDatosComprobante32(BDD, SRV, Almacen, Caja, Operacion, Consecutivo, "S")
                 If rs.HasRows = True Then
@@ -590,7 +614,7 @@ Public Class clsFactura
                                                                                 ' transfer taxes are then attached to a concept by
                                                                                 ' matching Secuencia, not by position.
                                                                                 For indice = 0 To UBound(Conceptos.cantidad)
-                                                                                    rs = oMantCFDI32.GrabarDatosConceptos32(BDD, SRV, Almacen, Caja, Operacion, Consecutivo, Conceptos.Secuencia(indice), Conceptos.cantidad(indice), Conceptos.unidad(indice), Conceptos.noIdentificacion(indice), Conceptos.descripcion(indice), Conceptos.valorUnitario(indice), Conceptos.importe(indice), ConceptosCP.Numero(indice))
+                                                                                    rs = oMantCFDI32.GrabarDatosConceptos32(BDD, SRV, Almacen, Caja, Operacion, Consecutivo, Conceptos.Secuencia(indice), Conceptos.cantidad(indice), Conceptos.unidad(indice), Conceptos.noIdentificacion(indice), Conceptos.descripcion(indice), Conceptos.valorUnitario(indice), Conceptos.importe(indice), If(Not IsNothing(ConceptosCP.Numero) AndAlso indice <= UBound(ConceptosCP.Numero), ConceptosCP.Numero(indice), ""))
                                                                                     If rs.HasRows = True Then
                                                                                         rs.Read()
                                                                                         If rs.Item("Resultado") = "OK" Then
@@ -619,6 +643,10 @@ Public Class clsFactura
                                                                                             End If
                                                                                         End If
                                                                                     End If
+                                                                                    If Not rs.IsClosed Then
+                                                                                        rs.Close()
+                                                                                        CodError = "ERR:GRABAR.CFDI" : MsgError = "No se pudo registrar completamente la informacion de la factura en la base de datos. Notifique a su administrador de sistemas."
+                                                                                    End If
                                                                                 Next
                                                                             End If
                                                                         End If
@@ -636,6 +664,11 @@ Public Class clsFactura
                         End If
                     End If
                 End If
+                If Not rs.IsClosed Then
+                    rs.Close()
+                    CodError = "ERR:GRABAR.CFDI" : MsgError = "No se pudo registrar completamente la informacion de la factura en la base de datos. Notifique a su administrador de sistemas."
+                End If
+                If CodError = "ERR:GRABAR.CFDI" Then If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
                 'Grabamos el PDF y el XML
                 iAv.GInformacion = True
                 iAv.Refresh()
@@ -645,7 +678,7 @@ Public Class clsFactura
                 ' Arch2. The PDF and cancellation arguments are empty, so only the XML is stored.
                 Dim Arch2 As String = Emisor.rfc.Trim & "_factura_" & Replace(Mid(Comprobante.fecha.Trim, 1, 10), "-", "") & "_" & Comprobante.serie.Trim & Comprobante.folio.Trim & ".xml"
                 Dim Arch1 As String = RAF_XML & Emisor.rfc.Trim & "_factura_" & Replace(Mid(Comprobante.fecha.Trim, 1, 10), "-", "") & "_" & Comprobante.serie.Trim & Comprobante.folio.Trim & ".xml"
-                GrabarPDFyXML(Almacen, Caja, Operacion, Consecutivo, "", "", Arch2, Arch1, "", "")
+                If bMovioXML Then GrabarPDFyXML(Almacen, Caja, Operacion, Consecutivo, "", "", Arch2, Arch1, "", "")
                 iAv.GenerandoImpresion = True
                 oRptFact32.GenerarReporteDeFactura(SRV, BDD, Almacen, Caja, Operacion, Consecutivo, "")
             End If
@@ -787,9 +820,9 @@ Public Class clsFactura
         If Ret = 0 Then If Len(RAF_XML.Trim) = 0 Then Return 2
         If Ret = 0 Then If Len(RAF_LOG.Trim) = 0 Then Return 7
         'Si no esta registrado el archivo key
-        If Ret = 0 Then If IsDBNull(binarioKey) Then Return 3
+        If Ret = 0 Then If IsNothing(binarioKey) Then Return 3
         'Si no esta registrado el archivo cer
-        If Ret = 0 Then If IsDBNull(binarioCer) Then Return 4
+        If Ret = 0 Then If IsNothing(binarioCer) Then Return 4
         'Si no esta registrado el nombre del archivo del key
         If Ret = 0 Then If Len(NombreKey.Trim) = 0 Then Return 5
         'Si no esta registrado el nombre del archivo del cer
@@ -897,12 +930,12 @@ Public Class clsFactura
             w.WriteEndElement()
         End If
         'Generar el elemento hijo RegimenFiscal
-        w.WriteStartElement("cfdi:RegimenFiscal")
         For indice = 0 To UBound(RF.Regimen)
+            w.WriteStartElement("cfdi:RegimenFiscal")
             w.WriteAttributeString("Regimen", RF.Regimen(indice))
+            'Cerrar el hijo RegimenFiscal 
+            w.WriteEndElement()
         Next
-        'Cerrar el hijo RegimenFiscal 
-        w.WriteEndElement()
         'Cerrar el hijo Emisor 
         w.WriteEndElement()
         'Generar el elemento hijo Receptor 
@@ -1091,10 +1124,10 @@ Public Class clsFactura
             Complemento.SelloSAT = Respuesta.FirstChild.Attributes.GetNamedItem("selloSAT").Value
         Else
             sb = New Text.StringBuilder
-            sb.Append("\n")
+            sb.Append(vbCrLf)
             ' Every Error element anywhere in the response adds one "codigo - mensaje" entry.
             For Each nodo As Xml.XmlNode In Respuesta.SelectNodes("//Error")
-                sb.Append(nodo.Attributes.GetNamedItem("codigo").Value & " - " & nodo.Attributes.GetNamedItem("mensaje").Value & "\n")
+                sb.Append(nodo.Attributes.GetNamedItem("codigo").Value & " - " & nodo.Attributes.GetNamedItem("mensaje").Value & vbCrLf)
             Next
             MsgBox(sb.ToString)
             CodError = "ERR:TIMBRADO"
