@@ -178,8 +178,8 @@ Public Class clsFactura33PPD
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivos log").ToString.Trim
             ' The key and certificate come as raw bytes from the Almacen row and are written to
             ' disk only while the seal is being generated.
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey"))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer"))
             NombreKey = dsInformacion.Tables("Almacen").Rows(0).Item("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0).Item("NombreCer").ToString.Trim
         Else
@@ -298,12 +298,16 @@ Public Class clsFactura33PPD
                     CodError = "CO33.XSLT"
                     MsgError = "No existe el archivo cadena original xslt correspondiente. PROCESO CANCELADO"
                     If TipoDeProceso Then MsgBox(CodError & " " & MsgError)
+                    FormAvance.Hide()
+                    FormAvance.Dispose()
                     Exit Sub
                 End If
                 If Not System.IO.File.Exists(RAU & "utilerias.xslt") Then
                     CodError = "UTILERIAS.XSLT"
                     MsgError = "No existe el archivo utilerias xslt correspondiente. PROCESO CANCELADO"
                     If TipoDeProceso Then MsgBox(CodError & " " & MsgError)
+                    FormAvance.Hide()
+                    FormAvance.Dispose()
                     Exit Sub
                 End If
                 ' The XML file name depends only on Folio, so two receipts with the same Folio in
@@ -312,6 +316,8 @@ Public Class clsFactura33PPD
                     CodError = "FACTURA.XML"
                     MsgError = "No existe el archivo de factura XML correspondiente. PROCESO CANCELADO"
                     If TipoDeProceso Then MsgBox(CodError & " " & MsgError)
+                    FormAvance.Hide()
+                    FormAvance.Dispose()
                     Exit Sub
                 End If
                 'Generamos la variable de la manipulación XML
@@ -349,6 +355,8 @@ Public Class clsFactura33PPD
                         MsgError = "No se genero el archivo (.pem). PROCESO CANCELADO"
                         If TipoDeProceso Then MsgBox(CodError & " " & MsgError)
                         BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante3_3.Folio)
+                        FormAvance.Hide()
+                        FormAvance.Dispose()
                         Exit Sub
                     End If
                 Catch ex As Exception
@@ -356,6 +364,8 @@ Public Class clsFactura33PPD
                     MsgError = "No se genero el archivo (.pem). PROCESO CANCELADO"
                     If TipoDeProceso Then MsgBox(CodError & " " & MsgError)
                     BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante3_3.Folio)
+                    FormAvance.Hide()
+                    FormAvance.Dispose()
                     Exit Sub
                 End Try
                 'Generamos el sello
@@ -375,6 +385,8 @@ Public Class clsFactura33PPD
                 If Sello.Trim = "" Then
                     If TipoDeProceso Then MsgBox(CodError & " " & MsgError)
                     BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante3_3.Folio)
+                    FormAvance.Hide()
+                    FormAvance.Dispose()
                     Exit Sub
                 End If
                 'Guardamos en disco duro el archivo cer en formato txt
@@ -390,6 +402,8 @@ Public Class clsFactura33PPD
                         MsgError = "No se genero el archivo del certificado(.txt). PROCESO CANCELADO"
                         If TipoDeProceso Then MsgBox(CodError & " " & MsgError)
                         BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante3_3.Folio)
+                        FormAvance.Hide()
+                        FormAvance.Dispose()
                         Exit Sub
                     End If
                 Catch ex As Exception
@@ -397,6 +411,8 @@ Public Class clsFactura33PPD
                     MsgError = "No se genero el archivo del certificado(.txt). PROCESO CANCELADO"
                     If TipoDeProceso Then MsgBox(CodError & " " & MsgError)
                     BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante3_3.Folio)
+                    FormAvance.Hide()
+                    FormAvance.Dispose()
                     Exit Sub
                 End Try
                 FormAvance.SellandoFactura = True
@@ -534,17 +550,23 @@ Public Class clsFactura33PPD
                 End If
                 Complemento.CadenaOriginal &= Complemento.SelloCFD & "|"
                 Complemento.CadenaOriginal &= Complemento.NoCertificadoSAT & "||"
+                Dim bMovioXML As Boolean = True
                 Try
                     ' The stored name follows the pattern
                     ' <Rfc>_factura_<yyyymmdd>_<Serie><Folio>.xml, where yyyymmdd comes from the
                     ' first 10 characters of Fecha with the dashes removed. NombreDelXMl and
                     ' RutaDelXMl further down must build the same name. Both moves are inside one
-                    ' Try, so if the first move fails the log move is not attempted, and no error
-                    ' is reported.
+                    ' Try, so if the first move fails the log move is not attempted, and the error
+                    ' is reported through CodError and MsgError.
                     System.IO.File.Move(RAU & "factura" & Comprobante3_3.Folio & ".xml", RAF_XML & Emisor.Rfc.Trim & "_factura_" & Replace(Mid(Comprobante3_3.Fecha.Trim, 1, 10), "-", "") & "_" & Comprobante3_3.Serie.Trim & Comprobante3_3.Folio.Trim & ".xml")
                     System.IO.File.Move(RAU & "logShellErr_CO" & Comprobante3_3.Folio & ".txt", RAF_LOG & "logShellErr_CO" & Emisor.Rfc.Trim & "_factura_" & Replace(Mid(Comprobante3_3.Fecha.Trim, 1, 10), "-", "") & "_" & Comprobante3_3.Serie.Trim & Comprobante3_3.Folio.Trim & ".txt")
                 Catch ex As Exception
-
+                    If System.IO.File.Exists(RAU & "factura" & Comprobante3_3.Folio & ".xml") Then
+                        bMovioXML = False
+                        CodError = "ERR:MOVER.XML"
+                        MsgError = "No se pudo colocar el archivo XML sellado en la ruta de facturas XML. " & ex.Message
+                        If TipoDeProceso Then MsgBox(CodError & " " & MsgError)
+                    End If
                 End Try
                 ' Runs after the move, so the temporary key, certificate, cadena original and QR
                 ' files never remain in RAU on the success path.
@@ -648,7 +670,7 @@ Public Class clsFactura33PPD
                                             For im = 0 To UpImpuestos
                                                 If Not IsNothing(Traslado.impuesto(im)) Then
                                                     If Traslado.Secuencia(im) = Concepto.Secuencia(i) Then
-                                                        rsResultado = oMantCFDI33PPD.GrabarDatosImpuestosRT33PPD(BDD, SRV, Credito, NumeroDeAbono, Secuencia, Retencion.Base(im), "T", Retencion.impuesto(im), Retencion.TipoFactor(im), Retencion.TasaOCuota(im), Retencion.importe(im), Retencion.ClaveImpuesto(im), Retencion.Porcentaje(im))
+                                                        rsResultado = oMantCFDI33PPD.GrabarDatosImpuestosRT33PPD(BDD, SRV, Credito, NumeroDeAbono, Secuencia, Traslado.Base(im), "T", Traslado.impuesto(im), Traslado.TipoFactor(im), Traslado.TasaOCuota(im), Traslado.importe(im), Traslado.ClaveImpuesto(im), Traslado.Porcentaje(im))
                                                         rsResultado.Close()
                                                     End If
                                                 End If
@@ -682,7 +704,7 @@ Public Class clsFactura33PPD
                                                                     Dim UpImpuestosCPA As Integer = 0
                                                                     UpImpuestosCPA = UBound(Aduana.NumeroPedimento)
                                                                     For impCP = 0 To UpImpuestosCPA
-                                                                        If Aduana.Secuencia(icp) = Concepto.Secuencia(i) Then
+                                                                        If Aduana.Secuencia(impCP) = Concepto.Secuencia(i) Then
                                                                             rsResultado = oMantCFDI33PPD.GrabarDatosIAPorParte33PPD(BDD, SRV, Credito, NumeroDeAbono, Secuencia, ComplementoAduana.NumeroPedimento(impCP))
                                                                             rsResultado.Close()
                                                                         End If
@@ -705,6 +727,7 @@ Public Class clsFactura33PPD
                             ' The QR image is stored as BMP bytes, or as DBNull when there is no
                             ' PictureBox.
                             rsResultado = oMantCFDI33PPD.RegrabarDatosComplementoTFD33PPD(BDD, SRV, Credito, NumeroDeAbono, Complemento.Version, Complemento.UUID, Complemento.FechaTimbrado, Complemento.RfcProvCertif, Complemento.Leyenda, Complemento.SelloCFD, Complemento.NoCertificadoSAT, Complemento.SelloSAT, Image2Bytes(PictureBox1), Complemento.CadenaOriginal)
+                            rsResultado.Close()
                         End If
                         If bInsertoEICP Then
                             ' Each saved payment returns its NumeroDePago, which is kept in
@@ -717,11 +740,14 @@ Public Class clsFactura33PPD
                                     rsResultado.Read()
                                     If rsResultado("Resultado") = "OK" Then
                                         Pedimento = rsResultado("NumeroDePago")
+                                        rsResultado.Close()
                                         For icdr = 0 To UBound(ComplementoDocumentoRelacionado.IdDocumento)
                                             rsResultado = oMantCFDI33PPD.GrabarDatosDoctoRelacionado33PPD(BDD, SRV, Receptor.Numero, Pedimento, Credito, NumeroDeAbono, ComplementoDocumentoRelacionado.IdDocumento(icdr), ComplementoDocumentoRelacionado.Serie(icdr), ComplementoDocumentoRelacionado.Folio(icdr), ComplementoDocumentoRelacionado.MonedaDR(icdr), ComplementoDocumentoRelacionado.TipoCambioDR(icdr), ComplementoDocumentoRelacionado.MetodoDePagoDR(icdr), ComplementoDocumentoRelacionado.ImpSaldAnt(icdr), ComplementoDocumentoRelacionado.ImpPagado(icdr), ComplementoDocumentoRelacionado.ImpSaldoInsoluto(icdr))
+                                            rsResultado.Close()
                                         Next icdr
                                     End If
                                 End If
+                                rsResultado.Close()
                             Next icpp
                         End If
                     End If
@@ -739,8 +765,10 @@ Public Class clsFactura33PPD
                 ' The report reads the stored data back using Receptor.Numero, the last
                 ' NumeroDePago, the credit and the payment number.
                 oRptFact33PPD.GenerarReporteDeFactura33PPD(SRV, BDD, Receptor.Numero, Pedimento, Credito, NumeroDeAbono, "", NombreDelPDF, RutaDelPDF)
-                NombreXML = NombreDelXMl
-                ArchivoXML = RutaDelXMl
+                If bMovioXML Then
+                    NombreXML = NombreDelXMl
+                    ArchivoXML = RutaDelXMl
+                End If
                 NombrePDF = NombreDelPDF
                 ArchivoPDF = RutaDelPDF
             End If
@@ -840,12 +868,12 @@ Public Class clsFactura33PPD
             End If
         End If
         If ValidaArchivosBaseSAT = 0 Then
-            If IsDBNull(binarioKey) Then
+            If IsNothing(binarioKey) Then
                 ValidaArchivosBaseSAT = 3
             End If
         End If
         If ValidaArchivosBaseSAT = 0 Then
-            If IsDBNull(binarioCer) Then
+            If IsNothing(binarioCer) Then
                 ValidaArchivosBaseSAT = 4
             End If
         End If
