@@ -13,7 +13,12 @@ Public Class clsMantImpresoras
         Cmm.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         AbrirConexion(cnn)
-        Return Cmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            Return Cmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cnn.Close()
+            Throw
+        End Try
     End Function
 
 
@@ -33,7 +38,12 @@ Public Class clsMantImpresoras
         Cmm.Parameters.Add("@NombreImpresora", SqlDbType.NVarChar, 255).Value = oProcGenerales.ValidaNulosCampoA(NombreImpresora, True)
         Cmm.Parameters.Add("@RutaImpresora", SqlDbType.NVarChar, 255).Value = oProcGenerales.ValidaNulosCampoA(RutaImpresora, True)
         AbrirConexion(cnn)
-        Return Cmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            Return Cmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cnn.Close()
+            Throw
+        End Try
     End Function
 
 
