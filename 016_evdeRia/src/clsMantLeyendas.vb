@@ -44,7 +44,12 @@ Public Class clsMantLeyendas
         _Comando.Parameters.Add("@Usuario", SqlDbType.NChar, 15).Value = UsuarioAGrabar
         _Comando.Parameters.Add("@FechaDeActualizacion", SqlDbType.NChar, 10).Value = FechaDeActualizacion
         AbrirConexion(_Conexion)
-        Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            _Conexion.Close()
+            Throw
+        End Try
 
     End Function
     ''' <summary>
