@@ -272,7 +272,12 @@ Public Class clsMantListasDePrecios
 
             AbrirConexion(cnn)
 
-            RegrabarPrecioEnLDP = cmm.ExecuteReader(CommandBehavior.CloseConnection)
+            Try
+                RegrabarPrecioEnLDP = cmm.ExecuteReader(CommandBehavior.CloseConnection)
+            Catch
+                cnn.Close()
+                Throw
+            End Try
         End If
     End Function
     Public Function BorrarListaDePrecios(ByVal BdD As String, ByVal Srvr As String, ByVal Lista As Integer) As SqlDataReader
