@@ -53,7 +53,12 @@ Public Class clsMantMembretes
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cnn.Close()
+            Throw
+        End Try
 
     End Function
     Public Function RegrabarMembrete(ByVal BdD As String, ByVal Srvr As String, ByVal Membrete As Integer, ByVal Descripcion As String, _
@@ -78,7 +83,12 @@ Public Class clsMantMembretes
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cnn.Close()
+            Throw
+        End Try
 
     End Function
     ''' <summary>
