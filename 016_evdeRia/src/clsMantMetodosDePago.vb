@@ -61,7 +61,12 @@ Public Class clsMantMetodosDePago
 
         AbrirConexion(cnn)
 
-        Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cnn.Close()
+            Throw
+        End Try
 
     End Function
 End Class
