@@ -653,10 +653,10 @@ Public Class clsMantNDC40
         oCmd.Parameters.Add("@Emisor_numero", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Numero, True)
         oCmd.Parameters.Add("@Emisor_rfc", SqlDbType.NVarChar, 13).Value = oProcGenerales.ValidaNulosCampoA(rfc, True)
         oCmd.Parameters.Add("@Emisor_nombre", SqlDbType.NVarChar, 256).Value = oProcGenerales.ValidaNulosCampoA(nombre, True)
-        ' CStr runs before ValidaNulosCampoA sees the value. If RegimenFiscal or FacAtrAdquiriente
-        ' is DBNull, CStr throws InvalidCastException here.
-        oCmd.Parameters.Add("@Emisor_RegimenFiscal", SqlDbType.NVarChar, 3).Value = oProcGenerales.ValidaNulosCampoA(CStr(RegimenFiscal), True)
-        oCmd.Parameters.Add("@Emisor_FacAtrAdquiriente", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(CStr(FacAtrAdquiriente), True)
+        ' RegimenFiscal and FacAtrAdquiriente reach ValidaNulosCampoA unconverted, so a DBNull
+        ' value is handled there.
+        oCmd.Parameters.Add("@Emisor_RegimenFiscal", SqlDbType.NVarChar, 3).Value = oProcGenerales.ValidaNulosCampoA(RegimenFiscal, True)
+        oCmd.Parameters.Add("@Emisor_FacAtrAdquiriente", SqlDbType.NVarChar, 10).Value = oProcGenerales.ValidaNulosCampoA(FacAtrAdquiriente, True)
 
         AbrirConexion(oCnx)
 
