@@ -399,7 +399,7 @@ Public Class clsMantNotasDeCredito
         cmd.Parameters.Add("@NotaDeCredito", SqlDbType.Int).Value = NotaDeCredito
         cmd.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         cmd.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
-        cmd.Parameters.Add("@Operacion", SqlDbType.Int).Value = Operacion
+        cmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
 
         'Abrir la conexion
         AbrirConexion(cn)
