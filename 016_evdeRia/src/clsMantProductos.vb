@@ -16,7 +16,7 @@ Public Class clsMantProductos
 
     ''' <summary>
     ''' Returns the rows of sp_DatosProducto for one product code as a live SqlDataReader. The
-    ''' caller owns the reader and must close it, and this method does not close the connection it
+    ''' caller owns the reader and must close it; closing it also closes the connection this method
     ''' opens.
     ''' </summary>
     Public Function ConsultaDatosProducto(ByVal BdD As String, _
@@ -656,9 +656,9 @@ Public Class clsMantProductos
         PrepararConexion(objConn)
         PrepararComandoPA(objConn, objCmd, "sp_RegrabarProducto")
         objCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
-        ' Descripcion is declared here with 60 characters, so a longer text reaches the procedure
-        ' as its first 60.
-        objCmd.Parameters.Add("@Descripcion", SqlDbType.NVarChar, 60).Value = oProcGenerales.ValidaNulosCampoA(Descripcion, True)
+        ' Descripcion is declared here with 1000 characters, as in GrabarDatosProducto, so a longer
+        ' text reaches the procedure as its first 1000.
+        objCmd.Parameters.Add("@Descripcion", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(Descripcion, True)
         objCmd.Parameters.Add("@ClaveProdServ", SqlDbType.NVarChar, 8).Value = oProcGenerales.ValidaNulosCampoA(ClaveProdServ, True)
         objCmd.Parameters.Add("@DescClaveProdServ", SqlDbType.NVarChar, 1000).Value = oProcGenerales.ValidaNulosCampoA(DescClaveProdServ, True)
         objCmd.Parameters.Add("@CodigoDeBarras", SqlDbType.NVarChar, 50).Value = oProcGenerales.ValidaNulosCampoA(CodigoDeBarras, True)
@@ -911,13 +911,14 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@Opo6", SqlDbType.Text).Value = Opo6
         objCmd.Parameters.Add("@Opo7", SqlDbType.Text).Value = Opo7
         AbrirConexion(objConn)
-        objReader = objCmd.ExecuteReader
+        objReader = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
         If objReader.HasRows = True Then
             objReader.Read()
             ' Entries are sent only when the first row's Resultado equals "OK". With any other
             ' answer, or no row at all, no ArrOPO entry reaches the database.
             If objReader.Item("Resultado") = "OK" Then
                 If IsNothing(ArrOPO) = False Then
+                    objReader.Close()
                     objReader = Nothing
                     ' ArrOPO must be an array whenever it is not Nothing, because UBound is
                     ' applied to it. An array with no elements (upper bound -1) sends nothing.
@@ -932,7 +933,7 @@ Public Class clsMantProductos
                         objCmd.Parameters.Add("@Id", SqlDbType.Int).Value = i + 1
                         objCmd.Parameters.Add("@Descripcion", SqlDbType.NVarChar, 256).Value = ArrOPO(i)
                         AbrirConexion(objConn)
-                        objReader = objCmd.ExecuteReader
+                        objReader = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
                         If objReader.HasRows = True Then
                             objReader.Read()
                             ' Only an explicit "NOK" counts as a failed entry. An empty reader or
@@ -945,10 +946,12 @@ Public Class clsMantProductos
                                 bResultado = False
                             End If
                         End If
+                        objReader.Close()
                     Next
                 End If
             End If
         End If
+        If objReader IsNot Nothing Then objReader.Close()
         RegistrarQuienesSomosYOportunidadesWeb = bResultado
     End Function
 
@@ -1019,13 +1022,14 @@ Public Class clsMantProductos
         objCmd.Parameters.Add("@ARCO6", SqlDbType.Text).Value = ARCO6
         objCmd.Parameters.Add("@ARCO7", SqlDbType.Text).Value = ARCO7
         AbrirConexion(objConn)
-        objReader = objCmd.ExecuteReader
+        objReader = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
         If objReader.HasRows = True Then
             objReader.Read()
             ' Both entry lists depend on this single "OK". Neither list is sent when the main
             ' record does not answer "OK".
             If objReader.Item("Resultado") = "OK" Then
                 If IsNothing(ArrDPR) = False Then
+                    objReader.Close()
                     objReader = Nothing
                     ' ArrDPR must be an array when it is not Nothing. Its entries are numbered
                     ' from Id 1, as in the ARCO list below.
@@ -1035,7 +1039,7 @@ Public Class clsMantProductos
                         objCmd.Parameters.Add("@Id", SqlDbType.Int).Value = i + 1
                         objCmd.Parameters.Add("@Descripcion", SqlDbType.NVarChar, 256).Value = ArrDPR(i)
                         AbrirConexion(objConn)
-                        objReader = objCmd.ExecuteReader
+                        objReader = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
                         If objReader.HasRows = True Then
                             objReader.Read()
                             If objReader.Item("Resultado") = "NOK" Then
@@ -1043,11 +1047,13 @@ Public Class clsMantProductos
                                 bResultado = False
                             End If
                         End If
+                        objReader.Close()
                     Next
                 End If
                 ' The ARCO entries are sent even when some DPR entries answered "NOK". A failure
                 ' in one list never stops the other.
                 If IsNothing(ArrARCO) = False Then
+                    If objReader IsNot Nothing Then objReader.Close()
                     objReader = Nothing
                     For i = 0 To UBound(ArrARCO)
                         PrepararConexion(objConn)
@@ -1057,7 +1063,7 @@ Public Class clsMantProductos
                         objCmd.Parameters.Add("@Id", SqlDbType.Int).Value = i + 1
                         objCmd.Parameters.Add("@Descripcion", SqlDbType.NVarChar, 256).Value = ArrARCO(i)
                         AbrirConexion(objConn)
-                        objReader = objCmd.ExecuteReader
+                        objReader = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
                         If objReader.HasRows = True Then
                             objReader.Read()
                             If objReader.Item("Resultado") = "NOK" Then
@@ -1065,10 +1071,12 @@ Public Class clsMantProductos
                                 bResultado = False
                             End If
                         End If
+                        objReader.Close()
                     Next
                 End If
             End If
         End If
+        If objReader IsNot Nothing Then objReader.Close()
         RegistrarAvisoDePrivacidadWeb = bResultado
     End Function
 
@@ -1126,7 +1134,7 @@ Public Class clsMantProductos
         ' limit.
         objCmd.Parameters.Add("@UbicacionGoogleMaps", SqlDbType.Text).Value = UbicacionGoogleMaps
         AbrirConexion(objConn)
-        objReader = objCmd.ExecuteReader
+        objReader = objCmd.ExecuteReader(CommandBehavior.CloseConnection)
         If objReader.HasRows = True Then
             objReader.Read()
             If objReader.Item("Resultado") = "NOK" Then
@@ -1134,6 +1142,7 @@ Public Class clsMantProductos
                 bResultado = False
             End If
         End If
+        objReader.Close()
         RegistrarContactoYPieDePaginaWeb = bResultado
     End Function
 
@@ -1540,7 +1549,7 @@ Public Class clsMantProductos
         BaseDeDatos = BdD
         Server = Srvr
         PrepararConexion(objConn)
-        PrepararComandoPA(objConn, objCmd, "sp_RegrabarProducto")
+        PrepararComandoPA(objConn, objCmd, "sp_RegrabarFotografia")
         objCmd.Parameters.Add("@Producto", SqlDbType.NVarChar, 50).Value = Producto
         objCmd.Parameters.Add("@Fotografia", SqlDbType.Image).Value = oProcGenerales.ValidaNulosCampoN(Fotografia, True)
         objCmd.Parameters.Add("@ExtensionDeLaFoto", SqlDbType.NVarChar, 4).Value = oProcGenerales.ValidaNulosCampoA(ExtensionDeLaFoto, True)
