@@ -29,7 +29,12 @@ Public Class clsMantProveedores
         AbrirConexion(cnnConsulta)
         ' The reader is returned still open, on a connection that is still open. The caller owns
         ' the reader and has to close it once it has read the results.
-        Return cmdConsulta.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            Return cmdConsulta.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cnnConsulta.Close()
+            Throw
+        End Try
     End Function
 
     Public Function ConsultaProveedoresPorNombre(ByVal BdD As String, ByVal Srvr As String) As SqlClient.SqlDataReader
