@@ -3,8 +3,8 @@ Imports System.Data.SqlClient.SqlCommand
 
 ''' <summary>
 ''' Each method makes its own connection and command and runs one stored procedure. Every method
-''' returns an open SqlDataReader over a connection it leaves open, so the caller owns the reader
-''' and must close it.
+''' returns an open SqlDataReader that closes its connection when the reader is closed, so the
+''' caller owns the reader and must close it.
 ''' </summary>
 Public Class clsMantTallas
 
@@ -37,7 +37,12 @@ Public Class clsMantTallas
         AVIRWTrnCmm.Parameters.Add("@Talla", SqlDbType.Int).Value = Talla
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            AVIRWTrnCnn.Close()
+            Throw
+        End Try
 
         Return Registros
 
@@ -73,7 +78,12 @@ Public Class clsMantTallas
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            AVIRWTrnCnn.Close()
+            Throw
+        End Try
 
         Return Registros
 
@@ -108,7 +118,12 @@ Public Class clsMantTallas
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            AVIRWTrnCnn.Close()
+            Throw
+        End Try
 
         Return Registros
 
@@ -137,7 +152,12 @@ Public Class clsMantTallas
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            AVIRWTrnCnn.Close()
+            Throw
+        End Try
 
         Return Registros
 
