@@ -242,13 +242,16 @@ Public Class clsMantTpoDeMoneda
         AVIRWTrnCmm.Parameters.Add("@TipoDeMoneda", SqlDbType.Int).Value = TipoDeMoneda
 
         AbrirConexion(AVIRWTrnCnn)
-        ' ExecuteNonQuery is used because no rows are read. The return value is filled in only
-        ' once the command has finished, so it is read after this line.
-        AVIRWTrnCmm.ExecuteNonQuery()
-        ' @RETURN_VALUE is not added in this method. The lookup by name raises an error unless a
-        ' parameter with exactly that name is already in the collection.
-        intRgCnn = AVIRWTrnCmm.Parameters("@RETURN_VALUE").Value
-        CerrarConexion(AVIRWTrnCnn)
+        Try
+            ' ExecuteNonQuery is used because no rows are read. The return value is filled in only
+            ' once the command has finished, so it is read after this line.
+            AVIRWTrnCmm.ExecuteNonQuery()
+            ' @RETURN_VALUE is not added in this method. The lookup by name raises an error unless a
+            ' parameter with exactly that name is already in the collection.
+            intRgCnn = AVIRWTrnCmm.Parameters("@RETURN_VALUE").Value
+        Finally
+            CerrarConexion(AVIRWTrnCnn)
+        End Try
 
         ' The Integer is widened to Int64 on return, so no value is lost.
         Return intRgCnn
