@@ -71,7 +71,12 @@ Public Class clsMantValesDeCaja
 
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            Conexion_a_BD.Close()
+            Throw
+        End Try
         GrabarDatosValeDeCaja = dr
 
     End Function
@@ -96,7 +101,12 @@ Public Class clsMantValesDeCaja
         Comando_Sql.Parameters.Add("@ValeDeCaja", SqlDbType.Int).Value = ValeDeCaja
 
         AbrirConexion(Conexion_a_BD)
-        dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
+        Try
+            dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            Conexion_a_BD.Close()
+            Throw
+        End Try
         CancelarValeDeCaja = dr
     End Function
 
