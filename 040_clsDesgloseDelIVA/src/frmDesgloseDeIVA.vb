@@ -55,12 +55,12 @@ Public Class frmDesgloseDeIVA
     End Sub
 
     Private Sub txtPrecioDeVenta_LostFocus(sender As Object, e As System.EventArgs) Handles txtPrecioDeVenta.LostFocus, txtPorcentajeDeIVA.LostFocus, txtPrecioDesglosado.LostFocus, txtIVA.LostFocus
-        oProcGenerales.AplicaFormatoDeMoneda(sender, sender.text)
+        oProcGenerales.PintaFondoDelObjeto(sender, Color.White)
         Select Case sender.name
-            ' The percentage box keeps its yellow background after losing focus.
+            ' The percentage box keeps its text as typed, without the currency format.
             Case "txtPorcentajeDeIVA"
             Case Else
-                oProcGenerales.PintaFondoDelObjeto(sender, Color.White)
+                oProcGenerales.AplicaFormatoDeMoneda(sender, sender.text)
         End Select
     End Sub
 
