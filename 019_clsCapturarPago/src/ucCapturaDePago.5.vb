@@ -115,7 +115,7 @@ Partial Public Class ucCapturaDePago
         If pCliente > 0 Then
             ' Third-party account options are enabled only for these two fixed tax IDs. Any other
             ' ID, or no customer, disables them.
-            If _taxId = "XAXX010101000" Or _taxId = "XEXX010101000" Then
+            If Replace(_taxId, "-", "") = "XAXX010101000" Or Replace(_taxId, "-", "") = "XEXX010101000" Then
 
                 HabilitarACuentaDeTerceros(True)
 
