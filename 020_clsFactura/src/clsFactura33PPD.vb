@@ -1177,9 +1177,9 @@ Public Class clsFactura33PPD
             Next y
         Else
             Dim miError As New System.Text.StringBuilder
-            miError.Append("\n")
+            miError.Append(vbCrLf)
             For Each e As XmlNode In Respuesta.SelectNodes("//Error")
-                miError.Append(e.Attributes("codigo").Value + " - " + e.Attributes("mensaje").Value + "\n")
+                miError.Append(e.Attributes("codigo").Value + " - " + e.Attributes("mensaje").Value + vbCrLf)
             Next
             MsgBox(miError.ToString)
             MsgError = miError.ToString.Trim

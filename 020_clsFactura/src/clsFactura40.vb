@@ -1650,10 +1650,10 @@ Public Class clsFactura40
         Else
             'No es valido
             Dim Errores As New System.Text.StringBuilder
-            Errores.Append("\n")
+            Errores.Append(vbCrLf)
 
             For Each Error1 As XmlNode In Respuesta.SelectNodes("//Error")
-                Errores.Append(Error1.Attributes("codigo").Value & " - " & Error1.Attributes("mensaje").Value & "\n")
+                Errores.Append(Error1.Attributes("codigo").Value & " - " & Error1.Attributes("mensaje").Value & vbCrLf)
             Next
             MsgError = Errores.ToString.Trim()
             CodError = "ERR:TIMBRADO"

@@ -1591,12 +1591,10 @@ Public Class clsNotaDeCredito40
             Loop
         Else
             Dim ListadoErrores As StringBuilder = New StringBuilder()
-            ' VB has no escape sequences, so "\n" appends a backslash and an n between error
-            ' entries, not a line break.
-            ListadoErrores.Append("\n")
+            ListadoErrores.Append(vbCrLf)
 
             For Each Nodo As System.Xml.XmlNode In Respuesta.SelectNodes("//Error")
-                ListadoErrores.Append(Nodo.Attributes("codigo").Value & " - " & Nodo.Attributes("mensaje").Value & "\n")
+                ListadoErrores.Append(Nodo.Attributes("codigo").Value & " - " & Nodo.Attributes("mensaje").Value & vbCrLf)
             Next
 
             ' Each provider error adds "codigo - mensaje" to MsgError.
