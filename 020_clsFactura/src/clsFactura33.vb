@@ -135,8 +135,8 @@ Public Class clsFactura33
                 RAF_PDF = .Item("Ruta archivo de facturas PDF").ToString.Trim
                 RAF_XML = .Item("Ruta archivo de facturas XML").ToString.Trim
                 RAF_LOG = .Item("Ruta archivos log").ToString.Trim
-                binarioKey = .Item("archivoKey")
-                binarioCer = .Item("archivoCer")
+                binarioKey = If(IsDBNull(.Item("archivoKey")), Nothing, .Item("archivoKey"))
+                binarioCer = If(IsDBNull(.Item("archivoCer")), Nothing, .Item("archivoCer"))
                 NombreKey = .Item("NombreKey").ToString.Trim
                 NombreCer = .Item("NombreCer").ToString.Trim
             End With

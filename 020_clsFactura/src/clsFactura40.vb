@@ -215,8 +215,8 @@ Public Class clsFactura40
             RAF_PDF = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas PDF").ToString.Trim
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas XML").ToString.Trim
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivos log").ToString.Trim
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey"))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer"))
             NombreKey = dsInformacion.Tables("Almacen").Rows(0).Item("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0).Item("NombreCer").ToString.Trim
         Else
@@ -1095,13 +1095,13 @@ Public Class clsFactura40
         End If
 
         If r = 0 Then
-            If IsDBNull(Me.binarioKey) Then
+            If IsNothing(Me.binarioKey) Then
                 r = 3
             End If
         End If
 
         If r = 0 Then
-            If IsDBNull(Me.binarioCer) Then
+            If IsNothing(Me.binarioCer) Then
                 r = 4
             End If
         End If

@@ -297,8 +297,8 @@ Public Class clsFactura40PPD
             RAF_PDF = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas PDF").ToString.Trim
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas XML").ToString.Trim
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivos log").ToString.Trim
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey"))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer"))
             NombreKey = dsInformacion.Tables("Almacen").Rows(0).Item("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0).Item("NombreCer").ToString.Trim
         Else
@@ -1318,11 +1318,11 @@ Public Class clsFactura40PPD
         End If
 
         If ResultadoTemp = 0 Then
-            If IsDBNull(binarioKey) = True Then ResultadoTemp = 3 '"*** ERR:BASESAT3.  No se ha realizado el proceso de archivo KEY. Verifique la informacion en el catalogo de Almacen, seccion SAT."
+            If IsNothing(binarioKey) = True Then ResultadoTemp = 3 '"*** ERR:BASESAT3.  No se ha realizado el proceso de archivo KEY. Verifique la informacion en el catalogo de Almacen, seccion SAT."
         End If
 
         If ResultadoTemp = 0 Then
-            If IsDBNull(binarioCer) = True Then ResultadoTemp = 4 '"*** ERR:BASESAT4.  No se ha realizado el proceso de archivo CER. Verifique la informacion en el catalogo de Almacen, seccion SAT."
+            If IsNothing(binarioCer) = True Then ResultadoTemp = 4 '"*** ERR:BASESAT4.  No se ha realizado el proceso de archivo CER. Verifique la informacion en el catalogo de Almacen, seccion SAT."
         End If
 
         If ResultadoTemp = 0 Then

@@ -127,8 +127,8 @@ Public Class clsGenerarCancelacion
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas XML").ToString.Trim
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivos log").ToString.Trim
             'obtiene de base de datos los archivos .cer .key y cadena de la llave privada
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0)("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0)("archivoCer")
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoKey"))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoCer"))
 
             NombreKey = dsInformacion.Tables("Almacen").Rows(0)("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0)("NombreCer").ToString.Trim
@@ -380,12 +380,12 @@ Public Class clsGenerarCancelacion
         End If
 
         If Respuesta = 0 Then
-            If IsDBNull(binarioKey) Then
+            If IsNothing(binarioKey) Then
                 Respuesta = 3
             End If
         End If
         If Respuesta = 0 Then
-            If IsDBNull(binarioCer) Then
+            If IsNothing(binarioCer) Then
                 Respuesta = 4
             End If
         End If

@@ -56,8 +56,8 @@ Public Class clsGenerarCancelacion33
       RAF_PDF = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas PDF").ToString.Trim
       RAF_XML = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas XML").ToString.Trim
       RAF_LOG = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivos log").ToString.Trim
-      binarioKey = CType(dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey"), Byte())
-      binarioCer = CType(dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer"), Byte())
+      binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey"))
+      binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer"))
       NombreKey = dsInformacion.Tables("Almacen").Rows(0).Item("NombreKey").ToString.Trim
       NombreCer = dsInformacion.Tables("Almacen").Rows(0).Item("NombreCer").ToString.Trim
     Else
@@ -226,8 +226,8 @@ Public Class clsGenerarCancelacion33
       RAF_PDF = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas PDF").ToString.Trim
       RAF_XML = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas XML").ToString.Trim
       RAF_LOG = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivos log").ToString.Trim
-      binarioKey = CType(dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey"), Byte())
-      binarioCer = CType(dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer"), Byte())
+      binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey"))
+      binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer"))
       NombreKey = dsInformacion.Tables("Almacen").Rows(0).Item("NombreKey").ToString.Trim
       NombreCer = dsInformacion.Tables("Almacen").Rows(0).Item("NombreCer").ToString.Trim
     Else
@@ -382,8 +382,8 @@ Public Class clsGenerarCancelacion33
     If Len(RAU.Trim) = 0 Then ValidaArchivosBaseSAT = 1
     If ValidaArchivosBaseSAT = 0 Then If Len(RAF_XML.Trim) = 0 Then ValidaArchivosBaseSAT = 2
     If ValidaArchivosBaseSAT = 0 Then If Len(RAF_LOG.Trim) = 0 Then ValidaArchivosBaseSAT = 7
-    If ValidaArchivosBaseSAT = 0 Then If IsDBNull(binarioKey) = True Then ValidaArchivosBaseSAT = 3
-    If ValidaArchivosBaseSAT = 0 Then If IsDBNull(binarioCer) = True Then ValidaArchivosBaseSAT = 4
+    If ValidaArchivosBaseSAT = 0 Then If IsNothing(binarioKey) = True Then ValidaArchivosBaseSAT = 3
+    If ValidaArchivosBaseSAT = 0 Then If IsNothing(binarioCer) = True Then ValidaArchivosBaseSAT = 4
     If ValidaArchivosBaseSAT = 0 Then If Len(NombreKey.Trim) = 0 Then ValidaArchivosBaseSAT = 5
     If ValidaArchivosBaseSAT = 0 Then If Len(NombreCer.Trim) = 0 Then ValidaArchivosBaseSAT = 6
   End Function

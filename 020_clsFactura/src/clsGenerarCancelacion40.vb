@@ -174,8 +174,8 @@ Public Class clsGenerarCancelacion40
             RAF_PDF = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas PDF").ToString.Trim
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas XML").ToString.Trim
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivos log").ToString.Trim
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0)("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0)("archivoCer")
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoKey"))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoCer"))
 
             NombreKey = dsInformacion.Tables("Almacen").Rows(0)("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0)("NombreCer").ToString.Trim
@@ -448,8 +448,8 @@ Public Class clsGenerarCancelacion40
             RAF_PDF = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas PDF").ToString.Trim
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas XML").ToString.Trim
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivos log").ToString.Trim
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0)("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0)("archivoCer")
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoKey"))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoCer"))
 
             NombreKey = dsInformacion.Tables("Almacen").Rows(0)("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0)("NombreCer").ToString.Trim
@@ -749,8 +749,8 @@ Public Class clsGenerarCancelacion40
             RAF_PDF = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas PDF").ToString.Trim
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas XML").ToString.Trim
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivos log").ToString.Trim
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0)("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0)("archivoCer")
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoKey"))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoCer"))
             ' Only this method reads archivoPFX.
             binarioPFX = dsInformacion.Tables("Almacen").Rows(0)("archivoPFX")
             NombreKey = dsInformacion.Tables("Almacen").Rows(0)("NombreKey").ToString.Trim
@@ -966,8 +966,8 @@ Public Class clsGenerarCancelacion40
             RAF_PDF = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas PDF").ToString.Trim
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas XML").ToString.Trim
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivos log").ToString.Trim
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0)("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0)("archivoCer")
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoKey"))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoCer"))
 
             NombreKey = dsInformacion.Tables("Almacen").Rows(0)("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0)("NombreCer").ToString.Trim
@@ -1268,8 +1268,8 @@ Public Class clsGenerarCancelacion40
             RAF_PDF = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas PDF").ToString.Trim
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas XML").ToString.Trim
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivos log").ToString.Trim
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0)("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0)("archivoCer")
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoKey"))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoCer"))
 
             NombreKey = dsInformacion.Tables("Almacen").Rows(0)("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0)("NombreCer").ToString.Trim
@@ -1515,8 +1515,8 @@ Public Class clsGenerarCancelacion40
         If Len(RAU.Trim) = 0 Then bAParametros = 1
         If bAParametros = 0 Then If Len(RAF_XML.Trim) = 0 Then bAParametros = 2
         If bAParametros = 0 Then If Len(RAF_LOG.Trim) = 0 Then bAParametros = 7
-        If bAParametros = 0 Then If IsDBNull(binarioKey) Then bAParametros = 3
-        If bAParametros = 0 Then If IsDBNull(binarioCer) Then bAParametros = 4
+        If bAParametros = 0 Then If IsNothing(binarioKey) Then bAParametros = 3
+        If bAParametros = 0 Then If IsNothing(binarioCer) Then bAParametros = 4
         If bAParametros = 0 Then If Len(NombreKey.Trim) = 0 Then bAParametros = 5
         If bAParametros = 0 Then If Len(NombreCer.Trim) = 0 Then bAParametros = 6
 

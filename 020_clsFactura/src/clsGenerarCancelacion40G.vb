@@ -84,8 +84,8 @@ Public Class clsGenerarCancelacion40G
             RAF_PDF = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas PDF").ToString.Trim
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas XML").ToString.Trim
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivos log").ToString.Trim
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0)("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0)("archivoCer")
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoKey"))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoCer"))
 
             NombreKey = dsInformacion.Tables("Almacen").Rows(0)("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0)("NombreCer").ToString.Trim
@@ -303,8 +303,8 @@ Public Class clsGenerarCancelacion40G
             RAF_PDF = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas PDF").ToString.Trim
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivo de facturas XML").ToString.Trim
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0)("Ruta archivos log").ToString.Trim
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0)("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0)("archivoCer")
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoKey"))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0)("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0)("archivoCer"))
 
             NombreKey = dsInformacion.Tables("Almacen").Rows(0)("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0)("NombreCer").ToString.Trim
@@ -523,11 +523,11 @@ Public Class clsGenerarCancelacion40G
         End If
         '' *** Informacion del archivo .KEY
         If Status = 0 Then
-            If IsDBNull(binarioKey) Then Status = 3
+            If IsNothing(binarioKey) Then Status = 3
         End If
         '' *** Informacion del archivo .CER
         If Status = 0 Then
-            If IsDBNull(binarioCer) Then Status = 4
+            If IsNothing(binarioCer) Then Status = 4
         End If
         '' *** Nombre del archivo .KEY
         If Status = 0 Then

@@ -56,8 +56,8 @@ Public Class clsGenerarCancelacionPPD
             RAF_PDF = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas PDF").ToString.Trim '  Ruta de archivos de facturas
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas XML").ToString.Trim '  Ruta de archivos de facturas
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivos log").ToString.Trim '  Ruta de los archivos de LOG
-            binarioKey = dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")
-            binarioCer = dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey"))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer"))
             NombreKey = dsInformacion.Tables("Almacen").Rows(0).Item("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0).Item("NombreCer").ToString.Trim
         Else : CodError = "ALM002"
@@ -283,8 +283,8 @@ Public Class clsGenerarCancelacionPPD
         If ValidaArchivosBaseSAT = 0 Then If Len(RAF_XML.Trim) = 0 Then ValidaArchivosBaseSAT = 2
         If ValidaArchivosBaseSAT = 0 Then If Len(RAF_LOG.Trim) = 0 Then ValidaArchivosBaseSAT = 7
 
-        If ValidaArchivosBaseSAT = 0 Then If IsDBNull(binarioKey) Then ValidaArchivosBaseSAT = 3
-        If ValidaArchivosBaseSAT = 0 Then If IsDBNull(binarioCer) Then ValidaArchivosBaseSAT = 4
+        If ValidaArchivosBaseSAT = 0 Then If IsNothing(binarioKey) Then ValidaArchivosBaseSAT = 3
+        If ValidaArchivosBaseSAT = 0 Then If IsNothing(binarioCer) Then ValidaArchivosBaseSAT = 4
 
         If ValidaArchivosBaseSAT = 0 Then If Len(NombreKey.Trim) = 0 Then ValidaArchivosBaseSAT = 5
         If ValidaArchivosBaseSAT = 0 Then If Len(NombreCer.Trim) = 0 Then ValidaArchivosBaseSAT = 6

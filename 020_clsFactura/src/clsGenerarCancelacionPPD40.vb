@@ -75,8 +75,8 @@ Public Class clsGenerarCancelacionPPD40
             RAF_PDF = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas PDF").ToString.Trim
             RAF_XML = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivo de facturas XML").ToString.Trim
             RAF_LOG = dsInformacion.Tables("Almacen").Rows(0).Item("Ruta archivos log").ToString.Trim
-            binarioKey = CType(dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey"), Byte())
-            binarioCer = CType(dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer"), Byte())
+            binarioKey = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoKey"))
+            binarioCer = If(IsDBNull(dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer")), Nothing, dsInformacion.Tables("Almacen").Rows(0).Item("archivoCer"))
             NombreKey = dsInformacion.Tables("Almacen").Rows(0).Item("NombreKey").ToString.Trim
             NombreCer = dsInformacion.Tables("Almacen").Rows(0).Item("NombreCer").ToString.Trim
         Else
@@ -365,12 +365,12 @@ Public Class clsGenerarCancelacionPPD40
             Exit Function
         End If
 
-        If IsDBNull(binarioKey) = True Then
+        If IsNothing(binarioKey) = True Then
             ValidaArchivosBaseSAT = 3
             Exit Function
         End If
 
-        If IsDBNull(binarioCer) = True Then
+        If IsNothing(binarioCer) = True Then
             ValidaArchivosBaseSAT = 4
             Exit Function
         End If
