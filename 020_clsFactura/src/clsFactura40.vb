@@ -395,6 +395,8 @@ Public Class clsFactura40
                 If TipoDeProceso Then
                     MsgBox(CodError & " " & MsgError)
                 End If
+                FAvance.Hide()
+                FAvance.Dispose()
                 Exit Sub
             End If
 
@@ -404,6 +406,8 @@ Public Class clsFactura40
                 If TipoDeProceso Then
                     MsgBox(CodError & " " & MsgError)
                 End If
+                FAvance.Hide()
+                FAvance.Dispose()
                 Exit Sub
             End If
 
@@ -415,6 +419,8 @@ Public Class clsFactura40
                 If TipoDeProceso Then
                     MsgBox(CodError & " " & MsgError)
                 End If
+                FAvance.Hide()
+                FAvance.Dispose()
                 Exit Sub
             End If
 
@@ -478,6 +484,8 @@ Public Class clsFactura40
                         MsgBox(CodError & " " & MsgError)
                     End If
                     BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
+                    FAvance.Hide()
+                    FAvance.Dispose()
                     Exit Sub
                 End If
             Catch ex As Exception
@@ -487,6 +495,8 @@ Public Class clsFactura40
                     MsgBox(CodError & " " & MsgError)
                 End If
                 BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
+                FAvance.Hide()
+                FAvance.Dispose()
                 Exit Sub
             End Try
             'Convertimos archivos a formato de una sola linea
@@ -508,6 +518,8 @@ Public Class clsFactura40
                     MsgBox(CodError & " " & MsgError)
                 End If
                 BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
+                FAvance.Hide()
+                FAvance.Dispose()
                 Exit Sub
             End If
 
@@ -527,6 +539,8 @@ Public Class clsFactura40
                         MsgBox(CodError & " " & MsgError)
                     End If
                     BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
+                    FAvance.Hide()
+                    FAvance.Dispose()
                     Exit Sub
                 End If
             Catch ex As Exception
@@ -536,6 +550,8 @@ Public Class clsFactura40
                     MsgBox(CodError & " " & MsgError)
                 End If
                 BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
+                FAvance.Hide()
+                FAvance.Dispose()
                 Exit Sub
             End Try
 

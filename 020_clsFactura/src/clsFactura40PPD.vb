@@ -442,6 +442,8 @@ Public Class clsFactura40PPD
                 CodError = "CO40.XSLT"
                 MsgError = "No existe el archivo cadena original xslt correspondiente. PROCESO CANCELADO"
                 If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
+                Banderazo.Hide()
+                Banderazo.Dispose()
                 Exit Sub
             End If
 
@@ -449,6 +451,8 @@ Public Class clsFactura40PPD
                 CodError = "UTILERIAS.XSLT"
                 MsgError = "No existe el archivo utilerias xslt correspondiente. PROCESO CANCELADO"
                 If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
+                Banderazo.Hide()
+                Banderazo.Dispose()
                 Exit Sub
             End If
 
@@ -457,6 +461,8 @@ Public Class clsFactura40PPD
                 CodError = "FACTURA.XML"
                 MsgError = "No existe el archivo de factura XML correspondiente. PROCESO CANCELADO"
                 If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
+                Banderazo.Hide()
+                Banderazo.Dispose()
                 Exit Sub
             End If
 
@@ -511,6 +517,8 @@ Public Class clsFactura40PPD
                     MsgError = "No se genero el archivo (.pem). PROCESO CANCELADO"
                     If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
                     BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
+                    Banderazo.Hide()
+                    Banderazo.Dispose()
                     Exit Sub
 
                 End If
@@ -519,6 +527,8 @@ Public Class clsFactura40PPD
                 MsgError = "No se genero el archivo (.pem). PROCESO CANCELADO"
                 If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
                 BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
+                Banderazo.Hide()
+                Banderazo.Dispose()
                 Exit Sub
             End Try
 
@@ -545,6 +555,8 @@ Public Class clsFactura40PPD
             If sello.Trim = "" Then
                 If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
                 BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
+                Banderazo.Hide()
+                Banderazo.Dispose()
                 Exit Sub
             End If
             'Barrer el archivo certificado.txt
@@ -564,6 +576,8 @@ Public Class clsFactura40PPD
                     MsgError = "No se genero el archivo del certificado(.txt). PROCESO CANCELADO"
                     If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
                     BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
+                    Banderazo.Hide()
+                    Banderazo.Dispose()
                     Exit Sub
                 End If
             Catch ex As Exception
@@ -571,6 +585,8 @@ Public Class clsFactura40PPD
                 MsgError = "No se genero el archivo del certificado(.txt). PROCESO CANCELADO"
                 If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
                 BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
+                Banderazo.Hide()
+                Banderazo.Dispose()
                 Exit Sub
             End Try
 

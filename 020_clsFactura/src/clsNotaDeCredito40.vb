@@ -428,6 +428,8 @@ Public Class clsNotaDeCredito40
                     MsgBox(CodError & " " & MsgError)
                 End If
 
+                oFormAvance.Hide()
+                oFormAvance.Dispose()
                 Exit Sub
             End If
 
@@ -439,6 +441,8 @@ Public Class clsNotaDeCredito40
                     MsgBox(CodError & " " & MsgError)
                 End If
 
+                oFormAvance.Hide()
+                oFormAvance.Dispose()
                 Exit Sub
             End If
 
@@ -451,6 +455,8 @@ Public Class clsNotaDeCredito40
                     MsgBox(CodError & " " & MsgError)
                 End If
 
+                oFormAvance.Hide()
+                oFormAvance.Dispose()
                 Exit Sub
             End If
 
@@ -526,6 +532,8 @@ Public Class clsNotaDeCredito40
 
                     BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
 
+                    oFormAvance.Hide()
+                    oFormAvance.Dispose()
                     Exit Sub
                 End If
             Catch ex As Exception
@@ -538,6 +546,8 @@ Public Class clsNotaDeCredito40
 
                 BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
 
+                oFormAvance.Hide()
+                oFormAvance.Dispose()
                 Exit Sub
             End Try
 
@@ -564,6 +574,8 @@ Public Class clsNotaDeCredito40
 
                 BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
 
+                oFormAvance.Hide()
+                oFormAvance.Dispose()
                 Exit Sub
             End If
 
@@ -588,6 +600,8 @@ Public Class clsNotaDeCredito40
 
                     BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
 
+                    oFormAvance.Hide()
+                    oFormAvance.Dispose()
                     Exit Sub
                 End If
             Catch ex As Exception
@@ -600,6 +614,8 @@ Public Class clsNotaDeCredito40
 
                 BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
 
+                oFormAvance.Hide()
+                oFormAvance.Dispose()
                 Exit Sub
             End Try
 
