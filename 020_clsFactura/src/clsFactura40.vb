@@ -716,15 +716,21 @@ Public Class clsFactura40
 
             'Si la factura ha sido timbrada, deberemos de mover de lugar los archivos
             'hacia las carpetas de facturas en el almacen correspondiente
+            Dim bMovioXML As Boolean = True
             Try
                 ' Same name pattern as the returned XML name. File.Move throws if the target
-                ' already exists, and the empty Catch then leaves the stamped XML in RAU.
+                ' already exists; the Catch then reports it and the stamped XML stays in RAU.
                 System.IO.File.Move(Path.Combine(Me.RAU, "factura" & Comprobante.Folio & ".xml"), Path.Combine(RAF_XML, Emisor.Rfc.Trim & "_factura_" & Replace(Mid(Comprobante.Fecha.Trim, 1, 10), "-", "") & "_" & Comprobante.Serie.Trim & Comprobante.Folio.Trim & ".xml"))
                 ' This runs after the XML move inside the same Try, so a missing log file never
                 ' undoes the XML move. The error is swallowed.
                 System.IO.File.Move(Path.Combine(Me.RAU, "logShellErr_CO" & Comprobante.Folio & ".txt"), Path.Combine(RAF_LOG, "logShellErr_CO" & Emisor.Rfc.Trim & "_factura_" & Replace(Mid(Comprobante.Fecha.Trim, 1, 10), "-", "") & "_" & Comprobante.Serie.Trim & Comprobante.Folio.Trim & ".txt"))
             Catch ex As Exception
-
+                If System.IO.File.Exists(Path.Combine(Me.RAU, "factura" & Comprobante.Folio & ".xml")) Then
+                    bMovioXML = False
+                    CodError = "ERR:MOVER.XML"
+                    MsgError = "No se pudo colocar el archivo XML sellado en la ruta de facturas XML. " & ex.Message
+                    If TipoDeProceso Then MsgBox(CodError & " " & MsgError)
+                End If
             End Try
 
             ' This runs after the QR image was disposed and the XML moved. It removes the key,
@@ -990,8 +996,10 @@ Public Class clsFactura40
             ' steps.
             oRptFact40.GenerarReporteDeFactura40(SRV, BDD, Almacen, Caja, Operacion, Consecutivo, "", IncluirAddenda, NombrePDFOrig, ArchivoPDFOrig)
 
-            NombreXML = NombreXMLOrig
-            ArchivoXML = ArchivoXMLOrig
+            If bMovioXML Then
+                NombreXML = NombreXMLOrig
+                ArchivoXML = ArchivoXMLOrig
+            End If
             NombrePDF = NombrePDFOrig
             ArchivoPDF = ArchivoPDFOrig
         End If

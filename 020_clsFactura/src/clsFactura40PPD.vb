@@ -807,12 +807,19 @@ Public Class clsFactura40PPD
             ComplementoTFD.CadenaOriginal &= ComplementoTFD.SelloCFD & "|"
             ComplementoTFD.CadenaOriginal &= ComplementoTFD.NoCertificadoSAT & "||"
 
+            Dim bMovioXML As Boolean = True
             Try
                 'El archivo XML lo pasaremos a otro directorio
                 System.IO.File.Move(RAU & "factura" & Comprobante.Folio & ".xml", RAF_XML & Emisor.Rfc.Trim & "_factura_" & Replace(Mid(Comprobante.Fecha.Trim, 1, 10), "-", "") & "_" & Comprobante.Serie.Trim & Comprobante.Folio.Trim & ".xml")
 
                 System.IO.File.Move(RAU & "logShellErr_CO" & Comprobante.Folio & ".txt", RAF_LOG & "logShellErr_CO" & Emisor.Rfc.Trim & "_factura_" & Replace(Mid(Comprobante.Fecha.Trim, 1, 10), "-", "") & "_" & Comprobante.Serie.Trim & Comprobante.Folio.Trim & ".txt")
             Catch ex As Exception
+                If System.IO.File.Exists(RAU & "factura" & Comprobante.Folio & ".xml") Then
+                    bMovioXML = False
+                    CodError = "ERR:MOVER.XML"
+                    MsgError = "No se pudo colocar el archivo XML sellado en la ruta de facturas XML. " & ex.Message
+                    If TipoDeProceso Then MsgBox(CodError & " " & MsgError)
+                End If
             End Try
 
             'Barrer el archivo factura+Folio+.txt 
@@ -1212,8 +1219,10 @@ Public Class clsFactura40PPD
 
             ' The ByRef outputs are set only on this full path. Every earlier Exit Sub leaves
             ' the caller's values unchanged.
-            NombreXML = NombreArchivoXML
-            ArchivoXML = RutaArchivoXML
+            If bMovioXML Then
+                NombreXML = NombreArchivoXML
+                ArchivoXML = RutaArchivoXML
+            End If
             NombrePDF = NombreReportePDF
             ArchivoPDF = ArchivoReportePDF
 

@@ -778,13 +778,20 @@ Public Class clsNotaDeCredito40
             Complemento.CadenaOriginal += Complemento.SelloCFD & "|"
             Complemento.CadenaOriginal += Complemento.NoCertificadoSAT & "||"
 
+            Dim bMovioXML As Boolean = True
             Try
                 ' The stamped XML is renamed to RFC_NDC_yyyyMMdd_SerieFolio.xml. The date is taken
-                ' from the first 10 characters of Fecha with the dashes removed. Errors are
-                ' ignored, and if the first move fails the log move is not attempted.
+                ' from the first 10 characters of Fecha with the dashes removed. A failed XML move is
+                ' reported, and then the log move is not attempted.
                 System.IO.File.Move(Path.Combine(RAU, "NDC" & Comprobante.Folio & ".xml"), Path.Combine(RAF_XML, Emisor.Rfc.Trim & "_NDC_" & Replace(Mid(Comprobante.Fecha.Trim, 1, 10), "-", "") & "_" & Comprobante.Serie.Trim & Comprobante.Folio.Trim & ".xml"))
                 System.IO.File.Move(Path.Combine(RAU, "logShellErr_" & "CO" & Comprobante.Folio & ".txt"), Path.Combine(RAF_LOG, "logShellErr_" & "CO" & Emisor.Rfc.Trim & "_NDC_" & Replace(Mid(Comprobante.Fecha.Trim, 1, 10), "-", "") & "_" & Comprobante.Serie.Trim & Comprobante.Folio.Trim & ".txt"))
             Catch ex As Exception
+                If System.IO.File.Exists(Path.Combine(RAU, "NDC" & Comprobante.Folio & ".xml")) Then
+                    bMovioXML = False
+                    CodError = "ERR:MOVER.XML"
+                    MsgError = "No se pudo colocar el archivo XML sellado en la ruta de facturas XML. " & ex.Message
+                    If TipoDeProceso Then MsgBox(CodError & " " & MsgError)
+                End If
             End Try
 
             ' From here on RAU keeps no key, certificate or QR file.
@@ -971,8 +978,10 @@ Public Class clsNotaDeCredito40
             ' above.
             oRptNDC40.GenerarReporteDeNDC40(SRV, BDD, Almacen, NotaDeCredito, "", IncluirAddenda, TmpNombrePDF, TmpArchivoPDF)
 
-            NombreXML = ArchivoXMLEnAppSAT40
-            ArchivoXML = ArchivoXMLEnCarpetasDeLaEmpresa40
+            If bMovioXML Then
+                NombreXML = ArchivoXMLEnAppSAT40
+                ArchivoXML = ArchivoXMLEnCarpetasDeLaEmpresa40
+            End If
             NombrePDF = TmpNombrePDF
             ArchivoPDF = TmpArchivoPDF
         End If
