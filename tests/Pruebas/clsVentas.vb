@@ -166,6 +166,22 @@ Public Class PruebasVentas
         Assert.True(UltimoTrabajoDeImpresion() > Trabajo)
     End Sub
 
+    <Fact>
+    Public Sub SinLlaveEnLaTiendaNoFacturaYAvisaQueFalta()
+        PrepararLaTiendaParaTimbrar()
+        Dim Cliente = ClienteConRFC()
+        ValorDe("UPDATE AVI002ALM SET ArchivoKey = NULL WHERE Almacen = @p0", Almacen)
+        PonerPaquete()
+        Try
+            VenderConFactura(Cliente)
+        Finally
+            QuitarPaquete()
+            PrepararLaTiendaParaTimbrar()
+        End Try
+        Assert.Equal(0L, CLng(Venta(UltimaVenta(), "Numero de Factura")))
+        Assert.Contains(Mensajes, Function(m) m.StartsWith("Codigo de error: [ERR:BASESAT3]"))
+    End Sub
+
     ''' <summary>En el cotizador (modo manual) captura Cantidad del Producto: descripción, cantidad y el precio de la lista.</summary>
     Private Shared Sub CotizarEnManual(uc As Control, Codigo As String, Cantidad As String)
         Teclear(uc, "txtCaptura", Codigo)

@@ -68,6 +68,13 @@ Public Class MantProductos
         Escribir(uc, "txtNombre", "Producto cambiado")
         Pulsar(uc, "btnAceptar")
         Assert.Equal("Producto cambiado", ValorDe("Select Descripcion from AVI010PRO where Producto = @p0", Codigo))
+        ' Un nombre de más de 60 letras se graba entero también al cambiarlo.
+        Escribir(uc, "txtProducto", Codigo)
+        Pulsar(uc, "btnAceptar")
+        Pulsar(uc, "btnModificar")
+        Escribir(uc, "txtNombre", New String("N"c, 70))
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal(New String("N"c, 70), ValorDe("Select Descripcion from AVI010PRO where Producto = @p0", Codigo))
 
         Escribir(uc, "txtProducto", Codigo)
         Pulsar(uc, "btnAceptar")
