@@ -638,6 +638,7 @@ Public Class clsFactura40
                             MsgBox("No se pudo registrar el numero de factura en la venta")
                         End If
                     End If
+                    rsdatos3.Close()
                 End If
             Else
                 If TipoDeProceso Then
