@@ -1048,6 +1048,7 @@ Public Class clsFactura40PPD
 
                                 If rsPreFactura("Resultado") = "OK" Then
                                     NumeroDePago = rsPreFactura("NumeroDePago")
+                                    rsPreFactura.Close()
                                     For b As Integer = 0 To UBound(ComplementoDocumentoRelacionado.IdDocumento)
                                         rsPreFactura = oMantCFDI40PPD.GrabarDatosDoctoRelacionado40PPD(BDD,
                                                                                                    SRV,
@@ -1065,6 +1066,7 @@ Public Class clsFactura40PPD
                                                                                                    ComplementoDocumentoRelacionado.ImpPagado(b),
                                                                                                    ComplementoDocumentoRelacionado.ImpSaldoInsoluto(b),
                                                                                                    ComplementoDocumentoRelacionado.ObjetoImpDR(b))
+                                        rsPreFactura.Close()
 
                                         If Not IsNothing(ComplementoRetencionDR.BaseDR) Then
                                             Dim LineasRetencionDR As Integer = 0
@@ -1174,6 +1176,7 @@ Public Class clsFactura40PPD
 
                                 End If
                             End If
+                            rsPreFactura.Close()
                         Next a
                     End If
 
@@ -1197,6 +1200,7 @@ Public Class clsFactura40PPD
                                                                                    ComplementoTFD.SelloSAT,
                                                                                    Image2Bytes(PGImagen),
                                                                                    ComplementoTFD.CadenaOriginal)
+                        rsPreFactura.Close()
                     End If
 
                 End If
