@@ -160,6 +160,7 @@ Public Class ucTallas
             BorrarRegistro = 1
         End If
 
+        rs.Close()
         Return BorrarRegistro
     End Function
 
@@ -189,6 +190,7 @@ Public Class ucTallas
             MsgBox("Ha ocurrido un error al grabar el documento. Notifique a su administrador del sistema.", MsgBoxStyle.Critical, "ERROR AL REGISTRAR DOCUMENTO")
         End If
 
+        rs.Close()
         Return GrabarRegistro
     End Function
 
@@ -216,6 +218,7 @@ Public Class ucTallas
             MsgBox("Ha ocurrido un error al actualizar el documento. Notifique a su administrador del sistema.", MsgBoxStyle.Critical, "ERROR AL REGISTRAR DOCUMENTO")
         End If
 
+        rs.Close()
         Return RegrabarRegistro
     End Function
 
@@ -252,6 +255,7 @@ Public Class ucTallas
                     MsgBox("El registro no existe.", MsgBoxStyle.Exclamation, "REGISTRO NO ENCONTRADO")
                     txtNumero.Focus()
                 End If
+                rsMarcas.Close()
             Else
                 MsgBox("Debe digitar un código de documento", MsgBoxStyle.Exclamation, "CÓDIGO DE DOCUMENTO")
                 txtNumero.Focus()
@@ -313,6 +317,7 @@ Public Class ucTallas
                 pProcesoDeOperacion = EnEspera
                 btnModificar.Focus()
             End If
+            rsMarcas.Close()
         End If
 
 
@@ -379,6 +384,7 @@ Public Class ucTallas
                 txtDescripcion.Text = ""
                 txtNumero.Focus()
             End If
+            rs.Close()
         Else
             ControlesInicioOperacion()
             pProcesoDeOperacion = EnEspera
