@@ -88,6 +88,7 @@ Public Class ucValeDeCaja
                     MsgBox("El registro no existe.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "REGISTRO NO ENCONTRADO")
                     txtValeDeCaja.Focus()
                 End If
+                rsDatos.Close()
             Else
                 MsgBox("Debe digitar un código de presentacion", MsgBoxStyle.Exclamation, "CÓDIGO DE PRESENTACION")
                 txtValeDeCaja.Focus()
@@ -249,6 +250,7 @@ Public Class ucValeDeCaja
             MsgBox("Hubo un problema al CANCELAR el vale de caja. Notifique a su administrador de sistemas.", MsgBoxStyle.Information, "VALE DE CAJA")
             BorrarRegistro = 1
         End If
+        rsDatos.Close()
 
     End Function
 
@@ -327,6 +329,7 @@ Public Class ucValeDeCaja
             MsgBox("Hubo un problema al registrar el vale de caja. Notifique a su administrador de sistemas.", MsgBoxStyle.Information, "VALE DE CAJA")
             GrabarRegistro = 1
         End If
+        rsDatos.Close()
 
     End Function
     Public Sub InicializarControl()
