@@ -124,6 +124,7 @@ Public Class ucDepartamentos
                 txtDescripcion.Text = ""
                 txtNumero.Focus()
             End If
+            rsTmp.Close()
         Else
             ControlesInicioOperacion()
             ProcesoDeOperacion = EnEspera
@@ -207,6 +208,7 @@ Public Class ucDepartamentos
                     MsgBox("El registro no existe.", MsgBoxStyle.Exclamation, "REGISTRO NO ENCONTRADO")
                     txtNumero.Focus()
                 End If
+                rsDocumentos.Close()
             Else
                 MsgBox("Debe digitar un código de documento", MsgBoxStyle.Exclamation, "CÓDIGO DE DOCUMENTO")
                 txtNumero.Focus()
@@ -421,6 +423,7 @@ Public Class ucDepartamentos
         Else
             Resultado = 1
         End If
+        rsTmp.Close()
         Return Resultado
     End Function
 
@@ -442,6 +445,7 @@ Public Class ucDepartamentos
         Else
             MsgBox("Ha ocurrido un error al grabar el departamento. Notifique a su administrador del sistema.", MsgBoxStyle.Critical, "ERROR AL REGISTRAR DEPARTAMENTO")
         End If
+        rsTmp.Close()
 
         Return Resultado
 
@@ -465,6 +469,7 @@ Public Class ucDepartamentos
         Else
             MsgBox("Ha ocurrido un error al actualizar el documento. Notifique a su administrador del sistema.", MsgBoxStyle.Critical, "ERROR AL REGISTRAR DOCUMENTO")
         End If
+        rsTmp.Close()
         Return Resultado
     End Function
 
