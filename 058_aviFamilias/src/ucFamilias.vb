@@ -217,6 +217,7 @@ Public Class ucFamilias
                 BorrarFamilia = 2
                 MsgBox("Ha ocurrido un error al actualizar la familia de productos. Notifique a su administrador del sistema.", MsgBoxStyle.Exclamation, "FAMILIA NO ACTUALIZADA")
             End If
+            rs.Close()
         End If
     End Function
 
@@ -243,6 +244,7 @@ Public Class ucFamilias
         Else
             MsgBox("Ha ocurrido un error al registrar la familia de productos. Notifique a su administrador del sistema.", MsgBoxStyle.Exclamation, "FAMILIA NO REGISTRADA")
         End If
+        rs.Close()
     End Function
 
     ''' <summary>
@@ -271,6 +273,7 @@ Public Class ucFamilias
             MsgBox("Ha ocurrido un error al actualizar la familia de productos. Notifique a su administrador del sistema.", MsgBoxStyle.Exclamation, "FAMILIA NO ACTUALIZADA")
             RegrabarFamilia = -2
         End If
+        rs.Close()
     End Function
 #End Region
 
@@ -329,6 +332,7 @@ Public Class ucFamilias
                     MsgBox("No se ha encontrado la familia solicitada.", MsgBoxStyle.Exclamation, "FAMILIA NO ENCONTRADA")
                     txtNumero.Focus()
                 End If
+                rsTmp.Close()
             ElseIf pProcesoDeOperacion = AgregandoRegistro Then
                 ' Libera el registro 
                 ValorCorrecto = ValidarInformacionIntroducida()
@@ -394,6 +398,7 @@ Public Class ucFamilias
                 ProcesoDeOperacion = EnEspera
                 btnModificar.Focus()
             End If
+            rs.Close()
         End If
     End Sub
 
@@ -452,6 +457,7 @@ Public Class ucFamilias
             ProcesoDeOperacion = EnEspera
             cmbDepartamento.Focus()
         End If
+        rs.Close()
     End Sub
 
     ''' <summary>
