@@ -40,12 +40,7 @@ Public Class clsConsClientes
         AbrirConexion(cn)
 
         '      Extraer un conjunto de registros 
-        Try
-            Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            cn.Close()
-            Throw
-        End Try
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>

@@ -157,11 +157,6 @@ Public Class clsConsConcDeMovto
         AbrirConexion(miConn)
 
         '      Extraer un conjunto de registros
-        Try
-            Return miCmd.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            miConn.Close()
-            Throw
-        End Try
+        Return EjecutarLector(miCmd)
     End Function
 End Class

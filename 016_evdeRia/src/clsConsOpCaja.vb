@@ -36,12 +36,7 @@ Public Class clsConsOpCaja
         AbrirConexion(oConn)
         ' Nothing here closes the reader. That is left to whoever receives the returned reader,
         ' and closing it also closes the connection.
-        Try
-            odtr = ocmm.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            oConn.Close()
-            Throw
-        End Try
+        odtr = EjecutarLector(ocmm)
 
         ConsultaVentasPorAlmacenNormales = odtr
 

@@ -35,12 +35,7 @@ Public Class clsConsProductos
         ' The connection is opened only after the parameters are in place. It stays open after
         ' this method returns, for as long as the reader is in use.
         AbrirConexion(myConnection)
-        Try
-            mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            myConnection.Close()
-            Throw
-        End Try
+        mydatareader = EjecutarLector(myCommand)
         ConsultaProductosPorAlmacenYNumero = mydatareader
 
     End Function
@@ -133,12 +128,7 @@ Public Class clsConsProductos
         myCommand.Parameters.Add("@Descripcion", SqlDbType.NVarChar, 60).Value = Descripcion
 
         AbrirConexion(myConnection)
-        Try
-            mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            myConnection.Close()
-            Throw
-        End Try
+        mydatareader = EjecutarLector(myCommand)
         ConsultaProductosConStockMinimoAMDFP = mydatareader
 
     End Function
@@ -364,12 +354,7 @@ Public Class clsConsProductos
         myCommand.Parameters.Add("@CadenaDeBusqueda", SqlDbType.NChar, 58).Value = CadenaDeBusqueda
 
         AbrirConexion(myConnection)
-        Try
-            mydatareader = myCommand.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            myConnection.Close()
-            Throw
-        End Try
+        mydatareader = EjecutarLector(myCommand)
         ConsultaProductosPorProdDescYCodBarSC = mydatareader
 
     End Function

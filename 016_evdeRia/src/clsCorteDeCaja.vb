@@ -544,15 +544,6 @@ Public Class clsCorteDeCaja
         ' closed, and the same holds for the insert functions.
         Return EjecutarLector(cmd)
     End Function
-
-    Private Function EjecutarLector(cmd As SqlCommand) As SqlDataReader
-        Try
-            Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            cmd.Connection.Close()
-            Throw
-        End Try
-    End Function
 #End Region
     ''' <summary>
     ''' Cadena de conexión a la base y el servidor que dejó fijos la última llamada a evdeRia.

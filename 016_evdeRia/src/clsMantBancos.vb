@@ -98,12 +98,7 @@ Public Class clsMantBancos
         CMD.Parameters.Add("@FechaDeActualizacion", SqlDbType.NChar, 10).Value = FechaDeActualizacion
 
         AbrirConexion(CN)
-        Try
-            Return CMD.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            CN.Close()
-            Throw
-        End Try
+        Return EjecutarLector(CMD)
     End Function
 
     ''' <summary>

@@ -36,12 +36,7 @@ Public Class clsMantCXC
         AbrirConexion(cnn)
         ' The connection opened here is not closed in this method. It stays open while the caller
         ' holds the returned reader.
-        Try
-            Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            cnn.Close()
-            Throw
-        End Try
+        Return EjecutarLector(cmm)
     End Function
     Public Function CrearRegistro(ByVal BdD As String, ByVal Srvr As String, _
                                              ByVal Cliente As Integer, _

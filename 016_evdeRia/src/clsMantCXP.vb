@@ -85,12 +85,7 @@ Public Class clsMantCXP
             CMD.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
 
             Call AbrirConexion(CNNSQL)
-            Try
-                ActualizarCXP = CMD.ExecuteReader(CommandBehavior.CloseConnection)
-            Catch
-                CNNSQL.Close()
-                Throw
-            End Try
+            ActualizarCXP = EjecutarLector(CMD)
         End With
     End Function
     ''' <summary>
@@ -509,12 +504,7 @@ Public Class clsMantCXP
         CMD.Parameters.Add("@Usuario", SqlDbType.NVarChar, 15).Value = Usuario
         CMD.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
         Call AbrirConexion(CNNSQL)
-        Try
-            RegrabarCalendarioDePagosParaProveedor = CMD.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            CNNSQL.Close()
-            Throw
-        End Try
+        RegrabarCalendarioDePagosParaProveedor = EjecutarLector(CMD)
     End Function
     ''' <summary>
     ''' Takes the same arguments as RegrabarCalendarioDePagosParaProveedor, minus FechaProgramada

@@ -57,12 +57,7 @@ Public Class clsMantColores
         End With
 
         AbrirConexion(oGrabarDatosColor)
-        Try
-            Return oComGrabarDatosColor.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            oGrabarDatosColor.Close()
-            Throw
-        End Try
+        Return EjecutarLector(oComGrabarDatosColor)
 
     End Function
     Public Function RegrabarDatosColor(ByVal BdD As String, _
@@ -93,12 +88,7 @@ Public Class clsMantColores
         End With
 
         AbrirConexion(oRegrabarDatosColor)
-        Try
-            Return oComRegrabarDatosColor.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            oRegrabarDatosColor.Close()
-            Throw
-        End Try
+        Return EjecutarLector(oComRegrabarDatosColor)
 
     End Function
     Public Function BorrarDatosColor(ByVal BdD As String, ByVal Srvr As String, _
@@ -120,11 +110,6 @@ Public Class clsMantColores
         End With
 
         AbrirConexion(oBorrarDatosColor)
-        Try
-            Return oComBorrarDatosColor.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            oBorrarDatosColor.Close()
-            Throw
-        End Try
+        Return EjecutarLector(oComBorrarDatosColor)
     End Function
 End Class

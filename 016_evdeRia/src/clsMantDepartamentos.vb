@@ -26,12 +26,7 @@ Public Class clsMantDepartamentos
         oCmm.Parameters.Add("@Departamento", SqlDbType.Int).Value = Departamento
 
         AbrirConexion(oCnn)
-        Try
-            ConsultaDatosDepartamento = oCmm.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            oCnn.Close()
-            Throw
-        End Try
+        ConsultaDatosDepartamento = EjecutarLector(oCmm)
     End Function
 
     Public Function GrabarDatosDepartamento(ByVal BdD As String, ByVal Srvr As String, ByVal Descripcion As String, ByVal Observaciones As String, ByVal UsuarioAGrabar As String, ByVal FechaDeAcualizacion As String) As SqlClient.SqlDataReader

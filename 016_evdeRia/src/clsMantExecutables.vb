@@ -22,12 +22,7 @@ Public Class clsMantExecutables
         cmm.Parameters.Add("@Executable", SqlDbType.NVarChar, 30).Value = Executable
 
         AbrirConexion(cnn)
-        Try
-            DatosExecutables = cmm.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            cnn.Close()
-            Throw
-        End Try
+        DatosExecutables = EjecutarLector(cmm)
     End Function
 
 End Class

@@ -13,12 +13,7 @@ Public Class clsMantImpresoras
         Cmm.Parameters.Add("@Almacen", SqlDbType.Int).Value = Almacen
         Cmm.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
         AbrirConexion(cnn)
-        Try
-            Return Cmm.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            cnn.Close()
-            Throw
-        End Try
+        Return EjecutarLector(Cmm)
     End Function
 
 
@@ -38,12 +33,7 @@ Public Class clsMantImpresoras
         Cmm.Parameters.Add("@NombreImpresora", SqlDbType.NVarChar, 255).Value = oProcGenerales.ValidaNulosCampoA(NombreImpresora, True)
         Cmm.Parameters.Add("@RutaImpresora", SqlDbType.NVarChar, 255).Value = oProcGenerales.ValidaNulosCampoA(RutaImpresora, True)
         AbrirConexion(cnn)
-        Try
-            Return Cmm.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            cnn.Close()
-            Throw
-        End Try
+        Return EjecutarLector(Cmm)
     End Function
 
 

@@ -44,12 +44,7 @@ Public Class clsMantLeyendas
         _Comando.Parameters.Add("@Usuario", SqlDbType.NChar, 15).Value = UsuarioAGrabar
         _Comando.Parameters.Add("@FechaDeActualizacion", SqlDbType.NChar, 10).Value = FechaDeActualizacion
         AbrirConexion(_Conexion)
-        Try
-            Return _Comando.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            _Conexion.Close()
-            Throw
-        End Try
+        Return EjecutarLector(_Comando)
 
     End Function
     ''' <summary>

@@ -272,12 +272,7 @@ Public Class clsMantListasDePrecios
 
             AbrirConexion(cnn)
 
-            Try
-                RegrabarPrecioEnLDP = cmm.ExecuteReader(CommandBehavior.CloseConnection)
-            Catch
-                cnn.Close()
-                Throw
-            End Try
+            RegrabarPrecioEnLDP = EjecutarLector(cmm)
         End If
     End Function
     Public Function BorrarListaDePrecios(ByVal BdD As String, ByVal Srvr As String, ByVal Lista As Integer) As SqlDataReader

@@ -53,12 +53,7 @@ Public Class clsMantMembretes
 
         AbrirConexion(cnn)
 
-        Try
-            Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            cnn.Close()
-            Throw
-        End Try
+        Return EjecutarLector(cmm)
 
     End Function
     Public Function RegrabarMembrete(ByVal BdD As String, ByVal Srvr As String, ByVal Membrete As Integer, ByVal Descripcion As String, _
@@ -83,12 +78,7 @@ Public Class clsMantMembretes
 
         AbrirConexion(cnn)
 
-        Try
-            Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            cnn.Close()
-            Throw
-        End Try
+        Return EjecutarLector(cmm)
 
     End Function
     ''' <summary>

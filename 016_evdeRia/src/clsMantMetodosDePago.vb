@@ -61,12 +61,7 @@ Public Class clsMantMetodosDePago
 
         AbrirConexion(cnn)
 
-        Try
-            Return cmm.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            cnn.Close()
-            Throw
-        End Try
+        Return EjecutarLector(cmm)
 
     End Function
 End Class

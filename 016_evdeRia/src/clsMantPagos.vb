@@ -41,7 +41,7 @@ Public Class clsMantPagos
         Call AbrirConexion(cnn)
         ' The reader reads through this connection, so the connection has to stay open until the
         ' caller is done with the rows.
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -64,7 +64,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -86,7 +86,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -109,7 +109,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@Operacion", SqlDbType.BigInt).Value = Operacion
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -134,7 +134,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@Secuencia", SqlDbType.Int).Value = Secuencia
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -159,7 +159,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -206,7 +206,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@MetodoDePago", SqlDbType.NVarChar, 3).Value = MetodoDePago
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -251,7 +251,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@HoraDelPago", SqlDbType.NChar, 8).Value = Format(HoraDelPago, "HH:mm:ss")
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -275,7 +275,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@Consecutivo", SqlDbType.Int).Value = Consecutivo
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -343,7 +343,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@IVA", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(IVA, False)
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -377,7 +377,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@ValorMXN", SqlDbType.Float).Value = ValorMXN
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
 
     Public Function RegrabarCobroPorAbonoAlCredito(ByVal BdD As String, ByVal Srvr As String, _
@@ -404,7 +404,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@FechaDeActualizacion", SqlDbType.NVarChar, 10).Value = FechaDeActualizacion
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
 
     ''' <summary>
@@ -437,7 +437,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@MetodoDePago", SqlDbType.NVarChar, 3).Value = MetodoDePago
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
     ''' <summary>
     ''' Foreign-currency part of an installment. There is no Secuencia parameter, so each line is
@@ -466,7 +466,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@ValorMXN", SqlDbType.Float).Value = ValorMXN
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
     ''' <summary>
     ''' Bank-transfer document for an installment. The sizes here differ from GrabarDocumentoDePago:
@@ -531,7 +531,7 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@IVA", SqlDbType.Float).Value = oProcGenerales.ValidaNulosCampoN(IVA, False)
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
+        Return EjecutarLector(cmd)
     End Function
     ''' <summary>
     ''' Runs the installment adjustment for one Credito and NumeroDeAbono. Usuario is Char(15), so
@@ -554,15 +554,6 @@ Public Class clsMantPagos
         cmd.Parameters.Add("@Usuario", SqlDbType.Char, 15).Value = Usuario
 
         Call AbrirConexion(cnn)
-        Return EjecutarLector(cnn, cmd)
-    End Function
-
-    Private Function EjecutarLector(ByVal cnn As SqlClient.SqlConnection, ByVal cmd As SqlClient.SqlCommand) As SqlClient.SqlDataReader
-        Try
-            Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            cnn.Close()
-            Throw
-        End Try
+        Return EjecutarLector(cmd)
     End Function
 End Class

@@ -29,12 +29,7 @@ Public Class clsMantProveedores
         AbrirConexion(cnnConsulta)
         ' The reader is returned still open, on a connection that is still open. The caller owns
         ' the reader and has to close it once it has read the results.
-        Try
-            Return cmdConsulta.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            cnnConsulta.Close()
-            Throw
-        End Try
+        Return EjecutarLector(cmdConsulta)
     End Function
 
     Public Function ConsultaProveedoresPorNombre(ByVal BdD As String, ByVal Srvr As String) As SqlClient.SqlDataReader

@@ -37,12 +37,7 @@ Public Class clsMantTallas
         AVIRWTrnCmm.Parameters.Add("@Talla", SqlDbType.Int).Value = Talla
         AbrirConexion(AVIRWTrnCnn)
 
-        Try
-            Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            AVIRWTrnCnn.Close()
-            Throw
-        End Try
+        Registros = EjecutarLector(AVIRWTrnCmm)
 
         Return Registros
 
@@ -78,12 +73,7 @@ Public Class clsMantTallas
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Try
-            Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            AVIRWTrnCnn.Close()
-            Throw
-        End Try
+        Registros = EjecutarLector(AVIRWTrnCmm)
 
         Return Registros
 
@@ -118,12 +108,7 @@ Public Class clsMantTallas
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Try
-            Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            AVIRWTrnCnn.Close()
-            Throw
-        End Try
+        Registros = EjecutarLector(AVIRWTrnCmm)
 
         Return Registros
 
@@ -152,12 +137,7 @@ Public Class clsMantTallas
 
         AbrirConexion(AVIRWTrnCnn)
 
-        Try
-            Registros = AVIRWTrnCmm.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            AVIRWTrnCnn.Close()
-            Throw
-        End Try
+        Registros = EjecutarLector(AVIRWTrnCmm)
 
         Return Registros
 

@@ -71,12 +71,7 @@ Public Class clsMantValesDeCaja
 
 
         AbrirConexion(Conexion_a_BD)
-        Try
-            dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            Conexion_a_BD.Close()
-            Throw
-        End Try
+        dr = EjecutarLector(Comando_Sql)
         GrabarDatosValeDeCaja = dr
 
     End Function
@@ -101,12 +96,7 @@ Public Class clsMantValesDeCaja
         Comando_Sql.Parameters.Add("@ValeDeCaja", SqlDbType.Int).Value = ValeDeCaja
 
         AbrirConexion(Conexion_a_BD)
-        Try
-            dr = Comando_Sql.ExecuteReader(CommandBehavior.CloseConnection)
-        Catch
-            Conexion_a_BD.Close()
-            Throw
-        End Try
+        dr = EjecutarLector(Comando_Sql)
         CancelarValeDeCaja = dr
     End Function
 

@@ -51,4 +51,17 @@ Module mdlDefinicionesGlobales
     Public Sub CerrarConexion(ByVal cnn As SqlClient.SqlConnection)
         cnn.Close()
     End Sub
+
+    ''' <summary>
+    ''' Ejecuta el comando y devuelve su lector, que al cerrarse cierra la conexión del comando. Si la
+    ''' ejecución falla, cierra la conexión y deja pasar el error.
+    ''' </summary>
+    Public Function EjecutarLector(ByVal cmd As SqlClient.SqlCommand) As SqlClient.SqlDataReader
+        Try
+            Return cmd.ExecuteReader(CommandBehavior.CloseConnection)
+        Catch
+            cmd.Connection.Close()
+            Throw
+        End Try
+    End Function
 End Module
