@@ -68,9 +68,9 @@ Public Class clsGeneraCodigoQR33
         ' Six decimals, no grouping: 1234.5 gives "1234.500000".
         txtTextoQR &= Format(total, "#########0.000000")
         txtTextoQR &= "&fe="
-        ' With a trimmed length of 100 this takes characters 92 to 99; the seal needs at least 9
-        ' characters after trimming, or Mid gets a start below 1.
-        txtTextoQR &= Mid(Sello, Len(Sello.Trim) - 8, 8)
+        ' With a trimmed length of 100 this takes characters 93 to 100; the seal needs at least 8
+        ' characters after trimming, or Substring gets a start below 0.
+        txtTextoQR &= Sello.Trim.Substring(Sello.Trim.Length - 8, 8)
 
       Try
             If opForzarUTF Then
@@ -81,6 +81,8 @@ Public Class clsGeneraCodigoQR33
 
             ' GuardarQR catches its own save errors, so the Catch below only sees encoding errors.
             GuardarQR(IO.Path.Combine(Ruta, Archivo), CodError, MsgError)
+            imgQR.Dispose()
+            imgQR = Nothing
 
         Catch ex As Exception
             CodError = "ERR.GENCODQR"
