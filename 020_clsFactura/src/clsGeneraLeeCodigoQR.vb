@@ -79,6 +79,11 @@ Public Class clsGeneraLeeCodigoQR
         Catch ex As Exception
             CodError = "ERR.GENCODQR"
             MsgError = ex.Message
+        Finally
+            If imgQR IsNot Nothing Then
+                imgQR.Dispose()
+                imgQR = Nothing
+            End If
         End Try
 
     End Sub
