@@ -41,14 +41,18 @@ Module mdlArmarYRegistrarLaFactura32
                 If dsInformacion.Tables("AlmacenEmisor").Rows.Count > 0 Then
                     Dim rowE As DataRow
                     ' The first AlmacenEmisor row flagged Emisor is used. If none is flagged,
-                    ' AlmacenEmisor stays 0, no row will match it when the issuer is loaded, and
-                    ' Emisor keeps whatever the caller passed.
+                    ' AlmacenEmisor stays 0 and error 2 is returned.
                     For Each rowE In dsInformacion.Tables("AlmacenEmisor").Rows
                         If CBool(rowE("Emisor")) Then
                             AlmacenEmisor = rowE("Almacen")
                             Exit For
                         End If
                     Next
+                    If AlmacenEmisor = 0 Then
+                        CodError = "ERR.EMISOR"
+                        MsgError = "No se ha podido obtener la informacion del Almacen Emisor. Notifique a su administrador de sistema."
+                        intError = 2
+                    End If
                 Else
                     CodError = "ERR.EMISOR"
                     MsgError = "No se ha podido obtener la informacion del Almacen Emisor. Notifique a su administrador de sistema."
@@ -229,6 +233,7 @@ Module mdlArmarYRegistrarLaFactura32
                        "ERROR AL OBTENER INFORMACION")
         End If
 
+        oData.Close()
         ' The result is True only when Resultado was "OK", despite the variable's name.
         Return bError
     End Function
@@ -273,10 +278,10 @@ Module mdlArmarYRegistrarLaFactura32
             End If
             If dsInformacion.Tables("DatosPago").Rows(0)("Importe en documentos") > 0 Or _
                dsInformacion.Tables("DatosPago").Rows(0)("Importe en documentos internos") > 0 Then
-                If Len(R.Trim) > 0 Then R += (", ")
                 If dsInformacion.Tables("DocumentosPago").Rows.Count > 0 Then
                     Dim DP As DataRow
                     For Each DP In dsInformacion.Tables("DocumentosPago").Rows
+                        If Len(R.Trim) > 0 Then R += (", ")
                         ' "100 N/A" is written as "No Aplica". Any other method text is copied as
                         ' it is.
                         If DP("Metodo de pago").ToString.Trim = "100 N/A" Then
@@ -288,10 +293,10 @@ Module mdlArmarYRegistrarLaFactura32
                         ' Comparing a string with "" using > is true for any non-empty string.
                         If DP("Institucion").ToString.Trim > "" Then R += (" " & DP("Institucion").ToString.Trim)
                         ' The ending and document number are appended only when Documento is
-                        ' non-empty, and only in that case is ", " added after the entry.
+                        ' non-empty.
                         If DP("Documento").ToString.Trim > "" Then
                             If DP("Terminacion").ToString.Trim > "" Then R += (" " & DP("Terminacion").ToString.Trim)
-                            R += (" " & DP("Documento").ToString.Trim) & ", "
+                            R += (" " & DP("Documento").ToString.Trim)
                         End If
                     Next DP
                 End If
