@@ -225,6 +225,7 @@ Module mdlArmarYRegistrarLaFactura33
                        "Notifique a su administrador de sistema.", MsgBoxStyle.Critical,
                        "ERROR AL OBTENER INFORMACION")
         End If
+        dr.Close()
 
         Return Res
 
@@ -306,7 +307,7 @@ Module mdlArmarYRegistrarLaFactura33
                             'La informacion del efectivo se la pasamos al pago
                             ClvFPago = "01"
                             DscFPago = "EFECTIVO" 'Efectivo
-                            ImpFPago = dsInformacion.Tables("MonedasDePago").Rows(n).Item("Importe")
+                            ImpFPago = dsInformacion.Tables("MonedasDePago").Rows(n).Item("ValorMXN")
                             Moneda = dsInformacion.Tables("MonedasDePago").Rows(n).Item("Moneda")
                             TipoDeCambio = dsInformacion.Tables("MonedasDePago").Rows(n).Item("TipoDeCambio")
                             Decimales = dsInformacion.Tables("MonedasDePago").Rows(n).Item("Decimales")
@@ -666,6 +667,7 @@ Module mdlArmarYRegistrarLaFactura33
                             End If
                         Next
                     End If
+                End If
 
                     '____________________________________________________________________________________________________
                     '____________________________________________________________________________________________________
@@ -699,7 +701,6 @@ Module mdlArmarYRegistrarLaFactura33
                             Next
                         End If
                     End If
-                End If
 
                 '____________________________________________________________________________________________________
                 'Obtenemos la información de Cuenta predial y Complemento de Concepto ______________________________
@@ -905,7 +906,7 @@ Module mdlArmarYRegistrarLaFactura33
         Comprobante.SubTotal = Format(SubTotal, vbDecimales)
         Comprobante.Descuento = Format(Descuento, vbDecimales)
 
-        Comprobante.Total = Format(SubTotal + TraslacionesImp + Descuento - RetricionesImp, vbDecimales)
+        Comprobante.Total = Format(SubTotal + TraslacionesImp - Descuento - RetricionesImp, vbDecimales)
 
         Impuestos.TotalImpuestosRetenidos = Format(RetricionesImp, vbDecimales)
         Impuestos.TotalImpuestosTrasladados = Format(TraslacionesImp, vbDecimales)
