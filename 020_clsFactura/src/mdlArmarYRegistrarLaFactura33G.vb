@@ -40,6 +40,8 @@ Module mdlArmarYRegistrarLaFactura33G
             ' non-zero.
             iResultado = CargaInformacionDelComprobante(BDD, SRV, dsInformacion, Comprobante, TipoDeComprobante, Decimales, CodError, MsgError)
             If iResultado = 0 Then
+                Comprobante.Serie = Convert.ToString(Serie)
+                Comprobante.Folio = Convert.ToString(Folio)
                 CargaInformacionDeRelaciones(dsInformacion, Relacionados, Relacionado)
                 CargaInformaciondelEmisor(dsInformacion, Emisor)
                 CargaInformacionDelReceptor(dsInformacion, Receptor)
@@ -106,8 +108,8 @@ Module mdlArmarYRegistrarLaFactura33G
         '***Inicializacion de variables de datos del comprobante
         Comprobante.SubTotal = 0.0
         Comprobante.Descuento = 0.0
-        Comprobante.Moneda = "XXX"
-        Comprobante.TipoCambio = 1.0
+        Comprobante.Moneda = Moneda
+        Comprobante.TipoCambio = TipoDeCambio
         Comprobante.Total = 0.0
         Comprobante.TipoDeComprobante = "I"
         Comprobante.MetodoPago = "PUE"
@@ -485,7 +487,7 @@ Module mdlArmarYRegistrarLaFactura33G
 
         Comprobante.SubTotal = Format(SubTotal, cTotales)
         Comprobante.Descuento = Format(Descuento, cTotales)
-        Comprobante.Total = Format(SubTotal + TotalRetenciones + TotalTraslados + Descuento, cTotales)
+        Comprobante.Total = Format(SubTotal - Descuento + TotalTraslados - TotalRetenciones, cTotales)
 
         Impuestos.TotalImpuestosRetenidos = Format(TotalRetenciones, cTotales)
         Impuestos.TotalImpuestosTrasladados = Format(TotalTraslados, cTotales)
