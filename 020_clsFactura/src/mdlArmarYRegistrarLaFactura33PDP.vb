@@ -57,7 +57,7 @@ Module mdlArmarYRegistrarLaFactura33PDP
             Comprobante.Serie = Serie
             Comprobante.Folio = Folio
             ' Local time with no offset, giving text such as "yyyy-MM-ddTHH:mm:ss".
-            Comprobante.Fecha = Format(Now, "yyyy-MM-dd") & "T" & Format(Now, "HH:mm:ss")
+            Comprobante.Fecha = Format(Now, "yyyy-MM-dd'T'HH:mm:ss")
             Comprobante.Sello = ""
             Comprobante.NoCertificado = dsInformacion.Tables("Almacen").Rows(0).Item("NoCertificado").ToString.Trim
             Comprobante.Certificado = ""
@@ -104,6 +104,7 @@ Module mdlArmarYRegistrarLaFactura33PDP
         Else
             MsgBox("Ocurrio un error al obtener el consecutivo de facturas. Notifique a su administrador de sistema.", MsgBoxStyle.Critical, "ERROR AL OBTENER INFORMACION")
         End If
+        dtDatos.Close()
         Return Resultado
     End Function
 
@@ -260,11 +261,11 @@ Module mdlArmarYRegistrarLaFactura33PDP
         Formato = "##########0." & New String("0", Decimales)
         ComplementoPago.MonedaP(cont) = Moneda
         ' TipoCambioP is filled only for a foreign currency. For MXN it stays unset.
-        If Not Moneda = "MXN" Then ComplementoPago.TipoCambioP(cont) = Format(TipoDeCambio, Formato)
+        If Not Moneda = "MXN" Then ComplementoPago.TipoCambioP(cont) = TipoDeCambio.ToString()
         ComplementoPago.Monto(cont) = Format(dsInformacion.Tables("DatosPago").Rows(0).Item("Total Pagado"), Formato)
-        ' A cash payment uses "01" as its operation number. Any other form reads DocumentosPago
-        ' row 0, so that table must have a row.
-        If ComplementoPago.FormaDePagoP(cont) = "01" Then
+        ' A cash payment, or one with no DocumentosPago row, uses its form as its operation
+        ' number. Any other form reads DocumentosPago row 0.
+        If ComplementoPago.FormaDePagoP(cont) = "01" Or dsInformacion.Tables("DocumentosPago").Rows.Count = 0 Then
             ComplementoPago.NumOperacion(cont) = ComplementoPago.FormaDePagoP(cont).Trim
         Else
             ComplementoPago.NumOperacion(cont) = dsInformacion.Tables("DocumentosPago").Rows(0).Item("Documento").ToString.Trim

@@ -191,6 +191,21 @@ Public Class PruebasFactura
         Assert.Contains("<pago10:DoctoRelacionado IdDocumento=""" & Factura & """", XML)
         Assert.Contains("UUID=""" & UUID & """", XML)
         Assert.True(IO.File.Exists(ArchivoPDF))
+
+        ' El segundo abono se pagó con vales, sin documentos: su recibo se timbra con la forma de pago 08.
+        ValorDe("INSERT INTO AVI044COB (Almacen, Caja, Operacion, Credito, NumeroDeAbono, [Fecha de cobro], [Importe del cobro], [Fecha de abono], " &
+                "[Importe de abono], [Saldo anterior]) VALUES (@p0, @p1, @p2, @p3, 2, '2026-01-20', 58, '2026-01-20', 58, 58)", Almacen, Caja, Operacion, Credito)
+        ValorDe("INSERT INTO AVI025PAG (Almacen, Caja, Operacion, Consecutivo, [Total a pagar], [Total pagado], [Importe en vales], [Fecha del pago], " &
+                "[Hora del pago]) VALUES (@p0, @p1, @p2, 2, 58, 58, 58, '2026-01-20', '12:00:00')", Almacen, Caja, Operacion)
+        PonerPaquete()
+        Try
+            Call New clsFactura.clsFactura33PPD().GenerarCFDI33PPD(Ajustes("Servidor"), Ajustes("BaseDeDatos"), Credito, 2, "P", False,
+                                                                 NombrePDF, ArchivoPDF, NombreXML, ArchivoXML, False, Codigo, Mensaje)
+        Finally
+            QuitarPaquete()
+        End Try
+        Assert.Equal("", Codigo & Mensaje)
+        Assert.Contains("<pago10:Pago FechaPago=""2026-01-20T12:00:00"" FormaDePagoP=""08"" MonedaP=""MXN"" Monto=""58.00""", IO.File.ReadAllText(ArchivoXML))
     End Sub
 
 End Class
