@@ -163,6 +163,7 @@ Module mdlArmarYRegistrarLaFactura40
             MsgBox("Ocurrio un error al obtener el consecutivo de facturas. Notifique a su administrador de sistema.", MsgBoxStyle.Critical, "ERROR AL OBTENER INFORMACION")
         End If
 
+        Datos.Close()
         Return ValorDevuelto
     End Function
 
@@ -225,7 +226,7 @@ Module mdlArmarYRegistrarLaFactura40
                         If dsInformacion.Tables("MonedasDePago").Rows(i)("ValorMXN") > FPWS Then
                             FormaDePagoAutorizada = "01"
                             DCFormaDePago = "EFECTIVO"
-                            FPWS = dsInformacion.Tables("MonedasDePago").Rows(i)("Importe")
+                            FPWS = dsInformacion.Tables("MonedasDePago").Rows(i)("ValorMXN")
                             Moneda = dsInformacion.Tables("MonedasDePago").Rows(i)("Moneda")
                             TipoDeCambio = dsInformacion.Tables("MonedasDePago").Rows(i)("TipoDeCambio")
                         End If
@@ -744,7 +745,9 @@ Module mdlArmarYRegistrarLaFactura40
 
         Comprobante.SubTotal = Format(TotalConcepImportes, NG)
         Comprobante.Descuento = Format(TotalConcepDescuentos, NG)
-        Comprobante.Total = Format(TotalConcepImportes + TotalConcepTrasladados + TotalConcepDescuentos - TotalConcepRetenidos, NG)
+        If Not (Comprobante.TipoDeComprobante = "P" Or Comprobante.TipoDeComprobante = "T") Then
+            Comprobante.Total = Format(TotalConcepImportes + TotalConcepTrasladados - TotalConcepDescuentos - TotalConcepRetenidos, NG)
+        End If
         Impuestos.TotalImpuestosRetenidos = Format(TotalConcepRetenidos, NG)
         Impuestos.TotalImpuestosTrasladados = Format(TotalConcepTrasladados, NG)
     End Sub
