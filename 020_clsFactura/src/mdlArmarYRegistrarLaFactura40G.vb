@@ -528,7 +528,7 @@ Module mdlArmarYRegistrarLaFactura40G
         Comprobante.Descuento = Format(Descuento, sFormato)
 
         'Actualizamos los impuestos retenidos y trasladados
-        Total = SubTotal + TotalRetenidos + TotalTrasladados + Descuento
+        Total = SubTotal - Descuento + TotalTrasladados - TotalRetenidos
         Comprobante.Total = Format(Total, sFormato)
         Impuestos.TotalImpuestosRetenidos = Format(TotalRetenidos, sFormato)
         Impuestos.TotalImpuestosTrasladados = Format(TotalTrasladados, sFormato)
