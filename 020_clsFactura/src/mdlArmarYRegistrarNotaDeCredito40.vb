@@ -219,6 +219,8 @@ Module mdlArmarYRegistrarNotaDeCredito40
 			MsgBox("Ocurrio un error al obtener el consecutivo de facturas. Notifique a su administrador de sistema.", MsgBoxStyle.Critical, "ERROR AL OBTENER INFORMACION")
 		End If
 
+		dtrAlm.Close()
+
 		Return boolOK
 
 	End Function
@@ -420,9 +422,9 @@ Module mdlArmarYRegistrarNotaDeCredito40
 			Next
 
 			' All concept rows share one description: each product text plus a space, joined with
-			' "y". For example "Tornillo" and "Tuerca" become "Tornillo yTuerca" after the Trim
+			' "y ". For example "Tornillo" and "Tuerca" become "Tornillo y Tuerca" after the Trim
 			' below.
-			Descripcion = String.Join("y", ArregloDeDescripciones)
+			Descripcion = String.Join("y ", ArregloDeDescripciones)
 			For Each Dato In dsInformacion.Tables("NdC").Rows
 				' Rows whose Cantidad is not numeric are skipped, and K advances only for kept
 				' rows, so concept arrays stay dense.
