@@ -318,6 +318,8 @@ Module mdlArmarYRegistrarTraslado33
                    "ERROR AL OBTENER INFORMACION")
         End If
 
+        oFolio.Close()
+
         Return bRegresa
     End Function
 
@@ -383,7 +385,7 @@ Module mdlArmarYRegistrarTraslado33
                         If dsInformacion.Tables("MonedasDePago").Rows(iInd1).Item("ValorMXN") > nNumeroDePagos Then
                             sFormaDePago = "01"
                             sDescripcionFDP = "EFECTIVO"
-                            nNumeroDePagos = dsInformacion.Tables("MonedasDePago").Rows(iInd1).Item("Importe")
+                            nNumeroDePagos = dsInformacion.Tables("MonedasDePago").Rows(iInd1).Item("ValorMXN")
 
                             Moneda = dsInformacion.Tables("MonedasDePago").Rows(iInd1).Item("Moneda")
                             TipoDeCambio = dsInformacion.Tables("MonedasDePago").Rows(iInd1).Item("TipoDeCambio")
@@ -1050,7 +1052,7 @@ Module mdlArmarYRegistrarTraslado33
             '-----------------------------------------------------------------------
             ' AGREGAR FORMULA DE CALCULO DEL TOTAL DEL COMPROBANTE
             '-----------------------------------------------------------------------
-            Comprobante.Total = Format((dGlobalDeImporteDeVenta + dGlobalTotalDeImpuestosRetenidos + dGlobalTotalDeImpuestosTrasladados + dGlobalImporteDeDescuento), sFormatoImporteTotal)
+            Comprobante.Total = Format((dGlobalDeImporteDeVenta - dGlobalImporteDeDescuento + dGlobalTotalDeImpuestosTrasladados - dGlobalTotalDeImpuestosRetenidos), sFormatoImporteTotal)
         End If
         '-----------------------------------------------------------------------
         ' IMPUESTOS DEL COMPROBANTE
