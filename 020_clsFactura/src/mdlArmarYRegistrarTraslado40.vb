@@ -178,6 +178,7 @@ Module mdlArmarYRegistrarTraslado40
         Else
             MsgBox("Ocurrio un error al obtener el consecutivo de facturas. Notifique a su administrador de sistema.", vbCritical, "ERROR AL OBTENER INFORMACION")
         End If
+        SQLResultado.Close()
 
         Return Retorno
     End Function
@@ -199,7 +200,7 @@ Module mdlArmarYRegistrarTraslado40
         Moneda = "MXN"
         TipoDeCambio = 1
         Decimales = 2
-        If dsInformacion.Tables("DatosPago").Rows(0).Item("Metodo de Pago").ToString.Trim = "PUE" Then
+        If dsInformacion.Tables("DatosPago").Rows.Count > 0 AndAlso dsInformacion.Tables("DatosPago").Rows(0).Item("Metodo de Pago").ToString.Trim = "PUE" Then
             If dsInformacion.Tables("DatosPago").Rows.Count > 0 Then
                 'se comienza con la informacion de los importes efectivos---------------------------------------------------
                 If dsInformacion.Tables("DatosPago").Rows(0).Item("Importe") > 0 Then
@@ -223,12 +224,12 @@ Module mdlArmarYRegistrarTraslado40
                 'se procede con las monedas--------------------------------------------------------------------------------
                 If dsInformacion.Tables("MonedasDePago").Rows.Count > 0 Then
                     For i As Integer = 0 To dsInformacion.Tables("MonedasDePago").Rows.Count - 1
-                        ' The comparison uses the amount converted to MXN, while ImportePago takes
-                        ' the amount in that currency.
+                        ' The comparison uses the amount converted to MXN, and ImportePago keeps
+                        ' that MXN amount.
                         If dsInformacion.Tables("MonedasDePago").Rows(i).Item("ValorMXN") > ImportePago Then
                             ClaveFormaDePago = "01"
                             DescrFormaDePago = "EFECTIVO"
-                            ImportePago = dsInformacion.Tables("MonedasDePago").Rows(i).Item("Importe")
+                            ImportePago = dsInformacion.Tables("MonedasDePago").Rows(i).Item("ValorMXN")
                             Moneda = dsInformacion.Tables("MonedasDePago").Rows(i).Item("Moneda")
                             TipoDeCambio = dsInformacion.Tables("MonedasDePago").Rows(i).Item("TipoDeCambio")
                             Decimales = dsInformacion.Tables("MonedasDePago").Rows(i).Item("Decimales")
@@ -480,15 +481,17 @@ Module mdlArmarYRegistrarTraslado40
                 Next
                 If TbLoaded = True Then
                     If dsInformacion.Tables("Parte").Rows.Count > 0 Then
-                        ptConta = 0
-                        ReDim ConPT.Secuencia(ptConta)
-                        ReDim ConPT.ClaveProdServ(ptConta)
-                        ReDim ConPT.NoIdentificacion(ptConta)
-                        ReDim ConPT.Cantidad(ptConta)
-                        ReDim ConPT.Unidad(ptConta)
-                        ReDim ConPT.Descripcion(ptConta)
-                        ReDim ConPT.ValorUnitario(ptConta)
-                        ReDim ConPT.Importe(ptConta)
+                        If dr Is dsInformacion.Tables("CotizacionDetalle").Rows(0) Then
+                            ptConta = 0
+                            ReDim ConPT.Secuencia(ptConta)
+                            ReDim ConPT.ClaveProdServ(ptConta)
+                            ReDim ConPT.NoIdentificacion(ptConta)
+                            ReDim ConPT.Cantidad(ptConta)
+                            ReDim ConPT.Unidad(ptConta)
+                            ReDim ConPT.Descripcion(ptConta)
+                            ReDim ConPT.ValorUnitario(ptConta)
+                            ReDim ConPT.Importe(ptConta)
+                        End If
                         For Each drImp In dsInformacion.Tables("Parte").Rows
                             If drImp.Item("Importe") > 0 Then
                                 ReDim Preserve ConPT.Secuencia(ptConta)
@@ -519,9 +522,11 @@ Module mdlArmarYRegistrarTraslado40
                                 Next
                                 If TbLoaded = True Then
                                     If dsInformacion.Tables("ParteIA").Rows.Count > 0 Then
-                                        ptiaConta = 0
-                                        ReDim ConPTIA.Secuencia(ptiaConta)
-                                        ReDim ConPTIA.NumeroPedimento(ptiaConta)
+                                        If ptConta = 0 Then
+                                            ptiaConta = 0
+                                            ReDim ConPTIA.Secuencia(ptiaConta)
+                                            ReDim ConPTIA.NumeroPedimento(ptiaConta)
+                                        End If
                                         For Each drPED In dsInformacion.Tables("ParteIA").Rows
                                             ' Rows with a zero or negative Pedimento are skipped.
                                             If drPED.Item("Pedimento") > 0 Then
@@ -538,31 +543,32 @@ Module mdlArmarYRegistrarTraslado40
                             End If
                         Next
                     End If
-                    ' This lookup sits inside the Parte check, so concept customs data is loaded
-                    ' only when a Parte table is present.
-                    TbLoaded = False
-                    For i = 0 To dsInformacion.Tables.Count - 1
-                        If dsInformacion.Tables(i).TableName = "InformacionAduanera" Then
-                            TbLoaded = True
-                            Exit For
-                        End If
-                    Next
-                    If TbLoaded = True Then
-                        If dsInformacion.Tables("InformacionAduanera").Rows.Count > 0 Then
+                End If
+                ' Concept customs data is loaded whether or not a Parte table is present.
+                TbLoaded = False
+                For i = 0 To dsInformacion.Tables.Count - 1
+                    If dsInformacion.Tables(i).TableName = "InformacionAduanera" Then
+                        TbLoaded = True
+                        Exit For
+                    End If
+                Next
+                If TbLoaded = True Then
+                    If dsInformacion.Tables("InformacionAduanera").Rows.Count > 0 Then
+                        If dr Is dsInformacion.Tables("CotizacionDetalle").Rows(0) Then
                             iaConta = 0
                             ReDim ConIA.Secuencia(iaConta)
                             ReDim ConIA.NumeroPedimento(iaConta)
-                            'se carga la informacion---------------------------------------------------------------------
-                            For Each drPED In dsInformacion.Tables("InformacionAduanera").Rows
-                                If drPED.Item("Pedimento") > 0 Then
-                                    ReDim Preserve ConIA.Secuencia(iaConta)
-                                    ReDim Preserve ConIA.NumeroPedimento(iaConta)
-                                    ConIA.Secuencia(iaConta) = dr.Item("Secuencia")
-                                    ConIA.NumeroPedimento(iaConta) = drPED.Item("Pedimento")
-                                    iaConta = iaConta + 1
-                                End If
-                            Next
                         End If
+                        'se carga la informacion---------------------------------------------------------------------
+                        For Each drPED In dsInformacion.Tables("InformacionAduanera").Rows
+                            If drPED.Item("Pedimento") > 0 Then
+                                ReDim Preserve ConIA.Secuencia(iaConta)
+                                ReDim Preserve ConIA.NumeroPedimento(iaConta)
+                                ConIA.Secuencia(iaConta) = dr.Item("Secuencia")
+                                ConIA.NumeroPedimento(iaConta) = drPED.Item("Pedimento")
+                                iaConta = iaConta + 1
+                            End If
+                        Next
                     End If
                 End If
                 TbLoaded = False
@@ -574,9 +580,11 @@ Module mdlArmarYRegistrarTraslado40
                 Next
                 If TbLoaded = True Then
                     If dsInformacion.Tables("CuentaPredial").Rows.Count > 0 Then
-                        cpConta = 0
-                        ReDim ConCP.Secuencia(cpConta)
-                        ReDim ConCP.Numero(cpConta)
+                        If dr Is dsInformacion.Tables("CotizacionDetalle").Rows(0) Then
+                            cpConta = 0
+                            ReDim ConCP.Secuencia(cpConta)
+                            ReDim ConCP.Numero(cpConta)
+                        End If
                         'se carga la informacion---------------------------------------------------------------------
                         For Each drPRED In dsInformacion.Tables("CuentaPredial").Rows
                             ' Only rows with a positive NumeroCP are added.
@@ -599,9 +607,11 @@ Module mdlArmarYRegistrarTraslado40
                 Next
                 If TbLoaded = True Then
                     If dsInformacion.Tables("ComplementoConcepto").Rows.Count > 0 Then
-                        ccConta = 0
-                        ReDim ConCC.Secuencia(ccConta)
-                        ReDim ConCC.ComplementoConcepto(ccConta)
+                        If dr Is dsInformacion.Tables("CotizacionDetalle").Rows(0) Then
+                            ccConta = 0
+                            ReDim ConCC.Secuencia(ccConta)
+                            ReDim ConCC.ComplementoConcepto(ccConta)
+                        End If
                         'se carga la informacion---------------------------------------------------------------------
                         For Each drPRED In dsInformacion.Tables("ComplementoConcepto").Rows
                             ' Only rows with a positive Complemento are added.
@@ -726,7 +736,7 @@ Module mdlArmarYRegistrarTraslado40
         Else
             Comprobante.SubTotal = Format(iBase, MascaraDouble)
             Comprobante.Descuento = Format(iDescuento, MascaraDouble)
-            Comprobante.Total = Format(iBase + iRetenidos + iTrasladados + iDescuento, MascaraDouble)
+            Comprobante.Total = Format(iBase - iDescuento - iRetenidos + iTrasladados, MascaraDouble)
         End If
         ' These replace the zero defaults set in CargaInformacionDeImpuestos.
         Impuestos.TotalImpuestosRetenidos = Format(iRetenidos, MascaraDouble)
