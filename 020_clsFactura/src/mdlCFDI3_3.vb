@@ -84,7 +84,7 @@ Module mdlCFDI3_3
             Dim SelloCFD As String
             Dim NoCertificadoSAT As String
             Dim SelloSAT As String
-            Dim CodigoQR As Byte
+            Dim CodigoQR() As Byte
             Dim CadenaOriginal As String
         End Structure
         ''' <summary>
