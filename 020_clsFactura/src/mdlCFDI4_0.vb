@@ -410,7 +410,7 @@ Module mdlCFDI4_0
         Dim SelloCFD As String
         Dim NoCertificadoSAT As String
         Dim SelloSAT As String
-        Dim CodigoQR As Byte
+        Dim CodigoQR() As Byte
         Dim CadenaOriginal As String
     End Structure
 End Module
