@@ -180,7 +180,7 @@ Public Class frmLevantarPDFyXMLSP
         ' NombreXML must not be Nothing, or ToString throws here.
         If Len(NombrePDF.ToString.Trim) > 0 Then
             ArchivoLectura = Nothing
-            ArchivoLectura = New System.IO.FileStream(ArchivoPDF.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            ArchivoLectura = New System.IO.FileStream(ArchivoPDF.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             ' The upper bound is the length minus one, so a 2,048-byte file gives indices 0 to
             ' 2047, which is 2,048 bytes. An empty file gives ReDim(-1), which is an empty array
             ' rather than Nothing.
@@ -191,7 +191,7 @@ Public Class frmLevantarPDFyXMLSP
 
         If Len(NombreXML.ToString.Trim) > 0 Then
             ArchivoLectura = Nothing
-            ArchivoLectura = New System.IO.FileStream(ArchivoXML.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            ArchivoLectura = New System.IO.FileStream(ArchivoXML.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             ReDim ArregloXML(ArchivoLectura.Length - 1)
             ArchivoLectura.Read(ArregloXML, 0, ArregloXML.Length)
             ArchivoLectura.Close()
@@ -200,7 +200,7 @@ Public Class frmLevantarPDFyXMLSP
         If Not IsNothing(NombreCXML) Then
             If Len(NombreCXML.ToString.Trim) > 0 Then
                 ArchivoLectura = Nothing
-                ArchivoLectura = New System.IO.FileStream(ArchivoCXML.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+                ArchivoLectura = New System.IO.FileStream(ArchivoCXML.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                 ReDim ArregloCXML(ArchivoLectura.Length - 1)
                 ArchivoLectura.Read(ArregloCXML, 0, ArregloCXML.Length)
                 ArchivoLectura.Close()
@@ -210,7 +210,7 @@ Public Class frmLevantarPDFyXMLSP
 
         ' GrabarPDFyXML33 returns a Boolean, but this function returns Long, so the result comes
         ' out as -1 when the save reports True and 0 when it reports False. RunWorkerCompleted
-        ' never reads e.Result, so a False result is not shown to the user.
+        ' shows a message to the user when e.Result is 0.
         pExisteOperacion = oInitMantCFDI33.GrabarPDFyXML33(BaseDeDatos, Servidor, Almacen, Caja, Operacion, Consecutivo, NombrePDF, ArregloPDF, NombreXML, ArregloXML, NombreCXML, ArregloCXML, pMsjAVII5)
 
         ' The bar jumps straight from 0 to 100 after the save returns. No progress is reported
@@ -235,7 +235,7 @@ Public Class frmLevantarPDFyXMLSP
 
         If Len(NombrePDF.ToString.Trim) > 0 Then
             ArchivoLectura = Nothing
-            ArchivoLectura = New System.IO.FileStream(ArchivoPDF.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            ArchivoLectura = New System.IO.FileStream(ArchivoPDF.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             ReDim ArregloPDF(ArchivoLectura.Length - 1)
             ArchivoLectura.Read(ArregloPDF, 0, ArregloPDF.Length)
             ArchivoLectura.Close()
@@ -243,7 +243,7 @@ Public Class frmLevantarPDFyXMLSP
 
         If Len(NombreXML.ToString.Trim) > 0 Then
             ArchivoLectura = Nothing
-            ArchivoLectura = New System.IO.FileStream(ArchivoXML.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            ArchivoLectura = New System.IO.FileStream(ArchivoXML.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             ReDim ArregloXML(ArchivoLectura.Length - 1)
             ArchivoLectura.Read(ArregloXML, 0, ArregloXML.Length)
             ArchivoLectura.Close()
@@ -253,7 +253,7 @@ Public Class frmLevantarPDFyXMLSP
         ' ArregloCXML as Nothing.
         If Len(NombreCXML.ToString.Trim) > 0 Then
             ArchivoLectura = Nothing
-            ArchivoLectura = New System.IO.FileStream(ArchivoCXML.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            ArchivoLectura = New System.IO.FileStream(ArchivoCXML.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             ReDim ArregloCXML(ArchivoLectura.Length - 1)
             ArchivoLectura.Read(ArregloCXML, 0, ArregloCXML.Length)
             ArchivoLectura.Close()
@@ -280,7 +280,7 @@ Public Class frmLevantarPDFyXMLSP
 
         If Len(NombrePDF.ToString.Trim) > 0 Then
             ArchivoLectura = Nothing
-            ArchivoLectura = New System.IO.FileStream(ArchivoPDF.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            ArchivoLectura = New System.IO.FileStream(ArchivoPDF.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             ReDim ArregloPDF(ArchivoLectura.Length - 1)
             ArchivoLectura.Read(ArregloPDF, 0, ArregloPDF.Length)
             ArchivoLectura.Close()
@@ -288,7 +288,7 @@ Public Class frmLevantarPDFyXMLSP
 
         If Len(NombreXML.ToString.Trim) > 0 Then
             ArchivoLectura = Nothing
-            ArchivoLectura = New System.IO.FileStream(ArchivoXML.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            ArchivoLectura = New System.IO.FileStream(ArchivoXML.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             ReDim ArregloXML(ArchivoLectura.Length - 1)
             ArchivoLectura.Read(ArregloXML, 0, ArregloXML.Length)
             ArchivoLectura.Close()
@@ -296,7 +296,7 @@ Public Class frmLevantarPDFyXMLSP
 
         If Len(NombreCXML.ToString.Trim) > 0 Then
             ArchivoLectura = Nothing
-            ArchivoLectura = New System.IO.FileStream(ArchivoCXML.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            ArchivoLectura = New System.IO.FileStream(ArchivoCXML.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             ReDim ArregloCXML(ArchivoLectura.Length - 1)
             ArchivoLectura.Read(ArregloCXML, 0, ArregloCXML.Length)
             ArchivoLectura.Close()
@@ -323,7 +323,7 @@ Public Class frmLevantarPDFyXMLSP
 
         If Len(NombrePDF.ToString.Trim) > 0 Then
             ArchivoLectura = Nothing
-            ArchivoLectura = New System.IO.FileStream(ArchivoPDF.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            ArchivoLectura = New System.IO.FileStream(ArchivoPDF.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             ReDim ArregloPDF(ArchivoLectura.Length - 1)
             ArchivoLectura.Read(ArregloPDF, 0, ArregloPDF.Length)
             ArchivoLectura.Close()
@@ -331,7 +331,7 @@ Public Class frmLevantarPDFyXMLSP
 
         If Len(NombreXML.ToString.Trim) > 0 Then
             ArchivoLectura = Nothing
-            ArchivoLectura = New System.IO.FileStream(ArchivoXML.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            ArchivoLectura = New System.IO.FileStream(ArchivoXML.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             ReDim ArregloXML(ArchivoLectura.Length - 1)
             ArchivoLectura.Read(ArregloXML, 0, ArregloXML.Length)
             ArchivoLectura.Close()
@@ -339,7 +339,7 @@ Public Class frmLevantarPDFyXMLSP
 
         If Len(NombreCXML.ToString.Trim) > 0 Then
             ArchivoLectura = Nothing
-            ArchivoLectura = New System.IO.FileStream(ArchivoCXML.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
+            ArchivoLectura = New System.IO.FileStream(ArchivoCXML.Trim, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             ReDim ArregloCXML(ArchivoLectura.Length - 1)
             ArchivoLectura.Read(ArregloCXML, 0, ArregloCXML.Length)
             ArchivoLectura.Close()
@@ -364,6 +364,8 @@ Public Class frmLevantarPDFyXMLSP
         ' failure while saving. Only its message is shown.
         If Not e.Error Is Nothing Then
             MsgBox(e.Error.Message, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly)
+        ElseIf e.Result IsNot Nothing AndAlso CLng(e.Result) = 0 Then
+            MsgBox("No se pudieron grabar los archivos", MsgBoxStyle.Exclamation, "LEVANTAR ARCHIVOS")
         End If
     End Sub
 
