@@ -13,6 +13,7 @@ Public Class frmConsPrecios
     End Sub
 
     Private Sub frmConsPrecios_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.KeyPreview = True
         UcConsPrecios1.InicializarControl()
         UcConsPrecios1.Focus()
         Me.Width = 1065
