@@ -249,15 +249,14 @@ Public Class frmConvertidor
     End Sub
 
     Private Sub ColocarFoco()
-        ' 0, 1 and 2 stand for SV, TC and KLI only while all three pages are shown in that order.
-        Select Case tcConvertidores.SelectedIndex
-            Case 0
-                txtLado1.Focus()
-            Case 1
-                txtHoras.Focus()
-            Case 2
-                txtPrecioXKL.Focus()
-        End Select
+        ' The selected page decides the field, whatever its position among the tabs.
+        If tcConvertidores.SelectedTab Is tpSV Then
+            txtLado1.Focus()
+        ElseIf tcConvertidores.SelectedTab Is tpTC Then
+            txtHoras.Focus()
+        ElseIf tcConvertidores.SelectedTab Is tpKLI Then
+            txtPrecioXKL.Focus()
+        End If
     End Sub
 
     Private Sub tsmiSV_Click(sender As Object, e As EventArgs) Handles tsmiSV.Click
