@@ -177,6 +177,7 @@ Module mdlFuncionesGenerales
         Else
             BuscarInformacionDelVendedor = False
         End If
+        rsDatosVendedor.Close()
 
     End Function
     '31-Mar-2015:************************************************************************************************
@@ -214,6 +215,7 @@ Module mdlFuncionesGenerales
         Else
             BuscarDetalleDeCotizacion = False
         End If
+        rsDatosCotizacionDetalle.Close()
 
     End Function
     '01-Abr-2015:************************************************************************************************
