@@ -64,6 +64,7 @@ Module mdlProcesosGenerales
                 .InicializarControl()
             End With
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     Public Sub ClicEnTxtAlarma(ByVal txtAlarma As TextBox)
@@ -300,6 +301,7 @@ Module mdlProcesosGenerales
 
                 End If
             End If
+            .Dispose()
 
         End With
     End Sub
@@ -1384,7 +1386,7 @@ Module mdlProcesosGenerales
             ' Only the first row's Lista is read here, and at most one option is built.
             cLista = dsInformacion.Tables(Tabla).Rows(0)("Lista")
 
-            TrabajarPrecios(dsInformacion, Tabla, cLista, Cantidad, cPrecUni, cImpRetPU, cImpTraPU, cPrecUniSI, cTotaGloSI, cTotaGlo, cDescuento, cImDesc, ImpRetDR, ImpTraDR, DetImpRet, DetImpTra, cAportExcenta, ValorEnPuntos)
+            TrabajarPrecios(dsInformacion, Tabla, 0, Cantidad, cPrecUni, cImpRetPU, cImpTraPU, cPrecUniSI, cTotaGloSI, cTotaGlo, cDescuento, cImDesc, ImpRetDR, ImpTraDR, DetImpRet, DetImpTra, cAportExcenta, ValorEnPuntos)
 
             ReDim Preserve Precio(17, NumRegs)
 
@@ -1536,7 +1538,6 @@ Module mdlProcesosGenerales
             For Each DR In dsInformacion.Tables("Impuestos").Rows
                 ' Only tax rows whose Lista equals the Lista of the price row count.
                 If DR("Lista") = dsInformacion.Tables(Tabla).Rows(Registro)("Lista") Then
-                    ReDim Preserve DetImpTra2(4, RegAct)
 
                     ' Each of these fields is assigned only when it has a value, so a blank field
                     ' keeps the value read from the previous matching tax row.
@@ -1548,7 +1549,8 @@ Module mdlProcesosGenerales
                     If IsNumeric(DR("Porcentaje")) Then PorcImp = DR("Porcentaje")
 
                     If TipImp = "R" Then 'T=Traslados   R=Retenciones
-                        ImpRetPU += DR("Impuesto fijo")
+                        IPU += FijoImp
+                        cRetenciones += FijoImp * cCantidad
 
                     ElseIf TipImp = "T" Then
                         ' The transfer tax is backed out of the discounted line total. ITU is the
@@ -1559,11 +1561,13 @@ Module mdlProcesosGenerales
                         PSI += System.Math.Round(PU / (1 + (TasaImp / 100)), 6)
                         IT += System.Math.Round(PSI * (TasaImp / 100), 6)
 
+                        ReDim Preserve DetImpTra2(4, RegAct)
                         DetImpTra2(0, RegAct) = NomImp
                         DetImpTra2(1, RegAct) = TasaImp
                         DetImpTra2(2, RegAct) = acumuladorIT
                         DetImpTra2(3, RegAct) = CveImp
                         DetImpTra2(4, RegAct) = PorcImp
+                        RegAct += 1
                     End If
                 End If
             Next
@@ -1581,7 +1585,7 @@ Module mdlProcesosGenerales
 
         'Si hay información en el campo de aportación libre, se completa la variable
         If IsNumeric(dsInformacion.Tables(Tabla).Rows(Registro)("Aportacion libre")) Then
-            AportacionExcenta = dsInformacion.Tables(Tabla).Rows(Registro)("Aportacion libre")
+            cAportacionExcenta = dsInformacion.Tables(Tabla).Rows(Registro)("Aportacion libre")
         End If
 
         ' Every output is rounded to 6 decimals, which is the most the grid and total formats
@@ -1637,10 +1641,10 @@ Module mdlProcesosGenerales
 
         If cEsDeCaja = True Then
             ' These totals are rewritten with six decimals and no currency sign.
-            txtDescuentoPorCliente.Text = Format(CDec(txtDescuentoPorCliente.Text) - cDescuentoPorCliente, "#,###,##0.000000")
+            txtDescuentoPorCliente.Text = Format(CDec(txtDescuentoPorCliente.Text) - cImpuestosTotales, "#,###,##0.000000")
             txtImpuestos.Text = Format((CDec(txtImpuestos.Text) - cImpuestosTrasladados) + cImpuestosRetenidos, "#,###,##0.000000")
             txtAportacionExcenta.Text = Format(CDec(txtAportacionExcenta.Text) - cAportacionExcenta, "#,###,##0.000000")
-            txtTotalAPagar.Text = Format(CDec(txtTotalAPagar.Text) - (cTotalAPagar + cAportacionExcenta), "#,###,##0.000000")
+            txtTotalAPagar.Text = Format(CDec(txtTotalAPagar.Text) - cTotalAPagar, "#,###,##0.000000")
             txtSubTotal.Text = Format(CDec(txtSubTotal.Text) - cSubTotal, "##,###,##0.000000")
         Else
             txtTotalEnPuntos.Text = Format(CDec(txtTotalEnPuntos.Text) - cTotalAPagar, "#,###,##0.000000")
