@@ -265,7 +265,7 @@ Partial Public Class ucCaja
             Imp5880 = False
             ImpPOS = True
         End If
-        oImpTicket.ImprimirTicket(pServidor, pBaseDeDatos, Almacen, Caja, Operacion, 0, Imp5880, ImpPOS, True, "", "")
+        oImpTicket.ImprimirTicket(pServidor, pBaseDeDatos, Almacen, Caja, Operacion, 0, Imp5880, ImpPOS, True, Correcto, MsjError)
         If Correcto.Trim > "" Then
             If Correcto = "WARNING" Then
                 MsgBox("Mensaje de advertencia: [" & MsjError & "]", , "ADVERTENCIA")
