@@ -392,17 +392,23 @@ Partial Public Class ucCaja
 
         PuntoRojo = oMantCajas.ConsultaDatosCaja(pBaseDeDatos, pServidor, txtAlmacen.Text, txtCaja.Text)
 
-        If PuntoRojo.HasRows = True Then
-            PuntoRojo.Read()
-            ' CInt and CBool throw on a DBNull column, so these fields must be filled in the
-            ' register record.
-            ImprimirTicket = CInt(PuntoRojo("Imprimir ticket"))
-            ' Set to 1 regardless of the register record.
-            NotaMatriz = 1
-            ImpresionPPLB = CBool(PuntoRojo("Impresion PPLB"))
-            MostrarCodigoDeProducto = CBool(PuntoRojo("Mostrar codigo de producto"))
-        Else
-            MsgBox("Ocurrio un error al consultar el registro de caja. Notifique al encargado del sistema.", MsgBoxStyle.Critical, "ERROR AL CONSULTAR DATOS CAJA")
-        End If
+        Try
+            If PuntoRojo.HasRows = True Then
+                PuntoRojo.Read()
+                ' CInt and CBool throw on a DBNull column, so these fields must be filled in the
+                ' register record.
+                ImprimirTicket = CInt(PuntoRojo("Imprimir ticket"))
+                ' Set to 1 regardless of the register record.
+                NotaMatriz = 1
+                ImpresionPPLB = CBool(PuntoRojo("Impresion PPLB"))
+                MostrarCodigoDeProducto = CBool(PuntoRojo("Mostrar codigo de producto"))
+            Else
+                MsgBox("Ocurrio un error al consultar el registro de caja. Notifique al encargado del sistema.", MsgBoxStyle.Critical, "ERROR AL CONSULTAR DATOS CAJA")
+            End If
+        Finally
+            If PuntoRojo IsNot Nothing Then
+                PuntoRojo.Close()
+            End If
+        End Try
     End Sub
 End Class
