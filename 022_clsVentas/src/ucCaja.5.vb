@@ -49,6 +49,7 @@ Partial Public Class ucCaja
                 MsgBox("Ha ocurrido un error al mover el registro de cotizacion a venta. Notifique al encargado de sistemas.", MsgBoxStyle.Critical, "ERROR AL REGISTRAR COTIZACION COMO VENTA")
             End If
         End If
+        dReader.Close()
 
     End Sub
 
@@ -97,6 +98,7 @@ Partial Public Class ucCaja
             End If
 
         End If
+        dReader.Close()
 
     End Sub
 
