@@ -5,7 +5,7 @@ Partial Public Class ucCotizador
 
     Private Sub dgvCaja_CellClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvCaja.CellClick
 
-        If e.ColumnIndex >= 0 Then
+        If e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 Then
             ' Clicks only act while no capture is in progress (state 0), so a half-entered line
             ' cannot be edited or deleted.
             If txtProcesoDeCaptura.Text = 0 Then
@@ -171,12 +171,16 @@ Partial Public Class ucCotizador
             ' catalogue code are rejected before any grid row is added or changed.
             If dsInformacion.Tables(cTabla).Rows(0).Item("Producto cancelado") = 1 Then
                 MsgBox("El producto esta cancelado, verifique su informacion.", vbCritical, "PRODUCTO CANCELADO")
+                HabilitaBotonesYGrid(True)
+                Me.Cursor = Cursors.Default
                 txtCaptura.Focus()
                 Exit Sub
             End If
 
             If dsInformacion.Tables(cTabla).Rows(0).Item("ClaveProdServ").ToString.Trim = "" Then
                 MsgBox("El producto aun no cuenta con una [Clave de Producto o Servicio] del catalogo [SATClaveProdServ]. Verifique la información en el catálogo de productos del sistema AVI5 e intentelo de nuevo.", vbCritical, "CLAVE DE PRODUCTO O SERVICIO NO ASIGNADO DESDE EL CATALOGO DEL SAT.")
+                HabilitaBotonesYGrid(True)
+                Me.Cursor = Cursors.Default
                 txtCaptura.Focus()
                 Exit Sub
             End If
@@ -347,12 +351,17 @@ Partial Public Class ucCotizador
       If Len(frm.UcNumDeSerie1.Serie.Trim) = 0 Then
         MsgBox("Debe seleccionar un numero de serie del producto en venta", vbExclamation, "SELECCIONE UN NUMERO DE SERIE")
         txtCaptura.Focus()
+        frm.Dispose()
         Exit Sub
       Else
-        If IsNumeric(frm.UcNumDeSerie1.Serie.Trim) Then
-          ' CInt turns the numeric serial into an integer, so "0042" is stored and compared as
-          ' "42".
-          cNumeroDeSerie = CInt(frm.UcNumDeSerie1.Serie)
+        Dim lnSerie As Long
+        If Long.TryParse(frm.UcNumDeSerie1.Serie.Trim, lnSerie) Then
+          ' A whole-number serial is turned into its numeric form, so "0042" is stored and
+          ' compared as "42". Any other serial is kept as selected, trimmed.
+          cNumeroDeSerie = lnSerie.ToString
+        Else
+          cNumeroDeSerie = frm.UcNumDeSerie1.Serie.Trim
+        End If
           'Ponemos la busqueda del numero de serie en el grid
           loEncontrado = False
           ' Every grid row is checked, including the current one. A serial already present
@@ -369,9 +378,9 @@ Partial Public Class ucCotizador
           Else
             MsgBox("El numero de serie: <" & cNumeroDeSerie.Trim & "> ya esta registrado en otro producto.", vbExclamation, "NUMERO DE SERIE DUPLICADO")
             txtCaptura.Focus()
+            frm.Dispose()
             Exit Sub
           End If
-        End If
       End If
 
       frm.Dispose()
