@@ -60,7 +60,8 @@ Partial Public Class ucCotizador
                         oProcGenerales.SeleccionaElTexto(txtCaptura)
                         txtCaptura.Focus()
                     Else
-                        CapturarElPrecioLibre()
+                        Resultado = CapturarElPrecioLibre()
+                        If Resultado Then
                         txtProcesoDeCaptura.Text = PorCaptura.Producto
                         cboPrecio.Items.Clear()
                         cboPrecio.Visible = False
@@ -70,6 +71,16 @@ Partial Public Class ucCotizador
                         txtCaptura.Enabled = True
                         LimpiarCamposDeCapturaPorProducto(cProducto, cClaveProdServ, cDescripcion, cCantidad, cUnidad, cClaveUnidad, cNumeroDeSerie, cPrecioPorUnidad, cImpRetPU, cImpTraPU, cPrecioPorUnidadSI, cTotalGlobalSI, cTotalGlobal, cDescuento, cImporteDescontado, cImpuestosRetenidos, cImpuestosTrasladados, cDetImpRet, cDetImpTra, cAportacionExcenta, cValorSignificativo, cListaDePrecios, cValorEnPuntos, cTipoDeMoneda, cPorcentajeDeDescuento, cPermiteFracciones, cPermiteCambiarCantidad, cPermiteCambiarImporte, cPermiteCambiarDescripcion)
                         txtCaptura.Focus()
+                        Else
+                            txtProcesoDeCaptura.Text = PorCaptura.Cantidad
+                            txtCaptura.Text = cCantidad
+                            txtCaptura.Visible = True
+                            txtCaptura.Enabled = True
+                            cboPrecio.Visible = False
+                            cboPrecio.Enabled = False
+                            oProcGenerales.SeleccionaElTexto(txtCaptura)
+                            txtCaptura.Focus()
+                        End If
                     End If
                 Else
                     If ModoDeOperacion = Operacion.Agregar Then
@@ -80,6 +91,7 @@ Partial Public Class ucCotizador
                         ArrPrecios = ArmaEstructuraParaMostrarPrecioDeVenta(dsInformacion, cProducto, cDescripcion, cTipoDeMoneda, ListaDePrecios, cCantidad, PorFSerie.Ver, ImpuestosEnPrecios, Moneda, PrecioPorUnidad, ImpRetPU, ImpTraPU, PrecioPorUnidadSI, TotalGlobalSI, TotalGlobal, Descuento, ImporteDescontado, ImpRetG, ImpTraG, DetImpRet, DetImpTra, AdValorem, ValorEnPuntos)
 
                         cboPrecio.Items.Clear()
+                        If Not IsNothing(ArrPrecios) Then
                         For Renglon As Integer = 0 To UBound(ArrPrecios, 2)
                             cboPrecio.Items.Add(ArrPrecios(2, Renglon))
                         Next
@@ -88,6 +100,7 @@ Partial Public Class ucCotizador
                         Catch ex As Exception
                             cboPrecio.SelectedIndex = 0
                         End Try
+                        End If
                         txtCaptura.Visible = False
                         txtCaptura.Enabled = False
                         cboPrecio.Visible = True
@@ -141,8 +154,9 @@ Partial Public Class ucCotizador
                 ImpRetPU = dgvCaja.Item(clsVentas.CProducto.ImpRet_PU, cNumeroDeRenglon).Value
                 ImpTraPU = dgvCaja.Item(clsVentas.CProducto.ImpTra_PU, cNumeroDeRenglon).Value
 
-                AcumulaImportesEnTotales(PrecioPorUnidad, 0,
-                                         ImpRetPU, ImpTraPU, 0, ImporteDescontado,
+                PrecioPorUnidadSI = PrecioPorUnidad - ImpTraPU + ImpRetPU
+                AcumulaImportesEnTotales(PrecioPorUnidadSI, ImporteDescontado,
+                                         ImpRetPU, ImpTraPU, 0, PrecioPorUnidad,
                                          0, txtSubTotalO, txtDescuentoPorClienteO, txtImpuestosO, txtAportacionExcentaO, txtTotalAPagarO, txtPuntosXVentaO)
 
                 Dim NoEstaEnCaja As System.Windows.Forms.TextBox = Nothing
@@ -349,6 +363,8 @@ Partial Public Class ucCotizador
             End If
         End With
 
+        FrmProductoLibre.Dispose()
+
         Return Resultado
     End Function
 
@@ -363,6 +379,7 @@ Partial Public Class ucCotizador
                 MsgBox("Ocurrio un error al borrar el registro original del producto en la base de datos. Notifique al encargado del sistema.", vbCritical, "ERROR AL BORRAR PRODUCTO DETALLE DE BASE DE DATOS")
             End If
         End If
+        Resultado.Close()
 
     End Sub
 
