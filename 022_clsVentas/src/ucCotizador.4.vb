@@ -348,6 +348,7 @@ Partial Public Class ucCotizador
         Else
             MsgBox("No existe un modulo de impresion de cotizaciones. Consulte a su administrador de sistemas.")
         End If
+        rsData.Close()
     End Sub
 
     Private Sub ImprimirNota()
