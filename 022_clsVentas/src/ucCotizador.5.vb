@@ -186,20 +186,21 @@ Partial Public Class ucCotizador
         Dim myError As StreamReader = proc.StandardError
         ' ReadToEnd blocks until the process closes its output, so this call waits for the command
         ' to finish.
+        Dim TareaError As System.Threading.Tasks.Task(Of String) = myError.ReadToEndAsync()
         Dim Respuesta As String = myOutput.ReadToEnd()
-        Dim MensajeError As String = myError.ReadToEnd()
+        Dim MensajeError As String = TareaError.Result
         proc.Close()
 
         If Len(Respuesta.Trim) > 0 Then
             'SI HAY RESPUESTA, CREAR EL ARCHIVO DE LOG
-            Call oProcGenerales.AbrirArchivoDeTextoEscritura(objStreamWriter, Path.Combine(Application.ExecutablePath & "logShellOut"))
+            Call oProcGenerales.AbrirArchivoDeTextoEscritura(objStreamWriter, Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "logShellOut"))
             Call oProcGenerales.EscribirLineaDeTexto(objStreamWriter, Respuesta)
             Call oProcGenerales.CerrarArchivoDeTextoEscritura(objStreamWriter)
         End If
 
         If Len(MensajeError.Trim) > 0 Then
             'SI HAY ERROR, CREAR EL ARCHIVO DE LOG
-            Call oProcGenerales.AbrirArchivoDeTextoEscritura(objStreamWriter, Path.Combine(Application.ExecutablePath & "logShellErr"))
+            Call oProcGenerales.AbrirArchivoDeTextoEscritura(objStreamWriter, Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "logShellErr"))
             Call oProcGenerales.EscribirLineaDeTexto(objStreamWriter, MensajeError)
             Call oProcGenerales.CerrarArchivoDeTextoEscritura(objStreamWriter)
         End If
@@ -222,6 +223,7 @@ Partial Public Class ucCotizador
                 pbFotografiaProducto.Image = Nothing
             End If
         End If
+        row.Close()
 
     End Sub
 
