@@ -913,7 +913,7 @@ Partial Class ucCotizador
         'Descuento
         '
         DataGridViewCellStyle7.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleRight
-        DataGridViewCellStyle7.Format = "99%"
+        DataGridViewCellStyle7.Format = "0.##'%'"
         DataGridViewCellStyle7.NullValue = "0"
         Me.Descuento.DefaultCellStyle = DataGridViewCellStyle7
         Me.Descuento.HeaderText = "Dcto."
