@@ -7,8 +7,8 @@ Module mdlDefinicionesGlobales
     Public Const MascaraMoneda As String = "$###,###,###,##0.00"
     Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
     ''' <summary>
-    ''' hh gives 12-hour values, with no AM/PM shown.
+    ''' HH gives 24-hour values.
     ''' </summary>
-    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraHoraHMS As String = "HH:mm:ss"
 
 End Module
