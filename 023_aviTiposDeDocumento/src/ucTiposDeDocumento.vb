@@ -39,8 +39,9 @@ Public Class ucTiposDeDocumento
                 Else
                     MsgBox("El registro no existe.", MsgBoxStyle.Exclamation, "REGISTRO NO ENCONTRADO")
                     ' Only repaints the field's background; focus is not moved.
-                    txtNumero_GotFocus(sender, e)
+                    txtNumero_GotFocus(txtNumero, e)
                 End If
+                rsDocumentos.Close()
             Else
                 MsgBox("Debe digitar un código de documento", MsgBoxStyle.Exclamation, "CÓDIGO DE DOCUMENTO")
                 txtNumero.Focus()
@@ -77,18 +78,18 @@ Public Class ucTiposDeDocumento
     ''' </summary>
     Private Sub MoverDatosRsAFormulario(rsData As SqlDataReader)
         rsData.Read()
-        txtDescripcion.Text = Trim(rsDocumentos.Item("Descripcion"))
+        txtDescripcion.Text = Trim(rsData.Item("Descripcion"))
 
-        If IsDBNull(rsDocumentos.Item("Usuario")) = True Then
+        If IsDBNull(rsData.Item("Usuario")) = True Then
             txtUsuario.Text = ""
         Else
-            txtUsuario.Text = rsDocumentos.Item("Usuario")
+            txtUsuario.Text = rsData.Item("Usuario")
         End If
 
-        If IsDBNull(rsDocumentos.Item("Fecha de actualizacion")) = True Then
+        If IsDBNull(rsData.Item("Fecha de actualizacion")) = True Then
             txtFecha.Text = ""
         Else
-            txtFecha.Text = Format(CDate(rsDocumentos.Item("Fecha de actualizacion")), "dd/MM/yyyy")
+            txtFecha.Text = Format(CDate(rsData.Item("Fecha de actualizacion")), "dd/MM/yyyy")
         End If
     End Sub
     Private Sub btnBorrar_Click() Handles btnBorrar.Click
@@ -119,6 +120,7 @@ Public Class ucTiposDeDocumento
                 ProcesoDeOperacion = EnEspera
                 btnModificar.Focus()
             End If
+            rsDocumentos.Close()
         End If
     End Sub
     Private Sub btnBuscar_Click()
@@ -141,6 +143,7 @@ Public Class ucTiposDeDocumento
                 txtDescripcion.Text = ""
                 txtNumero.Focus()
             End If
+            Registros.Close()
         Else
             ControlesInicioOperacion()
             ProcesoDeOperacion = 0
@@ -306,6 +309,7 @@ Public Class ucTiposDeDocumento
         Else
             MsgBox("Ha ocurrido un error al grabar el documento. Notifique a su administrador del sistema.", MsgBoxStyle.Critical, "ERROR AL REGISTRAR DOCUMENTO")
         End If
+        RsRecibeDatos.Close()
 
         Return Resultado
     End Function
@@ -329,6 +333,7 @@ Public Class ucTiposDeDocumento
         Else
             MsgBox("Ha ocurrido un error al actualizar el documento. Notifique a su administrador del sistema.", MsgBoxStyle.Critical, "ERROR AL REGISTRAR DOCUMENTO")
         End If
+        RsRecibeDatos.Close()
 
         Return Resultado
     End Function
@@ -353,6 +358,7 @@ Public Class ucTiposDeDocumento
         Else
             Resultado = 1
         End If
+        RsRecibeDatos.Close()
 
         Return Resultado
     End Function
@@ -437,6 +443,7 @@ Public Class ucTiposDeDocumento
             Catch ex As Exception
                 txtNumero.Text = ""
                 txtDescripcion.Text = ""
+                MsgBox("Ha ocurrido un error al cargar el registro. " + ex.Message, MsgBoxStyle.Critical, "BUSCAR REGISTRO")
             End Try
 
 
