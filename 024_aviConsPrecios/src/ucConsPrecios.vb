@@ -188,7 +188,14 @@ Public Class ucConsPrecios
                 ProgressBar1.Value = 0
                 Timer1.Enabled = True
             Else
-                If MsgBox("El producto no se tiene registrado, desea darlo de alta...?", vbYesNo + vbCritical + vbQuestion, "PRODUCTO NO REGISTRADO") = vbYes Then
+                Timer1.Enabled = False
+                tContadorDeSegundos = 0
+                ProgressBar1.Value = 0
+                txtDescripcion.Text = Nothing
+                UcCapturarPrecios1.Producto = ""
+                UcCapturarPrecios1.InicializarControl()
+                Me.UcCapturarPrecios1.Enabled = False
+                If MsgBox("El producto no se tiene registrado, desea darlo de alta...?", vbYesNo + vbQuestion, "PRODUCTO NO REGISTRADO") = vbYes Then
                 Else
                     txtProducto.Focus()
                 End If
@@ -267,5 +274,6 @@ Public Class ucConsPrecios
         txtProducto.Text = Nothing
         txtDescripcion.Text = Nothing
         UcCapturarPrecios1.InicializarControl()
+        Me.UcCapturarPrecios1.Enabled = False
     End Sub
 End Class

@@ -65,4 +65,16 @@ Public Class ConsPrecios
         Assert.Equal("", Ctl(Of TextBox)(uc, "txtDescripcion").Text)
         Assert.False(Ctl(Of Control)(uc, "UcCapturarPrecios1").Enabled)
     End Sub
+
+    <Fact>
+    Public Sub UnCodigoQueNoExisteTrasUnProductoQuitaLosDatosDelProducto()
+        Dim uc = AbrirDesdeElMenu("Ventas", "Consulta de precios")
+        Escribir(uc, "txtProducto", ProductoConPrecios())
+        Enter(uc)
+        Escribir(uc, "txtProducto", "NOEXISTE" & Guid.NewGuid().ToString("N").Substring(0, 6))
+        Respuestas.Enqueue(DialogResult.No)
+        Enter(uc)
+        Assert.Equal("", Ctl(Of TextBox)(uc, "txtDescripcion").Text)
+        Assert.False(Ctl(Of Control)(uc, "UcCapturarPrecios1").Enabled)
+    End Sub
 End Class
