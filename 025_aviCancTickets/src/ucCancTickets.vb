@@ -88,6 +88,7 @@ Public Class ucCancTickets
             ' Only the first row of GENERALES is read.
             PermitirSeleccionarAlmacen = (loReader.Item("Permitir seleccionar almacen"))
         End If
+        loReader.Close()
         'Llena el combo almacen
         cboAlmacenes.HoldFields()
         cboAlmacenes.ClearItems()
@@ -106,6 +107,7 @@ Public Class ucCancTickets
                 cboAlmacenes.AddItem(loReader("Nombre") & ";" & loReader("Almacen"))
             End While
         End If
+        loReader.Close()
         ' Setting the text fires cboAlmacenes_TextChanged, which loads the registers of pAlmacen.
         cboAlmacenes.Text = NombreDelAlmacen
     End Sub
@@ -179,6 +181,9 @@ Public Class ucCancTickets
             ' A non-empty text means an item is selected.
             If (cboAlmacenes.Text.Trim() > "") Then
                 Almacen = cboAlmacenes.Columns(1).Value
+                Caja = 0
+                Operacion = 0
+                btnCancelar.Enabled = False
             End If
         End If
 
@@ -192,6 +197,7 @@ Public Class ucCancTickets
                 cboCaja.AddItem("CAJA " & Format(loReader("Caja"), "000") & ";" & loReader("Caja"))
             End While
         End If
+        loReader.Close()
     End Sub
 
     Private Sub cboCaja_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cboCaja.TextChanged
@@ -204,6 +210,8 @@ Public Class ucCancTickets
     End Sub
 
         Private Sub CargarListaDeOperaciones()
+        Operacion = 0
+        btnCancelar.Enabled = False
         If (rbtnNormales.Checked = True) Then 'está cancelando un ticket
             LlenarListaDeOperacionesNormales()
         Else ' está descancelando un ticket
@@ -229,6 +237,7 @@ Public Class ucCancTickets
                     lbxOperacion.Items.Add(loReader.Item("Operacion"))
                 End While
             End If
+            loReader.Close()
         End If
     End Sub
 
@@ -249,6 +258,7 @@ Public Class ucCancTickets
                     lbxOperacion.Items.Add(loReader.Item("Operacion"))
                 End While
             End If
+            loReader.Close()
         End If
     End Sub
 
@@ -286,6 +296,12 @@ Public Class ucCancTickets
 
             ods = orl.DSTicket(Almacen, Caja, Operacion)
 
+            Dim RptAnterior As CrystalDecisions.CrystalReports.Engine.ReportDocument = TryCast(CrystalReportViewer1.ReportSource, CrystalDecisions.CrystalReports.Engine.ReportDocument)
+            If RptAnterior IsNot Nothing Then
+                CrystalReportViewer1.ReportSource = Nothing
+                RptAnterior.Close()
+                RptAnterior.Dispose()
+            End If
             Dim Rpt As New CrystalDecisions.CrystalReports.Engine.ReportDocument
             Rpt.Load(rptTkt)
             ' Subreport indexes 0 to 2 must match the order of the subreports inside the .rpt

@@ -165,4 +165,18 @@ Public Class PruebasCancTickets
         Cajas.SelectedIndex = Cajas.FindStringExact("CAJA 025")
         Assert.Contains(2508L, Tickets(uc))
     End Sub
+
+    <Fact>
+    Public Sub CambiarDeAlmacenTrasElegirElTicketNoCancelaElDelOtroAlmacen()
+        Venta(2509, Today)
+        Venta(2509, Today, Tienda:=2599)
+        ValorDe("INSERT INTO AVI001GEN ([Permitir seleccionar almacen]) SELECT 1 FROM DUAL WHERE NOT EXISTS (SELECT 1 FROM AVI001GEN)")
+        ValorDe("UPDATE AVI001GEN SET [Permitir seleccionar almacen] = 1")
+        Dim uc = Abrir(False)
+        Elegir(uc, 2509)
+        Dim Almacenes = Ctl(Of ComboBox)(uc, "cboAlmacenes")
+        Almacenes.SelectedIndex = Almacenes.FindStringExact("Tienda 025")
+        Pulsar(uc, "btnCancelar")
+        Assert.Equal(0, CInt(ValorDe("SELECT [Venta cancelada] FROM AVI028V01 WHERE Almacen = 2599 AND Caja = @p0 AND Operacion = 2509", Caja)))
+    End Sub
 End Class
