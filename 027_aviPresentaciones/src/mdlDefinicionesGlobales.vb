@@ -11,8 +11,8 @@ Module mdlDefinicionesGlobales
     ''' </summary>
     Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
     ''' <summary>
-    ''' "hh" is the 12-hour clock, so 13:05:09 shows as 01:05:09.
+    ''' "HH" is the 24-hour clock, so 13:05:09 shows as 13:05:09.
     ''' </summary>
-    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraHoraHMS As String = "HH:mm:ss"
 #End Region
 End Module
