@@ -153,6 +153,7 @@ Public Class ucPresentaciones
         Else
             Resultado = 1
         End If
+        rsResultado.Close()
 
         Return Resultado
     End Function
@@ -177,6 +178,7 @@ Public Class ucPresentaciones
         Else
             MsgBox("Ha ocurrido un error al grabar el documento. Notifique a su administrador del sistema.", vbCritical, "ERROR AL REGISTRAR DOCUMENTO")
         End If
+        rsResultado.Close()
 
         Return Resultado
     End Function
@@ -199,6 +201,7 @@ Public Class ucPresentaciones
         Else
             MsgBox("Ha ocurrido un error al actualizar el documento. Notifique a su administrador del sistema.", vbCritical, "ERROR AL REGISTRAR DOCUMENTO")
         End If
+        rsResultado.Close()
 
         Return Resultado
     End Function
@@ -215,14 +218,14 @@ Public Class ucPresentaciones
     End Function
 
     ''' <summary>
-    ''' In EnEspera mode txtNumero must hold numeric text, since CDbl raises an exception on empty
-    ''' or non-numeric text. In the other modes Aceptar validates and saves, or deletes.
+    ''' In EnEspera mode empty or non-numeric text in txtNumero is treated as a missing number.
+    ''' In the other modes Aceptar validates and saves, or deletes.
     ''' </summary>
     Private Sub btnAceptarClick()
         '1. Verificar que proceso se esta realizando con esta llamada al aceptar: buscar, agregar, modificar...
         If pProcesoDeOperacion = EnEspera Then
             '2.1 Verificar que el dato introducido sea un numero mayor a CERO (0)
-            If CDbl(txtNumero.Text) > 0 Then
+            If IsNumeric(txtNumero.Text) AndAlso CDbl(txtNumero.Text) > 0 Then
                 '3.1 Buscar este numero en la tabla; si el registro existe, desplegar la información en el formulario
                 rsPresentaciones = oMantPresentaciones.ConsultaDatosPresentaciones(pBaseDeDatos, pServidor, txtNumero.Text)
                 If rsPresentaciones.HasRows Then
@@ -233,6 +236,7 @@ Public Class ucPresentaciones
                     MsgBox("El registro no existe.", vbExclamation, "REGISTRO NO ENCONTRADO")
                     txtNumero.Focus()
                 End If
+                rsPresentaciones.Close()
             Else
                 MsgBox("Debe digitar un código de documento", vbExclamation, "CÓDIGO DE DOCUMENTO")
                 txtNumero.Focus()
@@ -293,6 +297,7 @@ Public Class ucPresentaciones
                 pProcesoDeOperacion = EnEspera
                 btnModificar.Focus()
             End If
+            rsPresentaciones.Close()
         End If
     End Sub
 
@@ -316,6 +321,7 @@ Public Class ucPresentaciones
                 txtDescripcion.Text = ""
                 txtNumero.Focus()
             End If
+            rsLocal.Close()
         Else
             Call ControlesInicioOperacion()
             pProcesoDeOperacion = EnEspera

@@ -64,9 +64,12 @@ Public Class aviPresentaciones
 
         Pulsar(uc, "btnCancelar")
         Pulsar(uc, "btnAceptar")
+        ' El número borrado y Enter (que no pasa por la validación al salir de la caja).
+        Escribir(uc, "txtNumero", "")
+        Pulsar(uc, "btnAceptar")
         Escribir(uc, "txtNumero", CStr(CInt(ValorDe("Select coalesce(max(Presentacion), 0) + 1 from AVI009PRE"))))
         Pulsar(uc, "btnAceptar")
-        Assert.Equal({"Debe especificar un documento", "Debe digitar un código de documento", "El registro no existe."}, Mensajes)
+        Assert.Equal({"Debe especificar un documento", "Debe digitar un código de documento", "Debe digitar un código de documento", "El registro no existe."}, Mensajes)
         Assert.True(Ctl(Of TextBox)(uc, "txtNumero").Enabled)
     End Sub
 End Class
