@@ -62,6 +62,7 @@ Public Class ucConsultaInformacion
 
         ' With no matching supplier the fields stay cleared; only the first row is read.
         If rs.HasRows = False Then
+            rs.Close()
             Exit Sub
         End If
 
@@ -80,6 +81,7 @@ Public Class ucConsultaInformacion
                 rsconexion.Read()
                 txtEmpresa.Text = rsconexion.Item("Nombre")
             End If
+            rsconexion.Close()
         End If
 
         txtCalle.Text = IIf(Len(rs.Item("Calle").ToString.Trim) = 0, "", rs.Item("Calle").ToString.Trim)
@@ -97,6 +99,7 @@ Public Class ucConsultaInformacion
         ' Column e-mail1 fills the web page box and e-mail2 the e-mail box.
         txtPaginaWeb.Text = IIf(Len(rs.Item("e-mail1").ToString.Trim) = 0, "", rs.Item("e-mail1").ToString.Trim)
         txtEMail.Text = IIf(Len(rs.Item("e-mail2").ToString.Trim) = 0, "", rs.Item("e-mail2").ToString.Trim)
+        rs.Close()
     End Sub
 
     Private Sub ControlesInicioOperacion()
