@@ -253,7 +253,7 @@ Partial Class ucBorraInformacion
         '
         Me.Hora.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.DisplayedCells
         DataGridViewCellStyle5.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft
-        DataGridViewCellStyle5.Format = "hh:mm:ss"
+        DataGridViewCellStyle5.Format = "HH:mm:ss"
         DataGridViewCellStyle5.NullValue = Nothing
         Me.Hora.DefaultCellStyle = DataGridViewCellStyle5
         Me.Hora.HeaderText = "Hora"
