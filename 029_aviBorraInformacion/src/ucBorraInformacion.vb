@@ -95,7 +95,7 @@ Public Class ucBorraInformacion
             ' Selection lives only in the back color of column 1: Yellow means marked for
             ' deletion. Columns 0, 1 and 2 must stay Almacen, Caja and Operacion, because the key
             ' is read from them by index.
-            If Me.dgvVentas.Item(1, I).Style.BackColor = Color.Yellow Then
+            If Me.dgvVentas.Item(1, I).Style.BackColor = Color.Yellow AndAlso Not String.IsNullOrEmpty(CStr(Me.dgvVentas.Item(2, I).Value)) Then
                 Almacen = Me.dgvVentas.Item(0, I).Value
                 Caja = Me.dgvVentas.Item(1, I).Value
                 Operacion = Me.dgvVentas.Item(2, I).Value
@@ -115,22 +115,23 @@ Public Class ucBorraInformacion
         ' Every table is cleared by the same three-part key: Almacen, Caja and Operacion. The sale
         ' header AVI028V01 is deleted last, after its detail, payment and receivable rows.
         Consulta = "Delete from AVI044COB where Almacen = " & Almacen & " and Caja = " & Caja & " and operacion = " & Operacion
-        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta)
+        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta).Close()
         Consulta = "Delete from AVI043CXC where Almacen = " & Almacen & " and Caja = " & Caja & " and operacion = " & Operacion
-        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta)
+        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta).Close()
         Consulta = "Delete from AVI025DOC where Almacen = " & Almacen & " and Caja = " & Caja & " and operacion = " & Operacion
-        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta)
+        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta).Close()
         Consulta = "Delete from AVI025PAG where Almacen = " & Almacen & " and Caja = " & Caja & " and operacion = " & Operacion
-        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta)
+        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta).Close()
         Consulta = "Delete from AVI028IRT where Almacen = " & Almacen & " and Caja = " & Caja & " and operacion = " & Operacion
-        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta)
+        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta).Close()
         Consulta = "Delete from AVI028V02 where Almacen = " & Almacen & " and Caja = " & Caja & " and operacion = " & Operacion
-        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta)
+        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta).Close()
         Consulta = "Delete from AVI028V01 where Almacen = " & Almacen & " and Caja = " & Caja & " and operacion = " & Operacion
-        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta)
+        Me.oClaseGenerica.ConsultaGenericaDeInformacion(Me.pBaseDeDatos, Me.pServidor, Consulta).Close()
     End Sub
     Private Sub ControlesInicio()
         Me.chkTodosLosRegistros.Enabled = True
+        HabilitaFechas(Not Me.chkTodosLosRegistros.Checked)
         Me.ProgressBar1.Visible = False
         Me.dgvVentas.Visible = False
         Me.chkSeleccionarTodo.Enabled = False
@@ -209,6 +210,7 @@ Public Class ucBorraInformacion
             ' This placeholder row is never painted, so it is skipped unless the operator marks
             ' it.
             Me.dgvVentas.Rows.Add(New String() {0, Format(0, "##0.00"), "", Format(0, "##0.000")})
+            rsVentas.Close()
         End If
         Me.dgvVentas.Visible = True
         Me.Cursor = Cursors.Default

@@ -116,4 +116,18 @@ Public Class PruebasBorraInformacion
         Assert.Equal({1, 1, 1, 1, 1, 2, 1}, Filas(293, 1))
         Assert.False(Ctl(Of DataGridView)(uc, "dgvVentas").Visible)
     End Sub
+
+    <Fact>
+    Public Sub BorrarSinVentasEnLasFechasNoFallaYDejaLasFechasDisponibles()
+        Dim uc = AbrirDesdeElMenu("Ventas", "Borrar información de ventas")
+        Ctl(Of DateTimePicker)(uc, "dtpFechaDesde").Value = New Date(1990, 1, 1)
+        Ctl(Of DateTimePicker)(uc, "dtpFechaHasta").Value = New Date(1990, 1, 2)
+        Pulsar(uc, "btnBuscar")
+        ' Sin ventas la lista muestra un renglón vacío; marcarlo con "Seleccionar todo" y borrar.
+        Ctl(Of CheckBox)(uc, "chkSeleccionarTodo").Checked = True
+        Pulsar(uc, "btnBorrar")
+        Assert.True(Ctl(Of DateTimePicker)(uc, "dtpFechaDesde").Enabled)
+        Assert.True(Ctl(Of DateTimePicker)(uc, "dtpFechaHasta").Enabled)
+        Assert.True(Ctl(Of Button)(uc, "btnBuscar").Enabled)
+    End Sub
 End Class
