@@ -155,6 +155,7 @@ Public Class frmDomicilioDeEntrega
             End If
 
         End If
+        rdr.Close()
 
         ' The form is hidden, not closed, on every path, including after a NOK result.
         Me.Hide()
@@ -180,6 +181,7 @@ Public Class frmDomicilioDeEntrega
                 End If
 
             End If
+            rdr.Close()
 
         End If
 
