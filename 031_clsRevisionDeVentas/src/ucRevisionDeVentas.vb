@@ -111,6 +111,7 @@ Public Class ucRevisionDeVentas
             rsInfoAux.Read()
             PermitirSeleccionarAlmacen = rsInfoAux.Item("Permitir seleccionar almacen")
         End If
+        rsInfoAux.Close()
 
         cboAlmacenes.HoldFields()
         cboAlmacenes.ClearItems()
@@ -123,6 +124,7 @@ Public Class ucRevisionDeVentas
                 cboAlmacenes.AddItem(rsInfoAux.Item("Nombre") & ";" & rsInfoAux.Item("Almacen"))
             Loop
         End If
+        rsInfoAux.Close()
 
         ' When this returns a row, its name replaces the one found in the list loop above.
         rsInfoAux = oMantAlmacenes.ConsultaDatosAlmacen(pBaseDeDatos, pServidor, pAlmacen)
@@ -236,6 +238,7 @@ Public Class ucRevisionDeVentas
                 cboCaja.AddItem("CAJA " & Format(rsInfoAux.Item("Caja"), "000") & ";" & rsInfoAux.Item("Caja"))
             Loop
         End If
+        rsInfoAux.Close()
     End Sub
 
     Private Sub cboCaja_TextChanged(sender As Object, e As EventArgs) Handles cboCaja.TextChanged
@@ -554,7 +557,7 @@ Public Class ucRevisionDeVentas
         End If
 
         ' DefaultButton2 makes No the default answer, so pressing Enter does not delete.
-        If MsgBox(MsgAlerta, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, "BORRAR INFORMACION") = MsgBoxResult.Yes Then
+        If MsgBox(MsgAlerta, MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2, "BORRAR INFORMACION") = MsgBoxResult.Yes Then
 
             Cursor = Cursors.WaitCursor
 
@@ -628,6 +631,7 @@ Public Class ucRevisionDeVentas
                 MsgBox("Ocurrio un error al Eliminar el producto de la venta. Notifique a su Administrador de sistemas.", MsgBoxStyle.Critical, "ERROR EN LA ELIMINACION")
             End If
         End If
+        rsInfoAux.Close()
     End Sub
 
     Private Sub EliminarElProductoDeLaVenta(Almacen As Integer, Caja As Integer, Operacion As Long, Producto As String)
@@ -642,6 +646,7 @@ Public Class ucRevisionDeVentas
                 MsgBox("Ocurrio un error al Eliminar el producto de la venta. Notifique a su Administrador de sistemas.", MsgBoxStyle.Critical, "ERROR EN LA ELIMINACION")
             End If
         End If
+        rsInfoAux.Close()
     End Sub
 
     ''' <summary>
