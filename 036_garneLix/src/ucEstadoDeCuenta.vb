@@ -359,6 +359,7 @@ Public Class ucEstadoDeCuenta
             .ShowInformation = True
         End With
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
     ''' <summary>
     ''' The payments are opened as a modal dialog with the same sale key.
@@ -375,5 +376,6 @@ Public Class ucEstadoDeCuenta
             .ShowInformation = True
         End With
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 End Class
