@@ -132,6 +132,7 @@ Public Class ucPagos
     End Function
     Private Sub MoverPagosAPantalla()
 
+        dgvPagos.Rows.Clear()
         For Each dwPagos As DataRow In DS.Tables("Pagos").Rows
 
             dgvPagos.Rows.Add()
@@ -191,8 +192,8 @@ Public Class ucPagos
         dgvPagos.Width = Me.Width - 3
 
         dgvDocumentos.Top = Me.Height / 2
-        ' With a height of 377, this gives 377 - 175 = 202.
-        dgvDocumentos.Height = Me.Height - 175
+        ' With a height of 377, this gives 377 - 188 = 189.
+        dgvDocumentos.Height = Me.Height - dgvDocumentos.Top
         dgvDocumentos.Width = Me.Width - 3
     End Sub
     Private Sub dgvPagos_CellEnter(sender As Object, e As DataGridViewCellEventArgs) Handles dgvPagos.CellEnter
