@@ -80,18 +80,24 @@ Public Class ucVenta
     Private Sub MuestraInformacion()
         Dim bPrimerRegistro As Boolean = True
         Dim tpDatos As SqlDataReader = Nothing
-        tpDatos = oOpCaja.DatosVenta(pBaseDeDatos, pServidor, pAlmacen, pCaja, pOperacion)
-        If tpDatos.HasRows Then
-            While tpDatos.Read
-                If bPrimerRegistro Then
-                    MoverVentaAPantalla(tpDatos)
-                    MoverProductosAPantalla(tpDatos)
-                    bPrimerRegistro = False
-                Else
-                    MoverProductosAPantalla(tpDatos)
-                End If
-            End While
-        End If
+        Try
+            tpDatos = oOpCaja.DatosVenta(pBaseDeDatos, pServidor, pAlmacen, pCaja, pOperacion)
+            If tpDatos.HasRows Then
+                While tpDatos.Read
+                    If bPrimerRegistro Then
+                        MoverVentaAPantalla(tpDatos)
+                        MoverProductosAPantalla(tpDatos)
+                        bPrimerRegistro = False
+                    Else
+                        MoverProductosAPantalla(tpDatos)
+                    End If
+                End While
+            End If
+        Finally
+            If tpDatos IsNot Nothing Then
+                tpDatos.Close()
+            End If
+        End Try
     End Sub
     Private Sub MoverVentaAPantalla(ByVal rsData As SqlDataReader)
         If Not IsDBNull(rsData("Vendedor")) Then
