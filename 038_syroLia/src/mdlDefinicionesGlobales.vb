@@ -14,5 +14,5 @@ Module mdlDefinicionesGlobales
     Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
 
     'Hora en formato hora-minuto-segundo
-    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraHoraHMS As String = "HH:mm:ss"
 End Module
