@@ -196,6 +196,7 @@ Public Class ucCapturaDePagoCXP
 
                 End If
             End If
+            dtrConsulta.Close()
         End If 'If Not lImporte = 0 Then
         Exit Function
     End Function
@@ -264,10 +265,12 @@ Public Class ucCapturaDePagoCXP
         'Llenamos las formas de pago
         dtrConsulta = oMantFDP.ConsultaFormasDePagoPorDescripcion(pBaseDeDatos, pServidor)
         Call oProcGenerales.LlenarComboFormaDePago(cmbFormaDePago, ArrFormaDePago, ArrBancarizado, ArrNumeroDeOperacion, ArrREMCtaOrd, ArrCtaOrd, ArrPatCtaOrd, ArrREMCtaBen, ArrCtaBen, ArrPatCtaBen, ArrTipoCadenaPago, ArrNomBcoEmiCtaOrdExt, ArrTerminacion, dtrConsulta, "FormaDePago", "Descripcion")
+        dtrConsulta.Close()
 
         'Llenamos los bancos
         dtrConsulta = oConsBancos.ConsultaBancosPorNombre(pBaseDeDatos, pServidor)
         Call oProcGenerales.LlenarComboArrayA(cmbBanco, ArrBancos, dtrConsulta, "Banco", "Descripcion")
+        dtrConsulta.Close()
 
         'Y limpiamos controles
         Call LimpiarControles()
