@@ -156,7 +156,7 @@ Public Class ucBuscar
 
     Private Sub BuscarRegistros(ByVal Texto As String)
         Dim Consulta As String = ""
-        Dim rsData As SqlClient.SqlDataReader
+        Dim rsData As SqlClient.SqlDataReader = Nothing
         Dim Element As Integer = 0
         Dim Valor = Nothing
         Dim ConCriterio As Boolean = False
@@ -202,6 +202,8 @@ Public Class ucBuscar
             End If
         Catch
             MsgBox("No se pudieron obtener los registros.", MsgBoxStyle.Exclamation, "ERROR DE LECTURA")
+        Finally
+            If rsData IsNot Nothing Then rsData.Close()
         End Try
     End Sub
 
@@ -224,6 +226,8 @@ Public Class ucBuscar
                 Loop
             End If
         Catch
+        Finally
+            If oDRegistros IsNot Nothing Then oDRegistros.Close()
         End Try
     End Sub
 
@@ -408,6 +412,7 @@ Public Class ucBuscar
             Else
                 MsgBox("No existen registros que cumplan el criterio de busqueda asignado.", MsgBoxStyle.Exclamation, "NO SE ENCONTRO INFORMACION")
             End If
+            oDrData.Close()
         End If
 
         Me.Cursor = Cursors.Default
@@ -419,7 +424,7 @@ Public Class ucBuscar
         AwCriterio = "Select * from " & Me.TablaOVista
 
         If Len(tbTelefono.Text.Trim) < 10 Then
-            AwCriterio += IIf(Len(tbTelefono.Text.Trim) > 0, " Where Telefono >= '" & tbTelefono.Text.Trim.Replace("'", "''") & "' Order by Nombre", "")
+            AwCriterio += IIf(Len(tbTelefono.Text.Trim) > 0, " Where Telefono like '" & tbTelefono.Text.Trim.Replace("'", "''") & "%' Order by Nombre", "")
         ElseIf Len(tbTelefono.Text.Trim) = 10 Then
             AwCriterio += IIf(Len(tbTelefono.Text.Trim) > 0, " Where Telefono = '" & tbTelefono.Text.Trim.Replace("'", "''") & "' Order by Nombre", "")
         End If

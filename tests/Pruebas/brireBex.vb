@@ -92,6 +92,29 @@ Public Class Clientes
     End Sub
 
     <Fact>
+    Public Sub BuscaPorLasPrimerasCifrasDelTelefono()
+        ' Dos teléfonos de diez cifras: el segundo es mayor que las cifras tecleadas, pero no empieza con ellas.
+        Dim Cifras = Aleatorio.Next(1000000, 8999999).ToString()
+        Dim Uno = NuevoCliente("CLIENTE TEL " & Cifras), Otro = NuevoCliente("CLIENTE TEL " & Cifras & " B")
+        ValorDe("UPDATE AVI023CLI SET Telefono = @p0 WHERE Cliente = @p1", Cifras & "123", Uno)
+        ValorDe("UPDATE AVI023CLI SET Telefono = @p0 WHERE Cliente = @p1", (CInt(Cifras) + 1) & "123", Otro)
+
+        Dim uc = AbrirDesdeElMenu("Catálogos", "Clientes")
+        Dim Encontrados As String() = Nothing
+        CuandoSeAbra(Of aviCajas.frmBuscar)(
+            Sub(f)
+                Escribir(f, "tbTelefono", Cifras)
+                Tecla(Ctl(Of TextBox)(f, "tbTelefono"), Keys.Return)
+                Encontrados = Ctl(Of ListBox)(f, "ListBox1").Items.Cast(Of Object).Select(Function(i) CStr(i)).ToArray()
+                Ctl(Of ListBox)(f, "ListBox1").SelectedIndex = 0
+                Pulsar(f, "btnAceptar")
+            End Sub)
+        Pulsar(uc, "btnBuscar")
+        Assert.Equal({"CLIENTE TEL " & Cifras}, Encontrados)
+        Assert.Equal(CStr(Uno), Ctl(Of TextBox)(uc, "txtCliente").Text)
+    End Sub
+
+    <Fact>
     Public Sub AlClienteDadoDeAltaSeLeFacturaHastaLaRevisionDelPaqueteDeTimbres()
         Dim uc = AbrirDesdeElMenu("Catálogos", "Clientes")
         Pulsar(uc, "btnNuevo")
