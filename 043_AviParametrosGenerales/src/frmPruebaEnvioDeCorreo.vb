@@ -88,13 +88,18 @@ Public Class frmPruebaEnvioDeCorreo
             Exit Sub
         End If
 
+        Dim AttachedPDFFile As Attachment = Nothing
+        Dim AttachedXMLFile As Attachment = Nothing
+        Dim message As MailMessage = Nothing
+        Dim client As SmtpClient = Nothing
+
         'Creamos el adjunto para el mensaje
         Try
-            Dim AttachedPDFFile As Attachment = New Attachment(tbArchivoPDF.Text.Trim())
-            Dim AttachedXMLFile As Attachment = New Attachment(tbArchivoXML.Text.Trim())
+            AttachedPDFFile = New Attachment(tbArchivoPDF.Text.Trim())
+            AttachedXMLFile = New Attachment(tbArchivoXML.Text.Trim())
 
             'Creamos el mensaje y configuramos los parametros
-            Dim message As MailMessage = New MailMessage()
+            message = New MailMessage()
             message.From = New MailAddress(tbUsuario.Text.Trim)
             message.Subject = tbAsunto.Text.Trim
             message.To.Add(tbDestinatario.Text.Trim)
@@ -103,7 +108,7 @@ Public Class frmPruebaEnvioDeCorreo
             message.Attachments.Add(AttachedXMLFile)
 
             'Creamos el cliente de correo
-            Dim client As SmtpClient = New SmtpClient()
+            client = New SmtpClient()
             client.Host = tbServidor.Text.Trim
             client.Port = CInt(tbPuerto.Text.Trim)
             client.EnableSsl = False
@@ -114,7 +119,12 @@ Public Class frmPruebaEnvioDeCorreo
 
             MsgBox("Correo enviado!")
         Catch ex As Exception
-            MsgBox("El correo no ha sido enviado!")
+            MsgBox("El correo no ha sido enviado!" & vbCrLf & ex.Message)
+        Finally
+            If client IsNot Nothing Then client.Dispose()
+            If message IsNot Nothing Then message.Dispose()
+            If AttachedXMLFile IsNot Nothing Then AttachedXMLFile.Dispose()
+            If AttachedPDFFile IsNot Nothing Then AttachedPDFFile.Dispose()
         End Try
 
     End Sub

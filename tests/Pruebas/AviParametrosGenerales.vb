@@ -85,6 +85,7 @@ Public Class PruebasParametrosGenerales
     <Fact>
     Public Sub ConContrasenaEquivocadaElCorreoNoSeEnvia()
         Assert.Empty(EnviarCorreoDePrueba("equivocada", "Prueba" & Guid.NewGuid().ToString("N")))
-        Assert.Equal({"El correo no ha sido enviado!"}, Mensajes)
+        ' El aviso dice también por qué no se envió.
+        Assert.StartsWith("El correo no ha sido enviado!" & vbCrLf, Assert.Single(Mensajes))
     End Sub
 End Class
