@@ -32,8 +32,9 @@ Public Class ucParametrosGenerales
                 ControlesEnOperacion()
             End If
         Else
-            MsgBox("Ha ocurrido un error al registrar Generales. Error:" & rsData.Item("Codigo de error"), MsgBoxStyle.Critical, "ERROR AL ACTUALIZAR GENERALES")
+            MsgBox("Ha ocurrido un error al registrar Generales.", MsgBoxStyle.Critical, "ERROR AL ACTUALIZAR GENERALES")
         End If
+        rsData.Close()
     End Sub
 
     ''' <summary>
@@ -51,6 +52,7 @@ Public Class ucParametrosGenerales
             LimpiarControles()
             ControlesAgrega()
         End If
+        rsData.Close()
     End Sub
 
     Private Sub MoverInformacionAPantalla(ByVal rsData As SqlClient.SqlDataReader)
