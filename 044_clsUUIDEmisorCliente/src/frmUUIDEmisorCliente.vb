@@ -165,8 +165,8 @@ Public Class frmUUIDEmisorCliente
 
     Private Sub dgvUUIDRelacionados_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvUUIDRelacionados.CellClick
 
-        ' A click on the row header has column -1 and is ignored.
-        If e.ColumnIndex < 0 Then Exit Sub
+        ' A click on the row header has column -1, and on a column header row -1; both are ignored.
+        If e.ColumnIndex < 0 OrElse e.RowIndex < 0 Then Exit Sub
 
         cNumeroDeRegistro = e.RowIndex
 
