@@ -259,6 +259,9 @@ Public Class ucSeleccionDeImpresion
                 Next
                 pUUIDRelacionados = ArrRelacionados
             End If
+        Else
+            pTipoDeRelacion = ""
+            pUUIDRelacionados = Nothing
         End If
 
         If cboUsoCFDI.Text.Trim > "" Then
