@@ -82,6 +82,7 @@ Public Class ucEstadisticaVtasPorFecha
             '-----> Si ya existe el codigo producto entonces
             ObtenerDescripcionDelProductoSeleccionado = Trim(oDataReaderTmp.Item("Descripcion"))
         End If
+        oDataReaderTmp.Close()
 
     End Function
 
@@ -246,6 +247,7 @@ Public Class ucEstadisticaVtasPorFecha
             Else
                 ' No rows means no series is added, and the chart stays empty because it was
                 ' cleared above.
+                .Close()
                 MsgBox("No se encontro informacion del producto especificado", MsgBoxStyle.OkOnly, "INFORMACION NO ENCONTRADA")
                 ' This also clears txtProducto, and TextChanged then disables Aceptar.
                 InicializarControl()
