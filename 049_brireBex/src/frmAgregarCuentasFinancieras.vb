@@ -52,9 +52,11 @@ Public Class frmAgregarCuentasFinancieras
             dr.Read()
             If dr("Resultado") = "NOK" Then
                 MsgBox("Ha ocurrido un error al registrar la CUENTA FINANCIERA. Notifique a su administrador de sistemas.", MsgBoxStyle.Critical, "ERROR AL REGISTRAR CUENTA FINANCIERA")
+                dr.Close()
                 Exit Sub
             End If
         End If
+        dr.Close()
         LimpiarCampos()
         ' The form is hidden rather than closed, with its fields cleared, so the same instance can
         ' be shown again.
@@ -83,9 +85,9 @@ Public Class frmAgregarCuentasFinancieras
         Dim IsValid As Boolean
         ' A blank account may leave the field; the save click rejects it instead.
         If txtCuenta.Text.Trim > "" Then
-            ' The pattern is not anchored, so any run of 10 or more letters, digits or underscores
-            ' inside the text passes; "AB-1234567890" is accepted.
-            IsValid = ValidaCuentaEmisorReceptor(txtCuenta.Text.Trim, "[A-Z0-9_]{10,50}")
+            ' The pattern is anchored, so the whole text must be 10 to 50 letters, digits or
+            ' underscores; "AB-1234567890" is rejected.
+            IsValid = ValidaCuentaEmisorReceptor(txtCuenta.Text.Trim, "^[A-Z0-9_]{10,50}$")
             If IsValid = False Then
                 MsgBox("La cuenta especificada no cumple con las reglas de obligatoriedad publicadas en la página del SAT", MsgBoxStyle.Critical, "NUMERO DE CUENTA NO VALIDA")
                 e.Cancel = True
