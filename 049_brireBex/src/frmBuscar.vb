@@ -6,6 +6,10 @@ Public Class frmBuscar
         Me.Dispose()
     End Sub
 
+    Private Sub frmBuscar_Load(sender As Object, e As EventArgs) Handles Me.Load
+        Me.KeyPreview = True
+    End Sub
+
     Private Sub frmBuscar_KeyPress(sender As Object, e As KeyPressEventArgs) Handles Me.KeyPress
         Dim iKeySel As Short
 
