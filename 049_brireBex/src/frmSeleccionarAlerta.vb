@@ -37,8 +37,8 @@ Public Class frmSeleccionarAlerta
         Dim iRenglon As Integer = 0
 
         dgvAlertasDeCliente.Rows.Clear()
+        Dim oDatos As SqlClient.SqlDataReader = Nothing
         Try
-            Dim oDatos As SqlClient.SqlDataReader
             ' Server and BaseDeDatos must be set before the form loads.
             oDatos = oMantAlertas.ConsultaDatosAlertas(BaseDeDatos, Server, 2)
             If oDatos.HasRows Then
@@ -52,6 +52,8 @@ Public Class frmSeleccionarAlerta
         Catch
             ' Any failure ends the read here.
             MsgBox("No se pudieron obtener los registros.", vbExclamation, "ERROR DE LECTURA")
+        Finally
+            If oDatos IsNot Nothing Then oDatos.Close()
         End Try
     End Sub
 
