@@ -11,9 +11,9 @@ Module mdlDefinicionesGlobales
     Public Const MascaraMoneda As String = "$###,###,###,##0.00"
     Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
     ''' <summary>
-    ''' hh is a 12-hour clock with no AM/PM: 14:05:09 shows as 02:05:09.
+    ''' HH is a 24-hour clock: 14:05:09 shows as 14:05:09.
     ''' </summary>
-    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraHoraHMS As String = "HH:mm:ss"
     Public Const MascaraPuntos As String = "###,###,###,##0.00"
     ''' <summary>
     ''' Sales grid column indexes; gv_Columnas is the count, so it must grow with any new column.
