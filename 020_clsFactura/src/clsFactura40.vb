@@ -489,6 +489,7 @@ Public Class clsFactura40
                     Exit Sub
                 End If
             Catch ex As Exception
+                If Not IsNothing(wFile) Then wFile.Close()
                 CodError = "ERR:PEM"
                 MsgError = "No se genero el archivo (.pem). PROCESO CANCELADO"
                 If TipoDeProceso Then
@@ -544,6 +545,7 @@ Public Class clsFactura40
                     Exit Sub
                 End If
             Catch ex As Exception
+                If Not IsNothing(wFile) Then wFile.Close()
                 CodError = "ERR:CER.TXT"
                 MsgError = "No se genero el archivo del certificado(.txt). PROCESO CANCELADO"
                 If TipoDeProceso Then
@@ -628,6 +630,7 @@ Public Class clsFactura40
                     Else
                         MsgBox("Ocurrio un error al incrementar el consecutivo de facturas. Notifique a su administrador de sistema.", MsgBoxStyle.Critical, "ERROR AL OBTENER INFORMACION")
                     End If
+                    rsdatos2.Close()
                     Dim rsdatos3 As SqlDataReader = Nothing
                     ' The sale is tagged with the new folio, series and version 4.0 right after
                     ' stamping, before the invoice data is saved.
@@ -756,8 +759,12 @@ Public Class clsFactura40
                         If rsDatos.Item("Resultado") = "OK" Then
                             rsDatos.Close()
                         Else
+                            rsDatos.Close()
                             RecargarArchivos = False
                         End If
+                    Else
+                        rsDatos.Close()
+                        RecargarArchivos = False
                     End If
 
                     If RecargarArchivos = True Then
@@ -769,8 +776,12 @@ Public Class clsFactura40
                                 If rsDatos.Item("Resultado") = "OK" Then
                                     rsDatos.Close()
                                 Else
+                                    rsDatos.Close()
                                     RecargarArchivos = False
                                 End If
+                            Else
+                                rsDatos.Close()
+                                RecargarArchivos = False
                             End If
                         End If
                     End If
@@ -788,8 +799,12 @@ Public Class clsFactura40
                                         If rsDatos.Item("Resultado") = "OK" Then
                                             rsDatos.Close()
                                         Else
+                                            rsDatos.Close()
                                             RecargarArchivos = False
                                         End If
+                                    Else
+                                        rsDatos.Close()
+                                        RecargarArchivos = False
                                     End If
                                 End If
                                 i = i + 1
@@ -806,8 +821,12 @@ Public Class clsFactura40
                             If rsDatos.Item("Resultado") = "OK" Then
                                 rsDatos.Close()
                             Else
+                                rsDatos.Close()
                                 RecargarArchivos = False
                             End If
+                        Else
+                            rsDatos.Close()
+                            RecargarArchivos = False
                         End If
                     End If
 
@@ -819,8 +838,12 @@ Public Class clsFactura40
                             If rsDatos.Item("Resultado") = "OK" Then
                                 rsDatos.Close()
                             Else
+                                rsDatos.Close()
                                 RecargarArchivos = False
                             End If
+                        Else
+                            rsDatos.Close()
+                            RecargarArchivos = False
                         End If
                     End If
 
@@ -932,7 +955,7 @@ Public Class clsFactura40
                                         For a = 0 To TotalPartes
                                             If Not IsNothing(ConPT.ClaveProdServ(a)) Then
                                                 If ConPT.Secuencia(a) = Concepto.Secuencia(i) Then
-                                                    rsDatos = oMantCFDI40.GrabarDatosParte40(BDD, SRV, Almacen, Caja, Operacion, Consecutivo, Concepto.Secuencia(a), ConPT.ClaveProdServ(a), ConPT.NoIdentificacion(a), ConPT.Cantidad(a), ConPT.Unidad(a), ConPT.Descripcion(a), ConPT.ValorUnitario(a), ConPT.Importe(a))
+                                                    rsDatos = oMantCFDI40.GrabarDatosParte40(BDD, SRV, Almacen, Caja, Operacion, Consecutivo, Concepto.Secuencia(i), ConPT.ClaveProdServ(a), ConPT.NoIdentificacion(a), ConPT.Cantidad(a), ConPT.Unidad(a), ConPT.Descripcion(a), ConPT.ValorUnitario(a), ConPT.Importe(a))
                                                     If rsDatos.HasRows Then
                                                         rsDatos.Read()
                                                         If rsDatos.Item("Resultado") = "OK" Then
@@ -940,26 +963,36 @@ Public Class clsFactura40
 
                                                             'Si existen/hay IAxParte que grabear
                                                             'Grabamos los InformacionAduanera por Parte (Si es que tiene)
-                                                            If Not IsNothing(ConIA.NumeroPedimento) Then
+                                                            If Not IsNothing(ConPTIA.NumeroPedimento) Then
                                                                 Dim n As Integer = 0
-                                                                Dim m As Integer = UBound(ConIA.NumeroPedimento)
+                                                                Dim m As Integer = UBound(ConPTIA.NumeroPedimento)
 
                                                                 For n = 0 To m
-                                                                    If ConIA.Secuencia(a) = Concepto.Secuencia(i) Then
+                                                                    If ConPTIA.Secuencia(n) = Concepto.Secuencia(i) Then
                                                                         rsDatos = oMantCFDI40.GrabarDatosIAPorParte40(BDD, SRV, Almacen, Caja, Operacion, Consecutivo, Concepto.Secuencia(i), ConPTIA.NumeroPedimento(n))
                                                                         rsDatos.Close()
                                                                     End If
                                                                 Next
                                                             End If
+                                                        Else
+                                                            rsDatos.Close()
+                                                            RecargarArchivos = False
                                                         End If
+                                                    Else
+                                                        rsDatos.Close()
+                                                        RecargarArchivos = False
                                                     End If
                                                 End If
                                             End If
                                         Next
                                     End If
                                 Else
+                                    rsDatos.Close()
                                     RecargarArchivos = False
                                 End If
+                            Else
+                                rsDatos.Close()
+                                RecargarArchivos = False
                             End If
                             i = i + 1
                         End While
@@ -972,10 +1005,31 @@ Public Class clsFactura40
                     If RecargarArchivos = True Then
                         'Grabamos los datos del complemento TFD [Timbre Fiscal Digital]
                         rsDatos = oMantCFDI40.RegrabarDatosComplementoTFD40(BDD, SRV, Almacen, Caja, Operacion, Consecutivo, Complemento.Version, Complemento.UUID, Complemento.FechaTimbrado, Complemento.RfcProvCertif, Complemento.Leyenda, Complemento.SelloCFD, Complemento.NoCertificadoSAT, Complemento.SelloSAT, Image2Bytes(CajaControlRev), Complemento.CadenaOriginal)
+                        If rsDatos.HasRows Then
+                            rsDatos.Read()
+                            If rsDatos.Item("Resultado") <> "OK" Then RecargarArchivos = False
+                        Else
+                            RecargarArchivos = False
+                        End If
+                        rsDatos.Close()
                         If RecargarArchivos = True Then
 
                         End If
                     End If
+                Else
+                    rsDatos.Close()
+                    RecargarArchivos = False
+                End If
+            Else
+                rsDatos.Close()
+                RecargarArchivos = False
+            End If
+
+            If RecargarArchivos = False Then
+                CodError = "ERR:GRABAR.CFDI"
+                MsgError = "No se pudo registrar completamente la informacion de la factura en la base de datos. Notifique a su administrador de sistemas."
+                If TipoDeProceso Then
+                    MsgBox(CodError & " " & MsgError)
                 End If
             End If
 
@@ -1389,7 +1443,7 @@ Public Class clsFactura40
             'COMPLEMENTO 4.0: ObjetoImp
             miXML.WriteAttributeString("ObjetoImp", Concepto.ObjetoImp(i).ToString.Trim)
 
-            miXML.WriteStartElement("cfdi:Impuestos")
+            If Concepto.ObjetoImp(i).ToString.Trim <> "01" Then miXML.WriteStartElement("cfdi:Impuestos")
             PartidaConImp = 0
 
             'Impuestos por concepto y traslados
@@ -1397,7 +1451,9 @@ Public Class clsFactura40
                 Dim cerotraslados As Boolean = False
 
                 For PartidaConImp = 0 To UBound(ConImpT.Base)
-                    If ConImpT.Base(PartidaConImp) > 0 Then cerotraslados = True
+                    If ConImpT.Secuencia(PartidaConImp) = Concepto.Secuencia(i) Then
+                        If ConImpT.Base(PartidaConImp) > 0 Then cerotraslados = True
+                    End If
                 Next
 
                 If cerotraslados = True Then
@@ -1427,8 +1483,6 @@ Public Class clsFactura40
 
                     miXML.WriteEndElement()
                 End If
-            ElseIf Concepto.ObjetoImp(i).ToString.Trim = "01" Then
-                miXML.WriteAttributeString("ObjetoImp", Concepto.ObjetoImp(i).ToString.Trim)
             End If
 
             'Impuestos por concepto y retenciones
@@ -1466,7 +1520,7 @@ Public Class clsFactura40
                 End If
             End If
 
-            miXML.WriteEndElement()
+            If Concepto.ObjetoImp(i).ToString.Trim <> "01" Then miXML.WriteEndElement()
 
             'Termina el cierre de IMPUESTOS
 
@@ -1502,38 +1556,37 @@ Public Class clsFactura40
 
             'Si existe informacion aduanera
             If Not IsNothing(ConIA.Secuencia) Then
-                miXML.WriteStartElement("cfdi:InformacionAduanera")
-
                 For j As Integer = 0 To UBound(ConIA.Secuencia)
+                    If ConIA.Secuencia(j) <> Concepto.Secuencia(i) Then Continue For
+                    miXML.WriteStartElement("cfdi:InformacionAduanera")
                     miXML.WriteAttributeString("NumeroPedimento", ConIA.NumeroPedimento(j))
+                    miXML.WriteEndElement()
                 Next
-
-                miXML.WriteEndElement()
             End If
 
             'Si existe cuentapredial
             If Not IsNothing(ConCP.Secuencia) Then
-                miXML.WriteStartElement("cfdi:CuentaPredial")
                 For j As Integer = 0 To UBound(ConCP.Secuencia)
+                    If ConCP.Secuencia(j) <> Concepto.Secuencia(i) Then Continue For
+                    miXML.WriteStartElement("cfdi:CuentaPredial")
                     miXML.WriteAttributeString("Numero", ConCP.Numero(j))
+                    miXML.WriteEndElement()
                 Next
-
-                miXML.WriteEndElement()
             End If
 
             If Not IsNothing(ConCC.Secuencia) Then
-                miXML.WriteStartElement("cfdi:ComplementoConcepto")
-
                 For j As Integer = 0 To UBound(ConCC.Secuencia)
+                    If ConCC.Secuencia(j) <> Concepto.Secuencia(i) Then Continue For
+                    miXML.WriteStartElement("cfdi:ComplementoConcepto")
                     miXML.WriteAttributeString("ComplementoConcepto", ConCC.ComplementoConcepto(j))
+                    miXML.WriteEndElement()
                 Next
-
-                miXML.WriteEndElement()
             End If
 
             'Si existen partes
             If Not IsNothing(ConPT.Secuencia) Then
                 For j As Integer = 0 To UBound(ConPT.Secuencia)
+                    If ConPT.Secuencia(j) <> Concepto.Secuencia(i) Then Continue For
                     miXML.WriteStartElement("cfdi:Parte")
                     miXML.WriteAttributeString("ClaveProdServ", ConPT.ClaveProdServ(j))
                     miXML.WriteAttributeString("NoIdentificacion", ConPT.NoIdentificacion(j))
@@ -1545,12 +1598,12 @@ Public Class clsFactura40
 
                     'Si existen información aduanera
                     If Not IsNothing(ConPTIA.Secuencia) Then
-                        miXML.WriteStartElement("cfdi:InformacionAduanera")
                         For k As Integer = 0 To UBound(ConPTIA.Secuencia)
+                            If ConPTIA.Secuencia(k) <> Concepto.Secuencia(i) Then Continue For
+                            miXML.WriteStartElement("cfdi:InformacionAduanera")
                             miXML.WriteAttributeString("NumeroPedimento", ConPTIA.NumeroPedimento(k))
+                            miXML.WriteEndElement()
                         Next
-
-                        miXML.WriteEndElement()
                     End If
                     miXML.WriteEndElement()
                 Next

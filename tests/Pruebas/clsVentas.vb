@@ -155,6 +155,35 @@ Public Class PruebasVentas
     End Sub
 
     <Fact>
+    Public Sub FacturaConCFDI40UnRenglonSinImpuestosSinNodoDeImpuestos()
+        PrepararLaTiendaParaTimbrar()
+        Dim Cliente = ClienteConRFC()
+        Dim Martillo = Producto("MARTILLO", 116), Libro = Producto("LIBRO", 50, CambiarCantidad:=False)
+        ValorDe("DELETE FROM AVI010PLI WHERE Producto = @p0", Libro)
+        Dim uc = Abrir("Caja", Manual:=False)
+        Teclear(uc, "txtCliente", CStr(Cliente))
+        Teclear(uc, "txtCaptura", Martillo)
+        Teclear(uc, "txtCaptura", "1")
+        Teclear(uc, "txtCaptura", Libro)
+        PagarEnEfectivo("166")
+        Imprimir("btnFactura")
+        PonerPaquete()
+        Try
+            Pulsar(uc, "btnRegistrar")
+        Finally
+            QuitarPaquete()
+        End Try
+        Dim Operacion = UltimaVenta()
+        Assert.True(CLng(Venta(Operacion, "Numero de Factura")) > 0)
+        ' El renglón sin impuestos va con ObjetoImp 01 y sin nodo Impuestos; el gravado, con su traslado y sin Traslados vacíos.
+        Dim cfdi As XNamespace = "http://www.sat.gob.mx/cfd/4"
+        Dim XML = XDocument.Load(IO.Directory.GetFiles(IO.Path.Combine(IO.Path.GetTempPath(), "Timbrado", "xml"),
+                                                       "*_" & CStr(Venta(Operacion, "Letra de factura")).Trim & CLng(Venta(Operacion, "Numero de Factura")) & ".xml").Single())
+        Assert.Equal({"MARTILLO 02 1", "LIBRO 01 0"}, XML.Descendants(cfdi + "Concepto").Select(Function(c) c.@Descripcion & " " & c.@ObjetoImp & " " & c.Elements(cfdi + "Impuestos").Count()))
+        Assert.DoesNotContain(XML.Descendants(cfdi + "Traslados"), Function(t) Not t.HasElements)
+    End Sub
+
+    <Fact>
     Public Sub SinPaqueteDeTimbresNoFacturaEImprimeElTicket()
         PrepararLaTiendaParaTimbrar()
         Dim Cliente = ClienteConRFC()
