@@ -245,7 +245,7 @@ Public Class ucTallas
         ' With no operation under way, Aceptar acts as a lookup by number. A number of 0, which
         ' the reset states put in the box, counts as no number entered.
         If pProcesoDeOperacion = EnEspera Then     'Accion cuando se desencadena el botón buscar, verifica que el registro exista.
-            If CDbl(txtNumero.Text) > 0 Then
+            If IsNumeric(txtNumero.Text) AndAlso CDbl(txtNumero.Text) > 0 Then
                 rsMarcas = oMantTallas.ConsultaDatosTallas(pBaseDeDatos, pServidor, CLng(txtNumero.Text))
                 If rsMarcas.HasRows Then
                     MoverDatosRsAFormulario(rsMarcas)

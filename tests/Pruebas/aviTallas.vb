@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Catálogo de tallas (037_aviTallas) desde el menú: alta, búsqueda con el diálogo de búsqueda,
-''' cambio y baja; una descripción vacía se rechaza.
+''' cambio y baja; una descripción vacía y un número vacío se rechazan.
 ''' </summary>
 Public Class aviTallas
 
@@ -42,11 +42,17 @@ Public Class aviTallas
     End Sub
 
     <Fact>
-    Public Sub RechazaLaDescripcionVacia()
+    Public Sub RechazaLaDescripcionVaciaYElNumeroVacio()
         Dim uc = AbrirDesdeElMenu("Catálogos", "Tallas")
         Pulsar(uc, "btnNuevo")
         Pulsar(uc, "btnAceptar")
         Assert.Equal({"Debe especificar un documento"}, Mensajes)
         Assert.False(uc.IsDisposed)
+
+        ' El número borrado y Enter (que no pasa por la validación al salir de la caja).
+        Pulsar(uc, "btnCancelar")
+        Escribir(uc, "txtNumero", "")
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal("Debe digitar un código de documento", Mensajes.Last())
     End Sub
 End Class
