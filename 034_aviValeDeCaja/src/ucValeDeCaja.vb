@@ -77,7 +77,7 @@ Public Class ucValeDeCaja
         If ProcesoDeOperacion = EnEspera Then
             ' Late-bound string-to-number comparison. LimpiarControles leaves "0" here, so a
             ' cleared box shows the prompt instead of running a lookup.
-            If txtValeDeCaja.Text > 0 Then
+            If IsNumeric(txtValeDeCaja.Text) AndAlso txtValeDeCaja.Text > 0 Then
                 rsDatos = oMantValesDeCaja.ConsultaDatosVDC(pBaseDeDatos, pServidor, pAlmacen, pCaja, txtValeDeCaja.Text)
                 If rsDatos.HasRows Then
                     MoverDatosRsAFormulario(rsDatos)

@@ -98,6 +98,10 @@ Public Class aviValeDeCaja
         uc = Consultar(Vale + 1000)
         Assert.Equal({"El registro no existe."}, Mensajes)
         Assert.Equal("", Ctl(Of TextBox)(uc, "txtCliente").Text)
+        ' El número borrado y Aceptar (la caja no pone "0" al salir).
+        Escribir(uc, "txtValeDeCaja", "")
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal("Debe digitar un código de presentacion", Mensajes.Last())
     End Sub
 
     <Fact>
