@@ -198,7 +198,7 @@ Public Class ucDepartamentos
         If pProcesoDeOperacion = EnEspera Then
             ' Only a number above 0 triggers a lookup. A 0, as left by ControlesInicioOperacion,
             ' shows the message instead.
-            If txtNumero.Text > 0 Then
+            If IsNumeric(txtNumero.Text) AndAlso txtNumero.Text > 0 Then
                 rsDocumentos = oMantDepartamentos.ConsultaDatosDepartamento(pBaseDeDatos, pServidor, CInt(txtNumero.Text))
                 If rsDocumentos.HasRows Then
                     MoverDatosRsAFormulario(rsDocumentos)

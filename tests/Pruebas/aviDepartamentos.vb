@@ -71,11 +71,14 @@ Public Class aviDepartamentos
     Public Sub AvisaLoQueNoSePuedeConsultarGrabarNiBorrar()
         Dim uc = AbrirDesdeElMenu("Catálogos", "Departamentos")
         Pulsar(uc, "btnAceptar")
+        ' El número borrado y Enter (que no pasa por la validación al salir de la caja).
+        Escribir(uc, "txtNumero", "")
+        Pulsar(uc, "btnAceptar")
         Escribir(uc, "txtNumero", CStr(ValorDe("Select coalesce(max(Departamento), 0) + 1000 from AVI007DEP")))
         Pulsar(uc, "btnAceptar")
         Pulsar(uc, "btnNuevo")
         Pulsar(uc, "btnAceptar")
-        Assert.Equal({"Debe digitar un código de documento", "El registro no existe.", "Debe especificar un documento"}, Mensajes)
+        Assert.Equal({"Debe digitar un código de documento", "Debe digitar un código de documento", "El registro no existe.", "Debe especificar un documento"}, Mensajes)
 
         ' El departamento desaparece entre la consulta y la baja: el control avisa y sigue abierto.
         Dim Numero = Alta("DEPTO QUE DESAPARECE", "")
