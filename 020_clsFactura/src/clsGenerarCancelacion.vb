@@ -309,28 +309,37 @@ Public Class clsGenerarCancelacion
 
             ' The request file sent here is the one regenerated with the real certificate and key,
             ' and the account credentials come from the package information read at the start.
-            RespuestaTimbrado = SvcTimbrar.cancelarComprobante(QuitarSaltosAUnArchivo(RAU + "Cancelacion" + Folio.ToString + Serie.Trim + ".xml"),
-                                                                CuentaGenerica,
-                                                                PwdGenerica)
-            'Generar el codigo del timbrado
-            CadenaOriginal = GenerarTimbrado(Respuesta:=RespuestaTimbrado, RAU:=RAU,
-                                           Folio:=Folio,
-                                           Serie:=Serie, CodError:=CodError, MsgError:=MsgError)
+            Try
+                RespuestaTimbrado = SvcTimbrar.cancelarComprobante(QuitarSaltosAUnArchivo(RAU + "Cancelacion" + Folio.ToString + Serie.Trim + ".xml"),
+                                                                    CuentaGenerica,
+                                                                    PwdGenerica)
+                'Generar el codigo del timbrado
+                CadenaOriginal = GenerarTimbrado(Respuesta:=RespuestaTimbrado, RAU:=RAU,
+                                               Folio:=Folio,
+                                               Serie:=Serie, CodError:=CodError, MsgError:=MsgError)
+            Catch ex As Exception
+                BorrarArchivosGenerados(NombreKey:=NombreKey, NombreCer:=NombreCer, Folio:=Folio, Serie:=Serie)
+                Throw
+            End Try
         End If
         'Despues de timbrar la cancelacion se procede a hacer lo siguiente:
         If CodError.Trim > "" Or MsgError.Trim > "" Then
             'Hubo error durante el timbrado
             CadenaOriginal = ""
+            BorrarArchivosGenerados(NombreKey:=NombreKey, NombreCer:=NombreCer, Folio:=Folio, Serie:=Serie)
             Return CadenaOriginal
         End If
 
         'Transportar el archivo XML Cancelado al repositorio de facturas 
         Try
-            ' Any failure of the move is ignored. The receipt is still read from the RAF_XML path
-            ' below.
+            ' A failure of the move stops the process with an error, so the receipt is only read
+            ' from the RAF_XML path below after it has been moved.
             System.IO.File.Move(RAU & "RCancelacion" & Folio.ToString + Serie.Trim & ".xml", RAF_XML & "RCancelacion" & Folio.ToString + Serie.Trim & ".xml")
         Catch ex As Exception
-
+            CodError = "ERR:RCANCELACION"
+            MsgError = "No se pudo guardar el acuse de cancelacion. " & ex.Message
+            BorrarArchivosGenerados(NombreKey:=NombreKey, NombreCer:=NombreCer, Folio:=Folio, Serie:=Serie)
+            Return ""
         End Try
 
 
@@ -444,7 +453,7 @@ Public Class clsGenerarCancelacion
         If XMLCancelacion.Trim > "" Then
             wFile = Nothing
             wFile = New System.IO.FileStream(XMLCancelacion.Trim, IO.FileMode.OpenOrCreate, IO.FileAccess.Read)
-            ReDim binarioXMLC(wFile.Length)
+            ReDim binarioXMLC(wFile.Length - 1)
             wFile.Read(binarioXMLC, 0, binarioXMLC.Length)
             wFile.Close()
         End If
@@ -661,7 +670,7 @@ Public Class clsGenerarCancelacion
 
         ' Only status "201" counts as a successful cancellation. Any other status sets the error
         ' and deletes the saved response, so the later move finds no receipt. When esValido is
-        ' false, CodError and MsgError are left as they were.
+        ' false, CodError and MsgError are set as well.
         If esValido Then
             'Hecho el timbrado, se continua normal a la generacion de cadena original y se copia el timbre al producto final.
             If Estatus = "201" Then
@@ -676,6 +685,9 @@ Public Class clsGenerarCancelacion
 
                 End Try
             End If
+        Else
+            CodError = "ERR:ESVALIDO"
+            MsgError = "La cancelacion ha fallado"
         End If
         ' Fecha is empty when the response has no Fecha attribute, and it is also returned when
         ' the cancellation failed.
