@@ -354,6 +354,7 @@ Public Class clsGenerarCancelacion33
     ' failure. Callers treat an empty return as failure.
     If CodError.Trim > "" Or MsgError.Trim > "" Then
       RTN = ""
+      BorrarArchivosGenerados(NombreKey, NombreCer, Folio, Serie)
       Return RTN
     End If
 
@@ -404,21 +405,21 @@ Public Class clsGenerarCancelacion33
       ArchivosPDF = Nothing
       ' OpenOrCreate creates an empty file if the path does not exist, instead of throwing.
       ArchivosPDF = New System.IO.FileStream(FacturaPDF.Trim, IO.FileMode.OpenOrCreate, IO.FileAccess.Read)
-      ReDim BinarioPDF(ArchivosPDF.Length)
+      ReDim BinarioPDF(ArchivosPDF.Length - 1)
       ArchivosPDF.Read(BinarioPDF, 0, BinarioPDF.Length)
       ArchivosPDF.Close()
     End If
     If FacturaXML.Trim > "" Then
       ArchivosPDF = Nothing
       ArchivosPDF = New System.IO.FileStream(FacturaXML.Trim, IO.FileMode.OpenOrCreate, IO.FileAccess.Read)
-      ReDim BinarioXML(ArchivosPDF.Length)
+      ReDim BinarioXML(ArchivosPDF.Length - 1)
       ArchivosPDF.Read(BinarioXML, 0, BinarioXML.Length)
       ArchivosPDF.Close()
     End If
     If XMLCancelacion.Trim > "" Then
       ArchivosPDF = Nothing
       ArchivosPDF = New System.IO.FileStream(XMLCancelacion.Trim, IO.FileMode.OpenOrCreate, IO.FileAccess.Read)
-      ReDim BinarioXMLC(ArchivosPDF.Length)
+      ReDim BinarioXMLC(ArchivosPDF.Length - 1)
       ArchivosPDF.Read(BinarioXMLC, 0, BinarioXMLC.Length)
       ArchivosPDF.Close()
     End If
@@ -581,8 +582,9 @@ Public Class clsGenerarCancelacion33
     objXmlReader.Close()
     objXmlReader.Dispose()
 
-    ' An error is set only when esValido is true and Estatus is not "201". When the error is set,
-    ' the saved reply is deleted so the caller's move finds nothing.
+    ' An error is set when esValido is true and Estatus is not "201" (the saved reply is then
+    ' deleted so the caller's move finds nothing), and when esValido is false, with the reply's
+    ' codes and messages.
     If EsValido = True Then
       If Estatus = "201" Then
       Else
@@ -593,6 +595,9 @@ Public Class clsGenerarCancelacion33
         Catch ex As Exception
         End Try
       End If
+    Else
+      CodError = codigo
+      MsgError = "La cancelacion ha fallado " & mensaje
     End If
     Return Fecha
   End Function
