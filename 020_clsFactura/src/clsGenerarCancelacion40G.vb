@@ -474,6 +474,7 @@ Public Class clsGenerarCancelacion40G
 
         If CodError.Trim > "" Or MsgError.Trim > "" Then
             BitacoraDeError = ""
+            BorrarArchivosGenerados(NombreKey, NombreCer, Folio, Serie)
             Return BitacoraDeError
         End If
 
@@ -573,7 +574,7 @@ Public Class clsGenerarCancelacion40G
         If XMLCancelacion.Trim > "" Then
             arch = Nothing
             arch = New FileStream(XMLCancelacion.Trim, FileMode.OpenOrCreate, FileAccess.Read)
-            ReDim MiXMLC(CInt(arch.Length))
+            ReDim MiXMLC(CInt(arch.Length) - 1)
             arch.Read(MiXMLC, 0, MiXMLC.Length)
             arch.Close()
         End If
@@ -756,9 +757,8 @@ Public Class clsGenerarCancelacion40G
         End While
         Documento.Close()
         Documento.Dispose()
-        ' When esValido is missing or false, CodError and MsgError are left as they came in, and
-        ' the date is returned as a success value. Only a valid response with an Estatus other
-        ' than 201 is reported as a failure.
+        ' When esValido is missing or false, the response codes and messages are reported as a
+        ' failure. A valid response with an Estatus other than 201 is also reported as a failure.
         If EsValido Then
             Select Case Estatus
                 ' 201 is the only status treated as success.
@@ -770,6 +770,9 @@ Public Class clsGenerarCancelacion40G
                     ' cancellation is moved or stored.
                     Try : File.Delete(RAU & "RCancelacion" & Folio.ToString & Serie.Trim & ".xml") : Catch ex As Exception : End Try
             End Select
+        Else
+            CodError = If(Codigo > "", Codigo, "CANCELACION.INVALIDA")
+            MsgError = "La cancelacion ha fallado " & Mensaje
         End If
         Return Fecha
     End Function
