@@ -227,9 +227,12 @@ Public Class clsGenerarCancelacionPPD
         Else
             'Guarda archivos
             Try
-                ' A failed move is ignored, and the upload below still points at the RAF_XML path.
+                ' A failed move is reported as an error, and the upload below is skipped.
                 File.Move(RAU & "RCancelacion" & Folio & Serie.Trim & ".xml", RAF_XML & "RCancelacion" & Folio & Serie.Trim & ".xml")
             Catch ex As Exception
+                CodError = "ERR:RCANCELACION"
+                MsgError = "No se pudo guardar el acuse de cancelacion. " & ex.Message
+                Nodo_Timbre = ""
             End Try
             Dim ArchivoXML_Obj As String = "RCancelacion" & Folio & Serie.Trim & ".xml"
             Dim ArchivoXML As String = RAF_XML & "RCancelacion" & Folio & Serie.Trim & ".xml"
@@ -393,7 +396,7 @@ Public Class clsGenerarCancelacionPPD
         ReadXML.Close()
         ReadXML.Dispose()
 
-        ' An error is set only when esValido is true and Estatus is not "201". Fecha is returned
+        ' An error is set unless esValido is true and Estatus is "201". Fecha is returned
         ' in every case.
         If Timbre = True Then
             If Estatus = "201" Then
@@ -410,6 +413,9 @@ Public Class clsGenerarCancelacionPPD
 
                 End Try
             End If
+        Else
+            CodError = "ERR:ESVALIDO"
+            MsgError = "La cancelacion ha fallado"
         End If
 
 
