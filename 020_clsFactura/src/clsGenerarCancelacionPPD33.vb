@@ -237,6 +237,7 @@ Public Class clsGenerarCancelacionPPD33
                 Exit Function
             End If
         Catch ex As Exception
+            If wFile IsNot Nothing Then wFile.Close()
             CodError = "ERR:CER.TXT"
             MsgError = "No se genero el archivo del certificado(.txt). PROCESO CANCELADO"
             BorrarArchivosGenerados(NombreKey,
@@ -289,16 +290,22 @@ Public Class clsGenerarCancelacionPPD33
         ' an empty string.
         If CodError.Trim > "" Or MsgError.Trim > "" Then
             Resultado = ""
+            BorrarArchivosGenerados(NombreKey,
+                                    NombreCer,
+                                    Folio,
+                                    Serie)
             GenerarCancelacionCFDI33PPD = Resultado
             Exit Function
         End If
         'Colocando el archivo de respuesta en el folder de RespuestaXML
         Try
-            ' If the move fails, for example because the destination already exists, the exception
-            ' is swallowed and the reply stays in RAU.
+            ' If the move fails, for example because the destination already exists, the error is
+            ' reported, the reply stays in RAU and the upload below is skipped.
             File.Move((RAU & "RCancelacion" & Folio & Serie.Trim & ".xml"), (RAF_XML & "RCancelacion" & Folio & Serie.Trim & ".xml"))
         Catch ex As Exception
-
+            CodError = "ERR:RCANCELACION"
+            MsgError = "No se pudo guardar el acuse de cancelacion. " & ex.Message
+            Resultado = ""
         End Try
         'Subiendo las facturas al servidor
         Dim NASCance_33, NASCance_33XML As String
@@ -484,10 +491,9 @@ SalirPorFalla:
 
         ArchivoXML.WriteAttributeString("UUID", UUID.Trim)
 
-        ' Under Option Strict Off the Decimal is converted with the current culture's number
-        ' format. For example, 1234.5 is written as "1234.5" only under a culture that uses "." as
-        ' the decimal separator.
-        ArchivoXML.WriteAttributeString("total", total)
+        ' The Decimal is converted with the invariant culture's number format. For example,
+        ' 1234.5 is written as "1234.5" under any culture.
+        ArchivoXML.WriteAttributeString("total", total.ToString(System.Globalization.CultureInfo.InvariantCulture))
 
         ArchivoXML.WriteAttributeString("rfcReceptor", rfcReceptor.Trim)
 
