@@ -291,6 +291,7 @@ Public Class clsGenerarCancelacionPPD40
         ' stamp yet still returns "".
         If CodError.Trim > "" Or MsgError.Trim > "" Then
             ArchivoAcuse = ""
+            BorrarArchivosGenerados(NombreKey, NombreCer, CInt(Folio), Serie)
             Return ArchivoAcuse
         End If
 
@@ -481,8 +482,8 @@ Public Class clsGenerarCancelacionPPD40
             Writer.WriteStartElement("Folios")
             Writer.WriteStartElement("Folio")
             Writer.WriteAttributeString("UUID", UUID.Trim)
-            ' The Decimal is turned into text with the current culture's decimal separator.
-            Writer.WriteAttributeString("total", total)
+            ' The Decimal is turned into text with the invariant culture's decimal separator.
+            Writer.WriteAttributeString("total", total.ToString(System.Globalization.CultureInfo.InvariantCulture))
             Writer.WriteAttributeString("rfcReceptor", rfcReceptor.Trim)
             Writer.WriteAttributeString("motivo", ClaveDeCancelacion.ToString.Trim)
             ' FolioSustitucion is trimmed late-bound, so at run time it must be a String or
@@ -577,7 +578,7 @@ Public Class clsGenerarCancelacionPPD40
 
         ' Success needs esValido true and Estatus "201". Any other status becomes CodError, and
         ' the response file is deleted. When esValido is false or missing, MsgError takes the
-        ' tipoCancelacion value, which can be empty. In both failure cases the returned date is
+        ' codes and messages of the answer. In both failure cases the returned date is
         ' discarded by the caller because CodError is set.
         If esValido Then
             If estatus = "201" Then
@@ -591,7 +592,7 @@ Public Class clsGenerarCancelacionPPD40
             End If
         Else
             CodError = "PPDNoValido"
-            MsgError = TipoDeCancelacion
+            MsgError = "La cancelacion ha fallado. " + MsgErr + mensaje
         End If
         Return fecha
     End Function
