@@ -1428,6 +1428,7 @@ Public Class clsGenerarCancelacion40
             End If
 
         Catch ex As Exception
+            If wFile IsNot Nothing Then wFile.Close()
             CodError = "ERR:CER.TXT"
             MsgError = "No se genero el archivo del certificado(.txt). PROCESO CANCELADO"
             BorrarArchivosGenerados(NombreKey, NombreCer, Folio, Serie.Trim)
@@ -1457,13 +1458,18 @@ Public Class clsGenerarCancelacion40
 
         Else
 
-            Dim CONSObj As New TCancelacion.Cancelacion
+            Try
+                Dim CONSObj As New TCancelacion.Cancelacion
 
-            ' Sends the CancelacionG request as it stands on disk after step 5.
-            Dim xmlcons As Xml.XmlNode = CONSObj.CancelarComprobante(QuitarSaltosAUnArchivo((RAU & "CancelacionG" & Folio & Serie.Trim & ".xml")), iD, driverV3_3)
+                ' Sends the CancelacionG request as it stands on disk after step 5.
+                Dim xmlcons As Xml.XmlNode = CONSObj.CancelarComprobante(QuitarSaltosAUnArchivo((RAU & "CancelacionG" & Folio & Serie.Trim & ".xml")), iD, driverV3_3)
 
-            ' 6 Generar el archivo con resultados de la cancelacion
-            bAParametros = GenerarTimbrado40(xmlcons, RAU, Folio, Serie, TipoDeCancelacion, CodError, MsgError)
+                ' 6 Generar el archivo con resultados de la cancelacion
+                bAParametros = GenerarTimbrado40(xmlcons, RAU, Folio, Serie, TipoDeCancelacion, CodError, MsgError)
+            Catch ex As Exception
+                BorrarArchivosGenerados(NombreKey, NombreCer, Folio, Serie)
+                Throw
+            End Try
 
         End If
 
@@ -1485,14 +1491,19 @@ Public Class clsGenerarCancelacion40
         ' 5.2 Grabar el PDF y XML en la base de datos
         If CodError.Trim > "" Or MsgError.Trim > "" Then
             bAParametros = ""
+            BorrarArchivosGenerados(NombreKey, NombreCer, Folio, Serie)
             Return bAParametros
         End If
 
         Try
-            ' As in the single cancellation, a failed move is ignored and the file found at the
-            ' RAF_XML path is what gets stored.
+            ' As in the single cancellation, a failed move stops the method with an error, so only
+            ' the file just moved to the RAF_XML path gets stored.
             File.Move(RAU & "RCancelacionG" & Folio & Serie.Trim & ".xml", RAF_XML & "RCancelacionG" & Folio & Serie.Trim & ".xml")
         Catch ex As Exception
+            CodError = "ERR:RCANCELACION"
+            MsgError = "No se pudo guardar el acuse de cancelacion. " & ex.Message
+            BorrarArchivosGenerados(NombreKey, NombreCer, Folio, Serie)
+            Return ""
         End Try
 
         ' Stored by Serie and Folio rather than by cash register and operation.
@@ -1571,7 +1582,7 @@ Public Class clsGenerarCancelacion40
             'Limpieza de variables
             oStream = Nothing
             oStream = New System.IO.FileStream(XMLCancelacion.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
-            ReDim foto_bin_CXML(oStream.Length)
+            ReDim foto_bin_CXML(oStream.Length - 1)
             oStream.Read(foto_bin_CXML, 0, foto_bin_CXML.Length)
             oStream.Close()
         End If
@@ -1629,7 +1640,7 @@ Public Class clsGenerarCancelacion40
             'Limpieza de variables
             oStream = Nothing
             oStream = New System.IO.FileStream(XMLCancelacion.Trim, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Read)
-            ReDim foto_bin_CXML(oStream.Length)
+            ReDim foto_bin_CXML(oStream.Length - 1)
             oStream.Read(foto_bin_CXML, 0, foto_bin_CXML.Length)
             oStream.Close()
         End If
@@ -1834,7 +1845,7 @@ Public Class clsGenerarCancelacion40
         xmlResp.WriteStartElement("Folios")
         xmlResp.WriteStartElement("Folio")
         xmlResp.WriteAttributeString("UUID", UUID.Trim)
-        xmlResp.WriteAttributeString("total", total)
+        xmlResp.WriteAttributeString("total", total.ToString(System.Globalization.CultureInfo.InvariantCulture))
         xmlResp.WriteAttributeString("rfcReceptor", rfcReceptor.Trim)
         xmlResp.WriteAttributeString("motivo", ClaveDeCancelacion.ToString.Trim)
         If FolioSustitucion.ToString.Trim > "" Then

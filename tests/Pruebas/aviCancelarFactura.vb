@@ -137,6 +137,8 @@ Public Class PruebasCancelarFactura
         End Try
         Assert.Equal("Error al cancelar factura. Codigo[205]. Mensaje:[La cancelacion ha fallado].", Mensajes.Last())
         Assert.False(Cancelada("G", CStr(Folio)))
+        ' La llave de la tienda no se queda escrita en su carpeta de utilerías.
+        Assert.False(IO.File.Exists(CStr(ValorDe("SELECT [Ruta de utilerias] FROM AVI002ALM WHERE Almacen = @p0", CInt(Ajustes("Almacen")))) & "llave.pem"))
     End Sub
 
     <Fact>
