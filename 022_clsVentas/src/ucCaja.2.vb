@@ -87,9 +87,20 @@ Partial Public Class ucCaja
 
                     Else
 
-                        ' The dialog's result is not checked here. The capture fields are reset
-                        ' whether or not a price was entered.
-                        Call CapturarElPrecioLibre()
+                        ' The capture fields are reset only when a price was entered. A cancelled
+                        ' dialog returns to quantity editing.
+                        If CapturarElPrecioLibre() = False Then
+                            txtProcesoDeCaptura.Text = CStr(2)
+                            txtCaptura.Text = cCantidad
+                            txtCaptura.Visible = True
+                            txtCaptura.Enabled = True
+                            cboPrecio.Visible = False
+                            cboPrecio.Enabled = False
+
+                            Call oProcGenerales.SeleccionaElTexto(txtCaptura)
+                            txtCaptura.Focus()
+                            Exit Sub
+                        End If
 
                         txtProcesoDeCaptura.Text = CStr(0)
                         cboPrecio.Items.Clear()
@@ -221,7 +232,8 @@ Partial Public Class ucCaja
                 PrecioConImpuesto = dgvCaja(12, cNumeroDeRenglon).Value
                 ImpuestosRetenidos = dgvCaja(16, cNumeroDeRenglon).Value
                 ImpuestosTrasladados = dgvCaja(17, cNumeroDeRenglon).Value
-                Call mdlProcesosGenerales.AcumulaImportesEnTotales(PrecioPorUnidad, 0, ImpuestosRetenidos, ImpuestosTrasladados, 0, PrecioConImpuesto, 0,
+                PrecioSinImpuesto = cTotalGlobalSI
+                Call mdlProcesosGenerales.AcumulaImportesEnTotales(PrecioSinImpuesto, 0, ImpuestosRetenidos, ImpuestosTrasladados, 0, PrecioConImpuesto, 0,
                                                                    txtSubTotalO, txtDescuentoPorClienteO,
                                                                    txtImpuestosO, txtAportacionExcentaO,
                                                                    txtTotalAPagarO, txtPuntosXVentaO)
@@ -481,6 +493,7 @@ Partial Public Class ucCaja
                 CapturarElPrecioLibre = False
 
             End If
+            .Dispose()
         End With
 
     End Function
@@ -562,6 +575,7 @@ Partial Public Class ucCaja
                         MsgBox("Ocurrio un error al actualizar UUIDs relacionados en la base de datos. Notifique al encargado del sistema.", 16, "ERROR AL ACTUALIZAR UUIDs RELACIONADOS EN LA BASE DE DATOS")
                     End If
                 End If
+                Resultado.Close()
 
             Next
         End If
@@ -582,6 +596,7 @@ Partial Public Class ucCaja
                 MsgBox("Ocurrio un error al borrar el registro original del producto en la base de datos. Notifique al encargado del sistema.", 16, "ERROR AL BORRAR PRODUCTO DETALLE DE BASE DE DATOS")
             End If
         End If
+        Resultado.Close()
 
     End Sub
 

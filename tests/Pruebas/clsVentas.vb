@@ -292,6 +292,24 @@ Public Class PruebasVentas
     End Sub
 
     <Fact>
+    Public Sub BorrarUnRenglonConDescuentoYAportacionLosQuitaDeLosTotales()
+        Dim Martillo = Producto("MARTILLO", 116, CambiarCantidad:=False), Clavos = Producto("CLAVOS", 58, CambiarCantidad:=False)
+        ValorDe("UPDATE AVI010PLP SET Descuento = 10, [Vigencia desde] = @p1, [Vigencia hasta] = @p2, [Aportacion libre] = 5 WHERE Producto = @p0",
+                Martillo, Today.AddDays(-1), Today.AddDays(1))
+        Dim uc = Abrir("Caja", Manual:=False)
+        Teclear(uc, "txtCaptura", Martillo)
+        Teclear(uc, "txtCaptura", Clavos)
+        Assert.Equal({"11.60", "5.00", "162.40"}, {Ctl(Of TextBox)(uc, "txtDescuentoPorCliente").Text, Ctl(Of TextBox)(uc, "txtAportacionExcenta").Text,
+                                                   Ctl(Of TextBox)(uc, "txtTotalAPagar").Text})
+        Dim dgv = Ctl(Of DataGridView)(uc, "dgvCaja")
+        dgv.FirstDisplayedScrollingColumnIndex = dgv.Columns("Borrar").Index
+        MarcarCasilla(uc, "dgvCaja", dgv.Columns("Borrar").Index, 0)
+        ' Quedan los clavos: sin el descuento ni la aportación del martillo.
+        Assert.Equal({"0.00", "0.00", "58.00"}, {Ctl(Of TextBox)(uc, "txtDescuentoPorCliente").Text, Ctl(Of TextBox)(uc, "txtAportacionExcenta").Text,
+                                                 Ctl(Of TextBox)(uc, "txtTotalAPagar").Text})
+    End Sub
+
+    <Fact>
     Public Sub UnCodigoQueNoEsProductoSeBuscaPorSusPalabras()
         Dim Descripcion = "SERRUCHO " & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
         Dim Serrucho = Producto(Descripcion, 232, CambiarCantidad:=False)
@@ -319,6 +337,24 @@ Public Class PruebasVentas
         Assert.Equal(1160D, CDec(ValorDe("SELECT [Importe de venta con impuestos] FROM AVI028V02 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Producto = @p3",
                                          Almacen, Caja, Operacion, Servicio)))
         Assert.Equal(160D, CDec(ValorDe("SELECT SUM(Importe) FROM AVI028IRT WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2", Almacen, Caja, Operacion)))
+    End Sub
+
+    <Fact>
+    Public Sub CancelarElPrecioLibreVuelveAPedirLaCantidad()
+        Dim Servicio = Producto("INSTALACION", 0, CambiarImporte:=True)
+        Dim uc = Abrir("Caja", Manual:=False)
+        CuandoSeAbra(Of clsVentas.frmCalculaProductoLibre)(Sub(f) Ctl(Of Button)(f, "btnCancelar").PerformClick())
+        Teclear(uc, "txtCaptura", Servicio)
+        Teclear(uc, "txtCaptura", "2")
+        Assert.Equal("2", Ctl(Of TextBox)(uc, "txtCaptura").Text)
+        CuandoSeAbra(Of clsVentas.frmCalculaProductoLibre)(
+            Sub(f)
+                Ctl(Of TextBox)(f, "txtPrecio").Text = "580"
+                Ctl(Of Button)(f, "btnAceptar").PerformClick()
+            End Sub)
+        Teclear(uc, "txtCaptura", "2")
+        Assert.Equal(1, Ctl(Of DataGridView)(uc, "dgvCaja").Rows.Count)
+        Assert.Equal("1,160.00", Ctl(Of TextBox)(uc, "txtTotalAPagar").Text)
     End Sub
 
     Private Shared Function Existencia(Codigo As String) As Decimal
