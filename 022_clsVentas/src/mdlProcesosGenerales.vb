@@ -426,6 +426,7 @@ Module mdlProcesosGenerales
                 .Cliente = txtCliente.Text
             End With
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
     Public Sub TextChangedEnTxtAlarma(ByRef txtAlarma As Windows.Forms.TextBox)
