@@ -240,7 +240,7 @@ Partial Public Class ucCaja
 
                 ' RegistrarProducto reads the current c* values and runs before they are passed to
                 ' LimpiarCamposDeCapturaPorProducto. On this path no tax detail arrays are sent.
-                Call RegistrarProducto(Programa, pBaseDeDatos, pServidor, pAlmacen, pCaja, pNombreDeUsuario, cNumeroDeRenglon,
+                Call RegistrarProducto(Programa, pBaseDeDatos, pServidor, pAlmacen, pCaja, pNombreDeUsuario, cNumeroDeRegistro,
                                        txtCotizacion, txtOperacion, txtCliente, cboSubCliente, ArrSubCliente, txtVendedor, txtPorcentajeDeComision,
                                        cProducto, cClaveProdServ, cDescripcion, cCantidad, cUnidad, cClaveUnidad, cTipoDeMoneda,
                                        cPrecioPorUnidad, cImpRetPU, cImpTraPU, cPrecioPorUnidadSI, cTotalGlobalSI, cTotalGlobal,
@@ -464,7 +464,7 @@ Partial Public Class ucCaja
                                                 txtTotalAPagarO, txtPuntosXVentaO)
                 ' Registration reads the current c* values, so it has to run before
                 ' LimpiarCamposDeCapturaPorProducto is given those same fields.
-                Call RegistrarProducto(Programa, pBaseDeDatos, pServidor, pAlmacen, pCaja, pNombreDeUsuario, cNumeroDeRenglon,
+                Call RegistrarProducto(Programa, pBaseDeDatos, pServidor, pAlmacen, pCaja, pNombreDeUsuario, cNumeroDeRegistro,
                                        txtCotizacion, txtOperacion, txtCliente, cboSubCliente, ArrSubCliente, txtVendedor, txtPorcentajeDeComision,
                                        cProducto, cClaveProdServ, cDescripcion, cCantidad, cUnidad, cClaveUnidad, cTipoDeMoneda,
                                        cPrecioPorUnidad, cImpRetPU, cImpTraPU, cPrecioPorUnidadSI, cTotalGlobalSI, cTotalGlobal,

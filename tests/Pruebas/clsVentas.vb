@@ -357,6 +357,29 @@ Public Class PruebasVentas
         Assert.Equal("1,160.00", Ctl(Of TextBox)(uc, "txtTotalAPagar").Text)
     End Sub
 
+    <Fact>
+    Public Sub UnPrecioLibreTrasBorrarUnRenglonNoPisaOtroRenglonDeLaVenta()
+        Dim Martillo = Producto("MARTILLO", 116, CambiarCantidad:=False), Clavos = Producto("CLAVOS", 58, CambiarCantidad:=False)
+        Dim Servicio = Producto("INSTALACION", 0, CambiarImporte:=True)
+        Dim uc = Abrir("Caja", Manual:=False)
+        Teclear(uc, "txtCaptura", Martillo)
+        Teclear(uc, "txtCaptura", Clavos)
+        Dim dgv = Ctl(Of DataGridView)(uc, "dgvCaja")
+        dgv.FirstDisplayedScrollingColumnIndex = dgv.Columns("Borrar").Index
+        MarcarCasilla(uc, "dgvCaja", dgv.Columns("Borrar").Index, 0)
+        CuandoSeAbra(Of clsVentas.frmCalculaProductoLibre)(
+            Sub(f)
+                Ctl(Of TextBox)(f, "txtPrecio").Text = "580"
+                Ctl(Of Button)(f, "btnAceptar").PerformClick()
+            End Sub)
+        Teclear(uc, "txtCaptura", Servicio)
+        Teclear(uc, "txtCaptura", "1")
+        Assert.Equal("638.00", Ctl(Of TextBox)(uc, "txtTotalAPagar").Text)
+        ' El renglón de precio libre se graba con su secuencia: los clavos, que siguen en la venta, siguen grabados.
+        Assert.Equal(2L, CLng(ValorDe("SELECT COUNT(*) FROM AVI028V02 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Producto IN (@p3, @p4)",
+                                      Almacen, Caja, UltimaVenta(), Clavos, Servicio)))
+    End Sub
+
     Private Shared Function Existencia(Codigo As String) As Decimal
         Return CDec(ValorDe("SELECT Existencia FROM AVI010EXI WHERE Almacen = @p0 AND Producto = @p1", Almacen, Codigo))
     End Function
