@@ -634,13 +634,18 @@ Public Class clsFactura40PPD
                 ' The service receives the whole sealed XML as a string, along with the
                 ' package credentials read at the start. The demo branch never reaches this
                 ' call.
-                Res = xml_producción.obtenerTimbrado(mdlDefinicionesGenerales.QuitarSaltosAUnArchivo(RAU & "factura" & Comprobante.Folio & ".xml"),
-                                                       UsuarioWS,
-                                                       PwdWS)
+                Try
+                    Res = xml_producción.obtenerTimbrado(mdlDefinicionesGenerales.QuitarSaltosAUnArchivo(RAU & "factura" & Comprobante.Folio & ".xml"),
+                                                           UsuarioWS,
+                                                           PwdWS)
 
-                ' The ByRef ComplementoTFD is filled only when the reply is valid. Otherwise
-                ' CodError becomes ERR:TIMBRADO.
-                GenerarTimbrado(Res, ComplementoTFD, CodError, MsgError)
+                    ' The ByRef ComplementoTFD is filled only when the reply is valid. Otherwise
+                    ' CodError becomes ERR:TIMBRADO.
+                    GenerarTimbrado(Res, ComplementoTFD, CodError, MsgError)
+                Catch ex As Exception
+                    CodError = "ERR:TIMBRADO"
+                    MsgError = ex.Message
+                End Try
 
                 Banderazo.TFactura = True
                 Banderazo.Refresh()
@@ -684,6 +689,7 @@ Public Class clsFactura40PPD
                     Else
                         MsgBox("Ocurrio un error al incrementar el consecutivo de facturas. Notifique a su administrador de sistema.", MsgBoxStyle.Critical, "ERROR AL OBTENER INFORMACION")
                     End If
+                    rs.Close()
 
                     'Se registra el numero de factura en la poliza del ABONO
                     Dim rsRCP As SqlClient.SqlDataReader = Nothing
@@ -723,6 +729,7 @@ Public Class clsFactura40PPD
                             MsgBox("Ah ocurrido un error al dar el RollBack de Factura 4.0 PPD. Notifique a su administrador de sistema.", MsgBoxStyle.Critical, "ERROR EN ROLLBACK FACTURA 4.0 PPD")
                         End If
                     End If
+                    rs.Close()
                 ElseIf TipoDeComprobante = "I" Then
                 End If
                 BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante.Folio)
@@ -982,6 +989,7 @@ Public Class clsFactura40PPD
                                     Commit = False
                                 End If
                             End If
+                            rsPreFactura.Close()
 
                         Next Referencia
 
@@ -1014,6 +1022,7 @@ Public Class clsFactura40PPD
                                 Commit = False
                             End If
                         End If
+                        rsPreFactura.Close()
                     End If
                     '*************************************************************************************************************
                     'GRABACION DE PAGOS Complemento de pagos4_0
@@ -1075,7 +1084,7 @@ Public Class clsFactura40PPD
                                             'Recorrido del arreglo de Impuesto retencion
                                             For IndiceRetencion As Integer = 0 To LineasRetencionDR
                                                 If Not IsNothing(ComplementoRetencionDR.BaseDR(IndiceRetencion)) Then
-                                                    If ComplementoRetencionDR.Secuencia(IndiceRetencion) = Concepto.Secuencia(Referencia) Then
+                                                    If ComplementoRetencionDR.Secuencia(IndiceRetencion) = ComplementoPago.Secuencia(a) Then
                                                         rsPreFactura = oMantCFDI40PPD.GrabarDatosImpuestosDRRT40PPD(BDD,
                                                                                                                SRV,
                                                                                                                Receptor.Numero,
@@ -1200,10 +1209,21 @@ Public Class clsFactura40PPD
                                                                                    ComplementoTFD.SelloSAT,
                                                                                    Image2Bytes(PGImagen),
                                                                                    ComplementoTFD.CadenaOriginal)
-                        rsPreFactura.Close()
+                        If rsPreFactura.HasRows Then
+                            rsPreFactura.Read()
+                            If rsPreFactura("Resultado") = "OK" Then rsPreFactura.Close()
+                        End If
                     End If
 
                 End If
+            End If
+            If Not rsPreFactura.IsClosed Then
+                rsPreFactura.Close()
+                Commit = False
+            End If
+            If Commit = False Then
+                CodError = "ERR:GRABAR.CFDI" : MsgError = "No se pudo registrar completamente la informacion de la factura en la base de datos. Notifique a su administrador de sistemas."
+                If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
             End If
 
             Banderazo.GInformacion = True

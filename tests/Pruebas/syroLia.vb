@@ -251,6 +251,33 @@ Public Class PruebasCXCDiaria
     End Sub
 
     <Fact>
+    Public Sub UnaVentaConRetencionGrabaElComplementoConLaRetencionDelDocumento()
+        Dim Nombre = "CXC " & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
+        Dim c = CreditoFacturado(Nombre, "1999-03-12", "1999-04-12")
+        ' En lugar de su IVA, la venta lleva una retención de ISR del 10 %, dada de alta como en Catálogos → Impuestos.
+        Const Retencion = "SELECT MIN(Llave) FROM AVI015IMP WHERE [Tipo de impuesto] = 'R' AND ClaveImpuesto = '001' AND Porcentaje = 10"
+        If ValorDe(Retencion) Is Nothing Then
+            Call New evdeRia.clsMantImpuestos().GrabarDatosImpuesto(Ajustes("BaseDeDatos"), Ajustes("Servidor"), "R", "ISR", "ISR 10%", 10, "PRUEBAS",
+                                                                      Format(Now, "yyyy-MM-dd")).Close()
+        End If
+        ValorDe("UPDATE AVI028IRT SET Llave = @p3, Importe = 100 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2",
+                Almacen, Caja, c.Operacion, CInt(ValorDe(Retencion)))
+        Dim uc = Abrir(#1999-03-12#)
+        PagarEnEfectivo("580")
+        Facturar()
+        PonerPaquete()
+        Try
+            PulsarAbono(uc, Nombre, c.Credito, "1999-03-12")
+        Finally
+            QuitarPaquete()
+        End Try
+
+        Assert.Matches("^[0-9A-F-]{36}$", CStr(ValorDe("SELECT Complemento_UUID FROM Comprobante40PPD WHERE Credito = @p0 AND NumeroDeAbono = 1", c.Credito)))
+        Assert.Equal(1, CInt(ValorDe("SELECT COUNT(*) FROM ImpuestoPago40PPD i JOIN DoctoRelacionado40PPD d ON d.Cliente = i.Cliente " &
+                                     "AND d.NumeroDePago = i.NumeroDePago WHERE d.Credito = @p0 AND i.Nivel = 'DR' AND i.TipoDeImpuesto = 'R'", c.Credito)))
+    End Sub
+
+    <Fact>
     Public Sub SinPaqueteDeTimbresElComplementoSeDetieneYElAbonoQuedaPendienteDeFacturar()
         Dim Nombre = "CXC " & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
         Dim c = CreditoFacturado(Nombre, "1998-11-10", "1998-12-10")
