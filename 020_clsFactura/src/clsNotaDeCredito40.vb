@@ -689,6 +689,7 @@ Public Class clsNotaDeCredito40
                     Else
                         MsgBox("Ocurrio un error al incrementar el consecutivo de notas de credito. Notifique a su administrador de sistema.", MsgBoxStyle.Critical, "ERROR AL OBTENER INFORMACION")
                     End If
+                    rs1.Close()
                 End If
             Else
                 If TipoDeProceso = True Then
@@ -948,6 +949,7 @@ Public Class clsNotaDeCredito40
                                     End If
                                 Else
                                     ContinuarConLaFactura = False
+                                    rs.Close()
                                 End If
                             End If
 
@@ -959,8 +961,20 @@ Public Class clsNotaDeCredito40
                         ' The QR image is stored as BMP bytes, or as DBNull when no image could be
                         ' made.
                         rs = oMantNDC40.RegrabarDatosComplementoTFDNDC40(BDD, SRV, NotaDeCredito, Complemento.Version, Complemento.UUID, Complemento.FechaTimbrado, Complemento.RfcProvCertif, Complemento.Leyenda, Complemento.SelloCFD, Complemento.NoCertificadoSAT, Complemento.SelloSAT, Image2Bytes(Tmppicture), Complemento.CadenaOriginal)
+                        If rs.HasRows Then
+                            rs.Read()
+                            If rs.Item("Resultado") = "OK" Then rs.Close()
+                        End If
                     End If
                 End If
+            End If
+            If Not rs.IsClosed Then
+                rs.Close()
+                ContinuarConLaFactura = False
+            End If
+            If ContinuarConLaFactura = False Then
+                CodError = "ERR:GRABAR.CFDI" : MsgError = "No se pudo registrar completamente la informacion de la nota de credito en la base de datos. Notifique a su administrador de sistemas."
+                If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
             End If
 
             oFormAvance.GInformacion = True
@@ -1380,15 +1394,18 @@ Public Class clsNotaDeCredito40
 
             writer.WriteAttributeString("ObjetoImp", Concepto.ObjetoImp(Contador).ToString.Trim)
 
-            writer.WriteStartElement("cfdi:Impuestos")
+            If Concepto.ObjetoImp(Contador).ToString.Trim <> "01" Then
+                writer.WriteStartElement("cfdi:Impuestos")
+            End If
 
             ' ConImpT.Base must be an allocated array here. The Traslados element is opened only
-            ' when at least one base is positive, so an empty element is never written.
+            ' when at least one base of this concept's Secuencia is positive, so an empty element
+            ' is never written.
             If UBound(ConImpT.Base, 1) >= 0 Then
                 Dim AgregaImpT As Boolean = False
 
                 For I = 0 To UBound(ConImpT.Base, 1)
-                    If ConImpT.Base(I) > 0 Then
+                    If ConImpT.Base(I) > 0 And ConImpT.Secuencia(I) = Concepto.Secuencia(Contador) Then
                         AgregaImpT = True
                     End If
                 Next
@@ -1399,7 +1416,7 @@ Public Class clsNotaDeCredito40
 
                     If IsNothing(ConImpT.Base) = False Then
                         For I = 0 To UBound(ConImpT.Base, 1)
-                            If ConImpT.Base(I) > 0 Then
+                            If ConImpT.Base(I) > 0 And ConImpT.Secuencia(I) = Concepto.Secuencia(Contador) Then
                                 writer.WriteStartElement("cfdi:Traslado")
                                 writer.WriteAttributeString("Base", Format(ConImpT.Base(I), Formato))
                                 writer.WriteAttributeString("Impuesto", ConImpT.ClaveImpuesto(I).Trim)
@@ -1418,11 +1435,6 @@ Public Class clsNotaDeCredito40
                     End If
 
                     writer.WriteEndElement()
-                End If
-            Else
-                If Concepto.ObjetoImp(Contador).ToString.Trim = "01" Then
-                    writer.WriteAttributeString("ObjetoImp", Concepto.ObjetoImp(Contador).ToString.Trim)
-
                 End If
             End If
 
@@ -1445,7 +1457,7 @@ Public Class clsNotaDeCredito40
 
                     If IsNothing(ConImpR.Base) = False Then
                         For I = 0 To UBound(ConImpR.Base, 1)
-                            If ConImpR.Base(I) > 0 Then
+                            If ConImpR.Base(I) > 0 And ConImpR.Secuencia(I) = Concepto.Secuencia(Contador) Then
                                 writer.WriteStartElement("cfdi:Retencion")
                                 writer.WriteAttributeString("Base", Format(ConImpR.Base(I), Formato))
                                 writer.WriteAttributeString("Impuesto", ConImpR.ClaveImpuesto(I))
@@ -1461,7 +1473,9 @@ Public Class clsNotaDeCredito40
                 End If
             End If
 
-            writer.WriteEndElement() 'Impuestos
+            If Concepto.ObjetoImp(Contador).ToString.Trim <> "01" Then
+                writer.WriteEndElement() 'Impuestos
+            End If
             writer.WriteEndElement() 'Concepto
             Contador += 1
         Loop
@@ -1632,7 +1646,7 @@ Public Class clsNotaDeCredito40
     Public Function ReversarNotaDeCredito40(ByVal BDD As String, ByVal SRV As String, ByVal NotaDeCredito As Integer) As DataSet
         Dim ds As New DataSet
 
-        dsInformacion = oFacturar.DSReversarNotaDeCredito40(BDD, SRV, NotaDeCredito)
+        ds = oFacturar.DSReversarNotaDeCredito40(BDD, SRV, NotaDeCredito)
 
         Return ds
     End Function

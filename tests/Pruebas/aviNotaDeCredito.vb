@@ -156,6 +156,33 @@ Public Class PruebasNotaDeCredito
     End Sub
 
     <Fact>
+    Public Sub UnaNotaDeDosFacturasLlevaEnCadaConceptoSoloElIVADeSuFactura()
+        PrepararLaTiendaParaTimbrar()
+        ValorDe("UPDATE AVI002ALM SET [Letra de notas de credito] = 'NC' WHERE Almacen = @p0", CInt(Ajustes("Almacen")))
+        Dim uc = Capturar(ClienteConFacturas(2).Cliente, "58")
+        Clic(uc, "dgvFacturas", "gfAgregar", 1)
+        ConfirmarImporte(uc, 0, "29")
+        ConfirmarImporte(uc, 1, "29")
+        PonerPaquete()
+        Try
+            Pulsar(uc, "btnAceptar")
+        Finally
+            QuitarPaquete()
+        End Try
+
+        ' Un concepto por factura, cada uno con un solo traslado: el de su secuencia.
+        Dim Nota = CInt(Texto(uc, "txtNotaDeCredito"))
+        Dim Limite = Now.AddSeconds(30)
+        Do While ValorDe("SELECT NombreXML FROM NDCPDFyXML WHERE NotaDeCredito = @p0", Nota) Is Nothing AndAlso Now < Limite
+            Inactivo()
+            Threading.Thread.Sleep(100)
+        Loop
+        Dim Xml = Text.Encoding.UTF8.GetString(CType(ValorDe("SELECT FacturaXML FROM NDCPDFyXML WHERE NotaDeCredito = @p0", Nota), Byte()))
+        Assert.Equal({1, 1}, Text.RegularExpressions.Regex.Matches(Xml, "<cfdi:Concepto .*?</cfdi:Concepto>", Text.RegularExpressions.RegexOptions.Singleline).
+                     Cast(Of Text.RegularExpressions.Match)().Select(Function(m) Text.RegularExpressions.Regex.Matches(m.Value, "<cfdi:Traslado ").Count))
+    End Sub
+
+    <Fact>
     Public Sub ComoValeDeCajaLaNotaSeGrabaSeAplicaYElValeSeImprime()
         Dim Cliente = ClienteConFacturas().Cliente
         Dim uc = Capturar(Cliente, "29")
