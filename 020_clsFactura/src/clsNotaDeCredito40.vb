@@ -652,8 +652,13 @@ Public Class clsNotaDeCredito40
                 Dim PAC As New wsTimbrado
                 ' The signed XML is sent as text, and the provider response node is parsed into
                 ' Complemento. A rejected stamp leaves CodError set to "ERR:TIMBRADO".
-                Respuesta = PAC.obtenerTimbrado(QuitarSaltosAUnArchivo(Path.Combine(RAU, "NDC" & Comprobante.Folio & ".xml")), TmpMsgParaError, TmpCodigoError)
-                GenerarTimbrado(Respuesta, Complemento, CodError, MsgError)
+                Try
+                    Respuesta = PAC.obtenerTimbrado(QuitarSaltosAUnArchivo(Path.Combine(RAU, "NDC" & Comprobante.Folio & ".xml")), TmpMsgParaError, TmpCodigoError)
+                    GenerarTimbrado(Respuesta, Complemento, CodError, MsgError)
+                Catch ex As Exception
+                    CodError = "ERR:TIMBRADO"
+                    MsgError = ex.Message
+                End Try
                 oFormAvance.TFactura = True
                 oFormAvance.Refresh()
             End If
