@@ -444,10 +444,15 @@ Public Class clsFactura
                     ' Demo mode sends to the test service with fixed credentials, while production
                     ' uses the package credentials. Both send the XML text as returned by
                     ' QuitarSaltosAUnArchivo.
-                    RespPr = oTimbPr.obtenerTimbrado(QuitarSaltosAUnArchivo(RAU & "factura" & Comprobante.folio & ".xml"), Usuario, Password)
-                    ' On a valid response GenerarTimbrado fills Complemento. Otherwise it sets
-                    ' CodError to "ERR:TIMBRADO", which is checked below.
-                    GenerarTimbrado(RespPr, Complemento, CodError, MsgError)
+                    Try
+                        RespPr = oTimbPr.obtenerTimbrado(QuitarSaltosAUnArchivo(RAU & "factura" & Comprobante.folio & ".xml"), Usuario, Password)
+                        ' On a valid response GenerarTimbrado fills Complemento. Otherwise it sets
+                        ' CodError to "ERR:TIMBRADO", which is checked below.
+                        GenerarTimbrado(RespPr, Complemento, CodError, MsgError)
+                    Catch ex As Exception
+                        CodError = "ERR:TIMBRADO"
+                        MsgError = ex.Message
+                    End Try
                     iAv.TFactura = True
                     iAv.Refresh()
 
@@ -456,8 +461,13 @@ Public Class clsFactura
                     Dim oTimbFE As New TimbradoFEProduccion.wsTimbrado
                     Dim RespFE As Xml.XmlNode = Nothing
 
-                    RespFE = oTimbFE.obtenerTimbrado(QuitarSaltosAUnArchivo(RAU & "factura" & Comprobante.folio & ".xml"), Usuario, Password)
-                    GenerarTimbrado(RespFE, Complemento, CodError, MsgError)
+                    Try
+                        RespFE = oTimbFE.obtenerTimbrado(QuitarSaltosAUnArchivo(RAU & "factura" & Comprobante.folio & ".xml"), Usuario, Password)
+                        GenerarTimbrado(RespFE, Complemento, CodError, MsgError)
+                    Catch ex As Exception
+                        CodError = "ERR:TIMBRADO"
+                        MsgError = ex.Message
+                    End Try
                     iAv.TFactura = True
                     iAv.Refresh()
                 End If

@@ -280,8 +280,13 @@ Public Class clsFactura33
             Complemento.SelloSAT = "===SELLO_SAT==="
         Else
             Dim Timbrado As New TimbradoFEProduccion.wsTimbrado
-            Dim Respuesta As System.Xml.XmlNode = Timbrado.obtenerTimbrado(QuitarSaltosAUnArchivo(RAU & "factura" & Comprobante.Folio & ".xml"), UsuarioPAC, PasswordPAC)
-            oFactura33PPD.GenerarTimbrado(Respuesta, Complemento, CodError, MsgError)
+            Try
+                Dim Respuesta As System.Xml.XmlNode = Timbrado.obtenerTimbrado(QuitarSaltosAUnArchivo(RAU & "factura" & Comprobante.Folio & ".xml"), UsuarioPAC, PasswordPAC)
+                oFactura33PPD.GenerarTimbrado(Respuesta, Complemento, CodError, MsgError)
+            Catch ex As Exception
+                CodError = "ERR:TIMBRADO"
+                MsgError = ex.Message
+            End Try
         End If
         FAvance.TFactura = True
         FAvance.Refresh()

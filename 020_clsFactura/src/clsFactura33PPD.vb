@@ -446,8 +446,13 @@ Public Class clsFactura33PPD
                     oWsTimbrado = New wsTimbrado
                     ' The provider receives the contents of the sealed XML file that was just
                     ' rewritten with Sello and Certificado.
-                    NodoOLC = oWsTimbrado.obtenerTimbrado(QuitarSaltosAUnArchivo(RAU & "factura" & Comprobante3_3.Folio & ".xml"), AliasPAC, RugPAC)
-                    GenerarTimbrado(NodoOLC, Complemento, CodError, MsgError)
+                    Try
+                        NodoOLC = oWsTimbrado.obtenerTimbrado(QuitarSaltosAUnArchivo(RAU & "factura" & Comprobante3_3.Folio & ".xml"), AliasPAC, RugPAC)
+                        GenerarTimbrado(NodoOLC, Complemento, CodError, MsgError)
+                    Catch ex As Exception
+                        CodError = "ERR:TIMBRADO"
+                        MsgError = ex.Message
+                    End Try
                     FormAvance.TFactura = True
                     FormAvance.Refresh()
                 End If

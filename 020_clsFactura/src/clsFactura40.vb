@@ -593,10 +593,15 @@ Public Class clsFactura40
                 Dim Timbrado As wsTimbrado = New wsTimbrado
                 ' The signed XML is sent as one line together with the package credentials.
                 ' GenerarTimbrado turns the answer into the TFD fields or into ERR:TIMBRADO.
-                Dim ResultadoXMLNode As XmlNode = Timbrado.obtenerTimbrado(QuitarSaltosAUnArchivo(Path.Combine(Me.RAU, "factura" & Comprobante.Folio & ".xml")), UsuarioPAC, PasswordPAC)
+                Try
+                    Dim ResultadoXMLNode As XmlNode = Timbrado.obtenerTimbrado(QuitarSaltosAUnArchivo(Path.Combine(Me.RAU, "factura" & Comprobante.Folio & ".xml")), UsuarioPAC, PasswordPAC)
 
-                'Interpretamos la respuesta y la convertimos
-                GenerarTimbrado(ResultadoXMLNode, Complemento, CodError, MsgError)
+                    'Interpretamos la respuesta y la convertimos
+                    GenerarTimbrado(ResultadoXMLNode, Complemento, CodError, MsgError)
+                Catch ex As Exception
+                    CodError = "ERR:TIMBRADO"
+                    MsgError = ex.Message
+                End Try
 
                 FAvance.TFactura = True
                 FAvance.Refresh()
