@@ -39,20 +39,24 @@ Public Module Timbrado
     ''' <summary>
     ''' Una venta de 116.00 al cliente genérico en la tienda de la configuración, facturada y timbrada con 020
     ''' (clsFactura40.GenerarCFDI4_0, o clsFactura33.GenerarCFDI3_3 con la Version 3.3) con lo que la tienda tenga guardado
-    ''' y un paquete que se quita al terminar. Devuelve el archivo XML de la factura.
+    ''' y un paquete que se quita al terminar. Con un Descuento, el producto de 100.00 lo lleva y el IVA es sobre el resto.
+    ''' Devuelve el archivo XML de la factura.
     ''' </summary>
-    Public Function FacturaTimbrada(Optional Version As String = "4.0") As String
+    Public Function FacturaTimbrada(Optional Version As String = "4.0", Optional Descuento As Decimal = 0) As String
         Dim Almacen = CInt(Ajustes("Almacen")), Caja = CInt(Ajustes("Caja"))
+        Dim Importe = 100 - Descuento, Iva = (100 - Descuento) * 0.16D
         Dim Operacion = CLng(ValorDe("SELECT COALESCE(MAX(Operacion), 0) + 1 FROM AVI028V01 WHERE Almacen = @p0 AND Caja = @p1", Almacen, Caja))
         ValorDe("INSERT INTO AVI028V01 (Almacen, Caja, Operacion, [Fecha de venta], [Hora de venta], Cliente, [Global de importe de venta], " &
-                "[Total de impuestos trasladados]) VALUES (@p0, @p1, @p2, DATE_FORMAT(CURDATE(), '%Y/%m/%d'), '10:30:00', @p3, 100, 16)",
-                Almacen, Caja, Operacion, CInt(Ajustes("ClienteGenerico")))
+                "[Global importe de descuento], [Total de impuestos trasladados]) VALUES (@p0, @p1, @p2, DATE_FORMAT(CURDATE(), '%Y/%m/%d'), " &
+                "'10:30:00', @p3, @p4, @p5, @p6)", Almacen, Caja, Operacion, CInt(Ajustes("ClienteGenerico")), Importe, Descuento, Iva)
         ValorDe("INSERT INTO AVI028V02 (Almacen, Caja, Operacion, Secuencia, Producto, Descripcion, Cantidad, Unidad, [Precio unitario], " &
-                "[Precio unitario con impuestos], [Importe de venta], [Importe de venta con impuestos], [Impuestos trasladados]) " &
-                "VALUES (@p0, @p1, @p2, 1, 'P006', 'PRODUCTO 006', 1, 'PIEZA', 100, 116, 100, 116, 16)", Almacen, Caja, Operacion)
-        ValorDe("INSERT INTO AVI028IRT (Almacen, Caja, Operacion, Secuencia, Llave, Base, Importe) VALUES (@p0, @p1, @p2, 1, @p3, 100, 16)", Almacen, Caja, Operacion, IVA16())
-        ValorDe("INSERT INTO AVI025PAG (Almacen, Caja, Operacion, Consecutivo, [Total a pagar], [Total pagado], Importe) VALUES (@p0, @p1, @p2, 0, 116, 116, 116)",
-                Almacen, Caja, Operacion)
+                "[Precio unitario con impuestos], [Importe de venta], [Importe de venta con impuestos], [Impuestos trasladados], [Importe de descuento]) " &
+                "VALUES (@p0, @p1, @p2, 1, 'P006', 'PRODUCTO 006', 1, 'PIEZA', 100, 116, @p3, @p4, @p5, @p6)",
+                Almacen, Caja, Operacion, Importe, Importe + Iva, Iva, Descuento)
+        ValorDe("INSERT INTO AVI028IRT (Almacen, Caja, Operacion, Secuencia, Llave, Base, Importe) VALUES (@p0, @p1, @p2, 1, @p3, @p4, @p5)",
+                Almacen, Caja, Operacion, IVA16(), Importe, Iva)
+        ValorDe("INSERT INTO AVI025PAG (Almacen, Caja, Operacion, Consecutivo, [Total a pagar], [Total pagado], Importe) VALUES (@p0, @p1, @p2, 0, @p3, @p3, @p3)",
+                Almacen, Caja, Operacion, Importe + Iva)
         Dim NombrePDF = "", ArchivoPDF = "", NombreXML = "", ArchivoXML = "", Codigo = "", Mensaje = ""
         PonerPaquete()
         Try

@@ -76,6 +76,17 @@ Public Class PruebasFactura
     End Sub
 
     <Fact>
+    Public Sub ElTotalDeLaFacturaLeRestaElDescuento()
+        PrepararLaTiendaParaTimbrar()
+        ' Un producto de 100.00 con 10.00 de descuento y el IVA sobre 90.00: 100.00 - 10.00 + 14.40.
+        For Each Version In {"3.3", "4.0"}
+            Dim XML = IO.File.ReadAllText(FacturaTimbrada(Version, Descuento:=10))
+            Assert.Contains(" Descuento=""10.00""", XML)
+            Assert.Contains(" Total=""104.40""", XML)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub TimbraElComprobanteDeTrasladoDeUnaCotizacion()
         PrepararLaTiendaParaTimbrar()
         Dim Operacion = CLng(ValorDe("SELECT COALESCE(MAX(Operacion), 0) + 1 FROM AVI028C01 WHERE Almacen = @p0", Almacen))
