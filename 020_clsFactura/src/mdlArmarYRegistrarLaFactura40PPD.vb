@@ -114,7 +114,7 @@ Module mdlArmarYRegistrarLaFactura40PPD
             Comprobante.Serie = Serie
             Comprobante.Folio = Folio
             ' Local time in year-month-day form, then "T", then 24-hour hour:minute:second.
-            Comprobante.Fecha = Format(Now, "yyyy-MM-dd") & "T" & Format(Now, "HH:mm:ss")
+            Comprobante.Fecha = Format(Now, "yyyy-MM-dd'T'HH:mm:ss")
             ' The header keeps zero totals and empty seal and certificate fields. The amounts of
             ' the payment go into the payment complement instead.
             Comprobante.Sello = ""
@@ -166,6 +166,7 @@ Module mdlArmarYRegistrarLaFactura40PPD
         Else
             MsgBox("Ocurrio un error al obtener el consecutivo de facturas. Notifique a su administrador de sistema.", vbCritical, "ERROR AL OBTENER INFORMACION")
         End If
+        dr.Close()
 
         Return Resultado
 
@@ -388,10 +389,9 @@ Module mdlArmarYRegistrarLaFactura40PPD
 
             .Monto(n) = Format(dsInformacion.Tables("DatosPago").Rows(0)("Total Pagado"), MascaraSegunMoneda)
 
-            ' For form "01" the operation number is the form code itself. Otherwise row 0 of
-            ' DocumentosPago is read before the row count check below, so that table must have a
-            ' row whenever the form is anything else.
-            If ComplementoPago.FormaDePagoP(n) = "01" Then
+            ' For form "01", or when DocumentosPago has no row, the operation number is the form
+            ' code itself. Otherwise it is the Documento of DocumentosPago row 0.
+            If ComplementoPago.FormaDePagoP(n) = "01" Or dsInformacion.Tables("DocumentosPago").Rows.Count = 0 Then
                 .NumOperacion(n) = .FormaDePagoP(n).Trim
             Else
                 .NumOperacion(n) = dsInformacion.Tables("DocumentosPago").Rows(0)("Documento").ToString.Trim
@@ -879,7 +879,7 @@ Module mdlArmarYRegistrarLaFactura40PPD
                     If dsInformacion.Tables("MonedasDePago").Rows(i)("ValorMXN") > ImporteMayor Then
                         FormaDePago = "01"
                         DescFormaDePago = "EFECTIVO"
-                        ImporteMayor = dsInformacion.Tables("MonedasDePago").Rows(i)("Importe")
+                        ImporteMayor = dsInformacion.Tables("MonedasDePago").Rows(i)("ValorMXN")
                         Moneda = dsInformacion.Tables("MonedasDePago").Rows(i)("Moneda")
                         TipoDeCambio = dsInformacion.Tables("MonedasDePago").Rows(i)("TipoDeCambio")
                         Decimales = dsInformacion.Tables("MonedasDePago").Rows(i)("Decimales")
