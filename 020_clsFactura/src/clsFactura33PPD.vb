@@ -1046,7 +1046,7 @@ Public Class clsFactura33PPD
             XML.WriteAttributeString("MonedaP", ComplementoPago.MonedaP(I).Trim)
             ' TipoCambioP is written only when the payment is not in MXN.
             If Not ComplementoPago.MonedaP(I).Trim = "MXN" Then
-                XML.WriteAttributeString("TipoCambioP", Format(ComplementoPago.TipoCambioP(I), mDecimales))
+                XML.WriteAttributeString("TipoCambioP", Format(ComplementoPago.TipoCambioP(I), "##########0.000000"))
             End If
             XML.WriteAttributeString("Monto", Format(ComplementoPago.Monto(I), mDecimales))
             XML.WriteAttributeString("NumOperacion", ComplementoPago.NumOperacion(I).Trim)
