@@ -213,7 +213,7 @@ Public Class ucColores
         If pProcesoDeOperacion = EnEspera Then '--- Inicio General del proceso
             ' The text is compared numerically, so "0" (the value left by a reset) is rejected as
             ' no number.
-            If txtNumero.Text > 0 Then
+            If IsNumeric(txtNumero.Text) AndAlso txtNumero.Text > 0 Then
 
                 rsColores = oMantColores.ConsultaDatosColores(pBaseDeDatos, pServidor, txtNumero.Text)
 
