@@ -31,7 +31,7 @@ Public Class ucImpuestos
         ' and modify states it validates and saves, and in any other state it does nothing.
         If ProcesoDeOperacion = EnEspera Then
             'Se estan tratando de recuperar los datos del registro capturado
-            If txtNumero.Text > 0 Then
+            If IsNumeric(txtNumero.Text) AndAlso txtNumero.Text > 0 Then
                 rsImpuestos = oMantImpuestos.ConsultaDatosImpuesto(pBaseDeDatos, pServidor, txtNumero.Text)
                 If rsImpuestos.HasRows Then
                     MoverDatosRsAFormulario(rsImpuestos)
