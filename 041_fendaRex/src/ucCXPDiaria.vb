@@ -323,6 +323,7 @@ Public Class ucCXPDiaria
                         Else
                             MsgBox("El Proveedor no ha sido localizado", MsgBoxStyle.Critical, "Proveedor NO LOCALIZADO [CXCDIARIA]")
                         End If
+                        drlLocalizaProveedor.Close()
 
                         NumeroDePago = ObtenerInformacionDeAbono(CodigoDeProveedor, CodigoDeCuenta, Fecha, TotalAPagar)
                         If NumeroDePago > 0 Then
