@@ -9,7 +9,7 @@ Partial Public Class ucClientes
     Private Sub cmbEstado_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbEstado.SelectedIndexChanged
         Me.Cursor = Cursors.WaitCursor
         ' With no municipalities loaded, the combo keeps whatever it held before.
-        If tMunicipios.Rows.Count > 0 Then
+        If tMunicipios.Rows.Count > 0 AndAlso cmbEstado.SelectedIndex >= 0 Then
             ' The matching rows are copied into a table of the same schema so that they can be
             ' addressed by position x in the same order as dr.
             Dim tMunicipiosTemporal = tMunicipios.Clone
@@ -26,8 +26,8 @@ Partial Public Class ucClientes
                     ' GrabarRegistro and RegrabarRegistro look up the municipality code by
                     ' cmbMunicipio.SelectedIndex, so this array is filled in the same pass and
                     ' order as the combo items.
-                    ReDim Preserve ArrMunicipios(x)
-                    ArrMunicipios(x) = tMunicipiosTemporal.Rows(x).Item("Municipio").ToString.Trim
+                    ReDim Preserve ArrMunicipios(cmbMunicipio.Items.Count)
+                    ArrMunicipios(cmbMunicipio.Items.Count) = tMunicipiosTemporal.Rows(x).Item("Municipio").ToString.Trim
                     cmbMunicipio.Items.Add(tMunicipiosTemporal.Rows(x).Item("Nombre").ToString.Trim)
                 End If
                 x = x + 1
@@ -121,6 +121,7 @@ Partial Public Class ucClientes
                 Operacion = oDataReaderDatosVentas("Operacion")
             Loop
         End If
+        oDataReaderDatosVentas.Close()
         dgvVentas.AutoResizeColumns()
     End Sub
     Private Sub dgvVentas_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvVentas.CellClick
@@ -183,6 +184,7 @@ Partial Public Class ucClientes
         Else
             MsgBox("No existe un modulo de facturacion personalizado. Si lo requiere, solicitelo a SYRALOR." & vbCrLf & vbCrLf & "Se imprimirá una nota por defecto.", MsgBoxStyle.Critical, "MODULO DE FACTURACION")
         End If
+        oDataReaderExecutable.Close()
     End Sub
     Private Function EjecutarShell(ByVal Almacen As Integer, ByVal Caja As Integer,
                                    ByVal Operacion As Int64,
@@ -205,8 +207,9 @@ Partial Public Class ucClientes
 
         ' ReadToEnd blocks until the module closes its output, so reprinting waits for the module
         ' to finish writing.
+        Dim errTask As System.Threading.Tasks.Task(Of String) = error_reader.ReadToEndAsync()
         Dim outString As String = output_reader.ReadToEnd()
-        Dim errString As String = error_reader.ReadToEnd()
+        Dim errString As String = errTask.Result
         proc.Close()
 
         If Len(outString.Trim) > 0 Then
@@ -315,6 +318,7 @@ Partial Public Class ucClientes
                             MsgBox("Ocurrio un error al registrar la addenda [" & dgvAddendas.Item(1, I).Value & "] para el cliente", MsgBoxStyle.Critical, "ERROR AL GRABAR ADDENDA POR CLIENTE")
                         End If
                     End If
+                    drDataReader.Close()
                 End If
             Next
             drDataReader = oMantClientes.RegrabarFotografia(pBaseDeDatos, pServidor, txtCliente.Text.Trim, oProcGenerales.Image2Bytes(pbFotografia), ".jpg")
@@ -425,6 +429,7 @@ Partial Public Class ucClientes
                 If drDataReader.HasRows Then
                     drDataReader.Read()
                     If drDataReader("Resultado") = "OK" Then
+                        drDataReader.Close()
                         For I As Integer = 0 To dgvAddendas.Rows.Count - 1
                             If dgvAddendas.Item(0, I).Value = True Then
                                 ' Here the customer key comes from grid column 3, while
@@ -436,10 +441,12 @@ Partial Public Class ucClientes
                                         MsgBox("Ocurrio un error al registrar la addenda [" & dgvAddendas.Item(1, I).Value & "] para el cliente", MsgBoxStyle.Critical, "ERROR AL GRABAR ADDENDA POR CLIENTE")
                                     End If
                                 End If
+                                drDataReader.Close()
                             End If
                         Next
                     End If
                 End If
+                drDataReader.Close()
             Else
                 Resultado = drDataReader("Resultado")
                 drDataReader.Close()
@@ -512,7 +519,7 @@ Partial Public Class ucClientes
                 Exit Function
             End If
         End If
-        If Not ArrPPredeterminado(cmbPais.SelectedIndex) Then
+        If cmbPais.SelectedIndex >= 0 AndAlso Not ArrPPredeterminado(cmbPais.SelectedIndex) Then
         End If
         Return resultado
     End Function
