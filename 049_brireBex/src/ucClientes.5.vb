@@ -49,6 +49,7 @@ Partial Public Class ucClientes
                 ' no longer be set, the combo is cleared.
                 rsGen = oMantEmpresas.ConsultaEmpresasPorNombre(pBaseDeDatos, pServidor)
                 oProcGenerales.LlenarCombo(cmbEmpresa, ArrEmpresa, rsGen, "Empresa", "Descripcion", Nothing, Nothing)
+                rsGen.Close()
                 Try
                     cmbEmpresa.Text = Seleccionado
                 Catch

@@ -160,6 +160,7 @@ Partial Public Class ucClientes
 			VerPuntosAcumulados(False)
 			HabilitarPuntosAcumulados(False)
 		End If
+		rsPais.Close()
 		' Cleared before any record is loaded, so RFCAnterior holds only the RFC read by
 		' MoverDatosRsAFormulario.
 		RFCAnterior = ""
