@@ -67,7 +67,7 @@ Partial Public Class ucClientes
 
         Select Case pProcesoDeOperacion
             Case 0
-                If txtCliente.Text > 0 Then
+                If IsNumeric(txtCliente.Text) AndAlso txtCliente.Text > 0 Then
                     DS = oMantClientes.DSInformacionGeneralCliente(pBaseDeDatos, pServidor, txtCliente.Text)
                     ' A missing "Cliente" table and an empty one are both reported as a record
                     ' that doesn't exist.
