@@ -790,7 +790,7 @@ Public Class ucCXCDiaria
         VistaPrevia = False
         Imprimir = True
         ' Prints straight away, without preview.
-        oImprimirComprobanteP.ImprimirComprobanteP(pServidor, pBaseDeDatos, Credito, VistaPrevia, Imprimir, "", "", "")
+        oImprimirComprobanteP.ImprimirComprobanteP(pServidor, pBaseDeDatos, Credito, VistaPrevia, Imprimir, "", CodigoDeError, MensajeDeError)
 
         If CodigoDeError.Trim > "" Then
             If CodigoDeError = "WARNING" Then
