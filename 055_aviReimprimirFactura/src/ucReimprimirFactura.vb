@@ -168,6 +168,7 @@ Public Class ucReimprimirFactura
                 cboAlmacenes.AddItem(rsDatos("Nombre") & ";" & rsDatos("Almacen"))
             End While
         End If
+        rsDatos.Close()
         ' Setting the text to the current store raises cboAlmacenes_TextChanged, which fills the
         ' register list. If pAlmacen is not among the rows, the name stays empty.
         cboAlmacenes.Text = NombreDelAlmacen
@@ -237,6 +238,7 @@ Public Class ucReimprimirFactura
                 ' Obtiene la ruta de utilerias del almacen para obtener el nombre del archivo maestro de PC
                 RutaArchivoUtilerias = rsDatosAlmacen("Ruta de utilerias").ToString.Trim
             End If
+            rsDatosAlmacen.Close()
         End If
 
         ' Comienza a llenar el combo
@@ -252,6 +254,7 @@ Public Class ucReimprimirFactura
 
             End While
         End If
+        rsConsulta.Close()
     End Sub
 
     Private Sub cboCaja_TextChanged(sender As Object, e As EventArgs) Handles cboCaja.TextChanged
@@ -359,6 +362,7 @@ Public Class ucReimprimirFactura
                 dgvVentas.Columns(gv_TotalDeLaVenta).DefaultCellStyle.Format = "###,###,###,##0.00"
                 dgvVentas.AutoResizeColumns()
             End If
+            rsVentasFactura.Close()
             Me.Cursor = Cursors.Default
         End If
     End Sub
