@@ -403,6 +403,7 @@ Public Class ucNotaDeCredito
                     MsgBox("El registro no existe.", MsgBoxStyle.Exclamation, "REGISTRO NO ENCONTRADO")
                     txtNotaDeCredito.Focus()
                 End If
+                rs.Close()
 
             Else
                 MsgBox("Debe digitar una nota de credito", MsgBoxStyle.Exclamation, "NOTA DE CREDITO")
@@ -765,6 +766,7 @@ Public Class ucNotaDeCredito
             rs.Read()
             Nombre = CType(rs("Nombre").ToString.Trim, String)
         End If
+        rs.Close()
 
         Return Nombre
 
@@ -884,6 +886,7 @@ Public Class ucNotaDeCredito
                             ' next line. The header number is still returned at the end.
                             If rs("Resultado") = "NOK" Then
                                 MsgBox("Error al registrar el detalle de la nota de credito. Linea numero: " & ISecuencia & " " & IPrecioUnitario & " " & ICantidad & ". Notifique a su administrador de sistema")
+                                rs.Close()
                             Else
                                 rs.Close()
 
@@ -899,6 +902,8 @@ Public Class ucNotaDeCredito
 
                 End If
                 Resultado = CType(txtNotaDeCredito.Text, Integer)
+            Else
+                rs.Close()
             End If
         End If
         Return Resultado
