@@ -810,10 +810,12 @@ Public Class ucCapturarPrecios
                 If rsDataL.HasRows = True Then
                     Call MoverDatosListasDePrecios(rsDataL, pTipoDeMoneda, GravaImpuestos)
                 Else
+                    rsDataL.Close()
                     Call LlenarRenglonesDeListasDePrecios(rsDataR("Lista"), 1)
                 End If
             End While
         End If
+        rsDataR.Close()
 
         '==> Selecciona la pestaña de grids.
         tcImpuestos.SelectTab(1)
@@ -916,6 +918,7 @@ Public Class ucCapturarPrecios
                 Call LlenarRenglonesDeListasDePrecios(rsM1("Lista"), 1)
             End While
         End If
+        rsM1.Close()
 
         '==> Limpia mensajes de error (Codigo/Descripcion).
         pCodigoDeError = ""
@@ -1025,8 +1028,8 @@ Public Class ucCapturarPrecios
                     '==> Agregamos el punto a la curva
                     serie.Points.Add(punto)
                 End While
-                .Close()
             End If
+            .Close()
         End With
 
         chrPLista.Series.Add(serie)
@@ -1055,6 +1058,7 @@ Public Class ucCapturarPrecios
         If rsDataR.HasRows = True Then
             LlenarDGVImpRet(rsDataR)
         Else
+            rsDataR.Close()
             '==> Si no se tienen impuestos retenidos, establece renglon con datos vacios.
             With dgvImpRet
                 ' When no taxes of this type exist, one blank row is added with minimum and
@@ -1086,6 +1090,7 @@ Public Class ucCapturarPrecios
         If rsDataR.HasRows = True Then
             LlenarDGVImpTra(rsDataR)
         Else
+            rsDataR.Close()
             '==> Si no se tienen impuestos trasladados, establece renglon con datos vacios.
             With dgvImpTra
                 .Rows.Add(New String(9) {})
@@ -1157,6 +1162,7 @@ Public Class ucCapturarPrecios
                     Next
                 End With
             End If
+            rsDataR.Close()
         End If
 
         '==> Sumariza Impuestos Retenidos.
@@ -1222,6 +1228,7 @@ Public Class ucCapturarPrecios
                     End With
                 End While
             End If
+            rsDataR.Close()
         End If
 
         '==> Sumariza Impuestos Trasladados.
@@ -1778,6 +1785,7 @@ Public Class ucCapturarPrecios
             MsgBox("Ha ocurrido un error al actualizar los datos del producto para esa lista de precios. [No se obtuvo respuesta]", MsgBoxStyle.Critical, "ERROR AL ACTUALIZAR INFORMACION")
             ActualizacionCorrecta = False
         End If
+        rsDataR.Close()
 
         '==> Devuelve valor de control.
         Return ActualizacionCorrecta
@@ -1816,6 +1824,7 @@ Public Class ucCapturarPrecios
             MsgBox("Ha ocurrido un error al actualizar los datos del producto para esa lista de precios. [No se obtuvo respuesta]", MsgBoxStyle.Critical, "ERROR AL ACTUALIZAR INFORMACION")
             ActualizacionCorrecta = False
         End If
+        rsDataR.Close()
 
         '==> Devuelve valor de control.
         Return ActualizacionCorrecta
