@@ -42,6 +42,7 @@ Public Class ucImpuestos
                     ' This only repaints the key box yellow; it does not move focus to it.
                     txtNumero_GotFocus(sender, e)
                 End If
+                rsImpuestos.Close()
             Else
                 MsgBox("Debe digitar un código de documento", MsgBoxStyle.Exclamation, "CÓDIGO DE DOCUMENTO")
                 Call txtNumero.Focus()
@@ -134,6 +135,7 @@ Public Class ucImpuestos
                 ProcesoDeOperacion = EnEspera
                 btnModificar.Focus()
             End If
+            rsImpuestos.Close()
         End If
     End Sub
 
@@ -192,6 +194,7 @@ Public Class ucImpuestos
                 txtDescripcion.Text = ""
                 txtNumero.Focus()
             End If
+            rsData.Close()
         Else
             ControlesInicioOperacion()
             ProcesoDeOperacion = EnEspera
@@ -403,6 +406,7 @@ Public Class ucImpuestos
             MsgBox("Ha ocurrido un error al grabar el documento. Notifique a su administrador del sistema.", MsgBoxStyle.Critical, "ERROR AL REGISTRAR DOCUMENTO")
             Devolver = False
         End If
+        rsData.Close()
         Return Devolver
     End Function
 
@@ -429,6 +433,7 @@ Public Class ucImpuestos
             MsgBox("Ha ocurrido un error al actualizar el documento. Notifique a su administrador del sistema.", MsgBoxStyle.Critical, "ERROR AL REGISTRAR DOCUMENTO")
             Devolver = False
         End If
+        rsData.Close()
         Return Devolver
     End Function
 
@@ -450,6 +455,7 @@ Public Class ucImpuestos
         Else
             Devolver = 1
         End If
+        rsData.Close()
         Return Devolver
     End Function
 
