@@ -380,6 +380,24 @@ Public Class PruebasVentas
                                       Almacen, Caja, UltimaVenta(), Clavos, Servicio)))
     End Sub
 
+    <Fact>
+    Public Sub CerrarElPrecioLibreSinDarloVuelveAPedirLaCantidadEnLaCotizacion()
+        Dim Servicio = Producto("INSTALACION", 0, CambiarImporte:=True)
+        Dim uc = Abrir("Cotizaciones", Manual:=False)
+        Pulsar(uc, "btnNuevaCotizacion")
+        CuandoSeAbra(Of clsVentas.frmCalculaProductoLibre)(Sub(f) f.Close())
+        Teclear(uc, "txtCaptura", Servicio)
+        Teclear(uc, "txtCaptura", "2")
+        Assert.Equal("2", Ctl(Of TextBox)(uc, "txtProcesoDeCaptura").Text)
+        CuandoSeAbra(Of clsVentas.frmCalculaProductoLibre)(
+            Sub(f)
+                Ctl(Of TextBox)(f, "txtPrecio").Text = "580"
+                Ctl(Of Button)(f, "btnAceptar").PerformClick()
+            End Sub)
+        Teclear(uc, "txtCaptura", "2")
+        Assert.Equal("1,160.00", Ctl(Of TextBox)(uc, "txtTotalAPagar").Text)
+    End Sub
+
     Private Shared Function Existencia(Codigo As String) As Decimal
         Return CDec(ValorDe("SELECT Existencia FROM AVI010EXI WHERE Almacen = @p0 AND Producto = @p1", Almacen, Codigo))
     End Function
