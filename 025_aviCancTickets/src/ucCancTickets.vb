@@ -143,7 +143,7 @@ Public Class ucCancTickets
                 ' does not change the ticket.
                 If Respuesta = 1 Then
                     'actualiza datos de la OpCaja
-                    oMantOpCaja.CancelarDescancelarVenta(pBaseDeDatos, pServidor, Almacen, Caja, Operacion, 1, pNombreDeUsuario, Format(Now, "yyyy-MM-dd"))
+                    oMantOpCaja.CancelarDescancelarVenta(pBaseDeDatos, pServidor, Almacen, Caja, Operacion, 1, pNombreDeUsuario, Format(Now, "yyyy-MM-dd")).Close()
                     'actualiza el status del numero de serie correspondiente al ticket consultado
                     oMantNumDeSerie.ActualizaEstadoDeNumeroDeSerie(pBaseDeDatos, pServidor, Almacen, Caja, Operacion, "C", True)
                     'actualiza kardex
@@ -155,7 +155,7 @@ Public Class ucCancTickets
                 Respuesta = MsgBox("El ticket sera descancelado y los productos serán" & vbCrLf & "restados a la existencia." & vbCrLf & vbCrLf & "Desea continuar...?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, "DESCANCELAR TICKET")
                 If Respuesta = 1 Then
                     'actualiza datos de la OpCaja
-                    oMantOpCaja.CancelarDescancelarVenta(pBaseDeDatos, pServidor, Almacen, Caja, Operacion, 0, pNombreDeUsuario, Format(Now, "yyyy-MM-dd"))
+                    oMantOpCaja.CancelarDescancelarVenta(pBaseDeDatos, pServidor, Almacen, Caja, Operacion, 0, pNombreDeUsuario, Format(Now, "yyyy-MM-dd")).Close()
                     'actualiza el status del numero de serie correspondiente al ticket consultado
                     oMantNumDeSerie.ActualizaEstadoDeNumeroDeSerie(pBaseDeDatos, pServidor, Almacen, Caja, Operacion, "V", False)
                     'actualiza kardex
