@@ -519,10 +519,9 @@ Module mdlArmarYRegistrarLaFactura40PPD
                                     .ClaveImpuestoDR(m) = Row("impuesto").ToString.Trim
                                     .PorcentajeDR(m) = Row("Tasa")
                                 End With
-
+                                m += 1
                             End If
                         End If
-                        m += 1
                     Next
                 End If
 
@@ -554,10 +553,9 @@ Module mdlArmarYRegistrarLaFactura40PPD
                                     .ClaveImpuestoDR(m) = Row("impuesto").ToString.Trim
                                     .PorcentajeDR(m) = Row("Tasa")
                                 End With
-
+                                m += 1
                             End If
                         End If
-                        m += 1
                     Next
                 End If
 

@@ -254,13 +254,13 @@ Public Class PruebasCXCDiaria
     Public Sub UnaVentaConRetencionGrabaElComplementoConLaRetencionDelDocumento()
         Dim Nombre = "CXC " & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
         Dim c = CreditoFacturado(Nombre, "1999-03-12", "1999-04-12")
-        ' En lugar de su IVA, la venta lleva una retención de ISR del 10 %, dada de alta como en Catálogos → Impuestos.
+        ' Además de su IVA, la venta lleva una retención de ISR del 10 %, dada de alta como en Catálogos → Impuestos.
         Const Retencion = "SELECT MIN(Llave) FROM AVI015IMP WHERE [Tipo de impuesto] = 'R' AND ClaveImpuesto = '001' AND Porcentaje = 10"
         If ValorDe(Retencion) Is Nothing Then
             Call New evdeRia.clsMantImpuestos().GrabarDatosImpuesto(Ajustes("BaseDeDatos"), Ajustes("Servidor"), "R", "ISR", "ISR 10%", 10, "PRUEBAS",
                                                                       Format(Now, "yyyy-MM-dd")).Close()
         End If
-        ValorDe("UPDATE AVI028IRT SET Llave = @p3, Importe = 100 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2",
+        ValorDe("INSERT INTO AVI028IRT SELECT Almacen, Caja, Operacion, Secuencia, @p3, Base, 100 FROM AVI028IRT WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2",
                 Almacen, Caja, c.Operacion, CInt(ValorDe(Retencion)))
         Dim uc = Abrir(#1999-03-12#)
         PagarEnEfectivo("580")
