@@ -118,6 +118,7 @@ Partial Public Class ucMantProductos33
             ' defaults to 1 and the grid keeps its previous contents.
             txtCantidadDeNumeros.Text = "1"
             i = 0
+            If oDrP IsNot Nothing Then oDrP.Close()
         End If
 
 
