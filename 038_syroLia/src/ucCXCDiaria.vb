@@ -481,17 +481,20 @@ Public Class ucCXCDiaria
                     If DR.HasRows Then
                         DR.Read()
                         If DR.Item("Resultado") = "OK" Then
+                            DR.Close()
                             'Graba el pago del abono al credito
                             DR = oMantPagos.GrabarPagoPorAbonoAlCredito(pBaseDeDatos, pServidor, Credito, NumeroDeAbono, TotalAPagar, pImporteMN, pImporteEnVales, pFechaDePago, pHoraDePago, pMetodoDePago)
 
                             If DR.HasRows Then
                                 DR.Read()
                                 If DR.Item("Resultado") = "OK" Then
+                                    DR.Close()
 
                                     'Monedas Extranjeras
                                     For a As Integer = 0 To UBound(pMonedaExtranjera, 2)
                                         If Len(Trim(pMonedaExtranjera(0, a))) > 0 Then
                                             DR = oMantPagos.GrabarPagoPorAbonoME(pBaseDeDatos, pServidor, Credito, NumeroDeAbono, pMonedaExtranjera(0, a), pMonedaExtranjera(2, a), pMonedaExtranjera(3, a), pMonedaExtranjera(4, a))
+                                            DR.Close()
                                         End If
                                     Next a
 
@@ -508,6 +511,7 @@ Public Class ucCXCDiaria
                                                                        pDocumentos(gd_TipoDeCambio, x), pDocumentos(gd_ENumInst, x), pDocumentos(gd_ERFC, x), pDocumentos(gd_ENombre, x), DBNull.Value,
                                                                        pDocumentos(gd_ETpoDeCta, x), pDocumentos(gd_ECuenta, x), pDocumentos(3, x), DBNull.Value, pDocumentos(16, x), pDocumentos(gd_RRFC, x), pDocumentos(gd_RNombre, x), DBNull.Value,
                                                                        pDocumentos(gd_RTpoDeCta, x), pDocumentos(gd_RCuenta, x), pDocumentos(gd_RConcepto, x), pDocumentos(gd_RIVA, x))
+                                            DR.Close()
 
                                         End If
                                     Next x
@@ -516,6 +520,7 @@ Public Class ucCXCDiaria
                             End If
                         End If
                     End If
+                    DR.Close()
 
                     'ajuste de abonos
                     DR = oMantPagos.AjusteDeAbonosPorImporteDiferente(pBaseDeDatos, pServidor, Credito, NumeroDeAbono, pNombreDeUsuario)
@@ -527,6 +532,7 @@ Public Class ucCXCDiaria
                         If DR.Item("Resultado") = "NOK" Then
                             MsgBox("Ocurrio un error al realizar ajuste de abonos por importe diferente. Notifique a su administrador de sistemas.", MsgBoxStyle.Critical, "ERROR EN AJUSTE DE ABONOS")
                         ElseIf DR.Item("Resultado") = "OK" Then
+                            DR.Close()
                             'ACTUALIZAR SALDO ANTERIOR EN CADA COBRO
                             DR = oMantCXC.ActualizaSaldoAnteriorEnCadaCobro(pBaseDeDatos, pServidor, Credito)
                             If DR.HasRows Then
@@ -538,6 +544,7 @@ Public Class ucCXCDiaria
                             DR.Close()
                         End If
                     End If
+                    DR.Close()
 
                     ' The caller's CodigoDeFin is written only here, so it becomes "NORMAL" only
                     ' on this branch; CANCELADO, CREDITO and GNDC leave it as passed in.
@@ -721,6 +728,7 @@ Public Class ucCXCDiaria
                         MsgBox("Ocurrio un error al actualizar UUIDs relacionados en la base de datos. Notifique al encargado del sistema.", MsgBoxStyle.Critical, "ERROR AL ACTUALIZAR UUIDs RELACIONADOS EN LA BASE DE DATOS")
                     End If
                 End If
+                DR.Close()
             Next x
         End If
     End Sub
@@ -755,7 +763,7 @@ Public Class ucCXCDiaria
                         MsgBox("Mensaje de advertencia: [" & MensajeDeError & "]", MsgBoxStyle.OkOnly, "ADVERTENCIA")
                     Else
                         MsgBox("Codigo de error: [" & CodigoDeError.Trim & "]. Mensaje de error: [" & MensajeDeError & "]", MsgBoxStyle.OkOnly, "ERROR AL GENERAR FACTURA ELECTRONICA")
-                        oRollBack.RollBackFactura33PPD(pBaseDeDatos, pServidor, Credito, NumeroDeAbono)
+                        oRollBack.RollBackFactura33PPD(pBaseDeDatos, pServidor, Credito, NumeroDeAbono).Close()
                     End If
                 End If
             Case "4.0"
@@ -766,7 +774,7 @@ Public Class ucCXCDiaria
                         MsgBox("Mensaje de advertencia: [" & MensajeDeError & "]", MsgBoxStyle.OkOnly, "ADVERTENCIA")
                     Else
                         MsgBox("Codigo de error: [" & CodigoDeError.Trim & "]. Mensaje de error: [" & MensajeDeError & "]", MsgBoxStyle.OkOnly, "ERROR AL GENERAR FACTURA ELECTRONICA")
-                        oRollBack.RollBackFactura40PPD(pBaseDeDatos, pServidor, Credito, NumeroDeAbono)
+                        oRollBack.RollBackFactura40PPD(pBaseDeDatos, pServidor, Credito, NumeroDeAbono).Close()
                     End If
                 End If
         End Select
