@@ -43,13 +43,14 @@ Public Class ucListasDePrecios
                                             rsDatos, _
                                             "Lista", _
                                             "Lista")
-            rsDatos.Close()
         End If
+        rsDatos.Close()
         ' grafica general
         rsDatos = oMantListasDePrecios.ConsultaListasDePreciosCaracteristicasGenerales(BaseDeDatos, Servidor)
         If rsDatos.HasRows Then
             LlenarGraficaDePorcentajesGenerales(rsDatos)
         End If
+        rsDatos.Close()
     End Sub
 
     Private Sub LlenarGridPorProducto()
@@ -58,6 +59,7 @@ Public Class ucListasDePrecios
         If rsDatos.HasRows Then
             Call MoverDatosListasDePrecios(rsDatos)
         End If
+        rsDatos.Close()
     End Sub
 
     Private Sub LlenarGridPorLista()
@@ -68,6 +70,7 @@ Public Class ucListasDePrecios
         If rsDatos.HasRows Then
             Call MoverDatosListasDePrecios(rsDatos)
         End If
+        rsDatos.Close()
     End Sub
 
     ''' <summary>
@@ -155,6 +158,7 @@ Public Class ucListasDePrecios
                 While .Read
                     ' Cargamos datos del producto y de la moneda del mismo
                     If Not bolMonedaLocalizada OrElse rsDatosDelProducto("Producto").ToString.Trim <> .Item("Producto").ToString.Trim Then
+                        If rsDatosDelProducto IsNot Nothing Then rsDatosDelProducto.Close()
                         rsDatosDelProducto = oMantProductos.ConsultaDatosProducto(BaseDeDatos, Servidor, .Item("Producto"))
                         If rsDatosDelProducto.HasRows Then
                             rsDatosDelProducto.Read()
@@ -165,6 +169,7 @@ Public Class ucListasDePrecios
                                 dblValorDeVenta = rsDatosDeLaMoneda.Item("ValorDeVenta")
                                 bolMonedaLocalizada = True
                             End If
+                            rsDatosDeLaMoneda.Close()
                         End If
                     End If
                     With dgvListasDePrecios
@@ -190,6 +195,7 @@ Public Class ucListasDePrecios
                     End With
                 End While
                 Call .Close()
+                rsDatosDelProducto.Close()
                 dgvListasDePrecios.Enabled = True
                 Me.Cursor = Cursors.Default
             Else ' mover_Datos
