@@ -501,6 +501,7 @@ Public Class clsFactura33PPD
                                 MsgBox("Ah ocurrido un error al dar el RollBack de Factura 3.3 PPD. Notifique a su administrador de sistema.", MsgBoxStyle.Critical, "ERROR EN ROLLBACK FACTURA 33 PPD")
                             End If
                         End If
+                        rsRollBackFact33PPD.Close()
                     End If
                     BorrarArchivosGenerados(NombreKey, NombreCer, Comprobante3_3.Folio)
                     FormAvance.Hide()
