@@ -85,6 +85,16 @@ Public Class PruebasNotaDeCredito
             Select(Function(m) CInt(m.Groups(1).Value)).DefaultIfEmpty(0).Max()
     End Function
 
+    ''' <summary>El XML timbrado de la nota, que se guarda en segundo plano (espera hasta 30 segundos).</summary>
+    Private Shared Function XMLDeLaNota(Nota As Integer) As String
+        Dim Limite = Now.AddSeconds(30)
+        Do While ValorDe("SELECT NombreXML FROM NDCPDFyXML WHERE NotaDeCredito = @p0", Nota) Is Nothing AndAlso Now < Limite
+            Inactivo()
+            Threading.Thread.Sleep(100)
+        Loop
+        Return Text.Encoding.UTF8.GetString(CType(ValorDe("SELECT FacturaXML FROM NDCPDFyXML WHERE NotaDeCredito = @p0", Nota), Byte()))
+    End Function
+
     <Fact>
     Public Sub SinPaqueteDeTimbresLaNotaSeDetieneEnLaRevisionYSeReversa()
         QuitarPaquete()
@@ -126,12 +136,7 @@ Public Class PruebasNotaDeCredito
         Assert.Equal(Factura.UUID, ValorDe("SELECT UUID FROM UUIDRelacionadoNDC40 WHERE NotaDeCredito = @p0", Nota))
 
         ' El PDF y el XML timbrado se guardan en segundo plano.
-        Dim Limite = Now.AddSeconds(30)
-        Do While ValorDe("SELECT NombreXML FROM NDCPDFyXML WHERE NotaDeCredito = @p0", Nota) Is Nothing AndAlso Now < Limite
-            Inactivo()
-            Threading.Thread.Sleep(100)
-        Loop
-        Assert.Contains("tfd:TimbreFiscalDigital", Text.Encoding.UTF8.GetString(CType(ValorDe("SELECT FacturaXML FROM NDCPDFyXML WHERE NotaDeCredito = @p0", Nota), Byte())))
+        Assert.Contains("tfd:TimbreFiscalDigital", XMLDeLaNota(Nota))
         Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(CType(ValorDe("SELECT FacturaPDF FROM NDCPDFyXML WHERE NotaDeCredito = @p0", Nota), Byte()), 0, 4))
 
         ' Una nota que no existe no se carga; la grabada se busca por su descripción y se imprime.
@@ -172,12 +177,7 @@ Public Class PruebasNotaDeCredito
 
         ' Un concepto por factura, cada uno con un solo traslado: el de su secuencia.
         Dim Nota = CInt(Texto(uc, "txtNotaDeCredito"))
-        Dim Limite = Now.AddSeconds(30)
-        Do While ValorDe("SELECT NombreXML FROM NDCPDFyXML WHERE NotaDeCredito = @p0", Nota) Is Nothing AndAlso Now < Limite
-            Inactivo()
-            Threading.Thread.Sleep(100)
-        Loop
-        Dim Xml = Text.Encoding.UTF8.GetString(CType(ValorDe("SELECT FacturaXML FROM NDCPDFyXML WHERE NotaDeCredito = @p0", Nota), Byte()))
+        Dim Xml = XMLDeLaNota(Nota)
         Assert.Equal({1, 1}, Text.RegularExpressions.Regex.Matches(Xml, "<cfdi:Concepto .*?</cfdi:Concepto>", Text.RegularExpressions.RegexOptions.Singleline).
                      Cast(Of Text.RegularExpressions.Match)().Select(Function(m) Text.RegularExpressions.Regex.Matches(m.Value, "<cfdi:Traslado ").Count))
     End Sub

@@ -53,6 +53,15 @@ Public Class PruebasVentas
             End Sub)
     End Sub
 
+    ''' <summary>Cuando se abra el diálogo de precio libre, teclea Precio y lo acepta.</summary>
+    Private Shared Sub DarElPrecioLibre(Precio As String)
+        CuandoSeAbra(Of clsVentas.frmCalculaProductoLibre)(
+            Sub(f)
+                Ctl(Of TextBox)(f, "txtPrecio").Text = Precio
+                Ctl(Of Button)(f, "btnAceptar").PerformClick()
+            End Sub)
+    End Sub
+
     ''' <summary>Cuando se abra la elección de impresión, pulsa Boton (y, para la factura, Ir con el uso del CFDI del cliente).</summary>
     Private Shared Sub Imprimir(Boton As String)
         CuandoSeAbra(Of brariLia.frmSeleccionDeImpresion)(
@@ -324,11 +333,7 @@ Public Class PruebasVentas
     Public Sub UnProductoDePrecioLibreTomaElPrecioQueSeTeclea()
         Dim Servicio = Producto("INSTALACION", 0, CambiarImporte:=True)
         Dim uc = Abrir("Caja", Manual:=False)
-        CuandoSeAbra(Of clsVentas.frmCalculaProductoLibre)(
-            Sub(f)
-                Ctl(Of TextBox)(f, "txtPrecio").Text = "580"
-                Ctl(Of Button)(f, "btnAceptar").PerformClick()
-            End Sub)
+        DarElPrecioLibre("580")
         Teclear(uc, "txtCaptura", Servicio)
         Teclear(uc, "txtCaptura", "2")
         Assert.Equal({"1,000.00", "160.00", "1,160.00"}, {Ctl(Of TextBox)(uc, "txtSubTotal").Text, Ctl(Of TextBox)(uc, "txtImpuestos").Text,
@@ -347,11 +352,7 @@ Public Class PruebasVentas
         Teclear(uc, "txtCaptura", Servicio)
         Teclear(uc, "txtCaptura", "2")
         Assert.Equal("2", Ctl(Of TextBox)(uc, "txtCaptura").Text)
-        CuandoSeAbra(Of clsVentas.frmCalculaProductoLibre)(
-            Sub(f)
-                Ctl(Of TextBox)(f, "txtPrecio").Text = "580"
-                Ctl(Of Button)(f, "btnAceptar").PerformClick()
-            End Sub)
+        DarElPrecioLibre("580")
         Teclear(uc, "txtCaptura", "2")
         Assert.Equal(1, Ctl(Of DataGridView)(uc, "dgvCaja").Rows.Count)
         Assert.Equal("1,160.00", Ctl(Of TextBox)(uc, "txtTotalAPagar").Text)
@@ -367,11 +368,7 @@ Public Class PruebasVentas
         Dim dgv = Ctl(Of DataGridView)(uc, "dgvCaja")
         dgv.FirstDisplayedScrollingColumnIndex = dgv.Columns("Borrar").Index
         MarcarCasilla(uc, "dgvCaja", dgv.Columns("Borrar").Index, 0)
-        CuandoSeAbra(Of clsVentas.frmCalculaProductoLibre)(
-            Sub(f)
-                Ctl(Of TextBox)(f, "txtPrecio").Text = "580"
-                Ctl(Of Button)(f, "btnAceptar").PerformClick()
-            End Sub)
+        DarElPrecioLibre("580")
         Teclear(uc, "txtCaptura", Servicio)
         Teclear(uc, "txtCaptura", "1")
         Assert.Equal("638.00", Ctl(Of TextBox)(uc, "txtTotalAPagar").Text)
@@ -389,11 +386,7 @@ Public Class PruebasVentas
         Teclear(uc, "txtCaptura", Servicio)
         Teclear(uc, "txtCaptura", "2")
         Assert.Equal("2", Ctl(Of TextBox)(uc, "txtProcesoDeCaptura").Text)
-        CuandoSeAbra(Of clsVentas.frmCalculaProductoLibre)(
-            Sub(f)
-                Ctl(Of TextBox)(f, "txtPrecio").Text = "580"
-                Ctl(Of Button)(f, "btnAceptar").PerformClick()
-            End Sub)
+        DarElPrecioLibre("580")
         Teclear(uc, "txtCaptura", "2")
         Assert.Equal("1,160.00", Ctl(Of TextBox)(uc, "txtTotalAPagar").Text)
     End Sub
