@@ -225,7 +225,7 @@ Partial Public Class ucClientes
             Case "txtCodigoPostal"
                 '<xs:pattern value="[0-9]{5}"/>
                 If txtCodigoPostal.Text.Trim.Length > 0 Then
-                    If ValidaPatronDeInformacionIngresada(txtCodigoPostal.Text.Trim, "[0-9]{5}") = False Then
+                    If ValidaPatronDeInformacionIngresada(txtCodigoPostal.Text.Trim, "^[0-9]{5}$") = False Then
                         MsgBox("El Código Postal no cumple con las reglas de obligatoriedad publicadas en los catálogos del SAT. Verifique.", MsgBoxStyle.Critical, "CODIGO POSTAL NO VALIDO")
                         ' Cancelling keeps focus in the box until the value passes. An empty box
                         ' is accepted.
