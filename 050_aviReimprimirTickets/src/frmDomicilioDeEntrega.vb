@@ -164,6 +164,8 @@ Public Class frmDomicilioDeEntrega
 
         End If
 
+        drSet.Close()
+
         ' The form is hidden, not closed, even after a reported failure, so the caller keeps the
         ' instance and its typed text.
         Me.Hide()
@@ -191,6 +193,8 @@ Public Class frmDomicilioDeEntrega
                 End If
 
             End If
+
+            drSet.Close()
 
         End If
 
