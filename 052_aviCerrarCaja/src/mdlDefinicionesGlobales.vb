@@ -6,5 +6,5 @@ Module mdlDefinicionesGlobales
     Public Const MascaraCantidad = "###,###,###,##0.000"
     Public Const MascaraMoneda = "$###,###,###,##0.00"
     Public Const MascaraFechaAMD = "yyyy-MM-dd"
-    Public Const MascaraHoraHMS = "hh:mm:ss"
+    Public Const MascaraHoraHMS = "HH:mm:ss"
 End Module
