@@ -46,7 +46,11 @@ Public Class frmRptNotaDeCredito
         ValorDeParametros = Environment.GetCommandLineArgs()
         ' Element 0 is the executable path, so the whole pipe line must come as the first
         ' argument, e.g. "d:\reportes|3|1|150|srv|bdd|1|A_". With no argument there is no element
-        ' 1 and loading fails.
+        ' 1, so an error message is shown and the process closes.
+        If UBound(ValorDeParametros) < 1 Then
+            MsgBox("Error al obtener los parametros de entrada " & "Elemento:[" & ArrParametros(NumParametro.iRuta) & "] " & vbCrLf)
+            End
+        End If
         Parametros = Split(ValorDeParametros(1), "|")
         NumParametros = ValidarParametrosDeEntrada(Parametros, MsgError)
         ' A nonzero value is the 1-based position of the last field found missing. End closes the
