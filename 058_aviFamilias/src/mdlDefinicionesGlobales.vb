@@ -11,6 +11,6 @@ Module mdlDefinicionesGlobales
     '*****************Mascara Fecha en Sql Server
     Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
     '----Mascara de Hora
-    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraHoraHMS As String = "HH:mm:ss"
 
 End Module
