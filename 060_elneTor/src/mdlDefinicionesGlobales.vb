@@ -4,9 +4,9 @@ Module mdlDefinicionesGlobales
     Public Const MascaraMoneda As String = "$###,###,###,##0.00"
     Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
     ''' <summary>
-    ''' hh is the 12-hour clock: 13:05:00 shows as "01:05:00".
+    ''' HH is the 24-hour clock: 13:05:00 shows as "13:05:00".
     ''' </summary>
-    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraHoraHMS As String = "HH:mm:ss"
 
 
 End Module
