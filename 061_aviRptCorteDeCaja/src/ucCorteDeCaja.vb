@@ -18,7 +18,7 @@ Public Class ucCorteDeCaja
     ''' Stays True until Load, so picker changes made before then do not write the time settings.
     ''' </summary>
     Private Cargando As Boolean = True
-    Private RutaDeReportes = Nothing
+    Private RutaDeReportes = ""
     Private Prefijo As String = ""
     Private rptCdC As String = "rptCorteDeCaja.rpt"
     Public WriteOnly Property Servidor() As String
@@ -83,6 +83,7 @@ Public Class ucCorteDeCaja
             Prefijo = Rdr("Prefijo").ToString.Trim
             RutaDeReportes = Rdr("Ruta de reportes").ToString.Trim
         End If
+        Rdr.Close()
         ' The prefixed report file wins over the plain one. For a prefix "A" it first tries
         ' "ArptCorteDeCaja.rpt" in the reports folder, then "rptCorteDeCaja.rpt", and gives up
         ' only if both are missing.
@@ -151,7 +152,12 @@ Public Class ucCorteDeCaja
             Reporte.Subreports("rptCCDetalleDeDocumentos").SetDataSource(Tabla.Tables("DDD"))
             Reporte.Subreports("rptCCTicketsCancelados").SetDataSource(Tabla.Tables("TC"))
             Reporte.Subreports("rptCCEfectivoAEntregar").SetDataSource(Tabla.Tables("EAE"))
+            Dim ReporteAnterior As ReportDocument = TryCast(CrystalReportViewer1.ReportSource, ReportDocument)
             CrystalReportViewer1.ReportSource = Reporte
+            If ReporteAnterior IsNot Nothing Then
+                ReporteAnterior.Close()
+                ReporteAnterior.Dispose()
+            End If
             CrystalReportViewer1.Show()
             CrystalReportViewer1.Visible = True
         Else
@@ -193,9 +199,12 @@ Public Class ucCorteDeCaja
 
             Rdr = oConsCajas.ConsultaCajasPorAlmacenYCaja(pBaseDeDatos, pServidor, CInt(txtAlmacen.Text))
 
-            ' With no rows the register combo is not refilled.
+            ' With no rows the register combo is emptied.
             If Rdr.HasRows Then
                 oProcGrales.LlenarCombo(cmbCajas, ArrCajas, Rdr, "Caja", "Descripcion", Nothing, Nothing)
+            Else
+                cmbCajas.Items.Clear()
+                cmbCajas.Text = ""
             End If
             Rdr.Close()
 
