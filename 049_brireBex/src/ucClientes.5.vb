@@ -123,6 +123,7 @@ Partial Public Class ucClientes
         AgregarCuenta.BaseDeDatos = pBaseDeDatos
         AgregarCuenta.Cliente = txtCliente.Text
         AgregarCuenta.ShowDialog(Me)
+        AgregarCuenta.Dispose()
         CargarCuentasFinancieras()
     End Sub
 
@@ -208,6 +209,7 @@ Partial Public Class ucClientes
                     btnModificar.Focus()
                 Else
                     ControlesInicioOperacion()
+                    pProcesoDeOperacion = 0
                     MsgBox("El registro no existe.", vbExclamation, "REGISTRO NO ENCONTRADO")
                     txtCliente.Focus()
                 End If
