@@ -102,6 +102,7 @@ Partial Public Class ucClientes
 				Case Xml.XmlNodeType.EndElement
 			End Select
 		End While
+		xtrData.Close()
 
 		cmbPais.Items.Clear()
 
@@ -109,19 +110,19 @@ Partial Public Class ucClientes
 		ReDim ArrPaises(0)
 		ReDim ArrPPredeterminado(0)
 
-		' ItemPais advances for every row, skipped or not, so an array position is always the
-		' row's index in tPaises.
+		' ItemPais advances only for rows that are added, so an array position is always the
+		' item's index in cmbPais.
 		For Each drPais In tPaises.Rows
-		    If Not IsDBNull(tPaises.Rows(ItemPais)("Pais")) Then
+		    If Not IsDBNull(drPais("Pais")) Then
 		        ReDim Preserve ArrPaises(ItemPais)
 		        ReDim Preserve ArrPPredeterminado(ItemPais)
-		        ArrPaises(ItemPais) = tPaises.Rows(ItemPais)("Pais").ToString.Trim
-		        ' Predeterminado is compared with a Boolean, so its text must convert to Boolean,
-		        ' such as "True" or "False".
-		        ArrPPredeterminado(ItemPais) = IIf(tPaises.Rows(ItemPais)("Predeterminado").ToString.Trim = False, False, True)
-		        cmbPais.Items.Add(tPaises.Rows(ItemPais)("Nombre").ToString.Trim)
+		        ArrPaises(ItemPais) = drPais("Pais").ToString.Trim
+		        ' An empty Predeterminado counts as False; other text is compared with a Boolean,
+		        ' so it must convert to Boolean, such as "True" or "False".
+		        ArrPPredeterminado(ItemPais) = IIf(drPais("Predeterminado").ToString.Trim.Length = 0 OrElse drPais("Predeterminado").ToString.Trim = False, False, True)
+		        cmbPais.Items.Add(drPais("Nombre").ToString.Trim)
+		        ItemPais = ItemPais + 1
 		    End If
-		    ItemPais = ItemPais + 1
 		Next
 
 		If pProcesoDeOperacion = OPERACIONES.ALTAS Then
