@@ -171,6 +171,7 @@ Public Class ucImpuestos
             Catch ex As Exception
                 txtNumero.Text = ""
                 txtImpuesto.Text = ""
+                MsgBox("Ha ocurrido un error al consultar el registro. Notifique al administrador del sistema.", MsgBoxStyle.Critical, "CONSULTAR REGISTRO")
             End Try
         End With
         ofBuscar.Dispose()
