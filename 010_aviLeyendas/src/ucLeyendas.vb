@@ -209,6 +209,7 @@ Public Class ucLeyendas
             Catch ex As Exception
                 txtNumero.Text = ""
                 txtDescripcion.Text = ""
+                MsgBox("Ha ocurrido un error al consultar el registro. Notifique al administrador del sistema.", vbCritical + vbOKOnly, "CONSULTAR REGISTRO")
             End Try
 
         End With
