@@ -369,6 +369,7 @@ Public Class ucPresentaciones
             Catch ex As Exception
                 txtNumero.Text = ""
                 txtDescripcion.Text = ""
+                MsgBox("Ha ocurrido un error al consultar el registro. Notifique al administrador del sistema.", vbCritical, "CONSULTAR REGISTRO")
             End Try
         End With
         ' A form shown with ShowDialog is hidden, not disposed, when it closes, so it is released
