@@ -100,6 +100,7 @@ Public Class ucDepartamentos
             Catch ex As Exception
                 txtNumero.Text = ""
                 txtDescripcion.Text = ""
+                MsgBox("Ha ocurrido un error al consultar el registro. Notifique al administrador del sistema.", MsgBoxStyle.Critical, "CONSULTAR REGISTRO")
             End Try
         End With
         frmBusqueda.Dispose()
