@@ -312,6 +312,7 @@ Public Class ucColores
                 End If
             Catch ex As Exception
                 txtNumero.Text = ""
+                MsgBox("Ha ocurrido un error al consultar el registro. Notifique al administrador del sistema.", vbCritical, "CONSULTAR REGISTRO")
             End Try
 
         End With
