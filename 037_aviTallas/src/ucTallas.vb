@@ -355,6 +355,7 @@ Public Class ucTallas
             Catch ex As Exception
                 txtNumero.Text = ""
                 txtDescripcion.Text = ""
+                MsgBox("Ha ocurrido un error al consultar el registro. Notifique al administrador del sistema.", MsgBoxStyle.Critical, "CONSULTAR REGISTRO")
             End Try
         End With
         ' A form shown with ShowDialog is not disposed when it closes, so it is disposed here
