@@ -434,6 +434,7 @@ Public Class ucFamilias
                 ' Any failure while loading the selection leaves both boxes empty.
                 txtNumero.Text = ""
                 txtDescripcion.Text = ""
+                MsgBox("Ha ocurrido un error al consultar el registro. Notifique al administrador del sistema.", MsgBoxStyle.Critical Or MsgBoxStyle.OkOnly, "CONSULTAR REGISTRO")
             End Try
         End With
         ' A form shown with ShowDialog is not disposed when it closes.
