@@ -262,6 +262,19 @@ Public Class Clientes
     End Sub
 
     <Fact>
+    Public Sub CancelarElCambioDeUnClienteYaBorradoVuelveALaBusqueda()
+        Dim Cliente = NuevoCliente("CLIENTE BORRADO"), Otro = NuevoCliente("CLIENTE QUE SE BUSCA")
+        Dim uc = AbrirCliente(Cliente)
+        Pulsar(uc, "btnModificar")
+        ValorDe("DELETE FROM AVI023CLI WHERE Cliente = @p0", Cliente)
+        Pulsar(uc, "btnCancelar")
+        Assert.Equal("El registro no existe.", Mensajes.Last())
+        Escribir(uc, "txtCliente", CStr(Otro))
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal("CLIENTE QUE SE BUSCA", Ctl(Of TextBox)(uc, "txtNombre").Text)
+    End Sub
+
+    <Fact>
     Public Sub ProcesaElEstadoDeCuentaDelCliente()
         Dim Cliente = NuevoCliente("CLIENTE CON VENTAS")
         Dim O = Cliente * 10L
