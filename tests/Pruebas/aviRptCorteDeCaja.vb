@@ -146,4 +146,19 @@ Public Class PruebasCorteDeCaja
         Assert.Equal({"No ha seleccionado la caja necesaria para generar el reporte."}, Mensajes)
     End Sub
 
+    <Fact>
+    Public Sub UnaTiendaSinCajasNoConservaLasCajasDeLaAnterior()
+        Reportes(Plantillas, "")
+        PrepararElDia(614, #2003-04-13#)
+        ValorDe("INSERT IGNORE INTO AVI002ALM (Almacen, Nombre) VALUES (615, 'Corte 615')")
+        Dim uc = Abrir(614, #2003-04-13#)
+        Dim Almacenes = Ctl(Of ComboBox)(uc, "cmbAlmacenes")
+        Almacenes.SelectedIndex = Almacenes.FindStringExact("Corte 615")
+
+        Assert.Equal(0, Ctl(Of ComboBox)(uc, "cmbCajas").Items.Count)
+        Pulsar(uc, "btnGenerar")
+        Assert.Null(Ctl(Of CrystalReportViewer)(uc, "CrystalReportViewer1").ReportSource)
+        Assert.Equal({"No ha seleccionado la caja necesaria para generar el reporte."}, Mensajes)
+    End Sub
+
 End Class
