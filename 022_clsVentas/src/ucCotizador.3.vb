@@ -62,15 +62,15 @@ Partial Public Class ucCotizador
                     Else
                         Resultado = CapturarElPrecioLibre()
                         If Resultado Then
-                        txtProcesoDeCaptura.Text = PorCaptura.Producto
-                        cboPrecio.Items.Clear()
-                        cboPrecio.Visible = False
-                        cboPrecio.Enabled = False
-                        txtCaptura.Text = ""
-                        txtCaptura.Visible = True
-                        txtCaptura.Enabled = True
-                        LimpiarCamposDeCapturaPorProducto(cProducto, cClaveProdServ, cDescripcion, cCantidad, cUnidad, cClaveUnidad, cNumeroDeSerie, cPrecioPorUnidad, cImpRetPU, cImpTraPU, cPrecioPorUnidadSI, cTotalGlobalSI, cTotalGlobal, cDescuento, cImporteDescontado, cImpuestosRetenidos, cImpuestosTrasladados, cDetImpRet, cDetImpTra, cAportacionExcenta, cValorSignificativo, cListaDePrecios, cValorEnPuntos, cTipoDeMoneda, cPorcentajeDeDescuento, cPermiteFracciones, cPermiteCambiarCantidad, cPermiteCambiarImporte, cPermiteCambiarDescripcion)
-                        txtCaptura.Focus()
+                            txtProcesoDeCaptura.Text = PorCaptura.Producto
+                            cboPrecio.Items.Clear()
+                            cboPrecio.Visible = False
+                            cboPrecio.Enabled = False
+                            txtCaptura.Text = ""
+                            txtCaptura.Visible = True
+                            txtCaptura.Enabled = True
+                            LimpiarCamposDeCapturaPorProducto(cProducto, cClaveProdServ, cDescripcion, cCantidad, cUnidad, cClaveUnidad, cNumeroDeSerie, cPrecioPorUnidad, cImpRetPU, cImpTraPU, cPrecioPorUnidadSI, cTotalGlobalSI, cTotalGlobal, cDescuento, cImporteDescontado, cImpuestosRetenidos, cImpuestosTrasladados, cDetImpRet, cDetImpTra, cAportacionExcenta, cValorSignificativo, cListaDePrecios, cValorEnPuntos, cTipoDeMoneda, cPorcentajeDeDescuento, cPermiteFracciones, cPermiteCambiarCantidad, cPermiteCambiarImporte, cPermiteCambiarDescripcion)
+                            txtCaptura.Focus()
                         Else
                             txtProcesoDeCaptura.Text = PorCaptura.Cantidad
                             txtCaptura.Text = cCantidad
@@ -92,14 +92,14 @@ Partial Public Class ucCotizador
 
                         cboPrecio.Items.Clear()
                         If Not IsNothing(ArrPrecios) Then
-                        For Renglon As Integer = 0 To UBound(ArrPrecios, 2)
-                            cboPrecio.Items.Add(ArrPrecios(2, Renglon))
-                        Next
-                        Try
-                            cboPrecio.SelectedIndex = Moneda
-                        Catch ex As Exception
-                            cboPrecio.SelectedIndex = 0
-                        End Try
+                            For Renglon As Integer = 0 To UBound(ArrPrecios, 2)
+                                cboPrecio.Items.Add(ArrPrecios(2, Renglon))
+                            Next
+                            Try
+                                cboPrecio.SelectedIndex = Moneda
+                            Catch ex As Exception
+                                cboPrecio.SelectedIndex = 0
+                            End Try
                         End If
                         txtCaptura.Visible = False
                         txtCaptura.Enabled = False
