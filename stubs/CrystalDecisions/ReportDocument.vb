@@ -35,7 +35,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
             _Datos = dataSet
         End Sub
 
-        ''' <summary>Lets go of the data it was handed, and its subreports' (014 closes the report it replaces).</summary>
+        ''' <summary>Lets go of the data it was handed, and its subreports' (014, 025 and 061 close the report they replace).</summary>
         Public Sub Close()
             _Datos = Nothing
             mSubreportes.Clear()
