@@ -14,7 +14,7 @@ Public Class clsMantVendedores
     End Function
 
     ''' <summary>
-    ''' Un vendedor con su Nombre y su "Porcentaje de comision" (022_clsVentas, al teclear el vendedor de una venta o
+    ''' Un vendedor con su Nombre y su "Porcentaje de comision" (clsVentas, al teclear el vendedor de una venta o
     ''' cotización); sin renglón cuando no existe.
     ''' </summary>
     Public Function ConsultaDatosVendedor(ByVal BdD As String, ByVal Srvr As String, ByVal Vendedor As Integer) As SqlClient.SqlDataReader
