@@ -387,8 +387,8 @@ Public Class clsFactura
                 ' The result of DecodePEMKey is passed as the XMLKey string of GetSello, which
                 ' loads it with RSA FromXmlString. Option Strict Off allows the conversion from
                 ' Object to String.
-                Dim lpm As Object = oG3.DecodePEMKey(llave)
-                sello = GetSello(lpm, cadorig, CodError, MsgError)
+                Dim oPEM As Object = oG3.DecodePEMKey(llave)
+                sello = GetSello(oPEM, cadorig, CodError, MsgError)
                 ' GetSello returns "" on any failure and has already set CodError and MsgError.
                 If sello.Trim = "" Then
                     If TipoDeProceso = True Then MsgBox(CodError & " " & MsgError)
@@ -753,21 +753,21 @@ Public Class clsFactura
     ''' </summary>
     Private Function CargarImagen(ByVal Imagen As Image, ByVal Ancho As Integer, ByVal Alto As Integer) As Image
         Try
-            Dim blnWidthConstrained As Double = CDbl(Ancho) / CDbl(Imagen.Width)
-            Dim blnHeightConstrained As Double = CDbl(Alto) / CDbl(Imagen.Height)
-            Dim blnScale As Double = 0
-            If blnHeightConstrained >= blnWidthConstrained Then
-                blnScale = blnWidthConstrained
+            Dim XFactor As Double = CDbl(Ancho) / CDbl(Imagen.Width)
+            Dim YFactor As Double = CDbl(Alto) / CDbl(Imagen.Height)
+            Dim Factor As Double = 0
+            If YFactor >= XFactor Then
+                Factor = XFactor
             Else
-                blnScale = blnHeightConstrained
+                Factor = YFactor
             End If
             If ((Imagen.Width) < (Ancho) And (Imagen.Height) < (Alto)) Then
-                blnScale = 1
+                Factor = 1
             End If
             ' GetThumbnailImage needs an abort callback. MycallBack always returns False, so it
             ' never aborts.
-            Return (Imagen.GetThumbnailImage(CType((Imagen.Width * blnScale), Integer), _
-                                          CType((Imagen.Height * blnScale), Integer), _
+            Return (Imagen.GetThumbnailImage(CType((Imagen.Width * Factor), Integer), _
+                                          CType((Imagen.Height * Factor), Integer), _
                                           CallBack, System.IntPtr.Zero))
         Catch ex As System.OutOfMemoryException
             System.Diagnostics.Debug.Print(ex.Message)
