@@ -354,11 +354,11 @@ Public Class clsGenerarCancelacion40
         ' Quitar los enters del archivo .PEM
 
         Sello = QuitarSaltosAUnArchivo((RAU & NombreKey.Trim))
-        Dim ccc As New G3SOpenSSLKey.G3SOpenSSL
+        Dim oG3 As New G3SOpenSSLKey.G3SOpenSSL
         Dim clave As Object
 
         ' The key file's text goes to DecodePEMKey, and its result is used only through ToString.
-        clave = ccc.DecodePEMKey(Sello)
+        clave = oG3.DecodePEMKey(Sello)
 
         ' The decoded key's text is UTF-8 encoded and then Base64 encoded, so it fits on one line
         ' in the llaveCertificado attribute. For example, the text "AB" becomes bytes 41 42, which
@@ -621,11 +621,11 @@ Public Class clsGenerarCancelacion40
         ' Quitar los enters del archivo .PEM
 
         Sello = QuitarSaltosAUnArchivo((RAU & NombreKey.Trim))
-        Dim ccc As New G3SOpenSSLKey.G3SOpenSSL
+        Dim oG3 As New G3SOpenSSLKey.G3SOpenSSL
         Dim clave As Object
 
         ' Same seal derivation as in the status query: decoded key text, UTF-8 bytes, then Base64.
-        clave = ccc.DecodePEMKey(Sello)
+        clave = oG3.DecodePEMKey(Sello)
 
         Sello = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(clave.ToString))
 
@@ -1137,12 +1137,12 @@ Public Class clsGenerarCancelacion40
         ' Quitar los enters del archivo .PEM
 
         sKey = QuitarSaltosAUnArchivo((RAU & NombreKey.Trim))
-        Dim ccc As New G3SOpenSSLKey.G3SOpenSSL
+        Dim oG3 As New G3SOpenSSLKey.G3SOpenSSL
         Dim clave As Object
 
         ' Same derivation, but the result goes into sKey for the llaveCertificado attribute of the
         ' batch request.
-        clave = ccc.DecodePEMKey(sKey)
+        clave = oG3.DecodePEMKey(sKey)
 
         sKey = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(clave.ToString))
 
@@ -1440,11 +1440,11 @@ Public Class clsGenerarCancelacion40
         ' Quitar los enters del archivo .PEM
 
         Sello = QuitarSaltosAUnArchivo((RAU & NombreKey.Trim))
-        Dim ccc As New G3SOpenSSLKey.G3SOpenSSL
+        Dim oG3 As New G3SOpenSSLKey.G3SOpenSSL
 
         Dim clave As Object
         ' Same seal derivation as in the single cancellation.
-        clave = ccc.DecodePEMKey(Sello)
+        clave = oG3.DecodePEMKey(Sello)
         Sello = Convert.ToBase64String(System.Text.Encoding.UTF8.GetBytes(clave.ToString))
         Certificado = QuitarSaltosAUnArchivo((RAU & NombreCer.Trim))
 

@@ -203,10 +203,10 @@ Module mdlArmarYRegistrarLaFactura33
                                         ByVal Almacen As Integer, ByVal Caja As Integer,
                                         ByRef Folio As Integer, ByRef Serie As String) As Boolean
         Dim Res As Boolean = False
-        Dim calm As New clsMantAlmacenes
+        Dim oMantAlmacenes As New clsMantAlmacenes
         Dim dr As SqlClient.SqlDataReader = Nothing
 
-        dr = calm.ConsecutivoFacturaNivelAlmacen(BDD, SRV, Almacen, Caja)
+        dr = oMantAlmacenes.ConsecutivoFacturaNivelAlmacen(BDD, SRV, Almacen, Caja)
 
         If dr.HasRows Then
             dr.Read()

@@ -414,7 +414,7 @@ Module mdlArmarYRegistrarLaFactura33G
         ' 002/Tasa/0.160000 with amounts 16.00 and 8.00 become one entry of 24.00, while a
         ' different rate starts a new entry.
         For tCtrl = 0 To UBound(ConImpT.Base)
-            Dim Simila As Decimal = 0.0
+            Dim ImporteDelGrupo As Decimal = 0.0
             Dim Renglon As Integer = -1
             Dim tCtrl1 As Integer = 0
             For tCtrl1 = 0 To UBound(ImpT.TasaOCuota)
@@ -426,9 +426,9 @@ Module mdlArmarYRegistrarLaFactura33G
                 End If
             Next
             If Renglon >= 0 Then
-                Simila = ImpT.Importe(Renglon)
-                Simila += ConImpT.importe(tCtrl)
-                ImpT.Importe(Renglon) = Simila
+                ImporteDelGrupo = ImpT.Importe(Renglon)
+                ImporteDelGrupo += ConImpT.importe(tCtrl)
+                ImpT.Importe(Renglon) = ImporteDelGrupo
             Else
                 ReDim Preserve ImpT.Secuencia(iTraslados)
                 ReDim Preserve ImpT.Impuesto(iTraslados)

@@ -144,10 +144,10 @@ Module mdlArmarYRegistrarLaFactura40
     ''' </summary>
     Private Function ObtenerFolioYSerie(ByVal BDD As String, ByVal SRV As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByRef Folio As Integer, ByRef Serie As String) As Boolean
         Dim ValorDevuelto As Boolean = False
-        Dim AV5 As New evdeRia.clsMantAlmacenes
+        Dim oMantAlmacenes As New evdeRia.clsMantAlmacenes
         Dim Datos As SqlClient.SqlDataReader = Nothing
 
-        Datos = AV5.ConsecutivoFacturaNivelAlmacen(BDD, SRV, Almacen, Caja)
+        Datos = oMantAlmacenes.ConsecutivoFacturaNivelAlmacen(BDD, SRV, Almacen, Caja)
 
         If Datos.HasRows = True Then
             Datos.Read()
