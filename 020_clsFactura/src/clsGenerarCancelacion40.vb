@@ -72,8 +72,9 @@ Public Class clsGenerarCancelacion40
     Private Const ele_Caja = 0
     ''' <summary>
     ''' Row indexes into the first dimension of ArrUUIDS, with one column per invoice; Caja is row 0
-    ''' above. The save loops read rows 0 to 2 and the batch request builder reads rows 3, 4, 5, 8
-    ''' and 9 by literal number, so a change here must also be made there.
+    ''' above. The save loops read rows 0 to 2 and the batch request builder rows 3, 4, 5, 8 and 9;
+    ''' dllSignature's CreaFirmaParaCancelacion reads the same rows by number, so a change here must
+    ''' also be made there.
     ''' </summary>
     Private Const ele_Operacion = 1
     Private Const ele_Consecutivo = 2
@@ -105,8 +106,8 @@ Public Class clsGenerarCancelacion40
     Private Const rc_Errores = 6
 
     ''' <summary>
-    ''' This is an upper bound, not a count: rows 0 to 6 give seven fields, matching ReDim
-    ''' ArrRCancelacion(6, 0).
+    ''' This is an upper bound, not a count: rows 0 to 6 give seven fields, as in ReDim
+    ''' ArrRCancelacion(rc_Columnas, 0).
     ''' </summary>
     Private Const rc_Columnas = 6
 
@@ -905,7 +906,7 @@ Public Class clsGenerarCancelacion40
 
             ' Rows 0, 1 and 2 give Caja, Operacion and Consecutivo for each invoice. Every invoice
             ' in the batch receives the same response file.
-            GrabarPDFyXML(Almacen, ArrUUIDS(0, index), ArrUUIDS(1, index), ArrUUIDS(2, index), "", "", "", "", "RCancelacionM" & Format(Fecha, "yyyyMMdd") & Format(Fecha, "HHmmss") & ".xml", (RAF_XML & "RCancelacionM" & Format(Fecha, "yyyyMMdd") & Format(Fecha, "HHmmss") & ".xml"), MsgError)
+            GrabarPDFyXML(Almacen, ArrUUIDS(ele_Caja, index), ArrUUIDS(ele_Operacion, index), ArrUUIDS(ele_Consecutivo, index), "", "", "", "", "RCancelacionM" & Format(Fecha, "yyyyMMdd") & Format(Fecha, "HHmmss") & ".xml", (RAF_XML & "RCancelacionM" & Format(Fecha, "yyyyMMdd") & Format(Fecha, "HHmmss") & ".xml"), MsgError)
 
         Next
 
@@ -1201,7 +1202,7 @@ Public Class clsGenerarCancelacion40
         For index As Integer = 0 To Contador
 
             ' Each invoice column is stored with the one batch response, keyed by rows 0 to 2.
-            GrabarPDFyXML(Almacen, ArrUUIDS(0, index), ArrUUIDS(1, index), ArrUUIDS(2, index), "", "", "", "", "RCancelacionM" & Format(Fecha, "yyyyMMdd") & Format(Fecha, "HHmmss") & ".xml", (RAF_XML & "RCancelacionM" & Format(Fecha, "yyyyMMdd") & Format(Fecha, "HHmmss") & ".xml"), MsgError)
+            GrabarPDFyXML(Almacen, ArrUUIDS(ele_Caja, index), ArrUUIDS(ele_Operacion, index), ArrUUIDS(ele_Consecutivo, index), "", "", "", "", "RCancelacionM" & Format(Fecha, "yyyyMMdd") & Format(Fecha, "HHmmss") & ".xml", (RAF_XML & "RCancelacionM" & Format(Fecha, "yyyyMMdd") & Format(Fecha, "HHmmss") & ".xml"), MsgError)
 
         Next
 
@@ -1897,13 +1898,13 @@ Public Class clsGenerarCancelacion40
         For ik As Integer = 0 To longi
             '****aqui empezar a escribir el ciclo para cada CFD que se va a grabar
             tmpXMLDoc.WriteStartElement("Folio")
-            tmpXMLDoc.WriteAttributeString("UUID", ArrUUIDS(4, ik)) 'UUID
-            tmpXMLDoc.WriteAttributeString("total", ArrUUIDS(5, ik)) 'total
-            tmpXMLDoc.WriteAttributeString("rfcReceptor", ArrUUIDS(3, ik)) 'rfcReceptor
-            tmpXMLDoc.WriteAttributeString("motivo", ArrUUIDS(8, ik)) 'motivo
+            tmpXMLDoc.WriteAttributeString("UUID", ArrUUIDS(ele_UUID, ik)) 'UUID
+            tmpXMLDoc.WriteAttributeString("total", ArrUUIDS(ele_Total, ik)) 'total
+            tmpXMLDoc.WriteAttributeString("rfcReceptor", ArrUUIDS(ele_RFCReceptor, ik)) 'rfcReceptor
+            tmpXMLDoc.WriteAttributeString("motivo", ArrUUIDS(ele_ClaveDeCancelacion, ik)) 'motivo
             ' Only motivo "01" carries a replacement folio. Row 9 is not read for other values.
-            If ArrUUIDS(8, ik) = "01" Then
-                tmpXMLDoc.WriteAttributeString("folioSustitucion", ArrUUIDS(9, ik)) 'folio de sustitucion
+            If ArrUUIDS(ele_ClaveDeCancelacion, ik) = "01" Then
+                tmpXMLDoc.WriteAttributeString("folioSustitucion", ArrUUIDS(ele_FolioSustitucion, ik)) 'folio de sustitucion
             End If
             tmpXMLDoc.WriteEndElement()
         Next
@@ -2037,7 +2038,7 @@ Public Class clsGenerarCancelacion40
 
         ' Rows 0 to 6 follow the rc_ constants. The array the caller passed in as Respuestas is
         ' replaced by this new one.
-        ReDim ArrRCancelacion(6, 0)
+        ReDim ArrRCancelacion(rc_Columnas, 0)
 
         oProcGenerales.AbrirArchivoDeTextoEscritura(objStreamWriter, RAU & "RCancelacionM" & Format(Fecha, "yyyyMMdd") & Format(Fecha, "HHmmss") & ".xml")
 
@@ -2057,19 +2058,19 @@ Public Class clsGenerarCancelacion40
                     If xr.HasAttributes Then
                         While xr.MoveToNextAttribute()
                             If xr.Name = "esValido" Then
-                                ArrRCancelacion(0, UBound(ArrRCancelacion, 2)) = Boolean.Parse(xr.Value)
+                                ArrRCancelacion(rc_EsValido, UBound(ArrRCancelacion, 2)) = Boolean.Parse(xr.Value)
                             ElseIf xr.Name = "UUID" Then
-                                ArrRCancelacion(1, UBound(ArrRCancelacion, 2)) = xr.Value
+                                ArrRCancelacion(rc_UUID, UBound(ArrRCancelacion, 2)) = xr.Value
                             ElseIf xr.Name = "Estatus" Then
-                                ArrRCancelacion(2, UBound(ArrRCancelacion, 2)) = xr.Value
+                                ArrRCancelacion(rc_Estatus, UBound(ArrRCancelacion, 2)) = xr.Value
                             ElseIf xr.Name = "Fecha" Then
-                                ArrRCancelacion(3, UBound(ArrRCancelacion, 2)) = xr.Value
+                                ArrRCancelacion(rc_FechaTimbrado, UBound(ArrRCancelacion, 2)) = xr.Value
                             ElseIf xr.Name = "tipoCancelacion" Then
-                                ArrRCancelacion(4, UBound(ArrRCancelacion, 2)) = xr.Value
+                                ArrRCancelacion(rc_TipoDeCancelacion, UBound(ArrRCancelacion, 2)) = xr.Value
                             ElseIf xr.Name = "codigo" Then
-                                ArrRCancelacion(5, UBound(ArrRCancelacion, 2)) = xr.Value
+                                ArrRCancelacion(rc_Codigo, UBound(ArrRCancelacion, 2)) = xr.Value
                             ElseIf xr.Name = "mensaje" Then
-                                ArrRCancelacion(6, UBound(ArrRCancelacion, 2)) = xr.Value
+                                ArrRCancelacion(rc_Errores, UBound(ArrRCancelacion, 2)) = xr.Value
                             End If
                         End While
                     End If
@@ -2084,11 +2085,11 @@ Public Class clsGenerarCancelacion40
         If Not IsNothing(ArrRCancelacion) Then
             ' The response must carry an esValido attribute. Without one the cell stays Nothing
             ' and Boolean.Parse throws out of this method.
-            boolEsValido = Boolean.Parse(ArrRCancelacion(0, 0))
-            Fecha_Timbrado = ArrRCancelacion(3, 0)
-            estatus = ArrRCancelacion(2, 0)
-            codigos = ArrRCancelacion(5, 0)
-            mensajes = ArrRCancelacion(6, 0)
+            boolEsValido = Boolean.Parse(ArrRCancelacion(rc_EsValido, 0))
+            Fecha_Timbrado = ArrRCancelacion(rc_FechaTimbrado, 0)
+            estatus = ArrRCancelacion(rc_Estatus, 0)
+            codigos = ArrRCancelacion(rc_Codigo, 0)
+            mensajes = ArrRCancelacion(rc_Errores, 0)
         End If
 
         If boolEsValido = True Then
