@@ -23,7 +23,7 @@ Public Class clsGeneraCodigoQR33
     Const fdi_bmp As Integer = 1
     Const fdi_gif As Integer = 2
     Const fdi_png As Integer = 3
-    Dim FormatoDeImagen = 0
+    Dim FormatoDeImagen = fdi_jpg
 
 
  Public Sub GenerarQR(ByVal Ruta As String,
