@@ -213,10 +213,10 @@ Public Class clsGenerarCancelacionPPD
         If VersionDeDemostracion = True Then
         Else 'Hacer llamadas al proceso de timrado
 
-            Dim Tfd As New Global.clsFactura.TimbradoFEProduccion.wsTimbrado
+            Dim oTimbFE As New Global.clsFactura.TimbradoFEProduccion.wsTimbrado
             ' The request file content is sent as a string, with the credentials obtained at the
             ' start.
-            oResultadoTimbre = Tfd.cancelarComprobante(QuitarSaltosAUnArchivo(RAU & "Cancelacion" & Folio & Serie.Trim & ".xml"), UsuarioFinkok, Password)
+            oResultadoTimbre = oTimbFE.cancelarComprobante(QuitarSaltosAUnArchivo(RAU & "Cancelacion" & Folio & Serie.Trim & ".xml"), UsuarioFinkok, Password)
             Nodo_Timbre = GenerarTimbrado(oResultadoTimbre, RAU, Folio, Serie, CodError, MsgError)
         End If
         ' Any non-empty CodError or MsgError counts as failure, including values the caller passed
