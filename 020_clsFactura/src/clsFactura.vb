@@ -105,7 +105,7 @@ Public Class clsFactura
 
         Dim NombreDelReporte As String = ""
         Dim NombreDelPDF As String = ""
-        Dim XPB As PictureBox = Nothing
+        Dim pbQR As PictureBox = Nothing
 
         ' Servidor and BaseDeDatos are kept outside this method because GrabarPDFyXML reads them.
         Servidor = SRV
@@ -534,10 +534,10 @@ Public Class clsFactura
                 'Genero el PictureBox con la imagen del QRCode
                 Dim ImgQR As Image = Image.FromFile(IO.Path.Combine(RAU, "CodigoQR" & Comprobante.folio & ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar))
                 Try
-                    XPB = New PictureBox
+                    pbQR = New PictureBox
                     ' Passing the image's own width and height makes CargarImagen return a
                     ' same-size copy (scale 1).
-                    XPB.Image = CargarImagen(ImgQR, ImgQR.Width, ImgQR.Height)
+                    pbQR.Image = CargarImagen(ImgQR, ImgQR.Width, ImgQR.Height)
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try
@@ -615,7 +615,7 @@ Public Class clsFactura
                                                                         rs.Close()
                                                                         ' The QR is stored as BMP bytes, or as DBNull when
                                                                         ' there is no PictureBox or image.
-                                                                        rs = oMantCFDI32.RegrabarDatosComplemento32(BDD, SRV, Almacen, Caja, Operacion, Consecutivo, Complemento.version, Complemento.UUID, Complemento.FechaTimbrado, Complemento.SelloCFD, Complemento.noCertificadoSAT, Complemento.SelloSAT, Image2Bytes(XPB), Complemento.CadenaOriginal)
+                                                                        rs = oMantCFDI32.RegrabarDatosComplemento32(BDD, SRV, Almacen, Caja, Operacion, Consecutivo, Complemento.version, Complemento.UUID, Complemento.FechaTimbrado, Complemento.SelloCFD, Complemento.noCertificadoSAT, Complemento.SelloSAT, Image2Bytes(pbQR), Complemento.CadenaOriginal)
                                                                         If rs.HasRows = True Then
                                                                             rs.Read()
                                                                             If rs.Item("Resultado") = "OK" Then

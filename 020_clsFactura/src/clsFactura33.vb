@@ -68,7 +68,7 @@ Public Class clsFactura33
         Dim FechaAdquisicion As String = ""
         Dim FechaVigencia As String = ""
         Dim FechaSys As Date = Now()
-        Dim CajaControlRev As PictureBox = Nothing
+        Dim pbQR As PictureBox = Nothing
         Dim Grabado As Boolean = True
 
         Servidor = SRV
@@ -330,7 +330,7 @@ Public Class clsFactura33
             Exit Sub
         End If
         Using Imagen As Image = Image.FromFile((RAU & "CodigoQR" & Comprobante.Folio & ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar))
-            CajaControlRev = New PictureBox With {.Image = oFactura33PPD.CargarImagen(Imagen, Imagen.Width, Imagen.Height)}
+            pbQR = New PictureBox With {.Image = oFactura33PPD.CargarImagen(Imagen, Imagen.Width, Imagen.Height)}
         End Using
 
         'Cadena original del complemento de certificacion digital del SAT
@@ -397,7 +397,7 @@ Public Class clsFactura33
             End If
         Next
         'Los datos del complemento TFD [Timbre Fiscal Digital] y la imagen del QR
-        If Grabado Then Grabar(oMantCFDI33.RegrabarDatosComplementoTFD33(BDD, SRV, Almacen, Caja, Operacion, Consecutivo, Complemento.Version, Complemento.UUID, Complemento.FechaTimbrado, Complemento.RfcProvCertif, Complemento.Leyenda, Complemento.SelloCFD, Complemento.NoCertificadoSAT, Complemento.SelloSAT, oFactura33PPD.Image2Bytes(CajaControlRev), Complemento.CadenaOriginal))
+        If Grabado Then Grabar(oMantCFDI33.RegrabarDatosComplementoTFD33(BDD, SRV, Almacen, Caja, Operacion, Consecutivo, Complemento.Version, Complemento.UUID, Complemento.FechaTimbrado, Complemento.RfcProvCertif, Complemento.Leyenda, Complemento.SelloCFD, Complemento.NoCertificadoSAT, Complemento.SelloSAT, oFactura33PPD.Image2Bytes(pbQR), Complemento.CadenaOriginal))
         FAvance.GInformacion = True
 
         'El PDF se arma con lo que quedo grabado

@@ -103,7 +103,7 @@ Public Class clsFactura33PPD
         Dim fHoy As Date = Now
         Dim sSql As String = ""
         Dim Tabla As String = ""
-        Dim PictureBox1 As PictureBox = Nothing
+        Dim pbQR As PictureBox = Nothing
         Dim bInsertoEICP As Boolean = True
         Dim Pedimento As Integer = 0
         Servidor = SRV
@@ -537,10 +537,10 @@ Public Class clsFactura33PPD
                 'Cargamos el código de barras QR en el objeto PictureBox
                 Dim oImagen As Image = Image.FromFile(System.IO.Path.Combine(RAU, "CodigoQR" & Comprobante3_3.Folio & ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar))
                 Try
-                    PictureBox1 = New PictureBox
+                    pbQR = New PictureBox
                     ' The requested size equals the image's own size, so CargarImagen keeps the
                     ' coefficient at 1 and returns a copy at full size.
-                    PictureBox1.Image = CargarImagen(oImagen, oImagen.Width, oImagen.Height)
+                    pbQR.Image = CargarImagen(oImagen, oImagen.Width, oImagen.Height)
                 Catch ex As Exception
                     MsgBox(ex.Message)
                 End Try
@@ -732,7 +732,7 @@ Public Class clsFactura33PPD
                         If bInsertoEICP Then
                             ' The QR image is stored as BMP bytes, or as DBNull when there is no
                             ' PictureBox.
-                            rsResultado = oMantCFDI33PPD.RegrabarDatosComplementoTFD33PPD(BDD, SRV, Credito, NumeroDeAbono, Complemento.Version, Complemento.UUID, Complemento.FechaTimbrado, Complemento.RfcProvCertif, Complemento.Leyenda, Complemento.SelloCFD, Complemento.NoCertificadoSAT, Complemento.SelloSAT, Image2Bytes(PictureBox1), Complemento.CadenaOriginal)
+                            rsResultado = oMantCFDI33PPD.RegrabarDatosComplementoTFD33PPD(BDD, SRV, Credito, NumeroDeAbono, Complemento.Version, Complemento.UUID, Complemento.FechaTimbrado, Complemento.RfcProvCertif, Complemento.Leyenda, Complemento.SelloCFD, Complemento.NoCertificadoSAT, Complemento.SelloSAT, Image2Bytes(pbQR), Complemento.CadenaOriginal)
                             rsResultado.Close()
                         End If
                         If bInsertoEICP Then

@@ -117,7 +117,7 @@ Public Class clsFactura40
         Dim AFAS As String = Format(FechaSys, "yyyy-MM-dd")
         Dim RecargarArchivos As Boolean = True
         Dim AFRR As String = ""
-        Dim CajaControlRev As PictureBox = Nothing
+        Dim pbQR As PictureBox = Nothing
 
         Servidor = SRV
         BaseDeDatos = BDD
@@ -698,10 +698,10 @@ Public Class clsFactura40
             Dim myfile As System.Drawing.Image = System.Drawing.Image.FromFile(Path.Combine(RAU, "CodigoQR" & Comprobante.Folio & ".jpg").Replace("\"c, IO.Path.DirectorySeparatorChar))
 
             Try
-                CajaControlRev = New PictureBox
+                pbQR = New PictureBox
                 ' Passing the image's own size gives a scale factor of 1, so this makes a
                 ' same-size copy that does not depend on the file.
-                CajaControlRev.Image = CargarImagen(myfile, myfile.Width, myfile.Height)
+                pbQR.Image = CargarImagen(myfile, myfile.Width, myfile.Height)
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try
@@ -1009,7 +1009,7 @@ Public Class clsFactura40
 
                     If RecargarArchivos = True Then
                         'Grabamos los datos del complemento TFD [Timbre Fiscal Digital]
-                        rsDatos = oMantCFDI40.RegrabarDatosComplementoTFD40(BDD, SRV, Almacen, Caja, Operacion, Consecutivo, Complemento.Version, Complemento.UUID, Complemento.FechaTimbrado, Complemento.RfcProvCertif, Complemento.Leyenda, Complemento.SelloCFD, Complemento.NoCertificadoSAT, Complemento.SelloSAT, Image2Bytes(CajaControlRev), Complemento.CadenaOriginal)
+                        rsDatos = oMantCFDI40.RegrabarDatosComplementoTFD40(BDD, SRV, Almacen, Caja, Operacion, Consecutivo, Complemento.Version, Complemento.UUID, Complemento.FechaTimbrado, Complemento.RfcProvCertif, Complemento.Leyenda, Complemento.SelloCFD, Complemento.NoCertificadoSAT, Complemento.SelloSAT, Image2Bytes(pbQR), Complemento.CadenaOriginal)
                         If rsDatos.HasRows Then
                             rsDatos.Read()
                             If rsDatos.Item("Resultado") <> "OK" Then RecargarArchivos = False
