@@ -882,8 +882,8 @@ Module mdlArmarYRegistrarLaFactura33
 
         Dim SubTotal As Decimal = 0
         Dim Descuento As Decimal = 0
-        Dim RetricionesImp As Decimal = 0
-        Dim TraslacionesImp As Decimal = 0
+        Dim Retenciones As Decimal = 0
+        Dim Traslados As Decimal = 0
         Dim Adenda As Decimal = 0
 
         Dim vbDecimales As String = "##########0." & New String("0", Decimales)
@@ -896,20 +896,20 @@ Module mdlArmarYRegistrarLaFactura33
         Next
 
         For i As Integer = 0 To UBound(ConImpR.Base)
-            RetricionesImp = RetricionesImp + ConImpR.importe(i)
+            Retenciones = Retenciones + ConImpR.importe(i)
         Next
 
         For i As Integer = 0 To UBound(ConImpT.Base)
-            TraslacionesImp = TraslacionesImp + ConImpT.importe(i)
+            Traslados = Traslados + ConImpT.importe(i)
         Next
 
         Comprobante.SubTotal = Format(SubTotal, vbDecimales)
         Comprobante.Descuento = Format(Descuento, vbDecimales)
 
-        Comprobante.Total = Format(SubTotal + TraslacionesImp - Descuento - RetricionesImp, vbDecimales)
+        Comprobante.Total = Format(SubTotal + Traslados - Descuento - Retenciones, vbDecimales)
 
-        Impuestos.TotalImpuestosRetenidos = Format(RetricionesImp, vbDecimales)
-        Impuestos.TotalImpuestosTrasladados = Format(TraslacionesImp, vbDecimales)
+        Impuestos.TotalImpuestosRetenidos = Format(Retenciones, vbDecimales)
+        Impuestos.TotalImpuestosTrasladados = Format(Traslados, vbDecimales)
     End Sub
 
     ''' <summary>
