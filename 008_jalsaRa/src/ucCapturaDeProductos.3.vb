@@ -125,23 +125,23 @@ Partial Public Class ucCapturaDeProductos
 
         ' The row array has 19 slots (0 to 18). Slots 7 to 9 start at zero, and the three flags
         ' are stored as True or False from the checkboxes, as the grid's readers compare them.
-        vRenglon(0) = vRegistro
-        vRenglon(1) = tbCNoIdentificacion.Text.Trim
-        vRenglon(2) = tbCDescripcion.Text.Trim
-        vRenglon(3) = tbCCantidad.Text
-        vRenglon(4) = Convert.ToString(cboCClaveDeUnidad.SelectedValue).Trim
-        vRenglon(5) = cboCClaveDeUnidad.Text.Trim 'Es necesario para poder crear la información necesaria a la cuenta por pagar
-        vRenglon(6) = tbCPUnitario.Text
-        vRenglon(7) = 0
-        vRenglon(8) = 0
-        vRenglon(9) = 0
+        vRenglon(gp_Secuencia) = vRegistro
+        vRenglon(gp_NoIdentificacion) = tbCNoIdentificacion.Text.Trim
+        vRenglon(gp_Descripcion) = tbCDescripcion.Text.Trim
+        vRenglon(gp_Cantidad) = tbCCantidad.Text
+        vRenglon(gp_CveUnidad) = Convert.ToString(cboCClaveDeUnidad.SelectedValue).Trim
+        vRenglon(gp_Unidad) = cboCClaveDeUnidad.Text.Trim 'Es necesario para poder crear la información necesaria a la cuenta por pagar
+        vRenglon(gp_PrecioUnitario) = tbCPUnitario.Text
+        vRenglon(gp_Descuento) = 0
+        vRenglon(gp_ImpuestoR) = 0
+        vRenglon(gp_ImpuestoT) = 0
         vRenglon(gp_Total) = tbCTotal.Text
         vRenglon(gp_ClaveSAT) = "" 'NO APLICA AUN PARA ESTE PROCESO
         vRenglon(gp_Omitir) = chbOmitir.Checked
         vRenglon(gp_Buscar) = ""
         vRenglon(gp_Existencia) = 0
         vRenglon(gp_EmasP) = chbEmasP.Checked
-        vRenglon(16) = chbEen0EmasP.Checked
+        vRenglon(gp_Een0EmasP) = chbEen0EmasP.Checked
         vRenglon(gp_Procesado) = 0
 
         ' The row is added before the capture controls are cleared, since every value is read from
@@ -340,13 +340,13 @@ Partial Public Class ucCapturaDeProductos
             For Each vRow As DataGridViewRow In dgvProductos.Rows
                 vRow.Cells(gp_Omitir).Value = False
                 vRow.Cells(gp_EmasP).Value = False
-                vRow.Cells(16).Value = False
+                vRow.Cells(gp_Een0EmasP).Value = False
                 If chbOmitir.CheckState = CheckState.Checked Then
                     vRow.Cells(gp_Omitir).Value = True
                 ElseIf chbEmasP.CheckState = CheckState.Checked Then
                     vRow.Cells(gp_EmasP).Value = True
                 ElseIf chbEen0EmasP.CheckState = CheckState.Checked Then
-                    vRow.Cells(16).Value = True
+                    vRow.Cells(gp_Een0EmasP).Value = True
 
                 End If
             Next
@@ -371,13 +371,13 @@ Partial Public Class ucCapturaDeProductos
             For Each vRow As DataGridViewRow In dgvProductos.Rows
                 vRow.Cells(gp_Omitir).Value = False
                 vRow.Cells(gp_EmasP).Value = False
-                vRow.Cells(16).Value = False
+                vRow.Cells(gp_Een0EmasP).Value = False
                 If chbOmitir.CheckState = CheckState.Checked Then
                     vRow.Cells(gp_Omitir).Value = True
                 ElseIf chbEmasP.CheckState = CheckState.Checked Then
                     vRow.Cells(gp_EmasP).Value = True
                 ElseIf chbEen0EmasP.CheckState = CheckState.Checked Then
-                    vRow.Cells(16).Value = True
+                    vRow.Cells(gp_Een0EmasP).Value = True
 
                 End If
             Next
@@ -402,20 +402,20 @@ Partial Public Class ucCapturaDeProductos
             For Each vRow As DataGridViewRow In dgvProductos.Rows
                 vRow.Cells(gp_Omitir).Value = False
                 vRow.Cells(gp_EmasP).Value = False
-                vRow.Cells(16).Value = False
+                vRow.Cells(gp_Een0EmasP).Value = False
                 If chbOmitir.CheckState = CheckState.Checked Then
                     vRow.Cells(gp_Omitir).Value = True
                 ElseIf chbEmasP.CheckState = CheckState.Checked Then
                     vRow.Cells(gp_EmasP).Value = True
                 ElseIf chbEen0EmasP.CheckState = CheckState.Checked Then
-                    vRow.Cells(16).Value = True
+                    vRow.Cells(gp_Een0EmasP).Value = True
 
                 End If
             Next
         Else
-            ' Unchecking clears only column 16.
+            ' Unchecking clears only the Een0EmasP column.
             For Each vRow As DataGridViewRow In dgvProductos.Rows
-                vRow.Cells(16).Value = False
+                vRow.Cells(gp_Een0EmasP).Value = False
             Next
         End If
 
@@ -431,7 +431,7 @@ Partial Public Class ucCapturaDeProductos
             SumarizaImpuestosTrasladados()
 
             'Se requiere afectar el precio unitario
-            Call CalculaPreciosDelGridDeProductos(gRegistro, 6)
+            Call CalculaPreciosDelGridDeProductos(gRegistro, gp_PrecioUnitario)
         End If
 
     End Sub
@@ -443,7 +443,7 @@ Partial Public Class ucCapturaDeProductos
             SumarizaImpuestosRetenidos()
 
             'Se requiere afectar el precio unitario
-            Call CalculaPreciosDelGridDeProductos(gRegistro, 6)
+            Call CalculaPreciosDelGridDeProductos(gRegistro, gp_PrecioUnitario)
         End If
 
     End Sub
@@ -455,21 +455,21 @@ Partial Public Class ucCapturaDeProductos
             ' made.
             dgvProductos.CommitEdit(DataGridViewDataErrorContexts.Commit)
 
-            ' Per-row version of the checkbox exclusion: setting one of Omitir, EmasP or column 16
+            ' Per-row version of the checkbox exclusion: setting one of Omitir, EmasP or Een0EmasP
             ' clears the other two in the row gColumna and gRegistro point at.
             If gColumna = gp_Omitir Then
-                If dgvProductos.Item(16, gRegistro).Value = True Or dgvProductos.Item(gp_EmasP, gRegistro).Value = True Then
-                    dgvProductos.Item(16, gRegistro).Value = False
+                If dgvProductos.Item(gp_Een0EmasP, gRegistro).Value = True Or dgvProductos.Item(gp_EmasP, gRegistro).Value = True Then
+                    dgvProductos.Item(gp_Een0EmasP, gRegistro).Value = False
                     dgvProductos.Item(gp_EmasP, gRegistro).Value = False
                 End If
 
             ElseIf gColumna = gp_EmasP Then
-                If dgvProductos.Item(gp_Omitir, gRegistro).Value = True Or dgvProductos.Item(16, gRegistro).Value = True Then
+                If dgvProductos.Item(gp_Omitir, gRegistro).Value = True Or dgvProductos.Item(gp_Een0EmasP, gRegistro).Value = True Then
                     dgvProductos.Item(gp_Omitir, gRegistro).Value = False
-                    dgvProductos.Item(16, gRegistro).Value = False
+                    dgvProductos.Item(gp_Een0EmasP, gRegistro).Value = False
                 End If
 
-            ElseIf gColumna = 16 Then
+            ElseIf gColumna = gp_Een0EmasP Then
                 If dgvProductos.Item(gp_Omitir, gRegistro).Value = True Or dgvProductos.Item(gp_EmasP, gRegistro).Value = True Then
                     dgvProductos.Item(gp_Omitir, gRegistro).Value = False
                     dgvProductos.Item(gp_EmasP, gRegistro).Value = False

@@ -306,15 +306,15 @@ Partial Public Class ucCapturaDeProductos
         ' gRegistro is updated even while the grid is being loaded.
         If CargandoGrid Then Exit Sub
         ' A new empty row has no value in column 0, so the tax selection is cleared instead.
-        If IsNothing(dgvProductos.Item(0, e.RowIndex).Value) Then
+        If IsNothing(dgvProductos.Item(gp_Secuencia, e.RowIndex).Value) Then
             LimpiarElementosSeleccionadosIntereses()
             Exit Sub
         End If
 
         ' A non-negative value in column 0 marks an existing line whose taxes are shown.
-        If dgvProductos.Item(0, e.RowIndex).Value >= 0 Then
+        If dgvProductos.Item(gp_Secuencia, e.RowIndex).Value >= 0 Then
             ' Si la partida existe
-            MostrarImpuestosDelProducto(dgvProductos.Item(0, e.RowIndex).Value)
+            MostrarImpuestosDelProducto(dgvProductos.Item(gp_Secuencia, e.RowIndex).Value)
         End If
     End Sub
 

@@ -320,11 +320,11 @@ Partial Public Class ucCapturaDeProductos
             Dim pTotEnLineaTota As Decimal = 0
             ' Columns 8 and 9 hold retained and transferred taxes, following the row layout built
             ' in MoverInformacionDeProductosAPantalla. Cells that are not numeric count as 0.
-            If IsNumeric(Grid.Item(8, iR).Value) Then
-                pTotEnLineaRet = Grid.Item(8, iR).Value
+            If IsNumeric(Grid.Item(gp_ImpuestoR, iR).Value) Then
+                pTotEnLineaRet = Grid.Item(gp_ImpuestoR, iR).Value
             End If
-            If IsNumeric(Grid.Item(9, iR).Value) Then
-                pTotEnLineaTras = Grid.Item(9, iR).Value
+            If IsNumeric(Grid.Item(gp_ImpuestoT, iR).Value) Then
+                pTotEnLineaTras = Grid.Item(gp_ImpuestoT, iR).Value
             End If
             If IsNumeric(Grid.Item(gp_Total, iR).Value) Then
                 pTotEnLineaTota = Grid.Item(gp_Total, iR).Value
