@@ -185,15 +185,15 @@ Partial Public Class ucCapturaDeProductos
                 Dim Vacio(gp_Total - 1) As String
                 .Rows.Add(Vacio)
             End With
-            dgvImpuestosR(0, 0).Value = ""
-            dgvImpuestosR(1, 0).Value = ""
-            dgvImpuestosR(2, 0).Value = False
-            dgvImpuestosR(3, 0).Value = ""
-            dgvImpuestosR(4, 0).Value = ""
-            dgvImpuestosR(5, 0).Value = "0"
-            dgvImpuestosR(6, 0).Value = "0"
-            dgvImpuestosR(7, 0).Value = ""
-            dgvImpuestosR(8, 0).Value = ""
+            dgvImpuestosR(ir_Impuesto, 0).Value = ""
+            dgvImpuestosR(ir_Porcentaje, 0).Value = ""
+            dgvImpuestosR(ir_IncluirImpuesto, 0).Value = False
+            dgvImpuestosR(ir_Descripcion, 0).Value = ""
+            dgvImpuestosR(ir_RangoOFijo, 0).Value = ""
+            dgvImpuestosR(ir_ValorMinimo, 0).Value = "0"
+            dgvImpuestosR(ir_ValorMaximo, 0).Value = "0"
+            dgvImpuestosR(ir_Factor, 0).Value = ""
+            dgvImpuestosR(ir_LocalOFederal, 0).Value = ""
             txtTotImpRet.Text = Format(0, "###,###,###,##0.00")
             rsData.Close()
         End If
@@ -207,15 +207,15 @@ Partial Public Class ucCapturaDeProductos
                 Dim Vacio(gp_Total - 1) As String
                 .Rows.Add(Vacio)
             End With
-            dgvImpuestosT(0, 0).Value = ""
-            dgvImpuestosT(1, 0).Value = ""
-            dgvImpuestosT(2, 0).Value = False
-            dgvImpuestosT(3, 0).Value = ""
-            dgvImpuestosT(4, 0).Value = ""
-            dgvImpuestosT(5, 0).Value = "0"
-            dgvImpuestosT(6, 0).Value = "0"
-            dgvImpuestosT(7, 0).Value = ""
-            dgvImpuestosT(8, 0).Value = ""
+            dgvImpuestosT(it_Impuesto, 0).Value = ""
+            dgvImpuestosT(it_Porcentaje, 0).Value = ""
+            dgvImpuestosT(it_IncluirImpuesto, 0).Value = False
+            dgvImpuestosT(it_Descripcion, 0).Value = ""
+            dgvImpuestosT(it_RangoOFijo, 0).Value = ""
+            dgvImpuestosT(it_ValorMinimo, 0).Value = "0"
+            dgvImpuestosT(it_ValorMaximo, 0).Value = "0"
+            dgvImpuestosT(it_Factor, 0).Value = ""
+            dgvImpuestosT(it_LocalOFederal, 0).Value = ""
             txtTotImpTra.Text = Format(0, "###,###,###,##0.00")
             rsData.Close()
         End If
@@ -234,18 +234,18 @@ Partial Public Class ucCapturaDeProductos
         Do While rsData.Read()
             ' B follows the row just added, so row B always matches the reader's current record.
             dgvImpuestosR.Rows.Add(New String(gp_Total - 1) {})
-            dgvImpuestosR(0, B).Value = rsData("Impuesto").ToString.Trim
-            dgvImpuestosR(1, B).Value = rsData("Porcentaje").ToString.Trim
+            dgvImpuestosR(ir_Impuesto, B).Value = rsData("Impuesto").ToString.Trim
+            dgvImpuestosR(ir_Porcentaje, B).Value = rsData("Porcentaje").ToString.Trim
 
             ' Column 2 is the selection box. Each tax starts unselected.
-            dgvImpuestosR(2, B).Value = False
+            dgvImpuestosR(ir_IncluirImpuesto, B).Value = False
 
-            dgvImpuestosR(3, B).Value = rsData("Descripcion").ToString.Trim
-            dgvImpuestosR(4, B).Value = rsData("RangoOFijo").ToString.Trim
-            dgvImpuestosR(5, B).Value = rsData("ValorMinimo").ToString.Trim
-            dgvImpuestosR(6, B).Value = rsData("ValorMaximo").ToString.Trim
-            dgvImpuestosR(7, B).Value = rsData("Factor").ToString.Trim
-            dgvImpuestosR(8, B).Value = rsData("LocalOFederal").ToString.Trim
+            dgvImpuestosR(ir_Descripcion, B).Value = rsData("Descripcion").ToString.Trim
+            dgvImpuestosR(ir_RangoOFijo, B).Value = rsData("RangoOFijo").ToString.Trim
+            dgvImpuestosR(ir_ValorMinimo, B).Value = rsData("ValorMinimo").ToString.Trim
+            dgvImpuestosR(ir_ValorMaximo, B).Value = rsData("ValorMaximo").ToString.Trim
+            dgvImpuestosR(ir_Factor, B).Value = rsData("Factor").ToString.Trim
+            dgvImpuestosR(ir_LocalOFederal, B).Value = rsData("LocalOFederal").ToString.Trim
 
             B = B + 1
         Loop
@@ -269,15 +269,15 @@ Partial Public Class ucCapturaDeProductos
             ' The column layout matches the retained tax grid and the placeholder row in
             ' LlenarGridsDeImpuestos.
             dgvImpuestosT.Rows.Add(New String(gp_Total - 1) {})
-            dgvImpuestosT(0, B).Value = rsData("Impuesto").ToString.Trim
-            dgvImpuestosT(1, B).Value = rsData("Porcentaje").ToString.Trim
-            dgvImpuestosT(2, B).Value = False
-            dgvImpuestosT(3, B).Value = rsData("Descripcion").ToString.Trim
-            dgvImpuestosT(4, B).Value = rsData("RangoOFijo").ToString.Trim
-            dgvImpuestosT(5, B).Value = rsData("ValorMinimo").ToString.Trim
-            dgvImpuestosT(6, B).Value = rsData("ValorMaximo").ToString.Trim
-            dgvImpuestosT(7, B).Value = rsData("Factor").ToString.Trim
-            dgvImpuestosT(8, B).Value = rsData("LocalOFederal").ToString.Trim
+            dgvImpuestosT(it_Impuesto, B).Value = rsData("Impuesto").ToString.Trim
+            dgvImpuestosT(it_Porcentaje, B).Value = rsData("Porcentaje").ToString.Trim
+            dgvImpuestosT(it_IncluirImpuesto, B).Value = False
+            dgvImpuestosT(it_Descripcion, B).Value = rsData("Descripcion").ToString.Trim
+            dgvImpuestosT(it_RangoOFijo, B).Value = rsData("RangoOFijo").ToString.Trim
+            dgvImpuestosT(it_ValorMinimo, B).Value = rsData("ValorMinimo").ToString.Trim
+            dgvImpuestosT(it_ValorMaximo, B).Value = rsData("ValorMaximo").ToString.Trim
+            dgvImpuestosT(it_Factor, B).Value = rsData("Factor").ToString.Trim
+            dgvImpuestosT(it_LocalOFederal, B).Value = rsData("LocalOFederal").ToString.Trim
             B = B + 1
         Loop
 
@@ -698,13 +698,13 @@ Partial Public Class ucCapturaDeProductos
         For X = 0 To dgvImpuestosR.Rows.Count - 1
             dgvImpuestosR.Rows.Item(X).Selected = False
             ' Unchecks the selection box in column 2 as well as the row highlight.
-            dgvImpuestosR(2, X).Value = False
+            dgvImpuestosR(ir_IncluirImpuesto, X).Value = False
         Next
     End Sub
     Private Sub LimpiarElementosSeleccionadosInteresesT()
         For X = 0 To dgvImpuestosT.Rows.Count - 1
             dgvImpuestosT.Rows.Item(X).Selected = False
-            dgvImpuestosT(2, X).Value = False
+            dgvImpuestosT(it_IncluirImpuesto, X).Value = False
         Next
     End Sub
     Private Sub LlenarComboAlmacenes()

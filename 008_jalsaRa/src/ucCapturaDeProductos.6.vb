@@ -21,8 +21,8 @@ Partial Public Class ucCapturaDeProductos
                 Dim R As Integer = If(IsNothing(ConImpR.Secuencia), NumeroDeRegistro, Array.IndexOf(ConImpR.Secuencia, NumeroDeRegistro))
                 If Not IsNothing(ConImpR.impuesto) AndAlso R >= 0 Then
                     For iR As Integer = 0 To dgvImpuestosR.Rows.Count - 1
-                        If dgvImpuestosR.Item(0, iR).Value = ConImpR.impuesto(R) And dgvImpuestosR.Item(6, iR).Value = ConImpR.TasaOCuota(R) * 100 Then
-                            dgvImpuestosR.Item(2, iR).Value = True
+                        If dgvImpuestosR.Item(ir_Impuesto, iR).Value = ConImpR.impuesto(R) And dgvImpuestosR.Item(ir_ValorMaximo, iR).Value = ConImpR.TasaOCuota(R) * 100 Then
+                            dgvImpuestosR.Item(ir_IncluirImpuesto, iR).Value = True
                             dgvImpuestosR.Refresh()
                         End If
                     Next
@@ -30,17 +30,17 @@ Partial Public Class ucCapturaDeProductos
                 If Not IsNothing(ConImpT.impuesto) Then
                     For iT As Integer = 0 To dgvImpuestosT.Rows.Count - 1
                         If pProcesoDeOperacion = 2 Then
-                            If dgvImpuestosT.Item(0, iT).Value = ConImpT.impuesto(NumeroDeRegistro) And dgvImpuestosT.Item(6, iT).Value = ConImpT.TasaOCuota(NumeroDeRegistro) * 100 Then
-                                dgvImpuestosT.Item(2, iT).Selected = True
-                                dgvImpuestosT.Item(2, iT).Value = True
+                            If dgvImpuestosT.Item(it_Impuesto, iT).Value = ConImpT.impuesto(NumeroDeRegistro) And dgvImpuestosT.Item(it_ValorMaximo, iT).Value = ConImpT.TasaOCuota(NumeroDeRegistro) * 100 Then
+                                dgvImpuestosT.Item(it_IncluirImpuesto, iT).Selected = True
+                                dgvImpuestosT.Item(it_IncluirImpuesto, iT).Value = True
                                 dgvImpuestosT.Refresh()
                             End If
                         Else
                             ' Outside operation 2, transferred taxes are looked up one position
                             ' before NumeroDeRegistro (the saved line's Secuencia).
-                            If dgvImpuestosT.Item(0, iT).Value = ConImpT.impuesto(NumeroDeRegistro - 1) And dgvImpuestosT.Item(6, iT).Value = ConImpT.TasaOCuota(NumeroDeRegistro - 1) * 100 Then
-                                dgvImpuestosT.Item(2, iT).Selected = True
-                                dgvImpuestosT.Item(2, iT).Value = True
+                            If dgvImpuestosT.Item(it_Impuesto, iT).Value = ConImpT.impuesto(NumeroDeRegistro - 1) And dgvImpuestosT.Item(it_ValorMaximo, iT).Value = ConImpT.TasaOCuota(NumeroDeRegistro - 1) * 100 Then
+                                dgvImpuestosT.Item(it_IncluirImpuesto, iT).Selected = True
+                                dgvImpuestosT.Item(it_IncluirImpuesto, iT).Value = True
                                 dgvImpuestosT.Refresh()
                             End If
                         End If
@@ -292,7 +292,7 @@ Partial Public Class ucCapturaDeProductos
 
         For iR = 0 To dgvImpuestosR.Rows.Count - 1
             ' This counts ticked rows, not amounts. Three ticked taxes put "3" in the box.
-            If dgvImpuestosR.Rows(iR).Cells(2).Value Then
+            If dgvImpuestosR.Rows(iR).Cells(ir_IncluirImpuesto).Value Then
                 TotalDeImpuestosRetenidos += 1
             End If
         Next
@@ -303,7 +303,7 @@ Partial Public Class ucCapturaDeProductos
         Dim iR As Integer
 
         For iR = 0 To dgvImpuestosT.Rows.Count - 1
-            If dgvImpuestosT.Rows(iR).Cells(2).Value Then
+            If dgvImpuestosT.Rows(iR).Cells(it_IncluirImpuesto).Value Then
                 TotalDeImpuestosTrasladados += 1
             End If
         Next
