@@ -206,9 +206,9 @@ Partial Public Class ucCapturaDeProductos
 
     Private Sub dgvProductos_CellBeginEdit(ByVal sender As Object, ByVal e As DataGridViewCellCancelEventArgs) Handles dgvProductos.CellBeginEdit
 
-        ' When pProcesoDeOperacion is 7 the product grid is read-only: every edit is cancelled
+        ' When pProcesoDeOperacion is ConsultandoRegistro the product grid is read-only: every edit is cancelled
         ' here and the Buscar click is ignored.
-        If pProcesoDeOperacion = 7 Then
+        If pProcesoDeOperacion = ConsultandoRegistro Then
             e.Cancel = True
         End If
 
@@ -223,12 +223,12 @@ Partial Public Class ucCapturaDeProductos
 
             ElseIf dgvProductos.Columns(e.ColumnIndex).Name = "Buscar" Then
 
-                If pProcesoDeOperacion = 7 Then
+                If pProcesoDeOperacion = ConsultandoRegistro Then
                     Exit Sub
                 End If
 
                 'Buscar el producto para revision
-                If pProcesoDeOperacion = 2 Or pProcesoDeOperacion = 3 Then
+                If pProcesoDeOperacion = AgregandoRegistro Or pProcesoDeOperacion = ModificandoRegistro Then
                     ' gRegistro is set in CellEnter, which fires before CellClick, so it points at
                     ' the clicked row. Only rows with a positive total are searched.
                     If dgvProductos.Item(gp_Total, gRegistro).Value > 0 Then
@@ -297,9 +297,9 @@ Partial Public Class ucCapturaDeProductos
 
     Private Sub RadioButtonsNotaFactura_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rbFactura.CheckedChanged, rbNota.CheckedChanged
         ' Factura enables the XML import and the series and invoice fields and locks manual
-        ' capture. Nota does the reverse. Both apply only when pProcesoDeOperacion is 2 or 3.
+        ' capture. Nota does the reverse. Both apply only when adding or modifying.
         If rbFactura.Checked = True Then
-            If pProcesoDeOperacion = 2 Or pProcesoDeOperacion = 3 Then
+            If pProcesoDeOperacion = AgregandoRegistro Or pProcesoDeOperacion = ModificandoRegistro Then
                 tbNota.Enabled = False
                 btnLeerXML.Enabled = True
                 tbSerie.Enabled = True
@@ -310,7 +310,7 @@ Partial Public Class ucCapturaDeProductos
             End If
 
         Else
-            If pProcesoDeOperacion = 2 Or pProcesoDeOperacion = 3 Then
+            If pProcesoDeOperacion = AgregandoRegistro Or pProcesoDeOperacion = ModificandoRegistro Then
                 tbNota.Enabled = True
                 btnLeerXML.Enabled = False
                 tbSerie.Enabled = False

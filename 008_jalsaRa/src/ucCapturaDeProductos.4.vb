@@ -6,8 +6,8 @@ Partial Public Class ucCapturaDeProductos
 #Region "Eventos For Each Para Evitar Repetir Órdenes"
 
     Private Sub dgvProductos_EditingControlShowing(sender As Object, e As DataGridViewEditingControlShowingEventArgs) Handles dgvProductos.EditingControlShowing
-        ' When pProcesoDeOperacion is 7, no key filter or upper-casing is applied to grid edits.
-        If pProcesoDeOperacion <> 7 Then
+        ' When pProcesoDeOperacion is ConsultandoRegistro, no key filter or upper-casing is applied to grid edits.
+        If pProcesoDeOperacion <> ConsultandoRegistro Then
             If TypeOf e.Control Is TextBox Then
                 Dim tb As TextBox = TryCast(e.Control, TextBox)
 
@@ -213,7 +213,7 @@ Partial Public Class ucCapturaDeProductos
         ' The invoice date is enabled only in process 3. A non-positive invoice number disables it
         ' in any process, while other processes leave it unchanged.
         If Factura > 0 Then
-            If pProcesoDeOperacion = 3 Then
+            If pProcesoDeOperacion = ModificandoRegistro Then
                 dtpFechaFactura.Enabled = True
             End If
         Else
@@ -288,14 +288,14 @@ Partial Public Class ucCapturaDeProductos
 
     Private Sub numAPagarEn_ValueChanged(sender As Object, e As EventArgs) Handles numAPagarEn.ValueChanged
         If Cargando Then Exit Sub
-        If pProcesoDeOperacion = 7 Then Exit Sub
+        If pProcesoDeOperacion = ConsultandoRegistro Then Exit Sub
         DistribuirPagos()
 
         VerificaMostrarBotonAceptar()
     End Sub
 
     Private Sub dtpAPartirDe_ValueChanged(sender As Object, e As EventArgs) Handles dtpAPartirDe.ValueChanged
-        If pProcesoDeOperacion = 7 Then Exit Sub
+        If pProcesoDeOperacion = ConsultandoRegistro Then Exit Sub
         DistribuirPagos()
     End Sub
 
@@ -338,7 +338,7 @@ Partial Public Class ucCapturaDeProductos
             End If
         End If
 
-        If pProcesoDeOperacion = 2 Then
+        If pProcesoDeOperacion = AgregandoRegistro Then
             If rbNota.Checked Then
                 If Nota > 0 Then
                     ' Each save step runs only if the one before it returned True. A failure stops
@@ -385,7 +385,7 @@ Partial Public Class ucCapturaDeProductos
                 End If
             End If
         Else
-            If pProcesoDeOperacion = 3 Or pProcesoDeOperacion = 6 Then
+            If pProcesoDeOperacion = ModificandoRegistro Or pProcesoDeOperacion = 6 Then
                 If ValidaInformacion() = True Then
                     If ActualizaInformacionGeneral() = True Then
                         ' The old schedule is deleted before the new one is written. The deletion

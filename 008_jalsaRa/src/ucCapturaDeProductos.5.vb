@@ -119,7 +119,7 @@ Partial Public Class ucCapturaDeProductos
         Dim Pagado As Decimal = 0.0
         Dim Saldo As Decimal = 0.0
 
-        If pProcesoDeOperacion = 2 Or pProcesoDeOperacion = 3 Or pProcesoDeOperacion = 6 Then
+        If pProcesoDeOperacion = AgregandoRegistro Or pProcesoDeOperacion = ModificandoRegistro Or pProcesoDeOperacion = 6 Then
             ' Text that is not numeric counts as 0 instead of raising an error.
             If IsNumeric(tbCreditoPor.Text) Then ACredito = CDec(tbCreditoPor.Text)
             If IsNumeric(tbTotalPagado.Text) Then Pagado = CDec(tbTotalPagado.Text)
@@ -153,7 +153,7 @@ Partial Public Class ucCapturaDeProductos
         ' Ingresar is enabled only when quantity, unit price and total are all positive, and only
         ' in modes 2 and 3.
         If Cantidad > 0 And PUnitario > 0 And Total > 0 Then
-            If pProcesoDeOperacion = 2 Or pProcesoDeOperacion = 3 Then
+            If pProcesoDeOperacion = AgregandoRegistro Or pProcesoDeOperacion = ModificandoRegistro Then
                 btnIngresar.Enabled = True
             Else
                 btnIngresar.Enabled = False
@@ -399,7 +399,7 @@ Partial Public Class ucCapturaDeProductos
         rbFactura.Enabled = Habilitar
 
         If rbFactura.Checked Then
-            If pProcesoDeOperacion = 2 Or pProcesoDeOperacion = 3 Then
+            If pProcesoDeOperacion = AgregandoRegistro Or pProcesoDeOperacion = ModificandoRegistro Then
                 tbNota.Enabled = False
                 btnLeerXML.Enabled = True
                 tbSerie.Enabled = True
@@ -413,7 +413,7 @@ Partial Public Class ucCapturaDeProductos
                 tbOrdenDeCompra.Enabled = False
             End If
         Else
-            If pProcesoDeOperacion = 2 Or pProcesoDeOperacion = 3 Then
+            If pProcesoDeOperacion = AgregandoRegistro Or pProcesoDeOperacion = ModificandoRegistro Then
                 tbNota.Enabled = True
                 btnLeerXML.Enabled = False
                 tbSerie.Enabled = False
@@ -530,9 +530,9 @@ Partial Public Class ucCapturaDeProductos
         If pProcesoDeOperacion = 0 Then
         ElseIf pProcesoDeOperacion = 1 Then
             Dim rsPDT As SqlClient.SqlDataReader = Nothing
-            ' Modes 1 and 7 both open the account read-only.
+            ' Modes 1 and ConsultandoRegistro both open the account read-only.
             ControlesConsultandoCuenta()
-        ElseIf pProcesoDeOperacion = 2 Then 'Capturar nuevo registro
+        ElseIf pProcesoDeOperacion = AgregandoRegistro Then 'Capturar nuevo registro
             CrearRegistro()
             ControlesNuevoRegistro()
             If PermitirSeleccionarAlmacen Then
@@ -540,9 +540,9 @@ Partial Public Class ucCapturaDeProductos
             Else
                 dtpFechaFactura.Focus()
             End If
-        ElseIf pProcesoDeOperacion = 7 Then 'Consulta
+        ElseIf pProcesoDeOperacion = ConsultandoRegistro Then 'Consulta
             ControlesConsultandoCuenta()
-        ElseIf pProcesoDeOperacion = 3 Then 'Modificar
+        ElseIf pProcesoDeOperacion = ModificandoRegistro Then 'Modificar
             tbCuenta.Text = pCuenta
             ' btnAceptarClick and ControlesModificandoNota run while the mode is 0, so any check
             ' of pProcesoDeOperacion inside them sees 0. That includes
@@ -551,7 +551,7 @@ Partial Public Class ucCapturaDeProductos
             pProcesoDeOperacion = 0
             btnAceptarClick()
             ControlesModificandoNota()
-            pProcesoDeOperacion = 3
+            pProcesoDeOperacion = ModificandoRegistro
             If PermitirSeleccionarAlmacen Then
                 cboAlmacenes.Focus()
             Else

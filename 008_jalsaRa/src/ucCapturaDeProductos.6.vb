@@ -29,14 +29,14 @@ Partial Public Class ucCapturaDeProductos
                 End If
                 If Not IsNothing(ConImpT.impuesto) Then
                     For iT As Integer = 0 To dgvImpuestosT.Rows.Count - 1
-                        If pProcesoDeOperacion = 2 Then
+                        If pProcesoDeOperacion = AgregandoRegistro Then
                             If dgvImpuestosT.Item(it_Impuesto, iT).Value = ConImpT.impuesto(NumeroDeRegistro) And dgvImpuestosT.Item(it_ValorMaximo, iT).Value = ConImpT.TasaOCuota(NumeroDeRegistro) * 100 Then
                                 dgvImpuestosT.Item(it_IncluirImpuesto, iT).Selected = True
                                 dgvImpuestosT.Item(it_IncluirImpuesto, iT).Value = True
                                 dgvImpuestosT.Refresh()
                             End If
                         Else
-                            ' Outside operation 2, transferred taxes are looked up one position
+                            ' Outside AgregandoRegistro, transferred taxes are looked up one position
                             ' before NumeroDeRegistro (the saved line's Secuencia).
                             If dgvImpuestosT.Item(it_Impuesto, iT).Value = ConImpT.impuesto(NumeroDeRegistro - 1) And dgvImpuestosT.Item(it_ValorMaximo, iT).Value = ConImpT.TasaOCuota(NumeroDeRegistro - 1) * 100 Then
                                 dgvImpuestosT.Item(it_IncluirImpuesto, iT).Selected = True
@@ -350,7 +350,7 @@ Partial Public Class ucCapturaDeProductos
                 ' sent to Next.
                 If (numAPagarEn.Value >= 1) And (cmbPeriodoDeTiempo.SelectedIndex >= 0) Then
                     ' Operation 7 disables both buttons even when the data is complete.
-                    If pProcesoDeOperacion = 7 Then
+                    If pProcesoDeOperacion = ConsultandoRegistro Then
                         btnSiguiente.Enabled = False
                         btnAceptar.Enabled = False
                     Else
