@@ -41,7 +41,7 @@ Partial Public Class ucCaja
 
             ' Stage codes in txtProcesoDeCaptura: 0 once a line is finished, 2 when the quantity
             ' is shown again for editing, and 3 while a price is expected.
-            txtProcesoDeCaptura.Text = CStr(3)
+            txtProcesoDeCaptura.Text = PorCaptura.Precio
 
             Dim ListaDePrecios As String = Nothing
             ' A numeric, nonzero list number selects "LDPXPL". Empty, non-numeric or zero text
@@ -62,7 +62,7 @@ Partial Public Class ucCaja
                     ' El producto indica que se puede cambiar el precio al venderlo
 
                     If pIVAEnTodosLosProductos = True Then
-                        txtProcesoDeCaptura.Text = CStr(3)
+                        txtProcesoDeCaptura.Text = PorCaptura.Precio
                         ArrPrecios = mdlProcesosGenerales.ArmaEstructuraParaMostrarPrecioDeVenta(dsInformacion, cProducto, cDescripcion,
                                                         cTipoDeMoneda, ListaDePrecios, cCantidad, 1,
                                                         ListadoDePrecios, NumeroDePrecio, PrecioLista, PrecioDeVenta,
@@ -90,7 +90,7 @@ Partial Public Class ucCaja
                         ' The capture fields are reset only when a price was entered. A cancelled
                         ' dialog returns to quantity editing.
                         If CapturarElPrecioLibre() = False Then
-                            txtProcesoDeCaptura.Text = CStr(2)
+                            txtProcesoDeCaptura.Text = PorCaptura.Cantidad
                             txtCaptura.Text = cCantidad
                             txtCaptura.Visible = True
                             txtCaptura.Enabled = True
@@ -102,7 +102,7 @@ Partial Public Class ucCaja
                             Exit Sub
                         End If
 
-                        txtProcesoDeCaptura.Text = CStr(0)
+                        txtProcesoDeCaptura.Text = PorCaptura.Producto
                         cboPrecio.Items.Clear()
                         cboPrecio.Visible = False
                         cboPrecio.Enabled = False
@@ -173,7 +173,7 @@ Partial Public Class ucCaja
                 ' If the free price dialog is cancelled, the quantity is shown again and selected
                 ' so it can be corrected.
                 If CapturarElPrecioLibre() = True Then
-                    txtProcesoDeCaptura.Text = CStr(0)
+                    txtProcesoDeCaptura.Text = PorCaptura.Producto
                     cboPrecio.Items.Clear()
                     cboPrecio.Visible = False
                     cboPrecio.Enabled = False
@@ -191,7 +191,7 @@ Partial Public Class ucCaja
                 Else
                     ' Returns to quantity editing with the current quantity, leaving the row
                     ' unregistered.
-                    txtProcesoDeCaptura.Text = CStr(2)
+                    txtProcesoDeCaptura.Text = PorCaptura.Cantidad
                     txtCaptura.Text = cCantidad
                     txtCaptura.Visible = True
                     txtCaptura.Enabled = True
@@ -248,7 +248,7 @@ Partial Public Class ucCaja
                                        cAportacionExcenta, cListaDePrecios, cValorSignificativo, cNumeroDeSerie, cValorEnPuntos,
                                        Nothing, Nothing)
 
-                txtProcesoDeCaptura.Text = CStr(0)
+                txtProcesoDeCaptura.Text = PorCaptura.Producto
                 cboPrecio.Items.Clear()
                 cboPrecio.Visible = False
                 cboPrecio.Enabled = False
@@ -267,7 +267,7 @@ Partial Public Class ucCaja
             Else
 
                 If CapturarElPrecioLibre() = True Then
-                    txtProcesoDeCaptura.Text = CStr(0)
+                    txtProcesoDeCaptura.Text = PorCaptura.Producto
                     cboPrecio.Items.Clear()
                     cboPrecio.Visible = False
                     cboPrecio.Enabled = False
@@ -282,7 +282,7 @@ Partial Public Class ucCaja
                                                cAportacionExcenta, cValorSignificativo, cListaDePrecios, cValorEnPuntos, cTipoDeMoneda, cPorcentajeDeDescuento,
                                                cPermiteFracciones, cPermiteCambiarCantidad, cPermiteCambiarImporte, cPermiteCambiarDescripcion)
                 Else
-                    txtProcesoDeCaptura.Text = CStr(2)
+                    txtProcesoDeCaptura.Text = PorCaptura.Cantidad
                     txtCaptura.Text = cCantidad
                     txtCaptura.Visible = True
                     txtCaptura.Enabled = True
@@ -472,7 +472,7 @@ Partial Public Class ucCaja
                                        cAportacionExcenta, cListaDePrecios, cValorSignificativo, cNumeroDeSerie, cValorEnPuntos,
                                        .UcCalculaProductoLibre1.DetImpRet, .UcCalculaProductoLibre1.DetImpTra)
 
-                txtProcesoDeCaptura.Text = CStr(0)
+                txtProcesoDeCaptura.Text = PorCaptura.Producto
                 cboPrecio.Items.Clear()
                 cboPrecio.Visible = False
                 cboPrecio.Enabled = False

@@ -72,7 +72,7 @@ Partial Public Class ucCaja
                     If Len(.UcBuscarP1.NumeroDeRegistro) > 0 Then
                         ' Puts capture back in state 0, the state ClicEnBtnF1 requires before it
                         ' repeats a product.
-                        txtProcesoDeCaptura.Text = 0
+                        txtProcesoDeCaptura.Text = PorCaptura.Producto
                         txtCaptura.Text = .UcBuscarP1.NumeroDeRegistro
                         ProcesaLaCapturaDelProducto(txtCaptura.Text)
                     End If

@@ -356,7 +356,7 @@ Partial Public Class ucCaja
                           cAportacionExcenta, cListaDePrecios, cValorSignificativo, cNumeroDeSerie, cValorEnPuntos, DetImpRet, DetImpTra)
 
 
-        txtProcesoDeCaptura.Text = 0
+        txtProcesoDeCaptura.Text = PorCaptura.Producto
         'El combo boxpPrecio se vacia porque solo se llena cuando hay mas de dos precios disponibles.
         'El combo boxpPrecio se habilitar cuando se teclea un codigo de producto y se verifica que tiene mas de un precio.
         cboPrecio.Items.Clear()

@@ -147,12 +147,12 @@ Partial Public Class ucCaja
                                           cDescuento, cImporteDescontado, cImpuestosRetenidos, cImpuestosTrasladados, cDetImpRet, cDetImpTra,
                                           cAportacionExcenta, cValorSignificativo, cListaDePrecios, cValorEnPuntos, cTipoDeMoneda, cPorcentajeDeDescuento,
                                           cPermiteFracciones, cPermiteCambiarCantidad, cPermiteCambiarImporte, cPermiteCambiarDescripcion)
-        txtProcesoDeCaptura.Text = 0
+        txtProcesoDeCaptura.Text = PorCaptura.Producto
         txtCaptura.Text = ""
     End Sub
 
     Private Sub PideLaCantidad()
-        txtProcesoDeCaptura.Text = 2
+        txtProcesoDeCaptura.Text = PorCaptura.Cantidad
         btnIncrementa1.Enabled = True
         btnDisminuye1.Enabled = True
         txtCaptura.Text = "1.000"
