@@ -122,7 +122,7 @@ Partial Public Class ucCaja
 
                 Else
 
-                    If ModoDeOperacion = 0 Then
+                    If ModoDeOperacion = Operacion.Agregar Then
 
                         ArrPrecios = mdlProcesosGenerales.ArmaEstructuraParaMostrarPrecioDeVenta(dsInformacion, cProducto, cDescripcion,
                                                             cTipoDeMoneda, ListaDePrecios, cCantidad, 1,
@@ -223,9 +223,9 @@ Partial Public Class ucCaja
         ' state stays as it was.
         If PrecioPorUnidad > 0 And PrecioPorUnidad <= 9999999.99 Then
 
-            ' 13 is the Enter key code. Any other key opens the free price dialog instead of
+            ' Any key other than Enter opens the free price dialog instead of
             ' accepting the price in the grid.
-            If TeclaEntrada = 13 Then
+            If TeclaEntrada = Keys.Enter Then
 
                 ' Columns 12, 16 and 17 of the current row must already hold the price with tax,
                 ' the retained taxes and the transferred taxes.
@@ -337,7 +337,7 @@ Partial Public Class ucCaja
         End If
 
         If PrecioPorUnidad > 0 And PrecioPorUnidad <= 9999999.99 Then
-            If TeclaEntrada = 13 Then
+            If TeclaEntrada = Keys.Enter Then
 
                 ' Splits a price that already includes VAT. With the default rate of 16, IvaOCapt
                 ' is 1.16, so a unit price of 116 gives 116 / 1.16 = 100 without tax and 16 of
@@ -348,7 +348,7 @@ Partial Public Class ucCaja
                 ' Column 4 holds the quantity of the row. VAT is taken from the line total instead
                 ' of multiplying the unit VAT, so rounding happens once per line: 3 units at 116
                 ' give 348, of which 48 is VAT and 300 is the amount without tax.
-                TotalConImpuesto = Math.Round(PrecioPorUnidad * dgvCaja(4, cNumeroDeRenglon).Value, 6)
+                TotalConImpuesto = Math.Round(PrecioPorUnidad * dgvCaja(clsVentas.CProducto.Cantidad, cNumeroDeRenglon).Value, 6)
                 TotalIVA = Math.Round(TotalConImpuesto - (TotalConImpuesto / IvaOCapt), 6)
                 TotalSinImpuesto = Math.Round(TotalConImpuesto - TotalIVA, 6)
 

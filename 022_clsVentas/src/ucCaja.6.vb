@@ -98,7 +98,7 @@ Partial Public Class ucCaja
             Exit Sub
         End If
 
-        If ModoDeOperacion = 0 Then
+        If ModoDeOperacion = Operacion.Agregar Then
             If cPermiteCambiarCantidad Then
                 PideLaCantidad()
             Else
@@ -184,7 +184,7 @@ Partial Public Class ucCaja
                     MueveLaDescripcionAlGrid(Texto, cNumeroDeRenglon, dgvCaja, cDescripcion)
                     PideLaCantidad()
                 End If
-            Case 2
+            Case PorCaptura.Cantidad
                 If IsNumeric(Texto) Then
                     If Not cPermiteFracciones And CDec(Texto) <> Int(CDec(Texto)) Then
                         MsgBox("El producto no se vende en fracciones.", MsgBoxStyle.Exclamation, "CANTIDAD DEL PRODUCTO")
@@ -193,7 +193,7 @@ Partial Public Class ucCaja
                         ProcesaLaCapturaDeLaCantidad(CDec(Texto))
                     End If
                 End If
-            Case 3
+            Case PorCaptura.Precio
                 If IsNumeric(Texto) Then
                     If pIVAEnTodosLosProductos Then
                         ProcesaLaCapturaDelPrecioTCIVA(CDec(Texto), Keys.Enter)
@@ -221,7 +221,7 @@ Partial Public Class ucCaja
     End Sub
 
     Private Sub chkProcesarManual_CheckedChanged(sender As Object, e As EventArgs) Handles chkProcesarManual.CheckedChanged
-        ModoDeOperacion = IIf(chkProcesarManual.Checked, 1, 0)
+        ModoDeOperacion = IIf(chkProcesarManual.Checked, 1, Operacion.Agregar)
         SaveSetting("AVI5", "OPVIS", "manual", chkProcesarManual.CheckState)
     End Sub
 
