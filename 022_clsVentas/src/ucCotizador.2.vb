@@ -22,7 +22,7 @@ Partial Public Class ucCotizador
                     BorrarRegistroDeGridDeImpuestos(dgvCaja.Item(1, cNumeroDeRenglon).Value, cNumeroDeRenglon)
                     ' The saved description is only written back on the manual path of
                     ' ProcesaLaCapturaDelProducto, so an edit switches to manual mode first.
-                    If ModoDeOperacion = 0 Then 'Automatico
+                    If ModoDeOperacion = Operacion.Agregar Then 'Automatico
                         MsgBox("El modo de operacion se cambiará a manual para hacer la modificacion.", vbInformation, "CAMBIO DE MODO DE OPERACION")
                         chkProcesarManual.CheckState = CheckState.Checked
                     End If
@@ -244,14 +244,14 @@ Partial Public Class ucCotizador
             ' In automatic mode, a product whose quantity may change stops at quantity capture
             ' (state 2) with 1.000 suggested. Otherwise the quantity is 1 and the prices and
             ' totals are computed at once.
-            If ModoDeOperacion = 0 Then
+            If ModoDeOperacion = Operacion.Agregar Then
 
                 MueveLaDescripcionAlGrid(dsInformacion.Tables(cTabla).Rows(0).Item("Descripcion").ToString.Trim, cNumeroDeRenglon, dgvCaja, cDescripcion)
 
                 'Modo automático
                 If cPermiteCambiarCantidad = True Then
                     'Cambiamos a Modo manual
-                    txtProcesoDeCaptura.Text = 2
+                    txtProcesoDeCaptura.Text = PorCaptura.Cantidad
                     txtCaptura.Text = "1.000"
                     txtCaptura.Visible = True
                     txtCaptura.Enabled = True
@@ -279,7 +279,7 @@ Partial Public Class ucCotizador
                         MuevePreciosYTotales(dsubtotal, dtotal, dTotalmn, dimporte, dimpimp, dimpimpe, ddescuento, ddescuentoe, dvalorpuntos, dunidadespuntos, dtotalpuntos, cCambioCantidad, cCambioImporte, cRenglones, dCliente, dtotalconimpuestos)
                     Else
                         MsgBox("No se ha encontrado informacion del precio. Indique el precio del producto.", vbExclamation, "PRECIO DEL PRODUCTO")
-                        txtProcesoDeCaptura.Text = 3
+                        txtProcesoDeCaptura.Text = PorCaptura.Precio
                         txtCaptura.Text = Format(1, "###,###,###,##0.00")
                         txtCaptura.Visible = True
                         txtCaptura.Enabled = True
@@ -320,7 +320,7 @@ Partial Public Class ucCotizador
       'habilita numero de serie por el dsInformacion
       If dsInformacion.Tables("Series").Rows.Count > 0 Then MuestraVentanaDeSeleccionDeNumeroDeSerie(dgvCaja.Rows.Count - 1)
       MueveLaDescripcionAlGrid(Descripcion, cNumeroDeRenglon, dgvCaja, cDescripcion)
-      txtProcesoDeCaptura.Text = 2
+      txtProcesoDeCaptura.Text = PorCaptura.Cantidad
       btnIncrementa1.Enabled = True
       btnDisminuye1.Enabled = True
       txtCaptura.Text = "1.000"

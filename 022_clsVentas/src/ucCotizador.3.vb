@@ -444,7 +444,7 @@ Partial Public Class ucCotizador
                 If CerrarPorEscape Then
                 Else
                     If Len(.UcBuscarP1.NumeroDeRegistro) > 0 Then
-                        txtProcesoDeCaptura.Text = 0
+                        txtProcesoDeCaptura.Text = PorCaptura.Producto
                         txtCaptura.Text = .UcBuscarP1.NumeroDeRegistro
                         ProcesaLaCapturaDelProducto(txtCaptura.Text)
                     End If

@@ -435,7 +435,7 @@ Partial Public Class ucCotizador
                           DetImpRet, DetImpTra)
 
         ' Resetting the capture state to 0 lets F1 repeat the last product again.
-        txtProcesoDeCaptura.Text = 0
+        txtProcesoDeCaptura.Text = PorCaptura.Producto
         cboPrecio.Items.Clear()
         cboPrecio.Enabled = False
         cboPrecio.Visible = False

@@ -234,7 +234,7 @@ Partial Public Class ucCotizador
         InitializeComponent()
 
         ' Add any initialization after the InitializeComponent() call.
-        txtProcesoDeCaptura.Text = 0
+        txtProcesoDeCaptura.Text = PorCaptura.Producto
 
     End Sub
 
