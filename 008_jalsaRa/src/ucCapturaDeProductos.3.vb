@@ -199,8 +199,7 @@ Partial Public Class ucCapturaDeProductos
 
     Private Sub btnValidarProductos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnValidarProductos.Click
 
-        Dim vRetorna As Boolean = False
-        vRetorna = btnValidarProductosClick()
+        btnValidarProductosClick()
 
     End Sub
 
