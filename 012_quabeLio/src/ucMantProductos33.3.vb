@@ -72,11 +72,11 @@ Partial Public Class ucMantProductos33
         Dim oDrP As SqlDataReader = Nothing
 
         If Len(txtNFactura.Text.Trim) = 0 And Len(cmbProveedor.Text.Trim) = 0 Then
-            oDrP = oMantNumDeSerie.ObtenerNumerosDeSeriePorProducto(pBaseDeDatos, pServidor, CStr(txtProducto.Text))
+            oDrP = oMantNumDeSerie.ObtenerNumerosDeSeriePorProducto(pBaseDeDatos, pServidor, txtProducto.Text)
         ElseIf Len(txtNFactura.Text.Trim) > 0 And Len(cmbProveedor.Text.Trim) > 0 Then
             oDrP = oMantNumDeSerie.ObtenerNumerosDeSeriePorPPFL(pBaseDeDatos,
                                                                   pServidor,
-                                                                  CStr(txtProducto.Text),
+                                                                  txtProducto.Text,
                                                                   Llave(ArrProveedor, cmbProveedor),
                                                                   txtNFactura.Text,
                                                                   txtLFactura.Text)
@@ -188,10 +188,10 @@ Partial Public Class ucMantProductos33
                             Dim oResp As New clsRegistrarProductoSP
 
                             With oResp
-                                .BaseDeDatos = CStr(pBaseDeDatos).Trim
-                                .Servidor = CStr(pServidor).Trim
+                                .BaseDeDatos = pBaseDeDatos.Trim
+                                .Servidor = pServidor.Trim
                                 .Almacen = pAlmacen
-                                .Producto = CStr(txtProducto.Text.Trim)
+                                .Producto = txtProducto.Text.Trim
                                 .GrabarCodigo = True
                             End With
 
@@ -214,10 +214,10 @@ Partial Public Class ucMantProductos33
                         Dim oResp As New clsRegistrarProductoSP
 
                         With oResp
-                            .BaseDeDatos = CStr(pBaseDeDatos).Trim
-                            .Servidor = CStr(pServidor).Trim
+                            .BaseDeDatos = pBaseDeDatos.Trim
+                            .Servidor = pServidor.Trim
                             .Almacen = pAlmacen
-                            .Producto = CStr(txtProducto.Text.Trim)
+                            .Producto = txtProducto.Text.Trim
                             .GrabarCodigo = True
                         End With
 
@@ -261,10 +261,10 @@ Partial Public Class ucMantProductos33
                     Dim oResp As New clsRegistrarProductoSP
 
                     With oResp
-                        .BaseDeDatos = CStr(pBaseDeDatos).Trim
-                        .Servidor = CStr(pServidor).Trim
+                        .BaseDeDatos = pBaseDeDatos.Trim
+                        .Servidor = pServidor.Trim
                         .Almacen = pAlmacen
-                        .Producto = CStr(txtProducto.Text.Trim)
+                        .Producto = txtProducto.Text.Trim
                         .GrabarCodigo = True
                     End With
 
@@ -288,10 +288,10 @@ Partial Public Class ucMantProductos33
                     Dim oResp As New clsRegistrarProductoSP
 
                     With oResp
-                        .BaseDeDatos = CStr(pBaseDeDatos).Trim
-                        .Servidor = CStr(pServidor).Trim
+                        .BaseDeDatos = pBaseDeDatos.Trim
+                        .Servidor = pServidor.Trim
                         .Almacen = pAlmacen
-                        .Producto = CStr(txtProducto.Text.Trim)
+                        .Producto = txtProducto.Text.Trim
                         .GrabarCodigo = True
                     End With
 

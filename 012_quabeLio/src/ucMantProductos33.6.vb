@@ -158,7 +158,7 @@ Partial Public Class ucMantProductos33
 
             ' With no price lists, a single placeholder row with list 0 and zero values is added,
             ' so the grid never stays empty.
-            strFila = New String() {CInt(0),
+            strFila = New String() {0,
                                     Format(0, "##0.00"),
                                     "",
                                     Format(0, "##0.000")}
