@@ -310,16 +310,14 @@ Partial Public Class ucMantProductos33
     ''' below the piece price.
     ''' </summary>
     Private Function CalculaUtilidadPorPieza(PrecioRedondeado As Decimal, PrecioPorPieza As Decimal) As Decimal
-        Dim Utilidad As Decimal = PrecioRedondeado - PrecioPorPieza
-        Return Utilidad
+        Return PrecioRedondeado - PrecioPorPieza
     End Function
 
     ''' <summary>
     ''' For example, 2.50 per piece times 4 gives 10.00.
     ''' </summary>
     Private Function CalculaUtilidadTotal(UtilidadPorPieza As Decimal, Cantidad As Decimal) As Decimal
-        Dim Utilidad As Decimal = UtilidadPorPieza * Cantidad
-        Return Utilidad
+        Return UtilidadPorPieza * Cantidad
     End Function
 
 #End Region
