@@ -360,7 +360,7 @@ Partial Public Class ucMantProductos33
     End Sub
 
     ''' <summary>
-    ''' Abre el mantenimiento de listas de precios (011) y al cerrarlo vuelve a leer las listas del producto.
+    ''' Abre el mantenimiento de listas de precios (aviMantPorcGenerales) y al cerrarlo vuelve a leer las listas del producto.
     ''' </summary>
     Private Sub btnAgregarLista_Click(sender As Object, e As EventArgs) Handles btnAgregarLista.Click
         Dim frmLista As New frmAgregarListaDePrecios
