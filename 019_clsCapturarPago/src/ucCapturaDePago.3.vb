@@ -141,9 +141,9 @@ Partial Public Class ucCapturaDePago
             If IsNumeric(txtPagoInicial.Text) Then
                 If txtPagoInicial.Text > 0 Then
                     ReDim pPagos(2, dgvPagos.RowCount)
-                    pPagos(0, intElemento) = txtPagoUno.Text
-                    pPagos(1, intElemento) = txtFechaPI.Text
-                    pPagos(2, intElemento) = txtPagoInicial.Text
+                    pPagos(gp_Pago, intElemento) = txtPagoUno.Text
+                    pPagos(gp_Fecha, intElemento) = txtFechaPI.Text
+                    pPagos(gp_Valor, intElemento) = txtPagoInicial.Text
                 End If
             Else
                 ' A non-numeric initial payment is rewritten as 0 so the numeric comparison in the
@@ -427,8 +427,8 @@ Partial Public Class ucCapturaDePago
                     dgvDocumentos(columna, e.RowIndex).Style.ForeColor = Color.Yellow
                 Next
 
-                ' Column 7 holds the document number shown in the prompt.
-                If MsgBox("El documento: [" & dgvDocumentos(7, e.RowIndex).Value.Trim & "] será eliminado del registro de documentos. Desea continuar?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, "BORRAR DOCUMENTO DEL REGISTRO") = MsgBoxResult.Cancel Then
+                ' The gd_Documento column holds the document number shown in the prompt.
+                If MsgBox("El documento: [" & dgvDocumentos(gd_Documento, e.RowIndex).Value.Trim & "] será eliminado del registro de documentos. Desea continuar?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, "BORRAR DOCUMENTO DEL REGISTRO") = MsgBoxResult.Cancel Then
                     For columna As Integer = 0 To dgvDocumentos.Rows(e.RowIndex).Cells.Count - 1
                         dgvDocumentos(columna, e.RowIndex).Style.BackColor = Color.Empty
                         dgvDocumentos(columna, e.RowIndex).Style.ForeColor = Color.Black

@@ -27,8 +27,8 @@ Partial Public Class ucCapturaDePago
                     dgvFormaDePagoME.Item(i, e.RowIndex).Style.ForeColor = Color.Yellow
                 Next
 
-                ' Column 1 holds the currency shown in the confirmation.
-                If MsgBox("El pago con la moneda: [" & dgvFormaDePagoME.Item(1, e.RowIndex).Value.Trim & "] será eliminado. Desea continuar?",
+                ' The gdm_NombreDeMoneda column holds the currency shown in the confirmation.
+                If MsgBox("El pago con la moneda: [" & dgvFormaDePagoME.Item(gdm_NombreDeMoneda, e.RowIndex).Value.Trim & "] será eliminado. Desea continuar?",
                           MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.OkCancel,
                           "BORRAR PAGO EN MONEDA EXTRANJERA DEL REGISTRO") = vbCancel Then
 
@@ -313,10 +313,10 @@ Partial Public Class ucCapturaDePago
         If Habilitar Then
             Try
                 TabFormasDePago.TabPages.Add(tabCreditoLocal)
-                ' Item(4) is expected to be tabCreditoLocal after the Add, so this depends on how
+                ' Item(tab_CreditoLocal) is expected to be tabCreditoLocal after the Add, so this depends on how
                 ' many tabs come before it. Any exception is caught and ignored, which skips the
                 ' rest of this branch, including enabling btnRegistrar.
-                TabFormasDePago.TabPages.Item(4).Enabled = Habilitar
+                TabFormasDePago.TabPages.Item(tab_CreditoLocal).Enabled = Habilitar
                 cboPeriodosDeTiempo.Enabled = Habilitar
                 ' Selecting index 0 raises cboPeriodosDeTiempo_SelectedIndexChanged, which builds
                 ' the schedule before nudNumeroDePagos is set to 1 below.
@@ -329,9 +329,9 @@ Partial Public Class ucCapturaDePago
             End Try
         Else
             Try
-                ' The tab is disabled before Remove, because after removal Item(4) would point at
+                ' The tab is disabled before Remove, because after removal Item(tab_CreditoLocal) would point at
                 ' a different tab.
-                TabFormasDePago.TabPages.Item(4).Enabled = Habilitar
+                TabFormasDePago.TabPages.Item(tab_CreditoLocal).Enabled = Habilitar
                 TabFormasDePago.TabPages.Remove(tabCreditoLocal)
                 cboPeriodosDeTiempo.Enabled = Habilitar
                 ' Index -1 does not rebuild the schedule, since the handler only acts on indexes
@@ -364,16 +364,16 @@ Partial Public Class ucCapturaDePago
         If Habilitar Then
             Try
                 TabFormasDePago.TabPages.Add(tabACuentaDeTerceros)
-                ' Item(6) is expected to be tabACuentaDeTerceros after the Add. Any failure is
+                ' Item(tab_ACT) is expected to be tabACuentaDeTerceros after the Add. Any failure is
                 ' caught and ignored.
-                TabFormasDePago.TabPages.Item(6).Enabled = Habilitar
+                TabFormasDePago.TabPages.Item(tab_ACT).Enabled = Habilitar
             Catch ex As Exception
 
             End Try
         Else
             Try
-                ' The tab is disabled before Remove, while Item(6) still refers to it.
-                TabFormasDePago.TabPages.Item(6).Enabled = Habilitar
+                ' The tab is disabled before Remove, while Item(tab_ACT) still refers to it.
+                TabFormasDePago.TabPages.Item(tab_ACT).Enabled = Habilitar
                 TabFormasDePago.TabPages.Remove(tabACuentaDeTerceros)
             Catch ex As Exception
 
@@ -388,8 +388,8 @@ Partial Public Class ucCapturaDePago
 
     Public Sub InicializarElFormulario()
         ' Runs first, while the seven tabs of the designer are all there: it addresses the
-        ' third-party tab as Item(6), and HabilitarCreditoLocal later counts on the credit tab
-        ' being Item(4).
+        ' third-party tab as Item(tab_ACT), and HabilitarCreditoLocal later counts on the credit tab
+        ' being Item(tab_CreditoLocal).
         VerificaHabilitarTabACuentaDeTerceros()
         ' The combos and their arrays must be filled before LimpiarCampos, which selects indexes
         ' and looks up "MXN" in ArrTDM.
