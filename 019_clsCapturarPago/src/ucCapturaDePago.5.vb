@@ -137,14 +137,9 @@ Partial Public Class ucCapturaDePago
     '   Fecha:          01/03/2016
     '***************************************************************************
     Private Function BuscaRegistroPredeterminado() As Integer
-        Dim Valor As Integer
-
-        Valor = -1
-        ' Array.IndexOf already returns -1 when no entry is True. Otherwise it gives the index of
+        ' Array.IndexOf returns -1 when no entry is True. Otherwise it gives the index of
         ' the first entry flagged True.
-        Valor = Array.IndexOf(ArrMetodoDePagoP, True)
-
-        Return Valor
+        Return Array.IndexOf(ArrMetodoDePagoP, True)
     End Function
     Private Sub PictureBox1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox1.Click
         MsgBox("Es la fecha de inicio del conteo de días de plazo. " & vbCrLf & vbCrLf &
