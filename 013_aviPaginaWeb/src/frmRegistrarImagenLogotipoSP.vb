@@ -204,7 +204,7 @@ Public Class frmRegistrarImagenLogotipoSP
 
     Private Sub GrabarSegundoPlano_ProgressChanged(sender As Object, e As ProgressChangedEventArgs) Handles GrabarSegundoPlano.ProgressChanged
         Try
-            ProgressBar.Value = CInt(e.ProgressPercentage)
+            ProgressBar.Value = e.ProgressPercentage
         Catch ex As Exception
 
         End Try
