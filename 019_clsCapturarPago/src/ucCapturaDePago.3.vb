@@ -388,7 +388,7 @@ Partial Public Class ucCapturaDePago
     Private Sub nudNumeroDePagos_ValueChanged(sender As System.Object, e As System.EventArgs) Handles nudNumeroDePagos.ValueChanged
         ' The If operator short-circuits, so the inner IIf comparison runs only when the initial
         ' payment text is numeric. The result is True only for an initial payment above zero.
-        Dim nPP As Boolean = If(IsNumeric(txtPagoInicial.Text), IIf(txtPagoInicial.Text > 0, True, False), False)
+        Dim HayPagoInicial As Boolean = If(IsNumeric(txtPagoInicial.Text), IIf(txtPagoInicial.Text > 0, True, False), False)
         ' Setting zero payments hides the schedule, clears the period and resets the start date to
         ' today.
         If nudNumeroDePagos.Value = 0 Then
@@ -402,7 +402,7 @@ Partial Public Class ucCapturaDePago
             dtpAPartirDe.Value = Format(Now, "yyyy-MM-dd")
             ' The return value is the balance still owed. Any positive remainder enables Registrar
             ' whatever the total of the payment is.
-            nSaldoFaltante = CalcularCantidadDePagos(nPP, nudNumeroDePagos.Value, txtSaldoACredito.Text, dtpAPartirDe.Value, txtPeriodoDeTiempo.Text)
+            nSaldoFaltante = CalcularCantidadDePagos(HayPagoInicial, nudNumeroDePagos.Value, txtSaldoACredito.Text, dtpAPartirDe.Value, txtPeriodoDeTiempo.Text)
             If nSaldoFaltante > 0 Then
                 btnRegistrar.Enabled = True
             Else
