@@ -241,9 +241,9 @@ Partial Public Class ucMantProductos33
     Private Function BuscarProducto()
         Dim strProductoBuscado As String = ""
 
-        Dim frmGenerico1 As New frmBuscarProducto
+        Dim frmBuscarProd As New frmBuscarProducto
 
-        With frmGenerico1
+        With frmBuscarProd
             .UcBuscarP1.BaseDeDatos = pBaseDeDatos
             .UcBuscarP1.Servidor = pServidor
             .UcBuscarP1.NombreDeUsuario = pNombreDeUsuario
@@ -264,9 +264,9 @@ Partial Public Class ucMantProductos33
             Catch ex As Exception
                 strProductoBuscado = ""
             End Try
-        End With  'frmGenerico1
+        End With  'frmBuscarProd
 
-        frmGenerico1.Dispose()
+        frmBuscarProd.Dispose()
 
         Return strProductoBuscado
     End Function
@@ -293,13 +293,13 @@ Partial Public Class ucMantProductos33
     Private Function BuscarNombreDelProductoSAT(CodigoABuscar As String) As String
         Dim strNombreDelProducto As String = ""
 
-        Dim dstDatosProdundoSAT As DataSet = Nothing
-        dstDatosProdundoSAT = oConsCatSAT.DSConsultaNombreDeProducto(pBaseDeDatos, pServidor, CodigoABuscar)
+        Dim dstDatosProductoSAT As DataSet = Nothing
+        dstDatosProductoSAT = oConsCatSAT.DSConsultaNombreDeProducto(pBaseDeDatos, pServidor, CodigoABuscar)
 
         ' Only the first row of the "ProductoSAT" table is used, and "" is returned when that
         ' table is empty.
-        If dstDatosProdundoSAT.Tables("ProductoSAT").Rows.Count > 0 Then
-            strNombreDelProducto = dstDatosProdundoSAT.Tables("ProductoSAT").Rows(0).Item("Descripcion")
+        If dstDatosProductoSAT.Tables("ProductoSAT").Rows.Count > 0 Then
+            strNombreDelProducto = dstDatosProductoSAT.Tables("ProductoSAT").Rows(0).Item("Descripcion")
         End If
 
         Return strNombreDelProducto
