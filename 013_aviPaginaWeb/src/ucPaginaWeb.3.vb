@@ -217,8 +217,8 @@ Partial Public Class ucPaginaWeb
 
     Private Function BuscarProducto() As String
         Dim strProductoBuscado As String = ""
-        Dim frmGenerico1 As New frmBuscarProducto
-        With frmGenerico1
+        Dim frmBuscarProd As New frmBuscarProducto
+        With frmBuscarProd
             .UcBuscarP1.BaseDeDatos = pBaseDeDatos
             .UcBuscarP1.Servidor = pServidor
             .UcBuscarP1.NombreDeUsuario = pNombreDeUsuario
@@ -231,7 +231,7 @@ Partial Public Class ucPaginaWeb
             End If
             CerrarPorEscape = False
         End With
-        frmGenerico1.Dispose()
+        frmBuscarProd.Dispose()
         Return strProductoBuscado
     End Function
 
