@@ -95,19 +95,19 @@ Partial Public Class ucMantProductos33
                 .Columns.Add("Cancelado", "Cancelado")
                 .Columns.Add("R.E.", "R.E.")
                 .AutoResizeColumns()
-                ' Column 4 (Cancelado) is filled in the loop but kept hidden.
-                .Columns(4).Visible = False
+                ' The Cancelado column is filled in the loop but kept hidden.
+                .Columns(ns_Cancelado).Visible = False
                 .RowsDefaultCellStyle.BackColor = Color.White
                 .AlternatingRowsDefaultCellStyle.BackColor = Color.Turquoise
             End With
             With Me.dgvSeriesRegistradas
                 Do While oDrP.Read
                     .Rows.Add()
-                    .Item(0, i).Value = oDrP.Item("Registro")
-                    .Item(1, i).Value = IIf(IsDBNull(oDrP.Item("Serie").ToString), "", oDrP.Item("Serie"))
-                    .Item(2, i).Value = IIf(oDrP.Item("Vendido"), "Si", "No")
-                    .Item(3, i).Value = IIf(oDrP.Item("Devuelto"), "Si", "No")
-                    .Item(4, i).Value = IIf(oDrP.Item("Cancelado"), "Si", "No")
+                    .Item(ns_Registro, i).Value = oDrP.Item("Registro")
+                    .Item(ns_Serie, i).Value = IIf(IsDBNull(oDrP.Item("Serie").ToString), "", oDrP.Item("Serie"))
+                    .Item(ns_Vendido, i).Value = IIf(oDrP.Item("Vendido"), "Si", "No")
+                    .Item(ns_Devuelto, i).Value = IIf(oDrP.Item("Devuelto"), "Si", "No")
+                    .Item(ns_Cancelado, i).Value = IIf(oDrP.Item("Cancelado"), "Si", "No")
                     i += 1
                 Loop
 

@@ -380,9 +380,9 @@ Partial Public Class ucMantProductos33
             .Columns.Add("Cancelado", "Cancelado")
             .Columns.Add("R.E.", "R.E.")
             .AutoResizeColumns()
-            ' Index 5 is the R.E. column only because of the order of the Add calls above.
+            ' ns_RegistroExt is the R.E. column only because of the order of the Add calls above.
             ' Inserting a column before it would hide the wrong one.
-            .Columns(5).Visible = False
+            .Columns(ns_RegistroExt).Visible = False
             .RowsDefaultCellStyle.BackColor = Color.White
 
             .AlternatingRowsDefaultCellStyle.BackColor = Color.Turquoise

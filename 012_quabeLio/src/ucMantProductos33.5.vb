@@ -254,20 +254,20 @@ Format(dsProductos.Tables("Productos").Rows(0).Item("Precio unitario"), "$###,##
                     ' RowCount is set to the full kit size so that cells 0 to 2 can be addressed
                     ' for every B below CantPdK.
                     .RowCount = CantPdK
-                    .Item(0, B).Value = row.Item("Producto de kit")
+                    .Item(pk_Producto, B).Value = row.Item("Producto de kit")
                     ' This makes one database query per kit component. When the component is not
                     ' found, its description cell stays empty.
                     RsDatosP = mdlDefinicionesGlobales.oMantProductos.ConsultaDatosProducto(mdlDefinicionesGlobales.pBaseDeDatos, mdlDefinicionesGlobales.pServidor, _
                             row.Item("Producto de kit").ToString.Trim)
                     If RsDatosP.HasRows Then
                         RsDatosP.Read()
-                        .Item(1, B).Value = Trim(RsDatosP.Item("Descripcion"))
+                        .Item(pk_Descripcion, B).Value = Trim(RsDatosP.Item("Descripcion"))
                     End If
                     RsDatosP.Close()
 
                     ' The quantity is shown with three decimals and thousands separators. For
                     ' example, 1234.5 gives "1,234.500".
-                    .Item(2, B).Value = Format(row.Item("Cantidad de productos"), "###,###,##0.000")
+                    .Item(pk_Cantidad, B).Value = Format(row.Item("Cantidad de productos"), "###,###,##0.000")
                     B = B + 1
                 End With
             Next
