@@ -55,7 +55,7 @@ Partial Public Class ucClientes
                 InicializarControl()
                 ControlesAgregaModifica()
                 btnCancelar.Enabled = False
-                pProcesoDeOperacion = 2
+                pProcesoDeOperacion = OPERACIONES.ALTAS
                 txtRFC.Select()
                 txtRFC.Focus()
                 ' DoEvents lets the focus move to txtRFC be processed before the setter returns.
@@ -229,7 +229,7 @@ Partial Public Class ucClientes
         ' finish the record first; in any other mode the click does nothing.
         If numCte > 0 Then
             btnAgregarCuentasClick()
-        ElseIf pProcesoDeOperacion = 2 Then
+        ElseIf pProcesoDeOperacion = OPERACIONES.ALTAS Then
             MsgBox("Aun no se tiene asignado un numero de cliente. Termine el ALTA del registro e Introduzca las cuentas utilizando el boton [Modificar Registro].")
         End If
     End Sub
@@ -303,7 +303,7 @@ Partial Public Class ucClientes
             If txtCliente.Text > 0.0 Then
                 ' Invoices load only for a positive customer number and in mode 3 or 0. A grid
                 ' that already has rows is reloaded only if the user answers Yes.
-                If pProcesoDeOperacion = 3 Or pProcesoDeOperacion = 0 Then
+                If pProcesoDeOperacion = OPERACIONES.CAMBIOS Or pProcesoDeOperacion = OPERACIONES.NINGUNA Then
                     If dgvVentas.RowCount > 0 Then
 
                         If MsgBox("El grid contiene informacion. Desea actualizarla", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "INFORMACION DE FACTURAS") = MsgBoxResult.Yes Then
@@ -493,7 +493,7 @@ Partial Public Class ucClientes
 
             ' In mode 3 the RFC is validated again only when it differs from RFCAnterior; an
             ' unchanged RFC skips validation.
-            If pProcesoDeOperacion = 3 Then
+            If pProcesoDeOperacion = OPERACIONES.CAMBIOS Then
                 If txtRFC.Text = RFCAnterior Then
                     'SIN CAMBIO
                 Else

@@ -48,7 +48,7 @@ Partial Public Class ucClientes
             If ArrPPredeterminado(cmbPais.SelectedIndex) Then
                 HabilitarInformacionDeExtranjero(False)
                 ' The RFC can be edited only in operation modes 2 and 3.
-                If pProcesoDeOperacion = 2 Or pProcesoDeOperacion = 3 Then
+                If pProcesoDeOperacion = OPERACIONES.ALTAS Or pProcesoDeOperacion = OPERACIONES.CAMBIOS Then
                     txtRFC.Enabled = True
                 Else
                     txtRFC.Enabled = False
@@ -470,7 +470,7 @@ Partial Public Class ucClientes
                 Case 4
                     MsgBox("Debe existir un guion separador entre la fecha y la homoclave del RFC", MsgBoxStyle.Exclamation, "FORMATO INCORRECTO XXXX-999999-XXX")
                 Case 5
-                    If pProcesoDeOperacion = 2 Then
+                    If pProcesoDeOperacion = OPERACIONES.ALTAS Then
                         MsgBox("El cliente ya se encuentra registrado con el numero: " & Cliente, MsgBoxStyle.Exclamation, "CLIENTE YA REGISTRADO")
                     Else
                         ' Outside mode 2, a duplicate reported by ValidarFormatoDeRFC is cleared
@@ -558,7 +558,7 @@ Partial Public Class ucClientes
                                 ' counts only when it belongs to a customer number other than the
                                 ' one in txtCliente, so a record keeps its own RFC. The result
                                 ' stays 0 in that case.
-                                If pProcesoDeOperacion = 2 Then
+                                If pProcesoDeOperacion = OPERACIONES.ALTAS Then
                                     Resultado = 5
                                     NumeroDeCliente = drDataReader("Cliente")
                                 Else

@@ -66,7 +66,7 @@ Partial Public Class ucClientes
         Dim DS As DataSet = Nothing
 
         Select Case pProcesoDeOperacion
-            Case 0
+            Case OPERACIONES.NINGUNA
                 If IsNumeric(txtCliente.Text) AndAlso txtCliente.Text > 0 Then
                     DS = oMantClientes.DSInformacionGeneralCliente(pBaseDeDatos, pServidor, txtCliente.Text)
                     ' A missing "Cliente" table and an empty one are both reported as a record
@@ -88,7 +88,7 @@ Partial Public Class ucClientes
                     MsgBox("Debe digitar un código de cliente", vbExclamation, "CÓDIGO DE CLIENTE")
                     txtCliente.Focus()
                 End If
-            Case 2
+            Case OPERACIONES.ALTAS
                 If ValidarInformacionIntroducida() Then
                     ' Only a return of 0 counts as saved. Any other value keeps the control open
                     ' in add mode with the entered data intact.
@@ -106,13 +106,13 @@ Partial Public Class ucClientes
                         End If
                     End If
                 End If
-            Case 3
+            Case OPERACIONES.CAMBIOS
                 If ValidarInformacionIntroducida() Then
                     If RegrabarRegistro() = 0 Then
                         RaiseEvent CerrarElControl()
                     End If
                 End If
-            Case 4
+            Case OPERACIONES.BAJAS
                 btnBorrarClick()
         End Select
     End Sub
@@ -169,7 +169,7 @@ Partial Public Class ucClientes
         If MsgBox("El registro será eliminado de la base de datos." & vbCrLf & vbCrLf & "Esto podría llevarse algo de tiempo" & vbCrLf & "desea continuar con la operación...?", vbOKCancel + vbQuestion + vbDefaultButton2, "BORRAR REGISTRO") = vbOK Then
             ' The mode is set to 4 before deleting. If the delete fails, a later Aceptar calls
             ' btnBorrarClick again.
-            pProcesoDeOperacion = 4
+            pProcesoDeOperacion = OPERACIONES.BAJAS
             rsGen = oMantClientes.BorrarCliente(pBaseDeDatos, pServidor, txtCliente.Text)
             ' Success is only a returned row whose Resultado is "OK". No rows, or any other value,
             ' is treated as a failure and the control stays open.
@@ -195,7 +195,7 @@ Partial Public Class ucClientes
         Dim rsGen As SqlDataReader = Nothing
         ' Only edit mode asks for confirmation and reloads the saved data. Every other mode just
         ' resets to the lookup layout.
-        If pProcesoDeOperacion = 3 Then
+        If pProcesoDeOperacion = OPERACIONES.CAMBIOS Then
             If MsgBox("Esta seguro de cancelar la edición. Los cambios realizados se perderán.", vbOKCancel + vbQuestion + vbDefaultButton2, "CANCELAR PROCESO") = vbOK Then
                 rsGen = oMantClientes.ConsultaDatosClientes(pBaseDeDatos, pServidor, txtCliente.Text)
                 If rsGen.HasRows Then
@@ -205,11 +205,11 @@ Partial Public Class ucClientes
                     ' both must fill the same controls.
                     MoverDatosRsAFormulario(rsGen)
                     ControlesEnOperacion()
-                    pProcesoDeOperacion = 0
+                    pProcesoDeOperacion = OPERACIONES.NINGUNA
                     btnModificar.Focus()
                 Else
                     ControlesInicioOperacion()
-                    pProcesoDeOperacion = 0
+                    pProcesoDeOperacion = OPERACIONES.NINGUNA
                     MsgBox("El registro no existe.", vbExclamation, "REGISTRO NO ENCONTRADO")
                     txtCliente.Focus()
                 End If
@@ -217,7 +217,7 @@ Partial Public Class ucClientes
             End If
         Else
             ControlesInicioOperacion()
-            pProcesoDeOperacion = 0
+            pProcesoDeOperacion = OPERACIONES.NINGUNA
             txtCliente.Focus()
         End If
     End Sub
@@ -227,7 +227,7 @@ Partial Public Class ucClientes
     End Sub
 
     Private Sub btnEmpresaClick()
-        If pProcesoDeOperacion = 2 Or pProcesoDeOperacion = 3 Then
+        If pProcesoDeOperacion = OPERACIONES.ALTAS Or pProcesoDeOperacion = OPERACIONES.CAMBIOS Then
             ActualizaInformacionDelCombo(btnEmpresa.Name)
         End If
     End Sub
@@ -262,13 +262,13 @@ Partial Public Class ucClientes
     Private Sub btnModificarClick()
         ' The mode must be set before ControlesAgregaModifica, which reads it to choose between
         ' the add and edit layouts.
-        pProcesoDeOperacion = 3
+        pProcesoDeOperacion = OPERACIONES.CAMBIOS
         ControlesAgregaModifica()
         txtRFC.Focus()
     End Sub
 
     Private Sub btnNuevoClick()
-        pProcesoDeOperacion = 2
+        pProcesoDeOperacion = OPERACIONES.ALTAS
         ControlesAgregaModifica()
         ' A new customer starts with number 0 until it is saved.
         txtCliente.Text = 0
@@ -295,7 +295,7 @@ Partial Public Class ucClientes
     Private Sub btnValidarRFCClick()
         Dim Formato As Integer
         Dim Clave As Integer = 0
-        If pProcesoDeOperacion = 2 Or pProcesoDeOperacion = 3 Then
+        If pProcesoDeOperacion = OPERACIONES.ALTAS Or pProcesoDeOperacion = OPERACIONES.CAMBIOS Then
             ' A blank RFC is ignored without any message.
             If Len(Trim(txtRFC.Text)) > 0 Then
                 ' Clave is filled only for code 5, which reports the existing customer number.
@@ -380,10 +380,10 @@ Partial Public Class ucClientes
     Private Sub ControlesAgregaModifica()
         txtCliente.Enabled = False
         btnBuscar.Enabled = False
-        If pProcesoDeOperacion = 2 Then
+        If pProcesoDeOperacion = OPERACIONES.ALTAS Then
             chkRegistroCancelado.Checked = False
             chkRegistroCancelado.Enabled = False
-        ElseIf pProcesoDeOperacion = 3 Then
+        ElseIf pProcesoDeOperacion = OPERACIONES.CAMBIOS Then
             chkRegistroCancelado.Enabled = True
         End If
         txtRFC.Enabled = True
@@ -393,7 +393,7 @@ Partial Public Class ucClientes
         txtNoExterior.Enabled = True
         txtNoInterior.Enabled = True
         cmbPais.Enabled = True
-        If pProcesoDeOperacion = 2 Then
+        If pProcesoDeOperacion = OPERACIONES.ALTAS Then
             cmbPais.SelectedIndex = Array.IndexOf(ArrPPredeterminado, True)
         End If
         cmbEstado.Enabled = True
@@ -421,11 +421,11 @@ Partial Public Class ucClientes
         End If
         dgvAddendas.Enabled = True
         ' The account statement is disabled while adding because the customer has no number yet.
-        If pProcesoDeOperacion = 2 Then
+        If pProcesoDeOperacion = OPERACIONES.ALTAS Then
             dtpFechaDesde.Enabled = False
             dtpFechaHasta.Enabled = False
             btnProcesar.Enabled = False
-        ElseIf pProcesoDeOperacion = 3 Then
+        ElseIf pProcesoDeOperacion = OPERACIONES.CAMBIOS Then
             dtpFechaDesde.Enabled = True
             dtpFechaHasta.Enabled = True
             btnProcesar.Enabled = True
