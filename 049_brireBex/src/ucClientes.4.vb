@@ -107,15 +107,15 @@ Partial Public Class ucClientes
                     dgvVentas.Rows.Add()
                     ' Columns 1 to 3 are read back by dgvVentas_CellClick as Almacen, Caja and
                     ' Operacion, so their positions must stay in step with it.
-                    dgvVentas(0, x).Value = oDataReaderDatosVentas("Secuencia")
-                    dgvVentas(1, x).Value = oDataReaderDatosVentas("Almacen").ToString.Trim
-                    dgvVentas(2, x).Value = oDataReaderDatosVentas("Caja").ToString.Trim
-                    dgvVentas(3, x).Value = oDataReaderDatosVentas("Operacion").ToString.Trim
-                    dgvVentas(4, x).Value = oDataReaderDatosVentas("Cliente").ToString.Trim
-                    dgvVentas(5, x).Value = oDataReaderDatosVentas("Nombre").ToString.Trim
-                    dgvVentas(6, x).Value = oDataReaderDatosVentas("Fecha de venta").ToString.Trim
-                    dgvVentas(7, x).Value = oDataReaderDatosVentas("Hora de venta").ToString.Trim
-                    dgvVentas(8, x).Value = Format(oDataReaderDatosVentas("Global de importe de venta"), "$###,###,###,##0.00")
+                    dgvVentas(gv_Secuencia, x).Value = oDataReaderDatosVentas("Secuencia")
+                    dgvVentas(gv_Almacen, x).Value = oDataReaderDatosVentas("Almacen").ToString.Trim
+                    dgvVentas(gv_Caja, x).Value = oDataReaderDatosVentas("Caja").ToString.Trim
+                    dgvVentas(gv_Operacion, x).Value = oDataReaderDatosVentas("Operacion").ToString.Trim
+                    dgvVentas(gv_Cliente, x).Value = oDataReaderDatosVentas("Cliente").ToString.Trim
+                    dgvVentas(gv_Nombre, x).Value = oDataReaderDatosVentas("Nombre").ToString.Trim
+                    dgvVentas(gv_Fecha, x).Value = oDataReaderDatosVentas("Fecha de venta").ToString.Trim
+                    dgvVentas(gv_Hora, x).Value = oDataReaderDatosVentas("Hora de venta").ToString.Trim
+                    dgvVentas(gv_TotalDeLaVenta, x).Value = Format(oDataReaderDatosVentas("Global de importe de venta"), "$###,###,###,##0.00")
                     x = x + 1
                 End If
                 Operacion = oDataReaderDatosVentas("Operacion")
@@ -132,9 +132,9 @@ Partial Public Class ucClientes
         If e.ColumnIndex >= 0 And e.RowIndex >= 0 Then
             If dgvVentas.Columns(e.ColumnIndex).Name = "Reimprimir" Then
                 Me.Cursor = Cursors.WaitCursor
-                Almacen = dgvVentas.Item(1, e.RowIndex).Value
-                Caja = dgvVentas.Item(2, e.RowIndex).Value
-                Operacion = dgvVentas.Item(3, e.RowIndex).Value
+                Almacen = dgvVentas.Item(gv_Almacen, e.RowIndex).Value
+                Caja = dgvVentas.Item(gv_Caja, e.RowIndex).Value
+                Operacion = dgvVentas.Item(gv_Operacion, e.RowIndex).Value
                 ' Reprints always use sequence 0.
                 GenerarReporteDeFactura(Almacen, Caja, Operacion)
                 Me.Cursor = Cursors.Default
