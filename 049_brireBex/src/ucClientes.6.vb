@@ -12,7 +12,7 @@ Partial Public Class ucClientes
 
     Public Sub InicializarControl()
         Dim drPais, drEstado, drMunicipios As DataRow
-        Dim rsPais, rsEmpresas As SqlClient.SqlDataReader
+        Dim rsAlmacen, rsEmpresas As SqlClient.SqlDataReader
         Dim xtrData As Xml.XmlTextReader = Nothing
         Dim ItemPais As Integer
 
@@ -143,11 +143,11 @@ Partial Public Class ucClientes
 		LlenarListasDePrecios()
 		' If the store has no row, the points system is treated as off and the utilities path
 		' stays unchanged.
-		rsPais = oMantAlmacenes.ConsultaDatosAlmacen(pBaseDeDatos, pServidor, pAlmacen)
-		If rsPais.HasRows Then
-			rsPais.Read()
-			RutaArchivoUtilerias = rsPais("Ruta de utilerias").ToString.Trim
-			If CBool(rsPais("Manejar sistema de puntos")) = True Then
+		rsAlmacen = oMantAlmacenes.ConsultaDatosAlmacen(pBaseDeDatos, pServidor, pAlmacen)
+		If rsAlmacen.HasRows Then
+			rsAlmacen.Read()
+			RutaArchivoUtilerias = rsAlmacen("Ruta de utilerias").ToString.Trim
+			If CBool(rsAlmacen("Manejar sistema de puntos")) = True Then
 				ManejaSistemaDePuntos = True
 				VerPuntosAcumulados(True)
 				HabilitarPuntosAcumulados(True)
@@ -161,7 +161,7 @@ Partial Public Class ucClientes
 			VerPuntosAcumulados(False)
 			HabilitarPuntosAcumulados(False)
 		End If
-		rsPais.Close()
+		rsAlmacen.Close()
 		' Cleared before any record is loaded, so RFCAnterior holds only the RFC read by
 		' MoverDatosRsAFormulario.
 		RFCAnterior = ""
