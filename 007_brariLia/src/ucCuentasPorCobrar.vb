@@ -57,7 +57,7 @@ Public Class ucCuentasPorCobrar
 
     ''' <summary>
     ''' Indexes into dgvCreditosPagados. The cancel handler reads the almacen, caja, operation,
-    ''' serie and folio at these positions by number.
+    ''' serie and folio at these positions.
     ''' </summary>
     Private Const cp_Cancelada As Integer = 0
     Private Const cp_ClaveDeCancelacion As Integer = 1
@@ -239,13 +239,13 @@ Public Class ucCuentasPorCobrar
                 Dim sMsgError As String = ""
                 Dim sMsgInnerException As String = ""
 
-                If IsNumeric(dgvCreditosPagados.Item(9, e.RowIndex).Value) Then iAlmacen = dgvCreditosPagados.Item(9, e.RowIndex).Value
-                If IsNumeric(dgvCreditosPagados.Item(10, e.RowIndex).Value) Then iCaja = dgvCreditosPagados.Item(10, e.RowIndex).Value
-                If IsNumeric(dgvCreditosPagados.Item(11, e.RowIndex).Value) Then dblOperacion = dgvCreditosPagados.Item(11, e.RowIndex).Value
+                If IsNumeric(dgvCreditosPagados.Item(cp_Almacen, e.RowIndex).Value) Then iAlmacen = dgvCreditosPagados.Item(cp_Almacen, e.RowIndex).Value
+                If IsNumeric(dgvCreditosPagados.Item(cp_Caja, e.RowIndex).Value) Then iCaja = dgvCreditosPagados.Item(cp_Caja, e.RowIndex).Value
+                If IsNumeric(dgvCreditosPagados.Item(cp_Operacion, e.RowIndex).Value) Then dblOperacion = dgvCreditosPagados.Item(cp_Operacion, e.RowIndex).Value
 
-                ' Column 0 holds the cancelled flag, so an invoice already marked cancelled is
+                ' cp_Cancelada holds the cancelled flag, so an invoice already marked cancelled is
                 ' left alone.
-                If dgvCreditosPagados.Item(0, e.RowIndex).Value = False Then
+                If dgvCreditosPagados.Item(cp_Cancelada, e.RowIndex).Value = False Then
                     Dim rspConsulta = Nothing
                     rspConsulta = MsgBox("La factura sera cancelada." & vbCrLf & vbCrLf & "Desea continuar...?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, "CANCELAR FACTURA")
                     If rspConsulta = MsgBoxResult.Ok Then
@@ -271,16 +271,16 @@ Public Class ucCuentasPorCobrar
                                 ' empty.
                                 sXMLCancelacion = clsCancelarCFDI.GenerarCancelacionCFDI33(pServidor,
                                                                                            pBaseDeDatos,
-                                                                                           Me.dgvCreditosPagados.Item(9, e.RowIndex).Value,
-                                                                                           Me.dgvCreditosPagados.Item(10, e.RowIndex).Value,
-                                                                                           Me.dgvCreditosPagados.Item(11, e.RowIndex).Value,
+                                                                                           Me.dgvCreditosPagados.Item(cp_Almacen, e.RowIndex).Value,
+                                                                                           Me.dgvCreditosPagados.Item(cp_Caja, e.RowIndex).Value,
+                                                                                           Me.dgvCreditosPagados.Item(cp_Operacion, e.RowIndex).Value,
                                                                                            0,
                                                                                            Me.dgvCreditosPagados.Item(cp_RFCEmisor, e.RowIndex).Value,
                                                                                            Me.dgvCreditosPagados.Item(cp_RFCReceptor, e.RowIndex).Value,
                                                                                            Me.dgvCreditosPagados.Item(cp_UUID, e.RowIndex).Value,
                                                                                            Me.dgvCreditosPagados.Item(cp_Total, e.RowIndex).Value,
-                                                                                           Me.dgvCreditosPagados.Item(13, e.RowIndex).Value,
-                                                                                           Me.dgvCreditosPagados.Item(12, e.RowIndex).Value,
+                                                                                           Me.dgvCreditosPagados.Item(cp_Folio, e.RowIndex).Value,
+                                                                                           Me.dgvCreditosPagados.Item(cp_Serie, e.RowIndex).Value,
                                                                                            False,
                                                                                            sSerie,
                                                                                            sMsgError,
@@ -292,9 +292,9 @@ Public Class ucCuentasPorCobrar
 
                                     Call oFactura.CancelarFacturaEmitida(pBaseDeDatos,
                                                                          pServidor,
-                                                                         Me.dgvCreditosPagados.Item(9, e.RowIndex).Value,
-                                                                         Me.dgvCreditosPagados.Item(10, e.RowIndex).Value,
-                                                                         Me.dgvCreditosPagados.Item(11, e.RowIndex).Value,
+                                                                         Me.dgvCreditosPagados.Item(cp_Almacen, e.RowIndex).Value,
+                                                                         Me.dgvCreditosPagados.Item(cp_Caja, e.RowIndex).Value,
+                                                                         Me.dgvCreditosPagados.Item(cp_Operacion, e.RowIndex).Value,
                                                                          0,
                                                                          sXMLCancelacion, sXMLOriginal, sSerie, sCodigoDeAutorizacion)
                                 Else
@@ -349,17 +349,16 @@ Public Class ucCuentasPorCobrar
 
                 Dim sMoneda = Nothing
 
-                ' Columns 5, 6, 7, 0 and 17 are cpp_Almacen, cpp_Caja, cpp_Operacion, cpp_Credito
-                ' and cpp_VersionCFDI. A key that is not numeric stays 0.
-                If IsNumeric(dgvCreditosPorPagar.Item(5, e.RowIndex).Value) Then iAlmacen = dgvCreditosPorPagar.Item(5, e.RowIndex).Value
-                If IsNumeric(dgvCreditosPorPagar.Item(6, e.RowIndex).Value) Then iCaja = dgvCreditosPorPagar.Item(6, e.RowIndex).Value
-                If IsNumeric(dgvCreditosPorPagar.Item(7, e.RowIndex).Value) Then dblOperacion = dgvCreditosPorPagar.Item(7, e.RowIndex).Value
-                If IsNumeric(dgvCreditosPorPagar.Item(0, e.RowIndex).Value) Then iCredito = dgvCreditosPorPagar.Item(0, e.RowIndex).Value
-                sVersionCFDI = dgvCreditosPorPagar.Item(17, e.RowIndex).Value
+                ' A key that is not numeric stays 0.
+                If IsNumeric(dgvCreditosPorPagar.Item(cpp_Almacen, e.RowIndex).Value) Then iAlmacen = dgvCreditosPorPagar.Item(cpp_Almacen, e.RowIndex).Value
+                If IsNumeric(dgvCreditosPorPagar.Item(cpp_Caja, e.RowIndex).Value) Then iCaja = dgvCreditosPorPagar.Item(cpp_Caja, e.RowIndex).Value
+                If IsNumeric(dgvCreditosPorPagar.Item(cpp_Operacion, e.RowIndex).Value) Then dblOperacion = dgvCreditosPorPagar.Item(cpp_Operacion, e.RowIndex).Value
+                If IsNumeric(dgvCreditosPorPagar.Item(cpp_Credito, e.RowIndex).Value) Then iCredito = dgvCreditosPorPagar.Item(cpp_Credito, e.RowIndex).Value
+                sVersionCFDI = dgvCreditosPorPagar.Item(cpp_VersionCFDI, e.RowIndex).Value
 
-                ' Column 18 is the Pagar button cell, whose text LlenarGridCreditos filled with
+                ' cpp_Pagar is the Pagar button cell, whose text LlenarGridCreditos filled with
                 ' the currency. An empty currency leaves sMoneda as Nothing.
-                If dgvCreditosPorPagar.Item(18, e.RowIndex).Value.ToString.Trim.Length > 0 Then sMoneda = dgvCreditosPorPagar.Item(18, e.RowIndex).Value
+                If dgvCreditosPorPagar.Item(cpp_Pagar, e.RowIndex).Value.ToString.Trim.Length > 0 Then sMoneda = dgvCreditosPorPagar.Item(cpp_Pagar, e.RowIndex).Value
 
                 Dim oMantCajas As New evdeRia.clsMantCajas
                 Dim rsCaja As SqlClient.SqlDataReader = Nothing
@@ -427,13 +426,13 @@ Public Class ucCuentasPorCobrar
                 Dim iCredito As Integer = 0
                 Dim sMoneda = Nothing
 
-                If IsNumeric(dgvCreditosPorPagar.Item(5, e.RowIndex).Value) Then iAlmacen = dgvCreditosPorPagar.Item(5, e.RowIndex).Value
-                If IsNumeric(dgvCreditosPorPagar.Item(6, e.RowIndex).Value) Then iCaja = dgvCreditosPorPagar.Item(6, e.RowIndex).Value
-                If IsNumeric(dgvCreditosPorPagar.Item(7, e.RowIndex).Value) Then dblOperacion = dgvCreditosPorPagar.Item(7, e.RowIndex).Value
-                If IsNumeric(dgvCreditosPorPagar.Item(0, e.RowIndex).Value) Then iCredito = dgvCreditosPorPagar.Item(0, e.RowIndex).Value
-                sVersionCFDI = dgvCreditosPorPagar.Item(17, e.RowIndex).Value
+                If IsNumeric(dgvCreditosPorPagar.Item(cpp_Almacen, e.RowIndex).Value) Then iAlmacen = dgvCreditosPorPagar.Item(cpp_Almacen, e.RowIndex).Value
+                If IsNumeric(dgvCreditosPorPagar.Item(cpp_Caja, e.RowIndex).Value) Then iCaja = dgvCreditosPorPagar.Item(cpp_Caja, e.RowIndex).Value
+                If IsNumeric(dgvCreditosPorPagar.Item(cpp_Operacion, e.RowIndex).Value) Then dblOperacion = dgvCreditosPorPagar.Item(cpp_Operacion, e.RowIndex).Value
+                If IsNumeric(dgvCreditosPorPagar.Item(cpp_Credito, e.RowIndex).Value) Then iCredito = dgvCreditosPorPagar.Item(cpp_Credito, e.RowIndex).Value
+                sVersionCFDI = dgvCreditosPorPagar.Item(cpp_VersionCFDI, e.RowIndex).Value
 
-                If dgvCreditosPorPagar.Item(18, e.RowIndex).Value.ToString.Trim.Length > 0 Then sMoneda = dgvCreditosPorPagar.Item(18, e.RowIndex).Value
+                If dgvCreditosPorPagar.Item(cpp_Pagar, e.RowIndex).Value.ToString.Trim.Length > 0 Then sMoneda = dgvCreditosPorPagar.Item(cpp_Pagar, e.RowIndex).Value
 
                 Dim oFormulario As New frmAbonosYProductos
 
