@@ -246,9 +246,7 @@ Public Class ucCuentasPorCobrar
                 ' cp_Cancelada holds the cancelled flag, so an invoice already marked cancelled is
                 ' left alone.
                 If dgvCreditosPagados.Item(cp_Cancelada, e.RowIndex).Value = False Then
-                    Dim rspConsulta = Nothing
-                    rspConsulta = MsgBox("La factura sera cancelada." & vbCrLf & vbCrLf & "Desea continuar...?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, "CANCELAR FACTURA")
-                    If rspConsulta = MsgBoxResult.Ok Then
+                    If MsgBox("La factura sera cancelada." & vbCrLf & vbCrLf & "Desea continuar...?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, "CANCELAR FACTURA") = MsgBoxResult.Ok Then
                         Dim oFormulario As New frmMotivo
                         With oFormulario
                             .Motivo = ""
