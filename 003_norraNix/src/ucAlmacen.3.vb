@@ -411,8 +411,7 @@ Partial Public Class ucAlmacen
                 .Description = " " + "Seleccionar la carpeta de utilerias para generacion de CFDI"
                 .SelectedPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal)
                 .ShowNewFolderButton = False
-                Dim res As DialogResult = .ShowDialog()
-                If res = DialogResult.OK Then
+                If .ShowDialog() = DialogResult.OK Then
                     ' Guarantees exactly one trailing backslash, which the handlers need because
                     ' they concatenate file names directly. For example "D:\Util" becomes
                     ' "D:\Util\" and the root "C:\" stays "C:\".
@@ -550,8 +549,7 @@ Partial Public Class ucAlmacen
                 .Description = " " + "Seleccionar la carpeta de resguardo de PDF's"
                 .SelectedPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.Personal)
                 .ShowNewFolderButton = False
-                Dim res As DialogResult = .ShowDialog()
-                If res = DialogResult.OK Then
+                If .ShowDialog() = DialogResult.OK Then
                     ' Same trailing backslash rule as the utilities folder, which the folder check
                     ' in btnValidaEmitirFacturas relies on when it drops the last character.
                     txtRutaPDF.Text = .SelectedPath.TrimEnd("\"c) & "\"

@@ -17,8 +17,7 @@ Partial Public Class ucAlmacen
                 .SelectedPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments)
                 ' Only folders that already exist can be picked.
                 .ShowNewFolderButton = False
-                Dim result As DialogResult = .ShowDialog()
-                If result = DialogResult.OK Then
+                If .ShowDialog() = DialogResult.OK Then
                     txtRutaXML.Text = .SelectedPath.TrimEnd("\"c) & "\"
                 End If
 
@@ -39,8 +38,7 @@ Partial Public Class ucAlmacen
                 .Description = " Seleccionar la carpeta de resguardo de LOG's"
                 .SelectedPath = System.Environment.GetFolderPath(System.Environment.SpecialFolder.MyDocuments)
                 .ShowNewFolderButton = False
-                Dim result As DialogResult = .ShowDialog()
-                If result = DialogResult.OK Then
+                If .ShowDialog() = DialogResult.OK Then
                     txtRutaLOGS.Text = .SelectedPath.TrimEnd("\"c) & "\"
                 End If
 
