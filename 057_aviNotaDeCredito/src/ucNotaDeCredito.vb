@@ -764,7 +764,7 @@ Public Class ucNotaDeCredito
         rs = oMantClientes.ConsultaDatosClientes(pBaseDeDatos, pServidor, NumeroDeCliente)
         If rs.HasRows Then
             rs.Read()
-            Nombre = CType(rs("Nombre").ToString.Trim, String)
+            Nombre = rs("Nombre").ToString.Trim
         End If
         rs.Close()
 
@@ -1318,7 +1318,7 @@ Public Class ucNotaDeCredito
                                                False, codigoError, mensajeError, strInnerError, ver)
                 ' Any non-empty code counts as a failure except "WARNING". A failure reverses the
                 ' saved note and skips sending it to the server.
-                If CType(codigoError.Trim, String) > "" Then
+                If codigoError.Trim > "" Then
                     If codigoError = "WARNING" Then
                         MsgBox("Mensaje de advertencia: [" & mensajeError & "]", MsgBoxStyle.OkOnly, "ADVERTENCIA")
                     Else
@@ -1327,8 +1327,8 @@ Public Class ucNotaDeCredito
                     End If
                 End If
 
-                If CType(Addenda, String) > "" Then
-                    If CType(codigoError.Trim, String) = "" Or CType(codigoError.Trim, String) = "WARNING" Then
+                If Addenda > "" Then
+                    If codigoError.Trim = "" Or codigoError.Trim = "WARNING" Then
                         Dim AvanceDeAddenda As Integer = 0
 
                         MsgBox("El cliente requiere el llenado de una Addenda para su facturacion. Se mostrará la ventana correspondiente.", MsgBoxStyle.Information, "ADDENDA REQUERIDA")
@@ -1342,7 +1342,7 @@ Public Class ucNotaDeCredito
                 End If
 
                 ' The note is sent only when generation gave no code or just a warning.
-                If CType(codigoError.Trim, String) = "" Or CType(codigoError.Trim, String) = "WARNING" Then
+                If codigoError.Trim = "" Or codigoError.Trim = "WARNING" Then
                     Dim MetodoDePago As String = ""
                     Dim NumeroDeCuenta As String = ""
                     EnviarNDCAlServidor(pBaseDeDatos, pServidor, CType(txtNotaDeCredito.Text, Integer), xMalFormado, xBienFormado, xSello, xCadenaOriginal, MetodoDePago, NumeroDeCuenta)
@@ -1391,7 +1391,7 @@ Public Class ucNotaDeCredito
 
         oImpNDC = New clsImprimirNotaDeCredito.clsImprimirNotaDeCredito
         oImpNDC.ImprimirNotaDeCredito(pServidor, pBaseDeDatos, pAlmacen, CType(txtNotaDeCredito.Text, Integer), "", CType("0", Integer))
-        If CType(xCodigoError.Trim, String) > "" Then
+        If xCodigoError.Trim > "" Then
             If xCodigoError = "WARNING" Then
                 MsgBox("Mensaje de advertencia: [" & xMensajeError & "]", MsgBoxStyle.OkOnly, "ADVERTENCIA")
             Else
