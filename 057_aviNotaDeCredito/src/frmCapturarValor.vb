@@ -1,4 +1,4 @@
-' Captura del importe de una factura de la nota de crédito (ucNotaDeCredito, columna gfsImporte): la forma que la parte llama y ninguna carpeta trae.
+' Captura del importe de una factura de la nota de crédito (ucNotaDeCredito, columna gfsImporte).
 ''' <summary>
 ''' Pide un valor partiendo de ValorEstablecido; SeleccionDeIngreso "P" lo pide como importe en pesos. Aceptar deja el
 ''' valor escrito en ValorEstablecido y "A" en tbSalir; cerrar o cancelar deja "S" y el valor como estaba.
