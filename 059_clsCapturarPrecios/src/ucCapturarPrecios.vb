@@ -19,8 +19,7 @@ Public Class ucCapturarPrecios
     Const ir_Impuesto As Integer = 0
     ''' <summary>
     ''' These indexes must match the order in which the designer adds the dgvImpRet columns,
-    ''' IRImpuesto through IRLocalOFederal. Other code also uses the literal positions 0 to 8 and
-    ''' Cells(2) for the same columns.
+    ''' IRImpuesto through IRLocalOFederal.
     ''' </summary>
     Const ir_Porcentaje As Integer = 1
     Const ir_IncluirImpuesto As Integer = 2
@@ -515,7 +514,7 @@ Public Class ucCapturarPrecios
     End Sub
 
     ''' <summary>
-    ''' Cells(2) is the IncluirImpuesto column. The total box gets 0 or 1 from the row just changed;
+    ''' The total box gets 0 or 1 from the row just changed;
     ''' a full count of checked rows is done only by SumarizaImpuestosRetenidos.
     ''' </summary>
     Private Sub dgvImpRet_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles dgvImpRet.CellValueChanged
@@ -524,7 +523,7 @@ Public Class ucCapturarPrecios
             '==> Verifica si es la columna de incluir impuesto.
             If e.ColumnIndex = ir_IncluirImpuesto Then
                 '==> Verifica si esta marcado para desmarcar impuesto o marcar impuesto.
-                If dgvImpRet.Rows(e.RowIndex).Cells(2).Value = False Then
+                If dgvImpRet.Rows(e.RowIndex).Cells(ir_IncluirImpuesto).Value = False Then
                     '==> Resta uno al sumarizador de impuestos.
                     txtTotImpRet.Text = 0
                 Else
@@ -541,7 +540,7 @@ Public Class ucCapturarPrecios
             '==> Verifica si es la columna de incluir impuesto.
             If e.ColumnIndex = it_IncluirImpuesto Then
                 '==> Verifica si esta marcado para desmarcar impuesto o marcar impuesto.
-                If dgvImpTra.Rows(e.RowIndex).Cells(2).Value = False Then
+                If dgvImpTra.Rows(e.RowIndex).Cells(it_IncluirImpuesto).Value = False Then
                     '==> Resta uno al sumarizador de impuestos.
                     txtTotImpTra.Text = 0
                 Else
@@ -848,8 +847,8 @@ Public Class ucCapturarPrecios
 
         '==> Para todas las columnas del 1 al Penultimo Renglon, despues del ultimo renglon pinta
         '    con el color en la ultima columna.
-        rg = fgListasDePrecios.GetCellRange(1, 9, fgListasDePrecios.Rows.Count - 1, 9)
-        ' Column 9 is fg_PrecioDeVenta. Only rows present at this moment get the gray style.
+        rg = fgListasDePrecios.GetCellRange(1, fg_PrecioDeVenta, fgListasDePrecios.Rows.Count - 1, fg_PrecioDeVenta)
+        ' Only rows present at this moment get the gray style.
         ' InicializarControl adds its rows before calling this, but rows added later by
         ' CargarInformacion are not painted, so KeyPress does not treat them as protected.
         rg.Style = fgListasDePrecios.Styles("PEGris")
@@ -1065,14 +1064,14 @@ Public Class ucCapturarPrecios
                 ' maximum "0", and the grid is disabled. Its include cell stays empty, which
                 ' compares as False, so it is never picked up as a selected tax.
                 .Rows.Add(New String(9) {})
-                .Item(0, 0).Value = ""      '==> Impuesto
-                .Item(1, 0).Value = ""      '==> Porcentaje
-                .Item(3, 0).Value = ""      '==> Descripcion.
-                .Item(4, 0).Value = ""      '==> Tipo (Fijo/Rango)
-                .Item(5, 0).Value = "0"     '==> Valor minimo.
-                .Item(6, 0).Value = "0"     '==> Valor Maximo.
-                .Item(7, 0).Value = ""      '==> Factor
-                .Item(8, 0).Value = ""      '==> Tipo (Local/Federal)
+                .Item(ir_Impuesto, 0).Value = ""      '==> Impuesto
+                .Item(ir_Porcentaje, 0).Value = ""      '==> Porcentaje
+                .Item(ir_Descripcion, 0).Value = ""      '==> Descripcion.
+                .Item(ir_RangoOFijo, 0).Value = ""      '==> Tipo (Fijo/Rango)
+                .Item(ir_ValorMinimo, 0).Value = "0"     '==> Valor minimo.
+                .Item(ir_ValorMaximo, 0).Value = "0"     '==> Valor Maximo.
+                .Item(ir_Factor, 0).Value = ""      '==> Factor
+                .Item(ir_LocalOFederal, 0).Value = ""      '==> Tipo (Local/Federal)
             End With
 
             '==> Inicializa etiqueta de impuestos retenidos
@@ -1094,14 +1093,14 @@ Public Class ucCapturarPrecios
             '==> Si no se tienen impuestos trasladados, establece renglon con datos vacios.
             With dgvImpTra
                 .Rows.Add(New String(9) {})
-                .Item(0, 0).Value = ""      '==> Impuesto
-                .Item(1, 0).Value = ""      '==> Porcentaje
-                .Item(3, 0).Value = ""      '==> Descripcion.
-                .Item(4, 0).Value = ""      '==> Tipo (Fijo/Rango)
-                .Item(5, 0).Value = "0"     '==> Valor minimo.
-                .Item(6, 0).Value = "0"     '==> Valor Maximo.
-                .Item(7, 0).Value = ""      '==> Factor
-                .Item(8, 0).Value = ""      '==> Tipo (Local/Federal)
+                .Item(it_Impuesto, 0).Value = ""      '==> Impuesto
+                .Item(it_Porcentaje, 0).Value = ""      '==> Porcentaje
+                .Item(it_Descripcion, 0).Value = ""      '==> Descripcion.
+                .Item(it_RangoOFijo, 0).Value = ""      '==> Tipo (Fijo/Rango)
+                .Item(it_ValorMinimo, 0).Value = "0"     '==> Valor minimo.
+                .Item(it_ValorMaximo, 0).Value = "0"     '==> Valor Maximo.
+                .Item(it_Factor, 0).Value = ""      '==> Factor
+                .Item(it_LocalOFederal, 0).Value = ""      '==> Tipo (Local/Federal)
             End With
 
             '==> Inicializa etiqueta de impuestos trasladados
@@ -1155,8 +1154,8 @@ Public Class ucCapturarPrecios
                 rsDataR.Read()
                 With dgvImpRet
                     For RowI = 0 To .RowCount - 1                                                              '==> Marca valores en el grid
-                        If .Item(0, RowI).Value = rsDataR("ClaveImpuesto") And .Item(1, RowI).Value = rsDataR("LlaveToC") Then
-                            .Item(2, RowI).Value = True                                                         '==> Incluir Impuesto
+                        If .Item(ir_Impuesto, RowI).Value = rsDataR("ClaveImpuesto") And .Item(ir_Porcentaje, RowI).Value = rsDataR("LlaveToC") Then
+                            .Item(ir_IncluirImpuesto, RowI).Value = True                                                         '==> Incluir Impuesto
                             Exit For
                         End If
                     Next
@@ -1193,15 +1192,15 @@ Public Class ucCapturarPrecios
             '==> Llena reglones del grid
             With dgvImpTra
                 .Rows.Add(New String(9) {})
-                .Item(0, renglon).Value = rsData("Impuesto").ToString.Trim
-                .Item(1, renglon).Value = rsData("Porcentaje").ToString.Trim                        '(Campo auxiliar)
-                .Item(2, renglon).Value = False
-                .Item(3, renglon).Value = rsData("Descripcion").ToString.Trim
-                .Item(4, renglon).Value = rsData("RangoOFijo").ToString.Trim                        '(Campo auxiliar)
-                .Item(5, renglon).Value = rsData("ValorMinimo").ToString.Trim
-                .Item(6, renglon).Value = rsData("ValorMaximo").ToString.Trim
-                .Item(7, renglon).Value = rsData("Factor").ToString.Trim                            '(Campo auxiliar)
-                .Item(8, renglon).Value = rsData("LocalOFederal").ToString.Trim                     '(Campo auxiliar)
+                .Item(it_Impuesto, renglon).Value = rsData("Impuesto").ToString.Trim
+                .Item(it_Porcentaje, renglon).Value = rsData("Porcentaje").ToString.Trim                        '(Campo auxiliar)
+                .Item(it_IncluirImpuesto, renglon).Value = False
+                .Item(it_Descripcion, renglon).Value = rsData("Descripcion").ToString.Trim
+                .Item(it_RangoOFijo, renglon).Value = rsData("RangoOFijo").ToString.Trim                        '(Campo auxiliar)
+                .Item(it_ValorMinimo, renglon).Value = rsData("ValorMinimo").ToString.Trim
+                .Item(it_ValorMaximo, renglon).Value = rsData("ValorMaximo").ToString.Trim
+                .Item(it_Factor, renglon).Value = rsData("Factor").ToString.Trim                            '(Campo auxiliar)
+                .Item(it_LocalOFederal, renglon).Value = rsData("LocalOFederal").ToString.Trim                     '(Campo auxiliar)
 
             End With
 
@@ -1219,8 +1218,8 @@ Public Class ucCapturarPrecios
                 While rsDataR.Read
                     With dgvImpTra
                         For RowI = 0 To .RowCount - 1                                                              '==> Marca valores en el grid
-                            If .Item(0, RowI).Value = rsDataR("ClaveImpuesto") And .Item(1, RowI).Value = rsDataR("Porcentaje") Then
-                                .Item(2, RowI).Value = True                                                         '==> Incluir Impuesto
+                            If .Item(it_Impuesto, RowI).Value = rsDataR("ClaveImpuesto") And .Item(it_Porcentaje, RowI).Value = rsDataR("Porcentaje") Then
+                                .Item(it_IncluirImpuesto, RowI).Value = True                                                         '==> Incluir Impuesto
                                 chkGravaImpuestos.Checked = True
                                 Exit For
                             End If
@@ -1632,7 +1631,7 @@ Public Class ucCapturarPrecios
         '==> Por cada uno de los renglones verifica si esta marcado en celda de seleccion.
         For Renglon = 0 To dgvImpRet.Rows.Count - 1
             ' A cell left empty, as in the placeholder row, evaluates as False and is not counted.
-            If dgvImpRet.Rows(Renglon).Cells(2).Value Then
+            If dgvImpRet.Rows(Renglon).Cells(ir_IncluirImpuesto).Value Then
                 '==> Marcado en celda de seleccion
                 TotalDeImpuestosRetenidos += 1
             End If
@@ -1650,7 +1649,7 @@ Public Class ucCapturarPrecios
 
         '==> Por cada uno de los renglones verifica si esta marcado en celda de seleccion.
         For Renglon = 0 To dgvImpTra.Rows.Count - 1
-            If dgvImpTra.Rows(Renglon).Cells(2).Value Then
+            If dgvImpTra.Rows(Renglon).Cells(it_IncluirImpuesto).Value Then
                 '==> Marcado en celda de seleccion
                 TotalDeImpuestosTrasladados += 1
             End If
