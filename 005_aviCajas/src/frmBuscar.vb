@@ -3,7 +3,7 @@ Public Class frmBuscar
     ''' <summary>
     ''' Hiding rather than closing keeps this form instance and its control alive.
     ''' </summary>
-    Private Sub UcClientes1_SeleccionTerminada() Handles UcBuscar1.SeleccionTerminada
+    Private Sub UcBuscar1_SeleccionTerminada() Handles UcBuscar1.SeleccionTerminada
         Me.Hide()
     End Sub
 

@@ -1,7 +1,7 @@
 Option Explicit On
 
 Public Class frmBuscar
-    Private Sub ucAbrirCaja_SeleccionTerminada() Handles UcBuscar1.SeleccionTerminada
+    Private Sub UcBuscar1_SeleccionTerminada() Handles UcBuscar1.SeleccionTerminada
         Me.Hide()
         Me.Dispose()
     End Sub
