@@ -247,12 +247,12 @@ Partial Public Class ucClientes
     ''' <summary>
     ''' Matches ignoring case with a 250 ms limit. A timeout counts as no match.
     ''' </summary>
-    Private Function ValidaPatronDeInformacionIngresada(ByVal Cuenta, ByVal Pattern) As Boolean
+    Private Function ValidaPatronDeInformacionIngresada(ByVal Informacion, ByVal Pattern) As Boolean
         'Verifica si la información cumple con las reglas de validación de las cuentas
         Dim rv As Boolean
         Dim bValidacionInicial As Boolean = True
         Try
-            rv = System.Text.RegularExpressions.Regex.IsMatch(Cuenta, Pattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase, TimeSpan.FromMilliseconds(250))
+            rv = System.Text.RegularExpressions.Regex.IsMatch(Informacion, Pattern, System.Text.RegularExpressions.RegexOptions.IgnoreCase, TimeSpan.FromMilliseconds(250))
         Catch e As System.Text.RegularExpressions.RegexMatchTimeoutException
             rv = False
         End Try
