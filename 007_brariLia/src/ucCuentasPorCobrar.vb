@@ -535,15 +535,15 @@ Public Class ucCuentasPorCobrar
     End Sub
 
     '////////////////////////////////////////////////////////////////////
-    Private Sub HabilitarControles(ByVal Proteger As Boolean)
+    Private Sub HabilitarControles(ByVal Habilitar As Boolean)
         ' Stays set around the Enabled change so that txtCliente_Validating ignores any validation
         ' the change triggers.
         ProtegiendoControles = True
 
         'Controles del encabezado
-        txtCliente.Enabled = Proteger
+        txtCliente.Enabled = Habilitar
 
-        btnAceptar.Enabled = Proteger
+        btnAceptar.Enabled = Habilitar
         ProtegiendoControles = False
     End Sub
 
