@@ -896,11 +896,7 @@ Public Class ucCuentasPorCobrar
     ''' Returns an open reader; the caller must close it.
     ''' </summary>
     Private Function ObtenerInformacionDeCreditos(ByVal NumeroDeCliente As Integer, ByVal TipoDeRegistros As String) As System.Data.SqlClient.SqlDataReader
-        Dim rsRegistro As SqlClient.SqlDataReader = Nothing
-
-        rsRegistro = oMantCXC.ConsultaCuentasPorCobrar(pBaseDeDatos, pServidor, pAlmacen, txtCliente.Text, TipoDeRegistros)
-
-        ObtenerInformacionDeCreditos = rsRegistro
+        ObtenerInformacionDeCreditos = oMantCXC.ConsultaCuentasPorCobrar(pBaseDeDatos, pServidor, pAlmacen, txtCliente.Text, TipoDeRegistros)
 
     End Function
 
