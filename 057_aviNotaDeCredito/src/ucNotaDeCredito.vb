@@ -274,7 +274,6 @@ Public Class ucNotaDeCredito
                     Dim Operacion As Int64 = 0
                     Dim Importe As Decimal = 0
                     Dim UUID As String = Nothing
-                    Dim SeleccionDeIngreso As String = "S"
 
                     If IsNumeric(dgvFacturasS(gfs_Almacen, e.RowIndex).Value) Then
                         Almacen = dgvFacturasS(gfs_Almacen, e.RowIndex).Value
@@ -310,9 +309,7 @@ Public Class ucNotaDeCredito
 
                         ' Only "A" in tbSalir applies the new amount. Any other value leaves the
                         ' row's amount and percentage unchanged, although the row stays yellow.
-                        SeleccionDeIngreso = .tbSalir.Text
-
-                        If SeleccionDeIngreso = "A" Then
+                        If .tbSalir.Text = "A" Then
 
                             Dim ImporteOriginal As Decimal = 0
                             Dim PorcentajeAntes As Decimal = 0
