@@ -82,13 +82,11 @@ Public Class frmAgregarCuentasFinancieras
     End Sub
 
     Private Sub txtCuenta_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtCuenta.Validating
-        Dim IsValid As Boolean
         ' A blank account may leave the field; the save click rejects it instead.
         If txtCuenta.Text.Trim > "" Then
             ' The pattern is anchored, so the whole text must be 10 to 50 letters, digits or
             ' underscores; "AB-1234567890" is rejected.
-            IsValid = ValidaCuentaEmisorReceptor(txtCuenta.Text.Trim, "^[A-Z0-9_]{10,50}$")
-            If IsValid = False Then
+            If ValidaCuentaEmisorReceptor(txtCuenta.Text.Trim, "^[A-Z0-9_]{10,50}$") = False Then
                 MsgBox("La cuenta especificada no cumple con las reglas de obligatoriedad publicadas en la página del SAT", MsgBoxStyle.Critical, "NUMERO DE CUENTA NO VALIDA")
                 e.Cancel = True
             End If
