@@ -43,8 +43,6 @@ Partial Public Class ucAlmacen
 
 #Region "Eventos de los controles"
     Private Sub btnAceptar_Click(sender As Object, e As EventArgs) Handles btnAceptar.Click
-        Dim Resultado As Long
-
         If ProcesoDeOperacion = EnEspera Then
             If Val(txtAlmacen.Text) > 0 Then
                 Dim rs As SqlDataReader = oMantAlmacenes.ConsultaDatosAlmacen(pBaseDeDatos, pServidor, CInt(Val(txtAlmacen.Text)))
@@ -63,8 +61,7 @@ Partial Public Class ucAlmacen
             End If
         ElseIf ProcesoDeOperacion = AgregandoRegistro Then
             If ValidarInformacionIntroducida() Then
-                Resultado = GrabarRegistro()
-                If Resultado > 0 Then RaiseEvent CerrarElControl()
+                If GrabarRegistro() > 0 Then RaiseEvent CerrarElControl()
             End If
         ElseIf ProcesoDeOperacion = ModificandoRegistro Then
             If ValidarInformacionIntroducida() Then
