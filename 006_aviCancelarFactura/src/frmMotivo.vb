@@ -1,4 +1,4 @@
-' Motivo de la cancelación de facturas (ucCancelarFacturaGlobal.CancelarFacturas): la variante de frmMotivo que la parte llama y ninguna carpeta trae.
+' Motivo de la cancelación de facturas (ucCancelarFacturaGlobal.CancelarFacturas).
 ''' <summary>
 ''' Pide la clave del SAT del motivo de cancelación, el motivo en texto y, para la clave "01" (emitido con
 ''' errores con relación), la factura del cliente que sustituye a la cancelada. Devuelve txtSalir "A" al

@@ -161,7 +161,7 @@ Public Class frmComplementarFactura
     End Sub
 
     ''' <summary>
-    ''' The Borrar button of a row takes that UUID off the list once the user confirms, as in 045's
+    ''' The Borrar button of a row takes that UUID off the list once the user confirms, as in
     ''' ucSeleccionDeImpresion; the row shows red while the question is open.
     ''' </summary>
     Private Sub dgvUUIDRelacionados_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvUUIDRelacionados.CellClick

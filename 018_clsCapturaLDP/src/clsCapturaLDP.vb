@@ -1,5 +1,5 @@
 ''' <summary>
-''' Hands one price-list row of a product (051 ucListasDePrecios, "Editar") to frmCapturaLDP, which saves it.
+''' Hands one price-list row of a product (ucListasDePrecios, "Editar") to frmCapturaLDP, which saves it.
 ''' ResultadoOK (mdlDefinicionesGlobales) is True afterwards when the row was saved.
 ''' </summary>
 Public Class clsCapturaLDP

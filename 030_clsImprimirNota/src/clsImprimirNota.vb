@@ -1,5 +1,4 @@
-' Impresión de la nota de venta (022 ucCaja.GenerarNota, 038 ucCXCDiaria.GenerarNota): la clase de la parte que ninguna carpeta
-' trae.
+' Impresión de la nota de venta (ucCaja.GenerarNota, ucCXCDiaria.GenerarNota).
 ''' <summary>
 ''' Imprime la nota de una venta en hoja, en la impresora predeterminada: pide antes el domicilio de entrega
 ''' (frmDomicilioDeEntrega) y pone el membrete y la leyenda de la caja (AVI003CAJ, evdeRia.clsDatosTicket), la venta con sus

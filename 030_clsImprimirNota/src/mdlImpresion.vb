@@ -1,4 +1,4 @@
-' Lo que comparten las clases de impresión (030 nota de venta, 072 ticket, 073 comprobante de pago, 074 nota de crédito): el
+' Lo que comparten las clases de impresión (nota de venta, ticket, comprobante de pago, nota de crédito): el
 ' acomodo de los renglones en Columnas caracteres y su envío a la impresora predeterminada.
 Public Module mdlImpresion
 
