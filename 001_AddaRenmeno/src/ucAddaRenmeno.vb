@@ -601,21 +601,21 @@ Public Class ucAddaRenmeno
             dgvDetalles.Rows.Add(parRenglon)
             For Columna As Integer = 0 To UBound(pDetalle, 1)
                 ' Maps source columns to grid columns: 0→0, 1→1, 3→2, 5→3, 4→4, 10→5, 7→6, 11→7,
-                ' 12→8. Case numbers equal the gc_ constants.
+                ' 12→8.
                 Select Case Columna
-                    Case 0 : dgvDetalles.Item(0, Renglon).Value = pDetalle(0, Renglon) 'numero
-                    Case 1 : dgvDetalles.Item(1, Renglon).Value = pDetalle(1, Renglon) 'codigo
-                    Case 3 : dgvDetalles.Item(2, Renglon).Value = pDetalle(3, Renglon) 'descripcion
-                    Case 5 : dgvDetalles.Item(3, Renglon).Value = pDetalle(5, Renglon) 'unidad
-                    Case 4 : dgvDetalles.Item(4, Renglon).Value = pDetalle(4, Renglon) 'cantidad
-                    Case 10 : dgvDetalles.Item(5, Renglon).Value = pDetalle(10, Renglon) 'precio sin iva
-                    Case 7 : dgvDetalles.Item(6, Renglon).Value = pDetalle(7, Renglon) ' precio con iva
-                    Case 11 : dgvDetalles.Item(7, Renglon).Value = pDetalle(11, Renglon) 'importe sin iva
-                    Case 12 : dgvDetalles.Item(8, Renglon).Value = pDetalle(12, Renglon) 'importe con iva
+                    Case gc_Secuencia : dgvDetalles.Item(0, Renglon).Value = pDetalle(gc_Secuencia, Renglon) 'numero
+                    Case gc_Producto : dgvDetalles.Item(1, Renglon).Value = pDetalle(gc_Producto, Renglon) 'codigo
+                    Case gc_Descripcion : dgvDetalles.Item(2, Renglon).Value = pDetalle(gc_Descripcion, Renglon) 'descripcion
+                    Case gc_Unidad : dgvDetalles.Item(3, Renglon).Value = pDetalle(gc_Unidad, Renglon) 'unidad
+                    Case gc_Cantidad : dgvDetalles.Item(4, Renglon).Value = pDetalle(gc_Cantidad, Renglon) 'cantidad
+                    Case gc_PrecioXUnidadSI : dgvDetalles.Item(5, Renglon).Value = pDetalle(gc_PrecioXUnidadSI, Renglon) 'precio sin iva
+                    Case gc_PrecioXUnidad : dgvDetalles.Item(6, Renglon).Value = pDetalle(gc_PrecioXUnidad, Renglon) ' precio con iva
+                    Case gc_TotalSI : dgvDetalles.Item(7, Renglon).Value = pDetalle(gc_TotalSI, Renglon) 'importe sin iva
+                    Case gc_Total : dgvDetalles.Item(8, Renglon).Value = pDetalle(gc_Total, Renglon) 'importe con iva
                     ' gc_ImpRet and gc_ImpTra are summed over all lines, e.g. 16.00 and 4.00 give
                     ' $20.00. Each value must convert to Decimal.
-                    Case 16 : ImpRet = ImpRet + pDetalle(16, Renglon)
-                    Case 17 : ImpTra = ImpTra + pDetalle(17, Renglon)
+                    Case gc_ImpRet : ImpRet = ImpRet + pDetalle(gc_ImpRet, Renglon)
+                    Case gc_ImpTra : ImpTra = ImpTra + pDetalle(gc_ImpTra, Renglon)
                 End Select
             Next
         Next
