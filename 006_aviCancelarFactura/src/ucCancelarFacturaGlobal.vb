@@ -91,10 +91,9 @@ Public Class ucCancelarFacturaGlobal
                 For Each r As DataGridViewRow In dgvFacturas.Rows
                     r.Cells(fac_Cancelar).Value = True
                     Cantidad += 1
-                    ' Column 8 is Total. Cells that are not numeric are counted but add nothing to
-                    ' the value.
-                    If IsNumeric(r.Cells(8).Value) Then
-                        Total += r.Cells(8).Value
+                    ' Cells that are not numeric are counted but add nothing to the value.
+                    If IsNumeric(r.Cells(fac_Total).Value) Then
+                        Total += r.Cells(fac_Total).Value
                     End If
                 Next
             Else
@@ -206,8 +205,8 @@ Public Class ucCancelarFacturaGlobal
         For Each r As DataGridViewRow In dgvFacturas.Rows
             If r.Cells(fac_Cancelar).Value = True Then
                 Cantidad += 1
-                If IsNumeric(r.Cells(8).Value) Then
-                    Total += r.Cells(8).Value
+                If IsNumeric(r.Cells(fac_Total).Value) Then
+                    Total += r.Cells(fac_Total).Value
                 End If
             End If
         Next
@@ -345,13 +344,13 @@ Public Class ucCancelarFacturaGlobal
                         RFCEmisor = fila.Cells(fac_RFCEmisor).Value
                         Primera = False
                     End If
-                    vFacturasACancelar(ele_Serie, UBound(vFacturasACancelar, 2)) = fila.Cells(3).Value
-                    vFacturasACancelar(ele_Folio, UBound(vFacturasACancelar, 2)) = fila.Cells(4).Value
+                    vFacturasACancelar(ele_Serie, UBound(vFacturasACancelar, 2)) = fila.Cells(fac_Serie).Value
+                    vFacturasACancelar(ele_Folio, UBound(vFacturasACancelar, 2)) = fila.Cells(fac_Folio).Value
                     vFacturasACancelar(ele_RFCReceptor, UBound(vFacturasACancelar, 2)) = fila.Cells(fac_RFCReceptor).Value
                     vFacturasACancelar(ele_UUID, UBound(vFacturasACancelar, 2)) = fila.Cells(fac_UUID).Value
                     ' Thousands separators are removed before sending, e.g. "1,234.50" becomes
                     ' "1234.50".
-                    vFacturasACancelar(ele_Total, UBound(vFacturasACancelar, 2)) = Replace(fila.Cells(8).Value.ToString.Trim, ",", "")
+                    vFacturasACancelar(ele_Total, UBound(vFacturasACancelar, 2)) = Replace(fila.Cells(fac_Total).Value.ToString.Trim, ",", "")
                     vFacturasACancelar(ele_ClaveDeCancelacion, UBound(vFacturasACancelar, 2)) = ClaveCancelacion
                     vFacturasACancelar(ele_FolioSustitucion, UBound(vFacturasACancelar, 2)) = UUIDSustitucion
                 End If
@@ -374,7 +373,7 @@ Public Class ucCancelarFacturaGlobal
                             For Each r As DataGridViewRow In dgvFacturas.Rows
                                 ' Rows are matched by folio alone, and only the first matching row
                                 ' is coloured.
-                                If r.Cells(4).Value = vFacturasACancelar(ele_Folio, k) Then
+                                If r.Cells(fac_Folio).Value = vFacturasACancelar(ele_Folio, k) Then
                                     r.DefaultCellStyle.BackColor = Color.Orange
                                     dgvFacturas.FirstDisplayedScrollingRowIndex = r.Index
                                     ' Controla los eventos de Windows que lleguen a la cola del interprete
