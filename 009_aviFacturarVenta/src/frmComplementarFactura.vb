@@ -149,11 +149,11 @@ Public Class frmComplementarFactura
                     If ArrUUID(i) > "" Then
                         dgvUUIDRelacionados.Rows.Add()
                         x = dgvUUIDRelacionados.Rows.Count - 1
-                        dgvUUIDRelacionados(0, x).Value = ArrAlm(i)
-                        dgvUUIDRelacionados(1, x).Value = ArrCja(i)
-                        dgvUUIDRelacionados(2, x).Value = ArrOpe(i)
-                        dgvUUIDRelacionados(3, x).Value = ArrUUID(i)
-                        dgvUUIDRelacionados(4, x).Value = ""
+                        dgvUUIDRelacionados(dgv_Almacen, x).Value = ArrAlm(i)
+                        dgvUUIDRelacionados(dgv_Caja, x).Value = ArrCja(i)
+                        dgvUUIDRelacionados(dgv_Operacion, x).Value = ArrOpe(i)
+                        dgvUUIDRelacionados(dgv_UUID, x).Value = ArrUUID(i)
+                        dgvUUIDRelacionados(dgv_Borrar, x).Value = ""
                     End If
                 Next
             End If
@@ -235,11 +235,11 @@ Public Class frmComplementarFactura
                     ReDim ArrRelacionados(3, dgvUUIDRelacionados.Rows.Count - 1)
                     For i = 0 To dgvUUIDRelacionados.Rows.Count - 1
                         ' A row with an empty UUID keeps its column, but the cells stay Nothing.
-                        If dgvUUIDRelacionados(3, i).Value > "" Then
-                            ArrRelacionados(0, i) = dgvUUIDRelacionados(0, i).Value
-                            ArrRelacionados(1, i) = dgvUUIDRelacionados(1, i).Value
-                            ArrRelacionados(2, i) = dgvUUIDRelacionados(2, i).Value
-                            ArrRelacionados(3, i) = dgvUUIDRelacionados(3, i).Value
+                        If dgvUUIDRelacionados(dgv_UUID, i).Value > "" Then
+                            ArrRelacionados(0, i) = dgvUUIDRelacionados(dgv_Almacen, i).Value
+                            ArrRelacionados(1, i) = dgvUUIDRelacionados(dgv_Caja, i).Value
+                            ArrRelacionados(2, i) = dgvUUIDRelacionados(dgv_Operacion, i).Value
+                            ArrRelacionados(3, i) = dgvUUIDRelacionados(dgv_UUID, i).Value
                         End If
                     Next
                     ' When TipoDeRelacion is empty, pUUIDRelacionados keeps whatever it held
