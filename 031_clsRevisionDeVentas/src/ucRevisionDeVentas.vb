@@ -489,11 +489,9 @@ Public Class ucRevisionDeVentas
                             Contador = 0
                         End If
 
-                        ' Index 8 is the position of dgv_VProcesar in the sale layout. It must
-                        ' move with that constant if the columns change.
-                        If dgvMovimientos.Rows(e.RowIndex).Cells(8).Value = True Then
+                        If dgvMovimientos.Rows(e.RowIndex).Cells(dgv_VProcesar).Value = True Then
                             Contador += 1
-                        ElseIf dgvMovimientos.Rows(e.RowIndex).Cells(8).Value = False Then
+                        ElseIf dgvMovimientos.Rows(e.RowIndex).Cells(dgv_VProcesar).Value = False Then
                             Contador -= 1
                         End If
                         txtAplicar.Text = Contador
