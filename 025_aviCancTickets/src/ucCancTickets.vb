@@ -139,9 +139,9 @@ Public Class ucCancTickets
         If Almacen > 0 And Caja > 0 And Operacion > 0 Then
             If rbtnNormales.Checked = True Then 'está cancelando un ticket
                 Respuesta = MsgBox("El ticket sera cancelado y los productos serán" & vbCrLf & "reintegrados a la existencia." & vbCrLf & vbCrLf & "Desea continuar...?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, "CANCELAR TICKET")
-                ' 1 is the OK button. DefaultButton2 makes Cancel the default, so pressing Enter
-                ' does not change the ticket.
-                If Respuesta = 1 Then
+                ' DefaultButton2 makes Cancel the default, so pressing Enter does not change the
+                ' ticket.
+                If Respuesta = MsgBoxResult.Ok Then
                     'actualiza datos de la OpCaja
                     oMantOpCaja.CancelarDescancelarVenta(pBaseDeDatos, pServidor, Almacen, Caja, Operacion, 1, pNombreDeUsuario, Format(Now, "yyyy-MM-dd")).Close()
                     'actualiza el status del numero de serie correspondiente al ticket consultado
@@ -153,7 +153,7 @@ Public Class ucCancTickets
                 End If
             Else ' está descancelando un ticket
                 Respuesta = MsgBox("El ticket sera descancelado y los productos serán" & vbCrLf & "restados a la existencia." & vbCrLf & vbCrLf & "Desea continuar...?", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton2, "DESCANCELAR TICKET")
-                If Respuesta = 1 Then
+                If Respuesta = MsgBoxResult.Ok Then
                     'actualiza datos de la OpCaja
                     oMantOpCaja.CancelarDescancelarVenta(pBaseDeDatos, pServidor, Almacen, Caja, Operacion, 0, pNombreDeUsuario, Format(Now, "yyyy-MM-dd")).Close()
                     'actualiza el status del numero de serie correspondiente al ticket consultado
