@@ -74,8 +74,8 @@ Public Class ucConsPrecios
         UcCapturarPrecios1.Producto = ""
         ' The exchange-rate arrays are only valid after LlenarComboTdMDS has run, so these
         ' assignments must come after it.
-        UcCapturarPrecios1.ArrTdMC = CType(ArrTdMC, Object)
-        UcCapturarPrecios1.ArrTdMV = CType(ArrTdMV, Object)
+        UcCapturarPrecios1.ArrTdMC = ArrTdMC
+        UcCapturarPrecios1.ArrTdMV = ArrTdMV
         UcCapturarPrecios1.TipoDeMoneda = CStr(0)
         UcCapturarPrecios1.PrecioDeLista = 0
         UcCapturarPrecios1.Descuento1 = 0
