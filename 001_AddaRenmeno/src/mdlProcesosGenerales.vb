@@ -67,24 +67,24 @@ Module mdlProcesosGenerales
                 ' default values: Nothing or 0.
                 For iGD As Integer = 0 To UBound(xDetalle, 1)
                     Select Case (iGD)
-                        Case 0
-                            Detalle.noLineaArticulo(jGD) = xDetalle(0, jGD)
-                        Case 1
-                            Detalle.codigoArticulo(jGD) = xDetalle(1, jGD)
-                        Case 2
-                            Detalle.descripcion(jGD) = xDetalle(2, jGD)
-                        Case 3
-                            Detalle.unidad(jGD) = xDetalle(3, jGD)
-                        Case 4
-                            Detalle.cantidad(jGD) = xDetalle(4, jGD)
-                        Case 5
-                            Detalle.precioSinIVA(jGD) = xDetalle(5, jGD)
-                        Case 6
-                            Detalle.precioConIVA(jGD) = xDetalle(6, jGD)
-                        Case 7
-                            Detalle.importeSinIVA(jGD) = xDetalle(7, jGD)
-                        Case 8
-                            Detalle.importeConIVA(jGD) = xDetalle(8, jGD)
+                        Case gd_Secuencia
+                            Detalle.noLineaArticulo(jGD) = xDetalle(gd_Secuencia, jGD)
+                        Case gd_Producto
+                            Detalle.codigoArticulo(jGD) = xDetalle(gd_Producto, jGD)
+                        Case gd_Descripcion
+                            Detalle.descripcion(jGD) = xDetalle(gd_Descripcion, jGD)
+                        Case gd_Unidad
+                            Detalle.unidad(jGD) = xDetalle(gd_Unidad, jGD)
+                        Case gd_Cantidad
+                            Detalle.cantidad(jGD) = xDetalle(gd_Cantidad, jGD)
+                        Case gd_PrecioXUnidadSI
+                            Detalle.precioSinIVA(jGD) = xDetalle(gd_PrecioXUnidadSI, jGD)
+                        Case gd_PrecioXUnidad
+                            Detalle.precioConIVA(jGD) = xDetalle(gd_PrecioXUnidad, jGD)
+                        Case gd_TotalSI
+                            Detalle.importeSinIVA(jGD) = xDetalle(gd_TotalSI, jGD)
+                        Case gd_Total
+                            Detalle.importeConIVA(jGD) = xDetalle(gd_Total, jGD)
                     End Select
                 Next
             Next
