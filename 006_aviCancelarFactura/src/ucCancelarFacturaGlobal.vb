@@ -359,13 +359,13 @@ Public Class ucCancelarFacturaGlobal
             For k = 0 To UBound(vFacturasACancelar, 2)
                 ErrNumero = ""
                 ErrDescripcion = ""
-                Dim io As New clsFactura.clsGenerarCancelacion40
-                sCancelacion = io.GenerarCancelacionGlobalCFDI40(pServidor, pBaseDeDatos, pAlmacen, vFacturasACancelar(ele_Serie, k), vFacturasACancelar(ele_Folio, k), RFCEmisor, vFacturasACancelar(ele_RFCReceptor, k), Now, vFacturasACancelar(ele_UUID, k), vFacturasACancelar(ele_Total, k), vFacturasACancelar(ele_ClaveDeCancelacion, k), vFacturasACancelar(ele_FolioSustitucion, k), False, XmlURIRespuestaCancelacion, ErrNumero, ErrDescripcion)
+                Dim oCancelacion As New clsFactura.clsGenerarCancelacion40
+                sCancelacion = oCancelacion.GenerarCancelacionGlobalCFDI40(pServidor, pBaseDeDatos, pAlmacen, vFacturasACancelar(ele_Serie, k), vFacturasACancelar(ele_Folio, k), RFCEmisor, vFacturasACancelar(ele_RFCReceptor, k), Now, vFacturasACancelar(ele_UUID, k), vFacturasACancelar(ele_Total, k), vFacturasACancelar(ele_ClaveDeCancelacion, k), vFacturasACancelar(ele_FolioSustitucion, k), False, XmlURIRespuestaCancelacion, ErrNumero, ErrDescripcion)
                 ' The database is updated only when the tax service returned no error number and
                 ' no description. A failed call leaves the database record untouched.
                 If ErrNumero.Trim = "" And ErrDescripcion.Trim = "" Then
-                    Dim io1 As New evdeRia.clsMantFacturas
-                    mcdReader = io1.CancelarFacturaGlobalEmitida(pBaseDeDatos, pServidor, pAlmacen, vFacturasACancelar(ele_Serie, k), vFacturasACancelar(ele_Folio, k), sCancelacion, ClaveCancelacion, XmlURIRespuestaCancelacion, MotivoCancelacion)
+                    Dim oMantFacturas As New evdeRia.clsMantFacturas
+                    mcdReader = oMantFacturas.CancelarFacturaGlobalEmitida(pBaseDeDatos, pServidor, pAlmacen, vFacturasACancelar(ele_Serie, k), vFacturasACancelar(ele_Folio, k), sCancelacion, ClaveCancelacion, XmlURIRespuestaCancelacion, MotivoCancelacion)
                     ' If the update returns no rows, no message is shown for that invoice.
                     If mcdReader.HasRows Then
                         mcdReader.Read()
