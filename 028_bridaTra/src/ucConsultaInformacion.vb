@@ -45,7 +45,7 @@ Public Class ucConsultaInformacion
 
     Private Sub MoverDatosRsAFormulario()
         Dim rs As SqlDataReader = Nothing
-        Dim rsconexion As SqlDataReader = Nothing
+        Dim rsEmpresa As SqlDataReader = Nothing
 
         ' Clearing comes first so an early exit never leaves the previous supplier's data on
         ' screen.
@@ -76,12 +76,12 @@ Public Class ucConsultaInformacion
         ' Company name is looked up only when the supplier has one; with no company row txtEmpresa
         ' stays empty.
         If Not IsDBNull(rs.Item("Empresa")) Then
-            rsconexion = oMantEmpresas.ConsultaDatosEmpresa(pBaseDeDatos, pServidor, rs.Item("Empresa"))
-            If rsconexion.HasRows Then
-                rsconexion.Read()
-                txtEmpresa.Text = rsconexion.Item("Nombre")
+            rsEmpresa = oMantEmpresas.ConsultaDatosEmpresa(pBaseDeDatos, pServidor, rs.Item("Empresa"))
+            If rsEmpresa.HasRows Then
+                rsEmpresa.Read()
+                txtEmpresa.Text = rsEmpresa.Item("Nombre")
             End If
-            rsconexion.Close()
+            rsEmpresa.Close()
         End If
 
         txtCalle.Text = IIf(Len(rs.Item("Calle").ToString.Trim) = 0, "", rs.Item("Calle").ToString.Trim)
