@@ -205,7 +205,7 @@ Public Class ucBorraInformacion
         Me.dgvVentas.Visible = False
         Me.dgvVentas.Rows.Clear()
         If rsVentas.HasRows Then
-            MoverDatosListasDePreciosBase(rsVentas)
+            MoverDatosDeVentas(rsVentas)
         Else
             ' This placeholder row is never painted, so it is skipped unless the operator marks
             ' it.
@@ -216,7 +216,7 @@ Public Class ucBorraInformacion
         Me.Cursor = Cursors.Default
         Me.dgvVentas.Visible = True
     End Sub
-    Private Sub MoverDatosListasDePreciosBase(rsVentas As SqlDataReader)
+    Private Sub MoverDatosDeVentas(rsVentas As SqlDataReader)
         Me.Cursor = Cursors.WaitCursor
         Me.dgvVentas.Visible = False
         ' Without the new-record row, RowCount - 1 below is the row just added, also on the first search.
