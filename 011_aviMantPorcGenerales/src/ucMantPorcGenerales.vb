@@ -58,8 +58,8 @@ Partial Public Class ucMantPorcGenerales
                     bGrabado = GrabarRegistro()
                     If bGrabado Then
                         Call ControlesInicioOperacion()
-                        ' Zero is EnEspera, so the next Aceptar performs a lookup again.
-                        ProcesoDeOperacion = 0
+                        ' The next Aceptar performs a lookup again.
+                        ProcesoDeOperacion = EnEspera
                         txtListaDePrecios.Focus()
                     End If
                 End If
@@ -70,7 +70,7 @@ Partial Public Class ucMantPorcGenerales
                         bGrabado = RegrabarRegistro()
                         If bGrabado Then
                             Call ControlesInicioOperacion()
-                            ProcesoDeOperacion = 0
+                            ProcesoDeOperacion = EnEspera
                             txtListaDePrecios.Focus()
                         End If
                     End If
