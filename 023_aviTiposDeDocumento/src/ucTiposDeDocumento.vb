@@ -134,11 +134,11 @@ Public Class ucTiposDeDocumento
             If Registros.HasRows = True Then
                 MoverDatosRsAFormulario(Registros)
                 ControlesEnOperacion()
-                ProcesoDeOperacion = 0
+                ProcesoDeOperacion = EnEspera
                 btnModificar.Focus()
             Else
                 ControlesInicioOperacion()
-                ProcesoDeOperacion = 0
+                ProcesoDeOperacion = EnEspera
                 txtNumero.Text = 0
                 txtDescripcion.Text = ""
                 txtNumero.Focus()
@@ -146,7 +146,7 @@ Public Class ucTiposDeDocumento
             Registros.Close()
         Else
             ControlesInicioOperacion()
-            ProcesoDeOperacion = 0
+            ProcesoDeOperacion = EnEspera
             txtNumero.Text = 0
             txtDescripcion.Text = ""
             txtNumero.Focus()
@@ -371,7 +371,7 @@ Public Class ucTiposDeDocumento
     ''' </summary>
     Public Sub InicializarControl()
         ControlesInicioOperacion()
-        ProcesoDeOperacion = 0
+        ProcesoDeOperacion = EnEspera
         txtDescripcion.Text = ""
     End Sub
 
