@@ -28,7 +28,7 @@ Public Class ucTallas
     Private oConsTallas As New evdeRia.clsConsTallas
     Private oProcGrales As New clsProcGenerales.clsProcGenerales
 
-    Private rsMarcas As SqlDataReader = Nothing
+    Private rsTallas As SqlDataReader = Nothing
 
 
     'Controles de no, cerrando el control se cierra la pestaña.
@@ -108,10 +108,10 @@ Public Class ucTallas
     Private Sub txtNumero_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtNumero.KeyPress
         ' Character code 13 is the Enter key, so Enter in the number box runs Aceptar instead of
         ' being typed.
-        Const tabulador As Short = 13
+        Const TeclaEnter As Short = 13
         Dim KeyAscii As Short = CShort(Asc(UCase(e.KeyChar)))
 
-        If KeyAscii = tabulador Then
+        If KeyAscii = TeclaEnter Then
             btnAceptar_Click(sender, e)
         Else
             ' A returned 0 is treated as a rejected key, and Handled keeps it out of the box.
@@ -246,16 +246,16 @@ Public Class ucTallas
         ' the reset states put in the box, counts as no number entered.
         If pProcesoDeOperacion = EnEspera Then     'Accion cuando se desencadena el botón buscar, verifica que el registro exista.
             If IsNumeric(txtNumero.Text) AndAlso CDbl(txtNumero.Text) > 0 Then
-                rsMarcas = oMantTallas.ConsultaDatosTallas(pBaseDeDatos, pServidor, CLng(txtNumero.Text))
-                If rsMarcas.HasRows Then
-                    MoverDatosRsAFormulario(rsMarcas)
+                rsTallas = oMantTallas.ConsultaDatosTallas(pBaseDeDatos, pServidor, CLng(txtNumero.Text))
+                If rsTallas.HasRows Then
+                    MoverDatosRsAFormulario(rsTallas)
                     ControlesEnOperacion()
                     btnModificar.Focus()
                 Else
                     MsgBox("El registro no existe.", MsgBoxStyle.Exclamation, "REGISTRO NO ENCONTRADO")
                     txtNumero.Focus()
                 End If
-                rsMarcas.Close()
+                rsTallas.Close()
             Else
                 MsgBox("Debe digitar un código de documento", MsgBoxStyle.Exclamation, "CÓDIGO DE DOCUMENTO")
                 txtNumero.Focus()
@@ -310,14 +310,14 @@ Public Class ucTallas
         Else
             ' Answering No reloads the record and returns to the browse layout in EnEspera, so a
             ' delete opened through InicializarControl falls back to viewing.
-            rsMarcas = oMantTallas.ConsultaDatosTallas(pBaseDeDatos, pServidor, CLng(txtNumero.Text))
-            If rsMarcas.HasRows Then
-                MoverDatosRsAFormulario(rsMarcas)
+            rsTallas = oMantTallas.ConsultaDatosTallas(pBaseDeDatos, pServidor, CLng(txtNumero.Text))
+            If rsTallas.HasRows Then
+                MoverDatosRsAFormulario(rsTallas)
                 ControlesEnOperacion()
                 pProcesoDeOperacion = EnEspera
                 btnModificar.Focus()
             End If
-            rsMarcas.Close()
+            rsTallas.Close()
         End If
 
 
