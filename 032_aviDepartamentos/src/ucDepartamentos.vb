@@ -20,7 +20,7 @@ Public Class ucDepartamentos
     Dim oMantDepartamentos As New evdeRia.clsMantDepartamentos
     Dim oProcGrales As New clsProcGenerales.clsProcGenerales
 
-    Dim rsDocumentos As SqlDataReader = Nothing
+    Dim rsDepartamentos As SqlDataReader = Nothing
 
 
     'EVENTOS--------------------------------------------------------------------
@@ -159,18 +159,18 @@ Public Class ucDepartamentos
     End Sub
 
     Private Sub txtNumero_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNumero.KeyPress
-        Dim numero As Int16
+        Dim KeyAscii As Int16
 
-        numero = Asc(UCase(e.KeyChar))
+        KeyAscii = Asc(UCase(e.KeyChar))
 
         ' Enter (13) acts like Aceptar. Any other key is passed to SoloNumeros, and a return of 0
         ' discards the keystroke.
-        If numero = 13 Then
+        If KeyAscii = 13 Then
             btnAceptarClick()
         Else
-            numero = oProcGrales.SoloNumeros(numero, True)
+            KeyAscii = oProcGrales.SoloNumeros(KeyAscii, True)
 
-            If numero = 0 Then
+            If KeyAscii = 0 Then
                 e.Handled = True
             End If
         End If
@@ -200,16 +200,16 @@ Public Class ucDepartamentos
             ' Only a number above 0 triggers a lookup. A 0, as left by ControlesInicioOperacion,
             ' shows the message instead.
             If IsNumeric(txtNumero.Text) AndAlso txtNumero.Text > 0 Then
-                rsDocumentos = oMantDepartamentos.ConsultaDatosDepartamento(pBaseDeDatos, pServidor, CInt(txtNumero.Text))
-                If rsDocumentos.HasRows Then
-                    MoverDatosRsAFormulario(rsDocumentos)
+                rsDepartamentos = oMantDepartamentos.ConsultaDatosDepartamento(pBaseDeDatos, pServidor, CInt(txtNumero.Text))
+                If rsDepartamentos.HasRows Then
+                    MoverDatosRsAFormulario(rsDepartamentos)
                     ControlesEnOperacion()
                     btnModificar.Focus()
                 Else
                     MsgBox("El registro no existe.", MsgBoxStyle.Exclamation, "REGISTRO NO ENCONTRADO")
                     txtNumero.Focus()
                 End If
-                rsDocumentos.Close()
+                rsDepartamentos.Close()
             Else
                 MsgBox("Debe digitar un código de documento", MsgBoxStyle.Exclamation, "CÓDIGO DE DOCUMENTO")
                 txtNumero.Focus()
