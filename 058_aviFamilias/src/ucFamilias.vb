@@ -137,23 +137,23 @@ Public Class ucFamilias
     End Sub
 
     Private Sub txtDescripcion_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtDescripcion.KeyPress
-        Dim acceso As Short
+        Dim KeyAscii As Short
         ' Code 13 is Enter. Pressing it in the description acts like the Aceptar button for the
         ' current mode.
-        acceso = Asc(UCase(e.KeyChar))
-        acceso = Asc(UCase(Chr(acceso)))
-        If acceso = 13 Then
+        KeyAscii = Asc(UCase(e.KeyChar))
+        KeyAscii = Asc(UCase(Chr(KeyAscii)))
+        If KeyAscii = 13 Then
             Call btnAceptar_Click(sender, e)
         End If
     End Sub
 
     Private Sub txtNumero_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtNumero.KeyPress
         'Esta rutina inmediatamente valida si el usuario presiono ENTER
-        Dim acceso As Short
+        Dim KeyAscii As Short
         ' Enter in the number box triggers the lookup while the mode is EnEspera.
-        acceso = Asc(UCase(e.KeyChar))
+        KeyAscii = Asc(UCase(e.KeyChar))
 
-        If acceso = 13 Then
+        If KeyAscii = 13 Then
             Call btnAceptar_Click(sender, e)
         End If
     End Sub
