@@ -7,7 +7,7 @@ Public Class clsRptNotaDeCredito
     ''' stay as they are.
     ''' </summary>
     Public Function DSNotaDeCredito(Almacen As Integer, Caja As Integer, NotaDeCredito As Integer, SRV As String, BDD As String) As DataSet
-        Dim dssck As New DataSet
+        Dim DS As New DataSet
 
         'Cadena de conexion
         Dim Cadena As String = "Database=" & BDD & "; Uid=" & Configuration.ConfigurationManager.AppSettings("UsuarioSQL") & "; Pwd=" & Configuration.ConfigurationManager.AppSettings("PasswordSQL") & ";Server=" & SRV
@@ -28,13 +28,13 @@ Public Class clsRptNotaDeCredito
             cmd.Parameters.Add("@Caja", SqlDbType.Int).Value = Caja
 
             da.SelectCommand = cmd
-            da.Fill(dssck, "Membrete")
+            da.Fill(DS, "Membrete")
 
             ' The same command is reused, so the legend procedure gets the same @Almacen and @Caja
             ' as the header.
             cmd.CommandText = "sp_NDCLeyenda"
             da.SelectCommand = cmd
-            da.Fill(dssck, "Leyenda")
+            da.Fill(DS, "Leyenda")
 
             cmd.CommandText = "sp_NotasDeCreditoDatosCompletos"
 
@@ -43,9 +43,9 @@ Public Class clsRptNotaDeCredito
             cmd.Parameters.Add("@NotaDeCredito", SqlDbType.Int).Value = NotaDeCredito
 
             da.SelectCommand = cmd
-            da.Fill(dssck, "Detalle")
+            da.Fill(DS, "Detalle")
         End Using
-        Return dssck
+        Return DS
     End Function
 
 End Class
