@@ -284,7 +284,7 @@ Public Class ucCXCDiaria
                 Next
 
                 If DS.Tables("Matriz").Rows.Count > 0 Then
-                    Dim iHoy As String = Format(Now, MascaraDeFecha)
+                    Dim FechaHoy As String = Format(Now, MascaraDeFecha)
 
                     Try
                         ' Leaves six scrolling columns before the picked date's column: Posicion
@@ -301,11 +301,11 @@ Public Class ucCXCDiaria
                             If dgvMatrizCXC.Item(c, f).Value.ToString.Trim > "" And c > 7 Then
                                 'Pinta rojo las que deben ser pagadas, azul las pendientes en el día de hoy
                                 'y verde las que se pagaran despues de hoy.
-                                If dgvMatrizCXC.Item(c, f).Value.ToString.Trim < iHoy Then
+                                If dgvMatrizCXC.Item(c, f).Value.ToString.Trim < FechaHoy Then
                                     dgvMatrizCXC.Item(c, f).Style.BackColor = Color.Red
-                                ElseIf dgvMatrizCXC.Item(c, f).Value.ToString.Trim = iHoy Then
+                                ElseIf dgvMatrizCXC.Item(c, f).Value.ToString.Trim = FechaHoy Then
                                     dgvMatrizCXC.Item(c, f).Style.BackColor = Color.Blue
-                                ElseIf dgvMatrizCXC.Item(c, f).Value.ToString.Trim > iHoy Then
+                                ElseIf dgvMatrizCXC.Item(c, f).Value.ToString.Trim > FechaHoy Then
                                     dgvMatrizCXC.Item(c, f).Style.BackColor = Color.Green
                                 End If
                             End If
