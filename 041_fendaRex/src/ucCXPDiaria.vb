@@ -129,7 +129,7 @@ Public Class ucCXPDiaria
         End Get
     End Property
 
-    Private Sub ucCXCDiaria_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ucCXPDiaria_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         dtpFechaActual.Value = Now()
         txtNombre.Text = ""
         Cargando = False
