@@ -189,7 +189,7 @@ Public Class frmUUIDEmisorCliente
         End If
     End Sub
 
-    Private Sub frmUUIDPorEmisor_Load(sender As Object, e As EventArgs) Handles Me.Load
+    Private Sub frmUUIDEmisorCliente_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         ' Starts with the single empty slot that stands for "no selection".
         ReDim wArrAlm(0)
