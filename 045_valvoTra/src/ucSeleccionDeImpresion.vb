@@ -115,8 +115,7 @@ Public Class ucSeleccionDeImpresion
             ' DS must be set first, because ArrUSO is filled from it. A code not in ArrUSO gives
             ' index -1, which clears the combo selection.
             If pUsoCFDI > "" Then
-                Dim Index As Integer = Array.IndexOf(ArrUSO, pUsoCFDI)
-                cboUsoCFDI.SelectedIndex = Index
+                cboUsoCFDI.SelectedIndex = Array.IndexOf(ArrUSO, pUsoCFDI)
             End If
         End Set
     End Property
@@ -477,7 +476,7 @@ Public Class ucSeleccionDeImpresion
                                                     )
     End Sub
 
-    Private Sub PictureBox1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles pbTipoDeRelacion.Click
+    Private Sub pbTipoDeRelacion_Click(ByVal sender As Object, ByVal e As EventArgs) Handles pbTipoDeRelacion.Click
         MsgBox("En caso de que la factura que se va a generar tenga relacion con facturas anteriores," &
                vbCrLf & "Especifique el tipo de relación y dé clic en el botón agregar [+]. " &
                vbCrLf & vbCrLf & "Seleccione y agregue las que correspondan." &
@@ -487,12 +486,12 @@ Public Class ucSeleccionDeImpresion
                "USO DEL CAMPO [A PARTIR DE:]")
     End Sub
 
-    Private Sub PictureBox1_MouseHover(ByVal sender As Object, ByVal e As EventArgs) Handles pbTipoDeRelacion.MouseHover
+    Private Sub pbTipoDeRelacion_MouseHover(ByVal sender As Object, ByVal e As EventArgs) Handles pbTipoDeRelacion.MouseHover
         ' Sets the cursor on the whole control while over the help icon; MouseLeave restores it.
         Me.Cursor = Cursors.Hand
     End Sub
 
-    Private Sub PictureBox1_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles pbTipoDeRelacion.MouseLeave
+    Private Sub pbTipoDeRelacion_MouseLeave(ByVal sender As Object, ByVal e As EventArgs) Handles pbTipoDeRelacion.MouseLeave
         Me.Cursor = Cursors.Default
     End Sub
 End Class
