@@ -4,7 +4,6 @@ Public Class frmPruebaEnvioDeCorreo
 
     Private Sub btnBuscarPDF_Click(sender As Object, e As EventArgs) Handles btnBuscarPDF.Click
         Dim fd As OpenFileDialog = New OpenFileDialog()
-        Dim strFileName As String
 
         fd.InitialDirectory = "c:\"
         fd.Filter = "txt files (*.txt)|*.txt|All files (*.*)|*.*"
@@ -13,8 +12,7 @@ Public Class frmPruebaEnvioDeCorreo
 
         If fd.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Try
-                strFileName = fd.FileName
-                tbArchivoPDF.Text = strFileName
+                tbArchivoPDF.Text = fd.FileName
 
             Catch Ex As Exception
                 MessageBox.Show("Cannot read file from disk. Original error: " & Ex.Message)
@@ -25,7 +23,6 @@ Public Class frmPruebaEnvioDeCorreo
 
     Private Sub btnBuscarXML_Click(sender As Object, e As EventArgs) Handles btnBuscarXML.Click
         Dim fd As OpenFileDialog = New OpenFileDialog()
-        Dim strFileName As String
 
         fd.InitialDirectory = "c:\"
         fd.Filter = "txt files (*.txt)|*.txt|All files (*.*)|*.*"
@@ -34,8 +31,7 @@ Public Class frmPruebaEnvioDeCorreo
 
         If fd.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             Try
-                strFileName = fd.FileName
-                tbArchivoXML.Text = strFileName
+                tbArchivoXML.Text = fd.FileName
 
             Catch Ex As Exception
                 MessageBox.Show("Cannot read file from disk. Original error: " & Ex.Message)
