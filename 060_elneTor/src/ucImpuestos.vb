@@ -74,7 +74,6 @@ Public Class ucImpuestos
 
     Private Sub MoverDatosRsAFormulario(ByVal rsData As SqlDataReader)
         Dim LimpiarFormularioAntesDeMover As Boolean = True
-        Dim FechaTemporal As Date
 
         If rsData.HasRows Then
             ' Only the first row of the reader is used.
@@ -94,9 +93,8 @@ Public Class ucImpuestos
                 txtUsuario.Text = ""
             End If
             If Not IsDBNull(rsData("Fecha de actualizacion")) Then
-                FechaTemporal = CDate(rsData("Fecha de actualizacion"))
                 ' The date is displayed as dd/MM/yyyy, while saves send it as yyyy-MM-dd.
-                txtFecha.Text = Format(FechaTemporal, "dd/MM/yyyy")
+                txtFecha.Text = Format(CDate(rsData("Fecha de actualizacion")), "dd/MM/yyyy")
             Else
                 txtFecha.Text = ""
             End If
