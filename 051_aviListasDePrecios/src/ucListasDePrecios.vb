@@ -143,8 +143,8 @@ Public Class ucListasDePrecios
     Private Sub MoverDatosListasDePrecios(ByVal rsLDP As SqlClient.SqlDataReader)
         Dim rsDatosDelProducto As SqlClient.SqlDataReader = Nothing
         Dim rsDatosDeLaMoneda As SqlClient.SqlDataReader = Nothing
-        Dim dblValorDeCompra As Decimal = 0
-        Dim dblValorDeVenta As Decimal = 0
+        Dim ValorDeCompra As Decimal = 0
+        Dim ValorDeVenta As Decimal = 0
         Dim bolMonedaLocalizada As Boolean = False
 
         ' The grid is hidden while rows are added and shown again after AutoResizeColumns.
@@ -165,8 +165,8 @@ Public Class ucListasDePrecios
                             rsDatosDeLaMoneda = oMantTdM.ConsultaDatosTipoDeMoneda(BaseDeDatos, Servidor, rsDatosDelProducto("Moneda"))
                             If rsDatosDeLaMoneda.HasRows Then
                                 rsDatosDeLaMoneda.Read()
-                                dblValorDeCompra = rsDatosDeLaMoneda.Item("ValorDeCompra")
-                                dblValorDeVenta = rsDatosDeLaMoneda.Item("ValorDeVenta")
+                                ValorDeCompra = rsDatosDeLaMoneda.Item("ValorDeCompra")
+                                ValorDeVenta = rsDatosDeLaMoneda.Item("ValorDeVenta")
                                 bolMonedaLocalizada = True
                             End If
                             rsDatosDeLaMoneda.Close()
@@ -187,7 +187,7 @@ Public Class ucListasDePrecios
                                   Format(rsLDP("Precio de venta"), "###,###,##0.00"), _
                                   Format(rsLDP("Aportacion libre"), "###,###,##0.00"), _
                                   Format(rsLDP("Precio final"), "###,###,##0.00"), _
-                                  Format(rsLDP("Precio final") * dblValorDeVenta, "###,###,##0.00"), _
+                                  Format(rsLDP("Precio final") * ValorDeVenta, "###,###,##0.00"), _
                                   rsLDP("Hasta agotar existencias"), _
                                   IIf(Len(rsLDP("Vigencia desde").ToString.Trim) = 0, "", rsLDP("Vigencia desde")), _
                                   IIf(Len(rsLDP("Vigencia hasta").ToString.Trim) = 0, "", rsLDP("Vigencia hasta"))})
