@@ -42,7 +42,7 @@ Public Class ucCXCDiaria
     Private Const dgv_LFactura As Integer = 6
     Private Const dgv_NFactura As Integer = 7
     ''' <summary>
-    ''' First date column; the literals 7 and 8 in this file mean this boundary.
+    ''' First date column.
     ''' </summary>
     Private Const dgv_ColsFijas As Integer = 8
 
@@ -190,7 +190,7 @@ Public Class ucCXCDiaria
             Next mFila
             'Mostramos las filas que cumplen las condiciones
             For mFila = 0 To dgvMatrizCXC.Rows.Count - 1
-                If dgvMatrizCXC.Item(1, mFila).Value.Contains(txtNombre.Text.Trim) Then
+                If dgvMatrizCXC.Item(dgv_Nombre, mFila).Value.Contains(txtNombre.Text.Trim) Then
                     dgvMatrizCXC.Rows(mFila).Visible = True
                 End If
             Next mFila
@@ -250,22 +250,22 @@ Public Class ucCXCDiaria
                     ' scroll; 3 and 4 show currency, 4 and 5 are hidden, and hidden column 5 still
                     ' feeds the CFDI version read in dgvMatrizCXC_CellClick. Columns from 8 on are
                     ' buttons holding due dates.
-                    If Columnas < 8 Then
+                    If Columnas < dgv_ColsFijas Then
                         Dim NuevaColumnaDeTexto As New DataGridViewTextBoxColumn
                         NuevaColumnaDeTexto.HeaderText = Arr(Columnas)
                         NuevaColumnaDeTexto.Frozen = True
-                        If Columnas = 3 Or Columnas = 4 Then
+                        If Columnas = dgv_SdoInsoluto Or Columnas = dgv_ImpAbono Then
                             NuevaColumnaDeTexto.DefaultCellStyle.Format = "c2"
                             NuevaColumnaDeTexto.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         End If
-                        If Columnas = 4 Then
+                        If Columnas = dgv_ImpAbono Then
                             NuevaColumnaDeTexto.Visible() = False
                         End If
-                        If Columnas = 5 Then
+                        If Columnas = dgv_VFactura Then
                             NuevaColumnaDeTexto.Visible() = False
                         End If
                         dgvMatrizCXC.Columns.Add(NuevaColumnaDeTexto)
-                    ElseIf Columnas >= 8 Then
+                    ElseIf Columnas >= dgv_ColsFijas Then
                         Dim NuevaColumnaDeBoton As New DataGridViewButtonColumn()
                         NuevaColumnaDeBoton.HeaderText = Arr(Columnas)
                         dgvMatrizCXC.Columns.Add(NuevaColumnaDeBoton)
@@ -298,7 +298,7 @@ Public Class ucCXCDiaria
                     'Cambia el color de fondo a las fechas del datagrid
                     For f As Integer = 0 To dgvMatrizCXC.Rows.Count - 1
                         For c As Integer = 0 To dgvMatrizCXC.Columns.Count - 1
-                            If dgvMatrizCXC.Item(c, f).Value.ToString.Trim > "" And c > 7 Then
+                            If dgvMatrizCXC.Item(c, f).Value.ToString.Trim > "" And c >= dgv_ColsFijas Then
                                 'Pinta rojo las que deben ser pagadas, azul las pendientes en el día de hoy
                                 'y verde las que se pagaran despues de hoy.
                                 If dgvMatrizCXC.Item(c, f).Value.ToString.Trim < FechaHoy Then
@@ -359,17 +359,17 @@ Public Class ucCXCDiaria
         Dim ImprimirTicket As String = "T"
         Dim ExisteCliente As Integer = 0
 
-        If e.ColumnIndex > 7 Then 'cuando es columna de abonos
+        If e.ColumnIndex >= dgv_ColsFijas Then 'cuando es columna de abonos
             If e.RowIndex >= 0 Then 'cuando es una fila valida.
                 If (dgvMatrizCXC.Item(e.ColumnIndex, e.RowIndex).Value.ToString).Trim > "" Then
                     If MsgBox("Desea realizar el pago de este abono..?", MsgBoxStyle.YesNo + MsgBoxStyle.Information + MsgBoxStyle.DefaultButton2, "PAGAR ABONO") = MsgBoxResult.Yes Then
-                        Cliente = dgvMatrizCXC.Item(0, e.RowIndex).Value
-                        Credito = dgvMatrizCXC.Item(2, e.RowIndex).Value
+                        Cliente = dgvMatrizCXC.Item(dgv_Cliente, e.RowIndex).Value
+                        Credito = dgvMatrizCXC.Item(dgv_Credito, e.RowIndex).Value
                         FechaDeCobro = dgvMatrizCXC.Item(e.ColumnIndex, e.RowIndex).Value
 
                         ' Hidden column 5; when empty the credit has no CFDI version, and FoM and
                         ' UsoCFDICliente stay empty.
-                        VersionCFDIDeLaFactura = dgvMatrizCXC.Item(5, e.RowIndex).Value.ToString.Trim
+                        VersionCFDIDeLaFactura = dgvMatrizCXC.Item(dgv_VFactura, e.RowIndex).Value.ToString.Trim
 
                         'Consulta las descripciones del cliente 
                         DR = oMantClientes.ConsultaDatosClientes(pBaseDeDatos, pServidor, Cliente)
@@ -890,10 +890,10 @@ Public Class ucCXCDiaria
         ' Starts at 8, so the fixed columns are never hidden. With no rows every date column
         ' counts as empty. Ocultar = False re-shows only empty columns; columns with data are left
         ' as they are.
-        For c As Integer = 8 To dgvMatrizCXC.Columns.Count - 1
+        For c As Integer = dgv_ColsFijas To dgvMatrizCXC.Columns.Count - 1
             Dim ColumnaSinInformacion As Boolean = True
             For f As Integer = 0 To dgvMatrizCXC.Rows.Count - 1
-                If dgvMatrizCXC.Item(c, f).Value.ToString.Trim > "" And c > 7 Then
+                If dgvMatrizCXC.Item(c, f).Value.ToString.Trim > "" And c >= dgv_ColsFijas Then
                     ColumnaSinInformacion = False
                 End If
             Next f
