@@ -76,9 +76,7 @@ Public Class ucCXPDiaria
     Private pCodigoDeFin As String = "CANCELADO"
 
     ''' <summary>
-    ''' Positions of the fixed columns that come before the date columns. The code uses the literals
-    ''' 0, 1, 2, 4 and 6 rather than these names, so a change in column order must be made in both
-    ''' places.
+    ''' Positions of the fixed columns that come before the date columns.
     ''' </summary>
     Private Const dgv_Proveedor As Integer = 0
     Private Const dgv_Nombre As Integer = 1
@@ -157,7 +155,7 @@ Public Class ucCXPDiaria
             For i = 0 To dgvMatrizCXP.Rows.Count - 1
                 ' Contains is case-sensitive. The textbox forces uppercase, so only names stored
                 ' in uppercase can match.
-                If dgvMatrizCXP.Item(1, i).Value.Contains(txtNombre.Text.Trim) Then
+                If dgvMatrizCXP.Item(dgv_Nombre, i).Value.Contains(txtNombre.Text.Trim) Then
                     dgvMatrizCXP.Rows(i).Visible = True
                 End If
             Next
@@ -212,22 +210,22 @@ Public Class ucCXPDiaria
                 ' The first six columns are frozen text columns. Columns 3 and 4 show currency,
                 ' and 4 and 5 are hidden. Every later column is a button column for one date.
                 For J = 0 To ColumnasVariables
-                    If J < 6 Then
+                    If J < dgv_ColsFijas Then
                         Dim Columna As New DataGridViewTextBoxColumn
                         Columna.HeaderText = ArrColumnas(J)
                         Columna.Frozen = True
-                        If J = 3 Or J = 4 Then
+                        If J = dgv_SdoInsoluto Or J = dgv_ImpAbono Then
                             Columna.DefaultCellStyle.Format = "c2"
                             Columna.DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
                         End If
-                        If J = 4 Then
+                        If J = dgv_ImpAbono Then
                             Columna.Visible = False
                         End If
-                        If J = 5 Then
+                        If J = dgv_Operacion Then
                             Columna.Visible = False
                         End If
                         dgvMatrizCXP.Columns.Add(Columna)
-                    ElseIf J >= 6 Then
+                    ElseIf J >= dgv_ColsFijas Then
                         Dim Columna As New DataGridViewButtonColumn
                         Columna.HeaderText = ArrColumnas(J)
                         dgvMatrizCXP.Columns.Add(Columna)
@@ -256,7 +254,7 @@ Public Class ucCXPDiaria
                             ' Date cells hold yyyy-MM-dd text, so string order equals date order:
                             ' red is past, blue is today and green is future. Cells in the first
                             ' six columns are never coloured.
-                            If dgvMatrizCXP.Item(Ci, Fi).Value.ToString.Trim > "" And Ci > 5 Then
+                            If dgvMatrizCXP.Item(Ci, Fi).Value.ToString.Trim > "" And Ci >= dgv_ColsFijas Then
                                 If dgvMatrizCXP.Item(Ci, Fi).Value.ToString.Trim < FechaHoy Then
                                     dgvMatrizCXP.Item(Ci, Fi).Style.BackColor = Color.Red
                                 ElseIf dgvMatrizCXP.Item(Ci, Fi).Value.ToString.Trim = FechaHoy Then
@@ -299,7 +297,7 @@ Public Class ucCXPDiaria
         Dim CodigoDeFin As Object = Nothing
 
         ' Only non-empty date cells outside the header start a payment.
-        If e.ColumnIndex > 5 Then
+        If e.ColumnIndex >= dgv_ColsFijas Then
             If e.RowIndex >= 0 Then
                 If dgvMatrizCXP.Item(e.ColumnIndex, e.RowIndex).Value.ToString.Trim > "" Then
                     Dim CodigoDeProveedor As Integer = 0
@@ -311,10 +309,10 @@ Public Class ucCXPDiaria
                     Dim NombreDelProveedor As String = ""
                     ' The default button is No, so pressing Enter does not record a payment.
                     If MsgBox("Desea realizar el pago de este adeudo..?", MsgBoxStyle.Information + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "REGISTRAR PAGO") = MsgBoxResult.Yes Then
-                        CodigoDeProveedor = CInt(dgvMatrizCXP.Item(0, e.RowIndex).Value)
-                        CodigoDeCuenta = CInt(dgvMatrizCXP.Item(2, e.RowIndex).Value)
+                        CodigoDeProveedor = CInt(dgvMatrizCXP.Item(dgv_Proveedor, e.RowIndex).Value)
+                        CodigoDeCuenta = CInt(dgvMatrizCXP.Item(dgv_Cuenta, e.RowIndex).Value)
                         Fecha = dgvMatrizCXP.Item(e.ColumnIndex, e.RowIndex).Value
-                        TotalAPagar = CDec(dgvMatrizCXP.Item(4, e.RowIndex).Value)
+                        TotalAPagar = CDec(dgvMatrizCXP.Item(dgv_ImpAbono, e.RowIndex).Value)
 
                         drlLocalizaProveedor = oMantProveedores.ConsultaDatosProveedores(pBaseDeDatos, pServidor, CodigoDeProveedor)
                         If drlLocalizaProveedor.HasRows Then
@@ -442,10 +440,10 @@ Public Class ucCXPDiaria
         Dim SinFecha As Boolean = False
         ' A date column counts as empty when no row has a value in it. With zero rows, every date
         ' column is empty. Passing False shows only the empty columns again.
-        For I = 6 To dgvMatrizCXP.Columns.Count - 1
+        For I = dgv_ColsFijas To dgvMatrizCXP.Columns.Count - 1
             SinFecha = True
             For J = 0 To dgvMatrizCXP.Rows.Count - 1
-                If dgvMatrizCXP.Item(I, J).Value.ToString.Trim > "" And I > 5 Then
+                If dgvMatrizCXP.Item(I, J).Value.ToString.Trim > "" And I >= dgv_ColsFijas Then
                     SinFecha = False
                 End If
             Next
