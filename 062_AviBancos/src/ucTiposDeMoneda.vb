@@ -105,9 +105,8 @@ Public Class ucTiposDeMoneda
         Resp = MsgBox("El registro será eliminado de la base de datos" & vbCrLf & vbCrLf & _
                       "Esto podría llevarse algo de tiempo" & vbCrLf & _
                       "desea continuar con la operación...?", MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton2, "BORRAR REGISTRO")
-        ' A result of 6 means Yes. DefaultButton2 makes No the default, so pressing Enter does not
-        ' delete.
-        If Resp = 6 Then
+        ' DefaultButton2 makes No the default, so pressing Enter does not delete.
+        If Resp = vbYes Then
             Cursor = Windows.Forms.Cursors.WaitCursor
             ProcesoDeOperacion = BorrandoRegistro
             Dim lnBorrado As Long
