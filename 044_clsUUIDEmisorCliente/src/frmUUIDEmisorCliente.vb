@@ -224,7 +224,7 @@ Public Class frmUUIDEmisorCliente
 
         ' Looks up the row by its UUID (column 8). Marking a UUID that is already listed
         ' overwrites its slot instead of adding a duplicate.
-        IndiceDelArray = Array.IndexOf(wArrUUID, dgvUUIDRelacionados.Item(8, NumeroDeRegistro).Value)
+        IndiceDelArray = Array.IndexOf(wArrUUID, dgvUUIDRelacionados.Item(dgv_UUID, NumeroDeRegistro).Value)
 
         If IndiceDelArray < 0 Then
             ' With one slot and an empty UUID, that slot is reused rather than grown. For example,
@@ -259,13 +259,13 @@ Public Class frmUUIDEmisorCliente
 
         ' Unused key columns hold "", stored here as 0. In "V" mode Credito and NumeroDeAbono
         ' become 0; in "A" mode Almacen and Caja become 0.
-        wArrAlm(IndiceDelArray) = IIf(dgvUUIDRelacionados.Item(0, NumeroDeRegistro).Value = "", 0, dgvUUIDRelacionados.Item(0, NumeroDeRegistro).Value)
-        wArrCja(IndiceDelArray) = IIf(dgvUUIDRelacionados.Item(1, NumeroDeRegistro).Value = "", 0, dgvUUIDRelacionados.Item(1, NumeroDeRegistro).Value)
-        wArrOpe(IndiceDelArray) = dgvUUIDRelacionados.Item(2, NumeroDeRegistro).Value
-        wArrCre(IndiceDelArray) = IIf(dgvUUIDRelacionados.Item(3, NumeroDeRegistro).Value = "", 0, dgvUUIDRelacionados.Item(3, NumeroDeRegistro).Value)
-        wArrNDA(IndiceDelArray) = IIf(dgvUUIDRelacionados.Item(4, NumeroDeRegistro).Value = "", 0, dgvUUIDRelacionados.Item(4, NumeroDeRegistro).Value)
+        wArrAlm(IndiceDelArray) = IIf(dgvUUIDRelacionados.Item(dgv_Almacen, NumeroDeRegistro).Value = "", 0, dgvUUIDRelacionados.Item(dgv_Almacen, NumeroDeRegistro).Value)
+        wArrCja(IndiceDelArray) = IIf(dgvUUIDRelacionados.Item(dgv_Caja, NumeroDeRegistro).Value = "", 0, dgvUUIDRelacionados.Item(dgv_Caja, NumeroDeRegistro).Value)
+        wArrOpe(IndiceDelArray) = dgvUUIDRelacionados.Item(dgv_Operacion, NumeroDeRegistro).Value
+        wArrCre(IndiceDelArray) = IIf(dgvUUIDRelacionados.Item(dgv_Credito, NumeroDeRegistro).Value = "", 0, dgvUUIDRelacionados.Item(dgv_Credito, NumeroDeRegistro).Value)
+        wArrNDA(IndiceDelArray) = IIf(dgvUUIDRelacionados.Item(dgv_NumeroDeAbono, NumeroDeRegistro).Value = "", 0, dgvUUIDRelacionados.Item(dgv_NumeroDeAbono, NumeroDeRegistro).Value)
 
-        wArrUUID(IndiceDelArray) = dgvUUIDRelacionados.Item(8, NumeroDeRegistro).Value
+        wArrUUID(IndiceDelArray) = dgvUUIDRelacionados.Item(dgv_UUID, NumeroDeRegistro).Value
 
     End Sub
 
@@ -298,7 +298,7 @@ Public Class frmUUIDEmisorCliente
         ' Rebuilds every array one element shorter without the removed UUID. For example, {a, b,
         ' c} minus b gives {a, c}. Removing the only entry leaves the one empty "no selection"
         ' slot.
-        IndiceDelArray = Array.IndexOf(wArrUUID, dgvUUIDRelacionados.Item(8, NumeroDeRegistro).Value)
+        IndiceDelArray = Array.IndexOf(wArrUUID, dgvUUIDRelacionados.Item(dgv_UUID, NumeroDeRegistro).Value)
 
         If IndiceDelArray >= 0 AndAlso UBound(wArrUUID) > 0 Then
             ReDim pArrAlmacen(UBound(wArrUUID) - 1)
@@ -379,28 +379,28 @@ Public Class frmUUIDEmisorCliente
                 dgvUUIDRelacionados.Rows.Add()
                 ' Clears all five key columns first, so the set the current mode does not fill
                 ' reads "" in AgregaUUIDAlArray.
-                dgvUUIDRelacionados.Item(0, dgvUUIDRelacionados.Rows.Count - 1).Value = ""
-                dgvUUIDRelacionados.Item(1, dgvUUIDRelacionados.Rows.Count - 1).Value = ""
-                dgvUUIDRelacionados.Item(2, dgvUUIDRelacionados.Rows.Count - 1).Value = ""
-                dgvUUIDRelacionados.Item(3, dgvUUIDRelacionados.Rows.Count - 1).Value = ""
-                dgvUUIDRelacionados.Item(4, dgvUUIDRelacionados.Rows.Count - 1).Value = ""
+                dgvUUIDRelacionados.Item(dgv_Almacen, dgvUUIDRelacionados.Rows.Count - 1).Value = ""
+                dgvUUIDRelacionados.Item(dgv_Caja, dgvUUIDRelacionados.Rows.Count - 1).Value = ""
+                dgvUUIDRelacionados.Item(dgv_Operacion, dgvUUIDRelacionados.Rows.Count - 1).Value = ""
+                dgvUUIDRelacionados.Item(dgv_Credito, dgvUUIDRelacionados.Rows.Count - 1).Value = ""
+                dgvUUIDRelacionados.Item(dgv_NumeroDeAbono, dgvUUIDRelacionados.Rows.Count - 1).Value = ""
 
                 If pVentaOAbono = "V" Then
-                    dgvUUIDRelacionados.Item(0, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Almacen")
-                    dgvUUIDRelacionados.Item(1, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Caja")
-                    dgvUUIDRelacionados.Item(2, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Operacion")
+                    dgvUUIDRelacionados.Item(dgv_Almacen, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Almacen")
+                    dgvUUIDRelacionados.Item(dgv_Caja, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Caja")
+                    dgvUUIDRelacionados.Item(dgv_Operacion, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Operacion")
                 ElseIf pVentaOAbono = "A" Then
-                    dgvUUIDRelacionados.Item(3, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Credito")
-                    dgvUUIDRelacionados.Item(4, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("NumeroDeAbono")
+                    dgvUUIDRelacionados.Item(dgv_Credito, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Credito")
+                    dgvUUIDRelacionados.Item(dgv_NumeroDeAbono, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("NumeroDeAbono")
                 End If
 
                 ' Replaces the "T" between the date and the time with a space.
-                dgvUUIDRelacionados.Item(5, dgvUUIDRelacionados.Rows.Count - 1).Value = Replace(ds.Tables("UUIDs").Rows(lcRenglon).Item("Fecha"), "T", " ")
-                dgvUUIDRelacionados.Item(6, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Serie").ToString().Trim()
-                dgvUUIDRelacionados.Item(7, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Folio")
-                dgvUUIDRelacionados.Item(8, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Complemento_UUID").ToString().Trim()
+                dgvUUIDRelacionados.Item(dgv_FechaYHora, dgvUUIDRelacionados.Rows.Count - 1).Value = Replace(ds.Tables("UUIDs").Rows(lcRenglon).Item("Fecha"), "T", " ")
+                dgvUUIDRelacionados.Item(dgv_Serie, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Serie").ToString().Trim()
+                dgvUUIDRelacionados.Item(dgv_Folio, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Folio")
+                dgvUUIDRelacionados.Item(dgv_UUID, dgvUUIDRelacionados.Rows.Count - 1).Value = ds.Tables("UUIDs").Rows(lcRenglon).Item("Complemento_UUID").ToString().Trim()
                 ' Two decimals with thousands separators, for example 1234.5 gives "1,234.50".
-                dgvUUIDRelacionados.Item(9, dgvUUIDRelacionados.Rows.Count - 1).Value = Format(ds.Tables("UUIDs").Rows(lcRenglon).Item("Total"), "###,###,###,##0.00")
+                dgvUUIDRelacionados.Item(dgv_Importe, dgvUUIDRelacionados.Rows.Count - 1).Value = Format(ds.Tables("UUIDs").Rows(lcRenglon).Item("Total"), "###,###,###,##0.00")
                 dgvUUIDRelacionados.Item(dgv_Seleccionar, dgvUUIDRelacionados.Rows.Count - 1).Value = ""
 
             Next
