@@ -291,12 +291,12 @@ Public Class ucBuscarCodProdSAT
         Renglon = e.RowIndex
         ' The guard skips reading cells while the grid does not have its six columns. Column 0 is
         ' the code, 3 is the class and 5 is the description.
-        If dgvProductos.Columns.Count = 6 Then
-            txtRegistro.Text = dgvProductos(0, e.RowIndex).Value
-            pRegistro = dgvProductos(0, e.RowIndex).Value
-            pTexto = dgvProductos(5, e.RowIndex).Value
+        If dgvProductos.Columns.Count = dgv_Columnas Then
+            txtRegistro.Text = dgvProductos(dgv_Clave, e.RowIndex).Value
+            pRegistro = dgvProductos(dgv_Clave, e.RowIndex).Value
+            pTexto = dgvProductos(dgv_Descripcion, e.RowIndex).Value
             ' A row whose class value is "00" cannot be accepted; any other value can.
-            If dgvProductos(3, e.RowIndex).Value = "00" Then
+            If dgvProductos(dgv_Cla, e.RowIndex).Value = "00" Then
                 NoElegible = True
             Else
                 NoElegible = False
@@ -343,7 +343,7 @@ Public Class ucBuscarCodProdSAT
             .Columns.Add("dgvDescripcion", "Descripcion")
             .AutoResizeColumns()
             ' The code column is hidden but still read by index 0 in RowEnter.
-            .Columns(0).Visible = False
+            .Columns(dgv_Clave).Visible = False
             .RowsDefaultCellStyle.BackColor = Color.White
             .AlternatingRowsDefaultCellStyle.BackColor = Color.Turquoise
             .SelectionMode = DataGridViewSelectionMode.FullRowSelect
