@@ -492,24 +492,22 @@ Public Class ucCXCDiaria
 
                                     'Monedas Extranjeras
                                     For a As Integer = 0 To UBound(pMonedaExtranjera, 2)
-                                        If Len(Trim(pMonedaExtranjera(0, a))) > 0 Then
-                                            DR = oMantPagos.GrabarPagoPorAbonoME(pBaseDeDatos, pServidor, Credito, NumeroDeAbono, pMonedaExtranjera(0, a), pMonedaExtranjera(2, a), pMonedaExtranjera(3, a), pMonedaExtranjera(4, a))
+                                        If Len(Trim(pMonedaExtranjera(gdm_Moneda, a))) > 0 Then
+                                            DR = oMantPagos.GrabarPagoPorAbonoME(pBaseDeDatos, pServidor, Credito, NumeroDeAbono, pMonedaExtranjera(gdm_Moneda, a), pMonedaExtranjera(gdm_Importe, a), pMonedaExtranjera(gdm_TipoDeCambio, a), pMonedaExtranjera(gdm_ValorMXN, a))
                                             DR.Close()
                                         End If
                                     Next a
 
                                     'Documentos del credito
                                     For x As Integer = 0 To UBound(pDocumentos, 2)
-                                        ' Rows with a blank gd_FormaPago are skipped. The literal
-                                        ' indexes are gd_ constants: 0 to 8 are gd_FecOper through
-                                        ' gd_CveFormaPago and 16 is gd_RNumInst; the argument
+                                        ' Rows with a blank gd_FormaPago are skipped. The argument
                                         ' order follows GrabarPagoPorAbonoDocumentos, not the
                                         ' field order.
-                                        If Len(Trim(pDocumentos(9, x))) > 0 Then
-                                            DR = oMantPagos.GrabarPagoPorAbonoDocumentos(pBaseDeDatos, pServidor, Credito, NumeroDeAbono, pDocumentos(0, x), pDocumentos(1, x),
-                                                                       pDocumentos(2, x), pDocumentos(4, x), pDocumentos(5, x), pDocumentos(6, x), pDocumentos(8, x), pDocumentos(7, x), pDocumentos(gd_RValor, x), pDocumentos(gd_Moneda, x),
+                                        If Len(Trim(pDocumentos(gd_FormaPago, x))) > 0 Then
+                                            DR = oMantPagos.GrabarPagoPorAbonoDocumentos(pBaseDeDatos, pServidor, Credito, NumeroDeAbono, pDocumentos(gd_FecOper, x), pDocumentos(gd_HorOper, x),
+                                                                       pDocumentos(gd_CveSPEI, x), pDocumentos(gd_CertPago, x), pDocumentos(gd_CadPago, x), pDocumentos(gd_SelloPago, x), pDocumentos(gd_CveFormaPago, x), pDocumentos(gd_Documento, x), pDocumentos(gd_RValor, x), pDocumentos(gd_Moneda, x),
                                                                        pDocumentos(gd_TipoDeCambio, x), pDocumentos(gd_ENumInst, x), pDocumentos(gd_ERFC, x), pDocumentos(gd_ENombre, x), DBNull.Value,
-                                                                       pDocumentos(gd_ETpoDeCta, x), pDocumentos(gd_ECuenta, x), pDocumentos(3, x), DBNull.Value, pDocumentos(16, x), pDocumentos(gd_RRFC, x), pDocumentos(gd_RNombre, x), DBNull.Value,
+                                                                       pDocumentos(gd_ETpoDeCta, x), pDocumentos(gd_ECuenta, x), pDocumentos(gd_TipoCadenaPago, x), DBNull.Value, pDocumentos(gd_RNumInst, x), pDocumentos(gd_RRFC, x), pDocumentos(gd_RNombre, x), DBNull.Value,
                                                                        pDocumentos(gd_RTpoDeCta, x), pDocumentos(gd_RCuenta, x), pDocumentos(gd_RConcepto, x), pDocumentos(gd_RIVA, x))
                                             DR.Close()
 
