@@ -76,8 +76,7 @@ Public Class frmRptNotaDeCredito
     Private Function ValidarParametrosDeEntrada(ByVal Parametros() As String, Optional ByRef MsgError As String = "") As Integer
         Dim iRet As Integer = 0
         Dim i As Integer = 0
-        Dim p As Integer = UBound(Parametros)
-        For i = 0 To p
+        For i = 0 To UBound(Parametros)
             If Not IsNothing(Parametros(i)) Then
                 Select Case i
                     Case NumParametro.iRuta
