@@ -419,16 +419,16 @@ Public Class ucBuscar
     End Sub
 
     Private Function ArmaCriterioDeBusqueda() As String
-        Dim AwCriterio As String = ""
+        Dim Criterio As String = ""
 
-        AwCriterio = "Select * from " & Me.TablaOVista
+        Criterio = "Select * from " & Me.TablaOVista
 
         If Len(tbTelefono.Text.Trim) < 10 Then
-            AwCriterio += IIf(Len(tbTelefono.Text.Trim) > 0, " Where Telefono like '" & tbTelefono.Text.Trim.Replace("'", "''") & "%' Order by Nombre", "")
+            Criterio += IIf(Len(tbTelefono.Text.Trim) > 0, " Where Telefono like '" & tbTelefono.Text.Trim.Replace("'", "''") & "%' Order by Nombre", "")
         ElseIf Len(tbTelefono.Text.Trim) = 10 Then
-            AwCriterio += IIf(Len(tbTelefono.Text.Trim) > 0, " Where Telefono = '" & tbTelefono.Text.Trim.Replace("'", "''") & "' Order by Nombre", "")
+            Criterio += IIf(Len(tbTelefono.Text.Trim) > 0, " Where Telefono = '" & tbTelefono.Text.Trim.Replace("'", "''") & "' Order by Nombre", "")
         End If
 
-        Return AwCriterio
+        Return Criterio
     End Function
 End Class
