@@ -1,5 +1,5 @@
-' Impresión de la nota de crédito (057 ucNotaDeCredito.ImprimirNotaDeCredito; 019 ucCapturaDePago crea una): la clase que
-' las partes llaman y ninguna carpeta trae.
+' Impresión de la nota de crédito, la que piden 057 ucNotaDeCredito.ImprimirNotaDeCredito y 019 ucCapturaDePago al
+' crear una.
 ''' <summary>
 ''' Imprime una nota de crédito en hoja, en la impresora predeterminada: el membrete y la leyenda que el almacén tiene para
 ''' las notas de crédito (AVI002ALM, evdeRia.clsDatosTicket) y la nota con sus renglones
