@@ -1,5 +1,5 @@
 -- Products (productos), keyed by the product code; 054_clsBuscarP's ucBuscarP searches it by code, description
--- and bar code (sp_ProductosPorProdDescYCodBarSC). The code gives no table name; this one is the project's.
+-- and bar code (sp_ProductosPorProdDescYCodBarSC).
 CREATE TABLE AVI010PRO (
     Producto           VARCHAR(50)   NOT NULL,
     Descripcion        VARCHAR(100)  NOT NULL DEFAULT '',

@@ -1,5 +1,5 @@
 -- Periods of time for credit instalments, with their length in days (019 ucCapturaDePago's "Pagar cada:",
--- sp_PeriodosDeTiempoPorNombre). The code gives no table name.
+-- sp_PeriodosDeTiempoPorNombre).
 CREATE TABLE AVI014PDT (
     Periodo                INT          NOT NULL,
     Descripcion            VARCHAR(30)  NOT NULL,

@@ -1,5 +1,4 @@
 -- Types of payment chain (SAT c_TipoCadenaPago) for banked documents (019 ucCapturaDePago, sp_TipoCadenaPagoPorNombre).
--- The code gives no table name.
 CREATE TABLE AVI014TCP (
     TipoCadena   CHAR(2)      NOT NULL,
     Descripcion  VARCHAR(60)  NOT NULL,

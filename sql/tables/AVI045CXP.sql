@@ -1,7 +1,7 @@
 -- Supplier bills (cuentas por pagar): one row per purchase account of a supplier, a note or an invoice with its totals;
 -- dates are text yyyy-MM-dd. 033_aviRptDeCompras lists them (sp_RDCComprasXFecha, sp_RDCComprasXProveedor); 008 is to keep them
 -- (sp_ActualizarCuentasPorPagar, sp_ObtenerInformacionCXPDatosGenerales, not written yet) under these column names.
--- Its payment plan is AVI045CDP. The code gives no table name; this one is the project's.
+-- Its payment plan is AVI045CDP.
 CREATE TABLE AVI045CXP (
     Proveedor                 INT            NOT NULL,
     Cuenta                    INT            NOT NULL,

@@ -2,7 +2,6 @@
 -- invoice, numbered by Secuencia from 1: the supplier's code and the local product it was matched with, and how
 -- the purchase affected stock (Metodo de impacto 0 none, 1 added, 2 stock set to the quantity). 008_jalsaRa
 -- ucCapturaDeProductos writes it (sp_ActualizarDetalleCXP) and shows it (sp_ObtenerInformacionDeProductosCXP).
--- The code gives no table name; this one is the project's.
 CREATE TABLE AVI045PCP (
     Proveedor                        INT            NOT NULL,
     Cuenta                           INT            NOT NULL,

@@ -2,7 +2,7 @@
 -- the "quiénes somos y oportunidades", privacy notice (aviso de privacidad, datos personales recabados, derechos ARCO)
 -- and contact-and-footer texts. Written by 013_aviPaginaWeb ucPaginaWeb through evdeRia.clsMantProductos
 -- (spRegistrarProductosEspecialesWeb, spRegistrarQuienesSomosYOportunidadesWeb, spRegistrarAvisoDePrivacidadWeb,
--- spRegistrarContactoYPieDePaginaWeb). The code gives no table name; this one is the project's.
+-- spRegistrarContactoYPieDePaginaWeb).
 CREATE TABLE AVI050WEB (
     Id                       INT           NOT NULL,
     Producto1                VARCHAR(50)   NULL,
