@@ -26,8 +26,7 @@ Namespace G3SOpenSSLKey
 
             Dim llave As RsaPrivateCrtKeyParameters
             If esPKCS1 Then
-                Dim rsa As RsaPrivateKeyStructure = RsaPrivateKeyStructure.GetInstance(Asn1Object.FromByteArray(der))
-                llave = New RsaPrivateCrtKeyParameters(rsa)
+                llave = New RsaPrivateCrtKeyParameters(RsaPrivateKeyStructure.GetInstance(Asn1Object.FromByteArray(der)))
             Else
                 llave = CType(PrivateKeyFactory.CreateKey(der), RsaPrivateCrtKeyParameters)
             End If
