@@ -72,12 +72,12 @@ Public Class clsImporteALetra
     Private Function HastaMil(ByVal Valor As Integer) As String
         If Valor = 100 Then Return "CIEN"
         Dim Texto As String = Centenas(Valor \ 100)
-        Dim Dos As Integer = Valor Mod 100
-        If Dos < 30 Then
-            Texto &= " " & Unidades(Dos)
+        Dim DecenasYUnidades As Integer = Valor Mod 100
+        If DecenasYUnidades < 30 Then
+            Texto &= " " & Unidades(DecenasYUnidades)
         Else
-            Texto &= " " & Decenas(Dos \ 10)
-            If Dos Mod 10 > 0 Then Texto &= " Y " & Unidades(Dos Mod 10)
+            Texto &= " " & Decenas(DecenasYUnidades \ 10)
+            If DecenasYUnidades Mod 10 > 0 Then Texto &= " Y " & Unidades(DecenasYUnidades Mod 10)
         End If
         Return Trim(Texto)
     End Function

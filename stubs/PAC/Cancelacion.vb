@@ -59,9 +59,9 @@ Public Module Cancelacion
             Return Nothing
         End If
 
-        Dim certificado2 As X509Certificate2
+        Dim certificadoDeLaPeticion As X509Certificate2
         Try
-            certificado2 = X509CertificateLoader.LoadCertificate(Convert.FromBase64String(raiz.GetAttribute("certificado")))
+            certificadoDeLaPeticion = X509CertificateLoader.LoadCertificate(Convert.FromBase64String(raiz.GetAttribute("certificado")))
         Catch ex As Exception
             Return Rechazo("302", "Certificado no valido")
         End Try
@@ -74,7 +74,7 @@ Public Module Cancelacion
         Dim prueba = Encoding.UTF8.GetBytes(raiz.GetAttribute("rfcEmisor"))
         Try
             Dim firma = llave.SignData(prueba, HashAlgorithmName.SHA256, RSASignaturePadding.Pkcs1)
-            If certificado2.GetRSAPublicKey()?.VerifyData(prueba, firma, HashAlgorithmName.SHA256, RSASignaturePadding.Pkcs1) Then Return Nothing
+            If certificadoDeLaPeticion.GetRSAPublicKey()?.VerifyData(prueba, firma, HashAlgorithmName.SHA256, RSASignaturePadding.Pkcs1) Then Return Nothing
         Catch ex As CryptographicException
             Return Rechazo("302", "Llave privada no valida: " & ex.Message)
         End Try

@@ -316,9 +316,9 @@ Public Class SesionTds
             w.ErrorToken(2812, 16, "Could not find stored procedure '" & nombre & "'.", "")
             Return False
         End If
-        Dim Del = Function(dp As ParametroMariaDB) ps.FirstOrDefault(Function(p) String.Equals(p.Nombre.TrimStart("@"c).TrimEnd(), dp.Nombre, StringComparison.OrdinalIgnoreCase))
+        Dim EnviadoPara = Function(dp As ParametroMariaDB) ps.FirstOrDefault(Function(p) String.Equals(p.Nombre.TrimStart("@"c).TrimEnd(), dp.Nombre, StringComparison.OrdinalIgnoreCase))
         For Each p In ps
-            If Not definicion.Any(Function(dp) Del(dp) Is p) Then
+            If Not definicion.Any(Function(dp) EnviadoPara(dp) Is p) Then
                 w.ErrorToken(8145, 16, p.Nombre & " is not a parameter for procedure " & proc & ".", proc)
                 Return False
             End If
@@ -330,7 +330,7 @@ Public Class SesionTds
         Dim variables As New List(Of String)
         For i = 0 To definicion.Count - 1
             Dim dp = definicion(i)
-            Dim p = Del(dp)
+            Dim p = EnviadoPara(dp)
             If p IsNot Nothing Then cmd.Parameters.AddWithValue("@p" & i, p.Valor)
             If dp.Modo = "IN" Then
                 argumentos.Add(If(p Is Nothing, "NULL", "@p" & i))
@@ -354,7 +354,7 @@ Public Class SesionTds
                         If String.Equals(dp.Nombre, "RETURN_VALUE", StringComparison.OrdinalIgnoreCase) Then
                             If Not TypeOf v Is DBNull Then retorno = Convert.ToInt32(v)
                         Else
-                            Dim p = Del(dp)
+                            Dim p = EnviadoPara(dp)
                             If p IsNot Nothing AndAlso p.Salida Then salidas(p) = v
                         End If
                     Next

@@ -277,13 +277,13 @@ Public Class Clientes
     <Fact>
     Public Sub ProcesaElEstadoDeCuentaDelCliente()
         Dim Cliente = NuevoCliente("CLIENTE CON VENTAS")
-        Dim O = Cliente * 10L
+        Dim BaseDeOperacion = Cliente * 10L
         ' Dos ventas de contado pagadas con cambio, antes del periodo y en él: sus pagos abonan lo que se quedó, no el cambio.
         ValorDe("INSERT INTO AVI028V01 (Almacen, Caja, Operacion, `Fecha de venta`, `Hora de venta`, Cliente, `Global de importe de venta`, `Total de impuestos trasladados`) " &
                 "VALUES (49, 1, @p0, '2024/12/20', '10:00:00', @p2, 1000, 160), (49, 1, @p1, '2025/01/10', '10:00:00', @p2, 500, 80), " &
-                "(49, 1, @p3, '2025/01/15', '10:00:00', @p2, 300, 48)", O + 1, O + 2, Cliente, O + 3)
+                "(49, 1, @p3, '2025/01/15', '10:00:00', @p2, 300, 48)", BaseDeOperacion + 1, BaseDeOperacion + 2, Cliente, BaseDeOperacion + 3)
         ValorDe("INSERT INTO AVI025PAG (Almacen, Caja, Operacion, Consecutivo, `Total a pagar`, `Total pagado`, `Cambio entregado`) " &
-                "VALUES (49, 1, @p0, 0, 1160, 1500, 340), (49, 1, @p1, 0, 580, 300, 0), (49, 1, @p2, 0, 348, 500, 152)", O + 1, O + 2, O + 3)
+                "VALUES (49, 1, @p0, 0, 1160, 1500, 340), (49, 1, @p1, 0, 580, 300, 0), (49, 1, @p2, 0, 348, 500, 152)", BaseDeOperacion + 1, BaseDeOperacion + 2, BaseDeOperacion + 3)
 
         Dim uc = AbrirCliente(Cliente)
         Dim Tabs = Ctl(Of TabControl)(uc, "TabClientes")
@@ -293,22 +293,22 @@ Public Class Clientes
         Pulsar(uc, "btnProcesar")
 
         Dim dgv = Ctl(Of DataGridView)(uc, "dgvDetalle")
-        Assert.Equal({$"{O + 2} 280.00", $"{O + 3} 0.00"}, dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("ecOperacion").Value & " " & CDec(r.Cells("ecSaldo").Value)))
+        Assert.Equal({$"{BaseDeOperacion + 2} 280.00", $"{BaseDeOperacion + 3} 0.00"}, dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("ecOperacion").Value & " " & CDec(r.Cells("ecSaldo").Value)))
         Assert.Equal({"$0.00", "$280.00", "$280.00"}, {"txtSaldoAnt", "txtSaldoAct", "txtSaldoGlo"}.Select(Function(n) Ctl(Of TextBox)(uc, n).Text))
     End Sub
 
     <Fact>
     Public Sub ListaSusVentasFacturadasYSinModuloDeFacturacionLoAvisa()
         Dim Cliente = NuevoCliente("CLIENTE CON FACTURAS")
-        Dim O = Cliente * 10L
+        Dim BaseDeOperacion = Cliente * 10L
         ValorDe("INSERT INTO AVI028V01 (Almacen, Caja, Operacion, `Fecha de venta`, `Hora de venta`, Cliente, `Numero de Factura`, `Global de importe de venta`) " &
-                "VALUES (49, 1, @p0, '2025/01/10', '10:00:00', @p2, 77, 500), (49, 1, @p1, '2025/01/11', '11:00:00', @p2, 0, 90)", O + 1, O + 2, Cliente)
+                "VALUES (49, 1, @p0, '2025/01/10', '10:00:00', @p2, 77, 500), (49, 1, @p1, '2025/01/11', '11:00:00', @p2, 0, 90)", BaseDeOperacion + 1, BaseDeOperacion + 2, Cliente)
 
         Dim uc = AbrirCliente(Cliente)
         Ctl(Of TabControl)(uc, "TabClientes").SelectedTab = Ctl(Of TabPage)(uc, "TabFacturas")
         Inactivo()
         Dim dgv = Ctl(Of DataGridView)(uc, "dgvVentas")
-        Assert.Equal({CStr(O + 1)}, dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("cOperacion").Value)))
+        Assert.Equal({CStr(BaseDeOperacion + 1)}, dgv.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("cOperacion").Value)))
         Assert.Equal("$500.00", dgv.Item("cTotalDeLaVenta", 0).Value)
 
         GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
