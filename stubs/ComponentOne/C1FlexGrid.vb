@@ -284,7 +284,7 @@ Namespace C1.Win.C1FlexGrid
 
         ''' <summary>Adds a row at the end; the text's tab-separated parts fill the columns from 0.</summary>
         Public Sub AddItem(texto As String)
-            AddItem(CType(If(texto, "").Split(ControlChars.Tab), Object()))
+            AddItem(If(texto, "").Split(ControlChars.Tab))
         End Sub
 
         Public Sub AddItem(valores() As Object)
