@@ -153,7 +153,7 @@ Public Class Clientes
         Pulsar(uc, "btnAceptar")
         Assert.Equal("Debe especificar un nombre para el cliente", Mensajes.Last())
         Assert.False(uc.IsDisposed)
-        Assert.Equal(CLng(1), ValorDe("SELECT COUNT(*) FROM AVI023CLI WHERE REPLACE(RFC, '-', '') = @p0", RFC.Replace("-", "")))
+        Assert.Equal(1L, ValorDe("SELECT COUNT(*) FROM AVI023CLI WHERE REPLACE(RFC, '-', '') = @p0", RFC.Replace("-", "")))
     End Sub
 
     <Fact>
@@ -224,7 +224,7 @@ Public Class Clientes
             Invoke(dgv, {New DataGridViewCellEventArgs(dgv.Columns("dgvBorrar").Index, 0)})
         Inactivo()
         Assert.Equal(0, dgv.Rows.Count)
-        Assert.Equal(CLng(0), ValorDe("SELECT COUNT(*) FROM AVI023CFI WHERE Cliente = @p0", Cliente))
+        Assert.Equal(0L, ValorDe("SELECT COUNT(*) FROM AVI023CFI WHERE Cliente = @p0", Cliente))
     End Sub
 
     <Fact>

@@ -138,7 +138,7 @@ Public Class norraNix
             Invoke(dgv, {New DataGridViewCellEventArgs(dgv.Columns("dgvBorrar").Index, 0)})
         Inactivo()
         Assert.Equal(0, dgv.Rows.Count)
-        Assert.Equal(CLng(0), ValorDe("SELECT COUNT(*) FROM AVI002CFI WHERE Almacen = @p0", Almacen))
+        Assert.Equal(0L, ValorDe("SELECT COUNT(*) FROM AVI002CFI WHERE Almacen = @p0", Almacen))
     End Sub
 
     <Fact>
