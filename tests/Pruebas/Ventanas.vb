@@ -23,8 +23,7 @@ Public Module Ventanas
         Respuestas.Clear()
         Acciones.Clear()
         Dim Principal = Entrar("Administrador", "admin")
-        Dim Menu As MenuStrip = Principal.MainMenuStrip
-        Dim mnuGrupo = Menu.Items.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = Grupo)
+        Dim mnuGrupo = Principal.MainMenuStrip.Items.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = Grupo)
         mnuGrupo.DropDownItems.OfType(Of ToolStripMenuItem)().First(Function(m) m.Text = Titulo).PerformClick()
         Inactivo()
         Return Principal.Controls.OfType(Of UserControl)().First()
