@@ -10,8 +10,8 @@ stubs/Impresora/start.sh
 stubs/Correo/start.sh
 stubs/PAC/start.sh
 stubs/FTP/start.sh
-dotnet build 063_Principal/src/Principal.vbproj -nologo -v q
-export MONO_IOMAP=all LANG=es_MX.UTF-8 FONTCONFIG_FILE=$PWD/063_Principal/src/fonts.conf
-cd 063_Principal/src/bin/Debug
+dotnet build Principal/src/Principal.vbproj -nologo -v q
+export MONO_IOMAP=all LANG=es_MX.UTF-8 FONTCONFIG_FILE=$PWD/Principal/src/fonts.conf
+cd Principal/src/bin/Debug
 if [ -n "${DISPLAY:-}" ]; then exec mono Principal.exe; fi
 exec xvfb-run -a -s "-screen 0 1280x1024x24" mono Principal.exe

@@ -4,7 +4,7 @@
 # under Xvfb, on databases made anew (AVI_BASES_NUEVAS=1). Needs the Debian packages that .ci/run installs and the .NET SDK.
 set -euo pipefail
 cd "$(dirname "$0")"
-export AVI_BASES_NUEVAS=1 MONO_IOMAP=all LANG=es_MX.UTF-8 FONTCONFIG_FILE=$PWD/063_Principal/src/fonts.conf
+export AVI_BASES_NUEVAS=1 MONO_IOMAP=all LANG=es_MX.UTF-8 FONTCONFIG_FILE=$PWD/Principal/src/fonts.conf
 # Mono's file dialog opens on the folder it used last (~/.mono/mwf_config) or, when a test has removed it, on the
 # Desktop, and refuses to open a file while its folder does not exist.
 mkdir -p "$HOME/Desktop"

@@ -1,5 +1,5 @@
 -- A VIEW, not a procedure (kept here because create.sh loads procedures/ after tables/): the customers as 042's finder
--- (frmBuscar) lists them for 022_clsVentas' customer search, by Nombre, with their Telefono and Fotografia.
+-- (frmBuscar) lists them for clsVentas' customer search, by Nombre, with their Telefono and Fotografia.
 CREATE OR REPLACE VIEW GARLERA023CLI AS
 SELECT c.Cliente, c.Nombre, c.RFC, c.Telefono, c.Movil, c.Fotografia
 FROM AVI023CLI c

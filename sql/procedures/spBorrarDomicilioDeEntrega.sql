@@ -1,4 +1,4 @@
--- Deletes the delivery address of a sale (evdeRia.clsMantOpCaja.BorrarDomicilioDeEntrega, from 030_clsImprimirNota's
+-- Deletes the delivery address of a sale (evdeRia.clsMantOpCaja.BorrarDomicilioDeEntrega, from clsImprimirNota's
 -- frmDomicilioDeEntrega). Status row: Resultado 'OK', or 'NOK' with the message in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE spBorrarDomicilioDeEntrega(IN Almacen INT, IN Caja INT, IN Operacion BIGINT)

@@ -1,4 +1,4 @@
--- The delivery address of a sale (evdeRia.clsMantOpCaja.ObtenerDomicilioDeEntrega; 030_clsImprimirNota prints it on the
+-- The delivery address of a sale (evdeRia.clsMantOpCaja.ObtenerDomicilioDeEntrega; clsImprimirNota prints it on the
 -- sales note). No row when the sale has none.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE spObtenerDomicilioDeEntrega(IN Almacen INT, IN Caja INT, IN Operacion BIGINT)

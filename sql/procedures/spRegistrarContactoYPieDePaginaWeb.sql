@@ -1,5 +1,5 @@
 -- Saves the web site's contact and footer details (AVI050WEB row Id). Status row Resultado 'OK', or 'NOK' with the
--- message in "Codigo de error" (evdeRia.clsMantProductos.RegistrarContactoYPieDePaginaWeb, from 013_aviPaginaWeb).
+-- message in "Codigo de error" (evdeRia.clsMantProductos.RegistrarContactoYPieDePaginaWeb, from aviPaginaWeb).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE spRegistrarContactoYPieDePaginaWeb(IN Id INT, IN Domicilio VARCHAR(256), IN Colonia VARCHAR(256),
     IN Municipio VARCHAR(60), IN Estado VARCHAR(50), IN Pais VARCHAR(100), IN CodigoDePaisWA VARCHAR(5), IN WhatsApp VARCHAR(15),

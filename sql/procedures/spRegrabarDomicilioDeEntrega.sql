@@ -1,5 +1,5 @@
 -- Saves the delivery address of a sale, replacing the one it had (evdeRia.clsMantOpCaja.RegrabarDomicilioDeEntrega, from
--- 030_clsImprimirNota's frmDomicilioDeEntrega). Status row: Resultado 'OK', or 'NOK' with the message in "Codigo de error".
+-- clsImprimirNota's frmDomicilioDeEntrega). Status row: Resultado 'OK', or 'NOK' with the message in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE spRegrabarDomicilioDeEntrega(IN Almacen INT, IN Caja INT, IN Operacion BIGINT,
     IN Domicilio VARCHAR(254), IN EntreCalles VARCHAR(254), IN Colonia VARCHAR(254), IN Municipio VARCHAR(100),

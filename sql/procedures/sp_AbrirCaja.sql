@@ -1,4 +1,4 @@
--- Opens a register's operating day with its opening float (evdeRia.clsMantCajas.AbrirCaja, 002_aviAbrirCaja).
+-- Opens a register's operating day with its opening float (evdeRia.clsMantCajas.AbrirCaja, aviAbrirCaja).
 -- Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error" (also when that day is already open).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_AbrirCaja(IN Almacen INT, IN Caja INT, IN FechaDeOperacion VARCHAR(10), IN HoraDeOperacion VARCHAR(8),

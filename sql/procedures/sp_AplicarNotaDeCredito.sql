@@ -1,5 +1,5 @@
 -- Applies a credit note (evdeRia.clsMantNotasDeCredito.AplicarNotaDeCredito): marks it used, with the sale it went to (Almacen,
--- Caja, Operacion), all 0 when 057_aviNotaDeCredito pays it out as a cash voucher. A note that does not exist, is cancelled or
+-- Caja, Operacion), all 0 when aviNotaDeCredito pays it out as a cash voucher. A note that does not exist, is cancelled or
 -- was applied already stays as it is. Status row: Resultado 'OK', or 'NOK' with the reason in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_AplicarNotaDeCredito(IN NotaDeCredito INT, IN Almacen INT, IN Caja INT, IN Operacion BIGINT)

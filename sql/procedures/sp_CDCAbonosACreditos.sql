@@ -1,4 +1,4 @@
--- Closing report (061_aviRptCorteDeCaja DSCorteDeCaja, table "AAC"; also evdeRia.clsCorteDeCaja.CorteDeCajaAbonosACreditos):
+-- Closing report (aviRptCorteDeCaja DSCorteDeCaja, table "AAC"; also evdeRia.clsCorteDeCaja.CorteDeCajaAbonosACreditos):
 -- a row per payment on a credit sale of the register (AVI025PAG, Consecutivo above 0) taken on the day ("Fecha del pago",
 -- 'yyyy-MM-dd') between HoraDesde and HoraHasta, with how it was paid; payments of cancelled sales are left out.
 DELIMITER //

@@ -1,4 +1,4 @@
--- Closing report (061_aviRptCorteDeCaja DSCorteDeCaja, table "DDD"; also evdeRia.clsCorteDeCaja.CorteDeCajaDetalleDeDocumentos):
+-- Closing report (aviRptCorteDeCaja DSCorteDeCaja, table "DDD"; also evdeRia.clsCorteDeCaja.CorteDeCajaDetalleDeDocumentos):
 -- the documents (cheques, cards, transfers: AVI025DOC) handed in at the register for its sales of the day (payment Consecutivo 0)
 -- between HoraDesde and HoraHasta; cancelled sales are left out.
 DELIMITER //

@@ -1,4 +1,4 @@
--- Closing report (061_aviRptCorteDeCaja DSCorteDeCaja, table "DDDC"): the documents (AVI025DOC) handed in for payments on credit
+-- Closing report (aviRptCorteDeCaja DSCorteDeCaja, table "DDDC"): the documents (AVI025DOC) handed in for payments on credit
 -- sales (Consecutivo above 0) taken on the day between HoraDesde and HoraHasta. The report sends no store or register, so it
 -- lists those of every register.
 DELIMITER //

@@ -1,4 +1,4 @@
--- Closing report (061_aviRptCorteDeCaja DSCorteDeCaja, table "DDP"; also evdeRia.clsCorteDeCaja.CorteDeCajaDetalleDePagos):
+-- Closing report (aviRptCorteDeCaja DSCorteDeCaja, table "DDP"; also evdeRia.clsCorteDeCaja.CorteDeCajaDetalleDePagos):
 -- a row per sale of the register on the day (AVI028V01, Fecha 'yyyy-MM-dd') between HoraDesde and HoraHasta, cancelled ones
 -- left out, with how its payment at the register (AVI025PAG, Consecutivo 0) was made: cash handed and change given (the cash
 -- kept is their difference), documents, vouchers, foreign currency, credit notes (internal documents), and what was left on

@@ -1,4 +1,4 @@
--- Closing report (061_aviRptCorteDeCaja DSCorteDeCaja, table "DDPC"): the payments scheduled (AVI025PAG, Consecutivo above 0,
+-- Closing report (aviRptCorteDeCaja DSCorteDeCaja, table "DDPC"): the payments scheduled (AVI025PAG, Consecutivo above 0,
 -- "Fecha programada") for the sales the register made on credit on the day between HoraDesde and HoraHasta, with what each
 -- has paid so far; cancelled sales are left out.
 DELIMITER //

@@ -1,4 +1,4 @@
--- Closing report (061_aviRptCorteDeCaja DSCorteDeCaja, table "EAE"): one row with what the cashier hands in for the day between
+-- Closing report (aviRptCorteDeCaja DSCorteDeCaja, table "EAE"): one row with what the cashier hands in for the day between
 -- HoraDesde and HoraHasta, counted as sp_CDCFondoDeCaja, sp_CDCDetalleDePagos (sales), sp_CDCAbonosACreditos (payments on
 -- credits) and sp_CDCValesDeCaja count it: the float and its top-ups, the cash kept from sales and from payments (cash handed
 -- less change), the vouchers paid out, and the other forms of payment taken. Cash to deliver = float + cash of sales + cash of

@@ -1,5 +1,5 @@
--- Closing report (061_aviRptCorteDeCaja DSCorteDeCaja, table "FDC"): the register's float for the day as 002_aviAbrirCaja
--- left it in AVI003EDC, its six top-ups, their total and the close (052_aviCerrarCaja); no row when the day was not opened.
+-- Closing report (aviRptCorteDeCaja DSCorteDeCaja, table "FDC"): the register's float for the day as aviAbrirCaja
+-- left it in AVI003EDC, its six top-ups, their total and the close (aviCerrarCaja); no row when the day was not opened.
 -- The float is the day's, so the hour window does not apply to it.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_CDCFondoDeCaja(IN Almacen INT, IN Caja INT, IN Fecha VARCHAR(10),

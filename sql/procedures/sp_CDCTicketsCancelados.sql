@@ -1,5 +1,5 @@
--- Closing report (061_aviRptCorteDeCaja DSCorteDeCaja, table "TC"; also evdeRia.clsCorteDeCaja.CorteDeCajaTicketsCancelados):
--- the register's sales of the day between HoraDesde and HoraHasta that were cancelled (025_aviCancTickets), with their totals.
+-- Closing report (aviRptCorteDeCaja DSCorteDeCaja, table "TC"; also evdeRia.clsCorteDeCaja.CorteDeCajaTicketsCancelados):
+-- the register's sales of the day between HoraDesde and HoraHasta that were cancelled (aviCancTickets), with their totals.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_CDCTicketsCancelados(IN Almacen INT, IN Caja INT, IN Fecha VARCHAR(10),
                                                     IN HoraDesde VARCHAR(8), IN HoraHasta VARCHAR(8))

@@ -1,4 +1,4 @@
--- Closing report (061_aviRptCorteDeCaja DSCorteDeCaja, table "VDC"): the active cash vouchers (AVI003VDC) the register paid
+-- Closing report (aviRptCorteDeCaja DSCorteDeCaja, table "VDC"): the active cash vouchers (AVI003VDC) the register paid
 -- out on the day (Fecha 'yyyy-MM-dd') between HoraDesde and HoraHasta, by folio.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_CDCValesDeCaja(IN Almacen INT, IN Caja INT, IN Fecha VARCHAR(10),

@@ -1,5 +1,5 @@
 -- The registers of one store by number (evdeRia.clsConsCajas.ConsultaCajasPorAlmacenYCaja: the till combos of
--- 014_aviRptVentasDiarias and 061_aviRptCorteDeCaja list Descripcion and keep Caja); no row when it has none.
+-- aviRptVentasDiarias and aviRptCorteDeCaja list Descripcion and keep Caja); no row when it has none.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_CajasPorAlmacenYCaja(IN Almacen INT)
 BEGIN

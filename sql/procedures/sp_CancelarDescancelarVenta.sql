@@ -1,5 +1,5 @@
 -- Cancels (Movimiento 1) or restores (Movimiento 0) a sale (evdeRia.clsMantOpCaja.CancelarDescancelarVenta, from
--- 025_aviCancTickets): marks "Venta cancelada" with who did it and when, and gives the products of its lines back to
+-- aviCancTickets): marks "Venta cancelada" with who did it and when, and gives the products of its lines back to
 -- the store's stock (AVI010EXI) or takes them out again. A sale already in that state is left as it is.
 -- Status row: Resultado 'OK', or 'ERROR' with the reason in "Codigo de error".
 DELIMITER //

@@ -1,4 +1,4 @@
--- Cancels a cash voucher (evdeRia.clsMantValesDeCaja.CancelarValeDeCaja, from 034_aviValeDeCaja): it is kept with Activo
+-- Cancels a cash voucher (evdeRia.clsMantValesDeCaja.CancelarValeDeCaja, from aviValeDeCaja): it is kept with Activo
 -- off, so the closing report (sp_CDCValesDeCaja) no longer takes it out of the cash. A voucher already cancelled is not
 -- cancelled again. Status row: Resultado 'OK', or 'ERROR' with the reason in "Codigo de error".
 DELIMITER //

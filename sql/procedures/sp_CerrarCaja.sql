@@ -1,4 +1,4 @@
--- Closes a register's operating day with the date and time given (evdeRia.clsMantCajas.CerrarCaja, 052_aviCerrarCaja).
+-- Closes a register's operating day with the date and time given (evdeRia.clsMantCajas.CerrarCaja, aviCerrarCaja).
 -- Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error" (also when that day was not opened).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_CerrarCaja(IN Almacen INT, IN Caja INT, IN FechaDeOperacion VARCHAR(10),

@@ -1,4 +1,4 @@
--- Every customer ordered by name (evdeRia.clsConsClientes.ConsultaClientesPorNombre; 017_clsBuscarCotizacion fills cboCliente).
+-- Every customer ordered by name (evdeRia.clsConsClientes.ConsultaClientesPorNombre; clsBuscarCotizacion fills cboCliente).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ClientesPorNombre()
 BEGIN

@@ -1,5 +1,5 @@
 -- The folio and series the next payment receipt of a store takes (evdeRia.clsMantAlmacenes.ConsecutivoComplementoDePagoNivelAlmacen,
--- 020_clsFactura 33PPD / 40PPD); the counter moves only when the receipt is stamped (sp_IncrementaConsecutivoDeComplementoDePago).
+-- clsFactura 33PPD / 40PPD); the counter moves only when the receipt is stamped (sp_IncrementaConsecutivoDeComplementoDePago).
 -- Status row: Resultado 'OK' with the folio in Llave and the series in Serie, or 'NOK' when the store does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsecutivoDeComplementoDePagoNivelAlmacen(IN Almacen INT, IN Caja INT)

@@ -1,4 +1,4 @@
--- The folio and series the next invoice of a store takes (evdeRia.clsMantAlmacenes.ConsecutivoFacturaNivelAlmacen, 020_clsFactura);
+-- The folio and series the next invoice of a store takes (evdeRia.clsMantAlmacenes.ConsecutivoFacturaNivelAlmacen, clsFactura);
 -- the store's counter moves only when the invoice is stamped (sp_IncrementaConsecutivoDeFacturas). Status row: Resultado 'OK'
 -- with the folio in Llave and the series in Serie, or 'NOK' when the store does not exist.
 DELIMITER //

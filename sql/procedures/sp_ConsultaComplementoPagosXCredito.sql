@@ -1,5 +1,5 @@
 -- The payment receipts (CFDI 4.0 or 3.3 with payment complement) stamped for the instalments of a credit: the instalment, the
--- receipt's UUID and its payment number (evdeRia.clsMantCXC.ConsultaComplementoDePagoXCredito; 055_aviReimprimirFactura lists
+-- receipt's UUID and its payment number (evdeRia.clsMantCXC.ConsultaComplementoDePagoXCredito; aviReimprimirFactura lists
 -- them beside sp_ConsultaPagosXCredito to reprint them). No row for an instalment without a receipt.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaComplementoPagosXCredito(IN Credito INT)

@@ -1,4 +1,4 @@
--- The addenda of a CFDI 3.3 of a sale (evdeRia.clsMantCFDI33.ConsultaDatoAdendas33; the printed invoice of 067_AviRptFact33 for a
+-- The addenda of a CFDI 3.3 of a sale (evdeRia.clsMantCFDI33.ConsultaDatoAdendas33; the printed invoice of AviRptFact33 for a
 -- customer with an addenda). No row when it has none.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatoAdendas33(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)

@@ -1,5 +1,5 @@
 -- The stamp (TimbreFiscalDigital 1.0), QR image and stamp cadena original of a CFDI 3.2 of a sale (evdeRia.clsMantCFDI32.
--- ConsultaDatoComplemento32; the printed invoice of 066_AviRptFact32). No row when it was not recorded.
+-- ConsultaDatoComplemento32; the printed invoice of AviRptFact32). No row when it was not recorded.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatoComplemento32(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)
 BEGIN

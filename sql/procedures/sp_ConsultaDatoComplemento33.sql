@@ -1,5 +1,5 @@
 -- The stamp (TimbreFiscalDigital), QR image and stamp cadena original of a CFDI 3.3 of a sale (evdeRia.clsMantCFDI33.
--- ConsultaDatoComplemento33; the printed invoice of 067_AviRptFact33). No row when it was not recorded.
+-- ConsultaDatoComplemento33; the printed invoice of AviRptFact33). No row when it was not recorded.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatoComplemento33(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)
 BEGIN

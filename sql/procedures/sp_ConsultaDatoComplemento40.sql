@@ -1,5 +1,5 @@
 -- The stamp (TimbreFiscalDigital), QR image and stamp cadena original of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.ConsultaDatoComplemento40;
--- the printed invoice of 069_aviRptFact40). No row when it was not recorded.
+-- the printed invoice of aviRptFact40). No row when it was not recorded.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatoComplemento40(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)
 BEGIN

@@ -1,4 +1,4 @@
--- The concepts of a CFDI 3.2 of a sale (evdeRia.clsMantCFDI32.ConsultaDatosConcepto32; the printed invoice of 066_AviRptFact32).
+-- The concepts of a CFDI 3.2 of a sale (evdeRia.clsMantCFDI32.ConsultaDatosConcepto32; the printed invoice of AviRptFact32).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatosConcepto32ACO(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)
 BEGIN

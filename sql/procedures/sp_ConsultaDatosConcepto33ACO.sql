@@ -1,4 +1,4 @@
--- The concepts of a CFDI 3.3 of a sale (evdeRia.clsMantCFDI33.ConsultaDatosConcepto33; the printed invoice of 067_AviRptFact33).
+-- The concepts of a CFDI 3.3 of a sale (evdeRia.clsMantCFDI33.ConsultaDatosConcepto33; the printed invoice of AviRptFact33).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatosConcepto33ACO(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)
 BEGIN

@@ -1,4 +1,4 @@
--- The concepts of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.ConsultaDatosConcepto40; the printed invoice of 069_aviRptFact40).
+-- The concepts of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.ConsultaDatosConcepto40; the printed invoice of aviRptFact40).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatosConcepto40ACO(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)
 BEGIN

@@ -1,5 +1,5 @@
 -- The taxes of the concepts of a CFDI 3.2 of a sale, transferred then withheld (evdeRia.clsMantCFDI32.ConsultaDatosImpuestosTR32; the
--- printed invoice of 066_AviRptFact32).
+-- printed invoice of AviRptFact32).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatosImpuestosTR32(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)
 BEGIN

@@ -1,5 +1,5 @@
 -- The taxes of the concepts of a CFDI 3.3 of a sale, transferred then withheld (evdeRia.clsMantCFDI33.ConsultaDatosImpuestosTR33;
--- the printed invoice of 067_AviRptFact33).
+-- the printed invoice of AviRptFact33).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatosImpuestosTR33(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)
 BEGIN

@@ -1,5 +1,5 @@
 -- The taxes of the concepts of a CFDI 4.0 of a sale, transferred then withheld (evdeRia.clsMantCFDI40.ConsultaDatosImpuestosTR40;
--- the printed invoice of 069_aviRptFact40).
+-- the printed invoice of aviRptFact40).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatosImpuestosTR40(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)
 BEGIN

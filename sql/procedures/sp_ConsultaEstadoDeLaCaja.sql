@@ -1,5 +1,5 @@
--- The state of a register for one operating day (evdeRia.clsConsCajas.ConsultaEstadoDeLaCaja, from 002_aviAbrirCaja
--- and 052_aviCerrarCaja); no row when the register was not opened that day.
+-- The state of a register for one operating day (evdeRia.clsConsCajas.ConsultaEstadoDeLaCaja, from aviAbrirCaja
+-- and aviCerrarCaja); no row when the register was not opened that day.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaEstadoDeLaCaja(IN Almacen INT, IN Caja INT, IN FechaDeOperacion VARCHAR(10))
 BEGIN

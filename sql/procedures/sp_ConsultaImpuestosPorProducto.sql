@@ -1,5 +1,5 @@
 -- The taxes of a product in every list, blank places left out (table Impuestos of the AVI5m service's
--- DSDatosProductoVenta; 022_clsVentas backs them out of the price of the same list).
+-- DSDatosProductoVenta; clsVentas backs them out of the price of the same list).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaImpuestosPorProducto(IN Producto VARCHAR(50))
 BEGIN

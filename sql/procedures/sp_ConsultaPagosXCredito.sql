@@ -1,4 +1,4 @@
--- The instalments of a credit in order (evdeRia.clsMantCXC.ConsultaAbonosXCredito, clsConsCuentasPorCobrar; 007_brariLia
+-- The instalments of a credit in order (evdeRia.clsMantCXC.ConsultaAbonosXCredito, clsConsCuentasPorCobrar; brariLia
 -- frmAbonosYProductos): due date and amount, and the payment made on each (date, hour, amount, invoice series and folio).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaPagosXCredito(IN Credito INT)

@@ -1,5 +1,5 @@
 -- The header of a CFDI 4.0 of a sale with its issuer, receiver and stamp (evdeRia.clsMantCFDI40.ConsultaDatosComprobante40ACOC; the
--- printed invoice of 069_aviRptFact40). No row when it was not recorded.
+-- printed invoice of aviRptFact40). No row when it was not recorded.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosComprobante40(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)
 BEGIN

@@ -1,4 +1,4 @@
--- The taxes of the lines of a quotation (table Impuestos of evdeRia.clsMantCotizaciones.DSDatosCotizacion; 022_clsVentas
+-- The taxes of the lines of a quotation (table Impuestos of evdeRia.clsMantCotizaciones.DSDatosCotizacion; clsVentas
 -- clsCargarCotizacion keeps the transferred ones of each line for its invoice).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosCotizacionImpuestos(IN Almacen INT, IN Operacion BIGINT)

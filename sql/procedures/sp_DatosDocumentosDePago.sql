@@ -1,5 +1,5 @@
 -- The documents (cards, cheques, transfers) handed in a payment of a sale, largest first: SAT c_FormaPago, the institution
--- that names it and the amount (evdeRia.clsFacturacion.DSDatosParaFacturar, table DocumentosPago of 020_clsFactura).
+-- that names it and the amount (evdeRia.clsFacturacion.DSDatosParaFacturar, table DocumentosPago of clsFactura).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosDocumentosDePago(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)
 BEGIN

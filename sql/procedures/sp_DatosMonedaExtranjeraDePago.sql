@@ -1,5 +1,5 @@
 -- The foreign currency handed in a payment of a sale, a row per line of 019's dialog (AVI025PME): amount, SAT c_Moneda,
--- exchange rate and its value in pesos (evdeRia.clsFacturacion.DSDatosParaFacturar, table MonedasDePago of 020_clsFactura);
+-- exchange rate and its value in pesos (evdeRia.clsFacturacion.DSDatosParaFacturar, table MonedasDePago of clsFactura);
 -- no row when none was.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosMonedaExtranjeraDePago(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)

@@ -1,6 +1,6 @@
 -- One credit note: a row per line (AVI027NDD), each carrying the header (AVI027NDC) and the customer's name, or the header
--- alone when the note has no lines (evdeRia.clsMantNotasDeCredito.DatosNotaDeCredito: 057_aviNotaDeCredito shows Descripcion,
--- Cliente and Valor, 074_clsImprimirNotaDeCredito prints it; table NdC of evdeRia.clsFacturacion.DSDatosParaNotaDeCredito40,
+-- alone when the note has no lines (evdeRia.clsMantNotasDeCredito.DatosNotaDeCredito: aviNotaDeCredito shows Descripcion,
+-- Cliente and Valor, clsImprimirNotaDeCredito prints it; table NdC of evdeRia.clsFacturacion.DSDatosParaNotaDeCredito40,
 -- whose first row gives Fecha, Hora, Total, Cliente and Condiciones, and whose lines give the concepts). No row when the note does
 -- not exist. A line's SubTotal is its Importe without the taxes that its share of the credited invoice (UUID in Comprobante40)
 -- carries (sp_DatosNotaDeCreditoImpuestos); the note has no payment conditions of its own.

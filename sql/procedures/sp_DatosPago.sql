@@ -1,5 +1,5 @@
 -- One payment of a sale with its SAT Metodo de Pago: PPD for a credit sale, else PUE (evdeRia.clsFacturacion.DSDatosParaFacturar,
--- table DatosPago of 020_clsFactura, which picks the Forma de pago from the amounts).
+-- table DatosPago of clsFactura, which picks the Forma de pago from the amounts).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosPago(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT)
 BEGIN

@@ -1,4 +1,4 @@
--- Sales of a store to review (evdeRia.clsMantOpCaja.DatosRevisionMovimientosGlobal, 031_clsRevisionDeVentas): of one day
+-- Sales of a store to review (evdeRia.clsMantOpCaja.DatosRevisionMovimientosGlobal, clsRevisionDeVentas): of one day
 -- (SeleccionarPor 'D', FechaInicial), a range ('R', FechaInicial to FechaFinal; yyyy/MM/dd) or a month ('M', AñoMes yyyy/MM),
 -- of one register or of all (Caja 0), by the sale's date. ProcesarPor 'V': a row per sale; 'P': a row per line of a sale.
 -- Impuestos are the withheld plus the transferred taxes; Total adds them and the exempt contribution to the amount, as

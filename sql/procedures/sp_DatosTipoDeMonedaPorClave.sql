@@ -1,5 +1,5 @@
 -- The currency with a SAT key (c_Moneda), with its exchange value for sales as ValorDeVenta (table TDM of the AVI5m
--- service's DSDatosProductoVenta, read by 022_clsVentas for a product's price).
+-- service's DSDatosProductoVenta, read by clsVentas for a product's price).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosTipoDeMonedaPorClave(IN Clave VARCHAR(3))
 BEGIN

@@ -1,5 +1,5 @@
 -- The CFDIs that the invoice of a sale relates to: TipoDeRelacion and UUID (evdeRia.clsFacturacion.DSDatosParaFacturar,
--- table UUIDRelacionados of 020_clsFactura); no row when it relates to none.
+-- table UUIDRelacionados of clsFactura); no row when it relates to none.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosUUIDRelacionados(IN Almacen INT, IN Caja INT, IN Operacion BIGINT)
 BEGIN

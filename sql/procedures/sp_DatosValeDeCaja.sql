@@ -1,4 +1,4 @@
--- One cash voucher of a register (evdeRia.clsMantValesDeCaja.ConsultaDatosVDC, from 034_aviValeDeCaja and its printing
+-- One cash voucher of a register (evdeRia.clsMantValesDeCaja.ConsultaDatosVDC, from aviValeDeCaja and its printing
 -- class clsImprimirVDC); no row when it does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosValeDeCaja(IN Almacen INT, IN Caja INT, IN ValeDeCaja INT)

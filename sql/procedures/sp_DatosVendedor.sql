@@ -1,4 +1,4 @@
--- One seller with his commission (evdeRia.clsMantVendedores.ConsultaDatosVendedor; 022_clsVentas fills the seller's name and
+-- One seller with his commission (evdeRia.clsMantVendedores.ConsultaDatosVendedor; clsVentas fills the seller's name and
 -- commission of a sale or quotation). No row when it does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosVendedor(IN Vendedor INT)

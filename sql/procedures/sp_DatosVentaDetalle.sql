@@ -1,5 +1,5 @@
 -- The lines of a sale with the SAT keys of their products and the currency they were sold in, for its invoice
--- (evdeRia.clsFacturacion.DSDatosParaFacturar, table VentaDetalle of 020_clsFactura). Precio unitario is without taxes; Importe
+-- (evdeRia.clsFacturacion.DSDatosParaFacturar, table VentaDetalle of clsFactura). Precio unitario is without taxes; Importe
 -- de descuento is per unit.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosVentaDetalle(IN Almacen INT, IN Caja INT, IN Operacion BIGINT)

@@ -1,5 +1,5 @@
 -- The taxes of the lines of a sale with their SAT keys (evdeRia.clsFacturacion.DSDatosParaFacturar, table VentaImpuestos of
--- 020_clsFactura): Tipo de impuesto R (withheld) or T (transferred), Tasa and Porcentaje in percent.
+-- clsFactura): Tipo de impuesto R (withheld) or T (transferred), Tasa and Porcentaje in percent.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosVentaDetalleImpuestos(IN Almacen INT, IN Caja INT, IN Operacion BIGINT)
 BEGIN

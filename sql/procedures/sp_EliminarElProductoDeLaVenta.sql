@@ -1,4 +1,4 @@
--- Takes a product out of a sale (evdeRia.clsMantOpCaja.EliminarElProductoDeLaVenta, 031_clsRevisionDeVentas): its lines
+-- Takes a product out of a sale (evdeRia.clsMantOpCaja.EliminarElProductoDeLaVenta, clsRevisionDeVentas): its lines
 -- (AVI028V02) and their taxes (AVI028IRT) go, and the sale's totals (AVI028V01) drop by what the lines carried.
 -- Status row: Resultado 'OK', or 'NOK' with the reason in "Codigo de error" (the sale has no such product, or it failed).
 DELIMITER //

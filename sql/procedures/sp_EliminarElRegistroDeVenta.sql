@@ -1,5 +1,5 @@
--- Deletes a sale with all that hangs on it (evdeRia.clsMantOpCaja.EliminarElRegistroDeVenta, 031_clsRevisionDeVentas):
--- collections, receivables, documents, payments, line taxes, lines and the header, in the order 029_aviBorraInformacion
+-- Deletes a sale with all that hangs on it (evdeRia.clsMantOpCaja.EliminarElRegistroDeVenta, clsRevisionDeVentas):
+-- collections, receivables, documents, payments, line taxes, lines and the header, in the order aviBorraInformacion
 -- uses. Status row: Resultado 'OK', or 'NOK' with the reason in "Codigo de error" (no such sale, or the deletion failed).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_EliminarElRegistroDeVenta(IN Almacen INT, IN Caja INT, IN Operacion BIGINT)

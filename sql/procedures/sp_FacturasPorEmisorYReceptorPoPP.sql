@@ -1,5 +1,5 @@
 -- One page (PageSize rows, page PageNumber from 1) of the stamped CFDI 4.0 invoices that store Emisor issued to customer Receptor,
--- newest first, and the number of pages in PageCount (evdeRia.clsFacturacion.DSFacturasPorEmisorYReceptorPoPP; 057_aviNotaDeCredito
+-- newest first, and the number of pages in PageCount (evdeRia.clsFacturacion.DSFacturasPorEmisorYReceptorPoPP; aviNotaDeCredito
 -- lists them to credit them, the cancelled ones marked).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_FacturasPorEmisorYReceptorPoPP(IN PageSize INT, IN PageNumber INT, OUT PageCount INT, IN Emisor INT, IN Receptor INT)

@@ -1,5 +1,5 @@
 -- Writes one line of a quotation, adding it or replacing the one with its sequence, and brings the quotation's totals up to
--- its lines whose value counts (evdeRia.clsMantCotizaciones.GrabarCotizacionDetalle, through 022_clsVentas
+-- its lines whose value counts (evdeRia.clsMantCotizaciones.GrabarCotizacionDetalle, through clsVentas
 -- clsRegistrarProductoSP.ProcesarCotizacion). PrecioUnitario is without taxes, PrecioUnitarioCImp with them. Status row:
 -- Resultado 'OK', or 'NOK' with "Codigo de error".
 DELIMITER //

@@ -1,4 +1,4 @@
--- Starts the record of a stamped CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.GrabarDatosComprobante40, 020_clsFactura): what an earlier
+-- Starts the record of a stamped CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.GrabarDatosComprobante40, clsFactura): what an earlier
 -- record of the same comprobante held goes, and its header row is made; the sp_Regrabar...40 and sp_Grabar...40 calls fill it.
 -- Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error".
 DELIMITER //

@@ -1,4 +1,4 @@
--- One concept of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.GrabarDatosConcepto40, 020_clsFactura). Status row as sp_GrabarDatosComprobante40.
+-- One concept of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.GrabarDatosConcepto40, clsFactura). Status row as sp_GrabarDatosComprobante40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosConcepto40(IN Almacen INT,
     IN Caja INT,

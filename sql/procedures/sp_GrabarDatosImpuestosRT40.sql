@@ -1,4 +1,4 @@
--- One tax of a concept of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.GrabarDatosImpuestosRT40, 020_clsFactura): TipoDeImpuesto R or T.
+-- One tax of a concept of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.GrabarDatosImpuestosRT40, clsFactura): TipoDeImpuesto R or T.
 -- Status row as sp_GrabarDatosComprobante40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosImpuestosRT40(IN Almacen INT,

@@ -1,4 +1,4 @@
--- Writes one tax of a line of a sale (evdeRia.clsMantOpCaja.GrabarDetalleDeImpuestosPorProducto, through 022_clsVentas
+-- Writes one tax of a line of a sale (evdeRia.clsMantOpCaja.GrabarDetalleDeImpuestosPorProducto, through clsVentas
 -- clsRegistrarProductoSP.ProcesarVenta): the tax of the catalogue (AVI015IMP) with that kind (R/T), SAT key and rate, the
 -- amount it is taken on and the tax amount.
 -- Status row: Resultado 'OK', or 'NOK' with "Codigo de error" (also when no tax of the catalogue fits).

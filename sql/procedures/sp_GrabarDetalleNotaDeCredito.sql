@@ -1,4 +1,4 @@
--- Saves one line of a credit note in AVI027NDD (evdeRia.clsMantNotasDeCredito.GrabarDetalleNotaDeCredito, 057_aviNotaDeCredito: one line
+-- Saves one line of a credit note in AVI027NDD (evdeRia.clsMantNotasDeCredito.GrabarDetalleNotaDeCredito, aviNotaDeCredito: one line
 -- per credited invoice, with its UUID and its share of the invoice in PVNDC). Status row: Resultado 'OK', or 'NOK' with the message in
 -- "Codigo de error".
 DELIMITER //

@@ -1,4 +1,4 @@
--- The InformacionGlobal of a global CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.GrabarInformacionGlobal40, 020_clsFactura). Status row as
+-- The InformacionGlobal of a global CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.GrabarInformacionGlobal40, clsFactura). Status row as
 -- sp_GrabarDatosComprobante40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarInformacionGlobal40(IN Almacen INT,

@@ -1,4 +1,4 @@
--- Saves a credit note's header in AVI027NDC (evdeRia.clsMantNotasDeCredito.GrabarDatosNotaDeCredito, 057_aviNotaDeCredito): NotaDeCredito 0
+-- Saves a credit note's header in AVI027NDC (evdeRia.clsMantNotasDeCredito.GrabarDatosNotaDeCredito, aviNotaDeCredito): NotaDeCredito 0
 -- takes the next number, any other rewrites that note. Status row: Resultado 'OK' with the note's number in Llave, or 'NOK' with the
 -- message in "Codigo de error".
 DELIMITER //

@@ -1,4 +1,4 @@
--- One CFDI that a CFDI 4.0 of a sale relates to (evdeRia.clsMantCFDI40.GrabarUUIDRelacionados40, 020_clsFactura). Status row as
+-- One CFDI that a CFDI 4.0 of a sale relates to (evdeRia.clsMantCFDI40.GrabarUUIDRelacionados40, clsFactura). Status row as
 -- sp_GrabarDatosComprobante40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarUUIDRelacionados40(IN Almacen INT,

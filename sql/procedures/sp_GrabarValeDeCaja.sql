@@ -1,4 +1,4 @@
--- Adds a cash voucher (evdeRia.clsMantValesDeCaja.GrabarDatosValeDeCaja, from 034_aviValeDeCaja); the number is the next
+-- Adds a cash voucher (evdeRia.clsMantValesDeCaja.GrabarDatosValeDeCaja, from aviValeDeCaja); the number is the next
 -- one of the register. One row with Resultado 'OK' and the new number in Llave; no row when it fails (the caller then
 -- tells the user that the voucher was not recorded).
 DELIMITER //

@@ -1,4 +1,4 @@
--- Every group ordered by number (evdeRia.clsConsGrupos.GruposPorNumero; 004_aviAutGruposYUsuarios lists them).
+-- Every group ordered by number (evdeRia.clsConsGrupos.GruposPorNumero; aviAutGruposYUsuarios lists them).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GruposPorNumero()
 BEGIN

@@ -1,5 +1,5 @@
 -- Moves the payment-receipt counter of a store once its receipt is stamped (evdeRia.clsMantAlmacenes.IncrementaConsecutivoComplementoDePago,
--- 020_clsFactura 33PPD / 40PPD). Status row: Resultado 'OK' with the folio taken in Llave, or 'NOK' when the store does not exist.
+-- clsFactura 33PPD / 40PPD). Status row: Resultado 'OK' with the folio taken in Llave, or 'NOK' when the store does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_IncrementaConsecutivoDeComplementoDePago(IN Almacen INT, IN Caja INT)
 BEGIN

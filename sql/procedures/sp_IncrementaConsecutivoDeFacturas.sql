@@ -1,5 +1,5 @@
 -- Moves the invoice counter of a store once its invoice is stamped (evdeRia.clsMantAlmacenes.IncrementaConsecutivoFacturas,
--- 020_clsFactura). Status row: Resultado 'OK' with the folio taken in Llave, or 'NOK' when the store does not exist.
+-- clsFactura). Status row: Resultado 'OK' with the folio taken in Llave, or 'NOK' when the store does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_IncrementaConsecutivoDeFacturas(IN Almacen INT, IN Caja INT)
 BEGIN

@@ -1,5 +1,5 @@
 -- Rewrites the opening float and the six top-ups of an open operating day (evdeRia.clsMantCajas.ModificarFondoDeCaja,
--- 002_aviAbrirCaja). Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error" (also when that
+-- aviAbrirCaja). Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error" (also when that
 -- day was not opened or is already closed).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ModificarFondoDeCaja(IN Almacen INT, IN Caja INT, IN FechaDeOperacion VARCHAR(10), IN HoraDeOperacion VARCHAR(8),

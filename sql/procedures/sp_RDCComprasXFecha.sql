@@ -1,4 +1,4 @@
--- Purchases report of all suppliers (033_aviRptDeCompras: DSCompras.DSComprasXF, table "Reporte"): a row per supplier bill
+-- Purchases report of all suppliers (aviRptDeCompras: DSCompras.DSComprasXF, table "Reporte"): a row per supplier bill
 -- dated from FechaDesde to FechaHasta (yyyy-MM-dd), with the supplier's name.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RDCComprasXFecha(IN FechaDesde VARCHAR(10), IN FechaHasta VARCHAR(10))

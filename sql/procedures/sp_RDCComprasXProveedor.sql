@@ -1,4 +1,4 @@
--- Purchases report of one supplier (033_aviRptDeCompras: DSCompras.DSComprasXP, table "Reporte"): the columns of
+-- Purchases report of one supplier (aviRptDeCompras: DSCompras.DSComprasXP, table "Reporte"): the columns of
 -- sp_RDCComprasXFecha, for the supplier's bills dated from FechaDesde to FechaHasta (yyyy-MM-dd).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RDCComprasXProveedor(IN Proveedor INT, IN FechaDesde VARCHAR(10), IN FechaHasta VARCHAR(10))

@@ -1,4 +1,4 @@
--- Sets the customer and sub-customer of a quotation (evdeRia.clsMantCotizaciones.RegrabarClienteDeCotizacion; 022_clsVentas
+-- Sets the customer and sub-customer of a quotation (evdeRia.clsMantCotizaciones.RegrabarClienteDeCotizacion; clsVentas
 -- ucCotizador with each line and when it is registered). Status row: Resultado 'OK', or 'NOK' when it does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarClienteDeCotizacion(IN Almacen INT, IN Operacion BIGINT, IN Cliente INT, IN SubCliente INT)

@@ -1,5 +1,5 @@
 -- Sets the customer and sub-customer of a sale and whether it is on credit, with its down payment and number of payments
--- (evdeRia.clsMantOpCaja.RegrabarClienteDeVenta; 022_clsVentas with each line and when the sale is paid). Status row:
+-- (evdeRia.clsMantOpCaja.RegrabarClienteDeVenta; clsVentas with each line and when the sale is paid). Status row:
 -- Resultado 'OK', or 'NOK' when the sale does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarClienteDeVenta(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Cliente INT, IN SubCliente INT,

@@ -1,5 +1,5 @@
 -- The stamp (TimbreFiscalDigital), the QR image and the stamp's cadena original of a CFDI 4.0 of a sale
--- (evdeRia.clsMantCFDI40.RegrabarDatosComplementoTFD40, 020_clsFactura). Status row as sp_GrabarDatosComprobante40.
+-- (evdeRia.clsMantCFDI40.RegrabarDatosComplementoTFD40, clsFactura). Status row as sp_GrabarDatosComprobante40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosComplementoTFD40(IN Almacen INT,
     IN Caja INT,

@@ -1,4 +1,4 @@
--- The header data of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.RegrabarDatosComprobante40, 020_clsFactura). Status row as sp_GrabarDatosComprobante40.
+-- The header data of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.RegrabarDatosComprobante40, clsFactura). Status row as sp_GrabarDatosComprobante40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosComprobante40(IN Almacen INT,
     IN Caja INT,

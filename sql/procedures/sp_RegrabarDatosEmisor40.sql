@@ -1,4 +1,4 @@
--- The issuer of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.RegrabarDatosEmisor40, 020_clsFactura). Status row as sp_GrabarDatosComprobante40.
+-- The issuer of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.RegrabarDatosEmisor40, clsFactura). Status row as sp_GrabarDatosComprobante40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosEmisor40(IN Almacen INT,
     IN Caja INT,

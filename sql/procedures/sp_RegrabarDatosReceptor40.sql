@@ -1,4 +1,4 @@
--- The receiver of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.RegrabarDatosReceptor40, 020_clsFactura). Status row as sp_GrabarDatosComprobante40.
+-- The receiver of a CFDI 4.0 of a sale (evdeRia.clsMantCFDI40.RegrabarDatosReceptor40, clsFactura). Status row as sp_GrabarDatosComprobante40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosReceptor40(IN Almacen INT,
     IN Caja INT,

@@ -1,4 +1,4 @@
--- Sets the remarks of a sale, printed on its invoice (evdeRia.clsMantOpCaja.RegrabarObservacionesVenta; 022_clsVentas when the
+-- Sets the remarks of a sale, printed on its invoice (evdeRia.clsMantOpCaja.RegrabarObservacionesVenta; clsVentas when the
 -- sale is paid). Status row: Resultado 'OK', or 'NOK' when the sale does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarObservacionesVenta(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Observaciones VARCHAR(254))

@@ -1,4 +1,4 @@
--- Sets the seller of a quotation and his commission (evdeRia.clsMantCotizaciones.RegrabarVendedorDeCotizacion; 022_clsVentas
+-- Sets the seller of a quotation and his commission (evdeRia.clsMantCotizaciones.RegrabarVendedorDeCotizacion; clsVentas
 -- with each line). Status row: Resultado 'OK', or 'NOK' when it does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarVendedorDeCotizacion(IN Almacen INT, IN Operacion BIGINT, IN Vendedor INT, IN PorcentajeDeComision DOUBLE)

@@ -1,4 +1,4 @@
--- Sets the seller of a sale and his commission (evdeRia.clsMantOpCaja.RegrabarVendedorDeVenta; 022_clsVentas with each line).
+-- Sets the seller of a sale and his commission (evdeRia.clsMantOpCaja.RegrabarVendedorDeVenta; clsVentas with each line).
 -- Status row: Resultado 'OK', or 'NOK' when the sale does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarVendedorDeVenta(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Vendedor INT, IN PorcentajeDeComision DOUBLE)

@@ -1,5 +1,5 @@
 -- Marks a sale as invoiced with the folio, series, today's date and CFDI version of its invoice (evdeRia.clsMantOpCaja.RegrabarVentaFacturada,
--- 020_clsFactura). Status row: Resultado 'OK', or 'NOK' when the sale does not exist.
+-- clsFactura). Status row: Resultado 'OK', or 'NOK' when the sale does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarVentaFacturada(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN NumeroDeFactura INT,
     IN LetraDeFactura VARCHAR(10), IN Version VARCHAR(3))

@@ -1,5 +1,5 @@
 -- Undoes a credit note whose CFDI 4.0 could not be made (evdeRia.clsFacturacion.DSReversarNotaDeCredito40 through 020
--- clsNotaDeCredito40.ReversarNotaDeCredito40, called by 057_aviNotaDeCredito): the note, its lines and whatever of its CFDI was saved go,
+-- clsNotaDeCredito40.ReversarNotaDeCredito40, called by aviNotaDeCredito): the note, its lines and whatever of its CFDI was saved go,
 -- unless it was stamped. Status row: Resultado 'OK', or 'NOK' with the reason in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RollBackNotaDeCredito40(IN NotaDeCredito INT)

@@ -1,4 +1,4 @@
--- Every sub-customer ordered by name (evdeRia.clsConsSubClientes.ConsultaSubClientesPorNombre; 022_clsVentas fills its
+-- Every sub-customer ordered by name (evdeRia.clsConsSubClientes.ConsultaSubClientesPorNombre; clsVentas fills its
 -- sub-customer combo).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_SubClientesPorNombre()

@@ -1,4 +1,4 @@
--- The totals of a sale for its ticket (evdeRia.clsDatosTicket.DatosTicketTotales; table Impuestos of 025_aviCancTickets
+-- The totals of a sale for its ticket (evdeRia.clsDatosTicket.DatosTicketTotales; table Impuestos of aviCancTickets
 -- clsDSTicket): amount, discount, taxes, total, what was paid at the register (AVI025PAG, Consecutivo 0) and whether the
 -- sale is cancelled. No row when the sale does not exist.
 DELIMITER //

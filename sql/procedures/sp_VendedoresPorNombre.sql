@@ -1,4 +1,4 @@
--- Every seller ordered by name (evdeRia.clsMantVendedores.ConsultaVendedores; 017_clsBuscarCotizacion fills cboVendedor).
+-- Every seller ordered by name (evdeRia.clsMantVendedores.ConsultaVendedores; clsBuscarCotizacion fills cboVendedor).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_VendedoresPorNombre()
 BEGIN

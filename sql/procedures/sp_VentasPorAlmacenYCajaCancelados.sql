@@ -1,5 +1,5 @@
 -- The sales of a store, of the registers CajaDesde to CajaHasta and the days FechaDesde to FechaHasta (yyyy/MM/dd),
--- that are cancelled (evdeRia.clsConsOpCaja.ConsultaVentasPorAlmacenYCajaCancelados: 025_aviCancTickets lists their
+-- that are cancelled (evdeRia.clsConsOpCaja.ConsultaVentasPorAlmacenYCajaCancelados: aviCancTickets lists their
 -- Operacion to restore one).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_VentasPorAlmacenYCajaCancelados(IN Almacen INT, IN CajaDesde INT, IN CajaHasta INT,

@@ -1,5 +1,5 @@
 -- The sales of a store, of the registers CajaDesde to CajaHasta and the days FechaDesde to FechaHasta (yyyy/MM/dd),
--- that are not cancelled (evdeRia.clsConsOpCaja.ConsultaVentasPorAlmacenYCajaNormales: 025_aviCancTickets lists their
+-- that are not cancelled (evdeRia.clsConsOpCaja.ConsultaVentasPorAlmacenYCajaNormales: aviCancTickets lists their
 -- Operacion to cancel one).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_VentasPorAlmacenYCajaNormales(IN Almacen INT, IN CajaDesde INT, IN CajaHasta INT,

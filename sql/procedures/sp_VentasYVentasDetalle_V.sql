@@ -1,5 +1,5 @@
 -- A VIEW, not a procedure (kept here because create.sh loads procedures/ after tables/): each sale line (AVI028V02) with
--- its header (AVI028V01); the sale's `Venta cancelada` shows as `Operacion cancelada`. 046_aviEstadisticaVtasPorFecha
+-- its header (AVI028V01); the sale's `Venta cancelada` shows as `Operacion cancelada`. aviEstadisticaVtasPorFecha
 -- ucEstadisticaVtasPorFecha selects from it with its own SQL text (count of a product's lines by month of Fecha, of one
 -- warehouse, between two dates, where [Operacion cancelada] = 0).
 CREATE OR REPLACE VIEW sp_VentasYVentasDetalle_V AS

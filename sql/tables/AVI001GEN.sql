@@ -1,4 +1,4 @@
--- General settings (generales): one row, kept by 043_AviParametrosGenerales through evdeRia.clsMantGenerales
+-- General settings (generales): one row, kept by AviParametrosGenerales through evdeRia.clsMantGenerales
 -- (sp_ConsultaDatosGenerales, sp_RegrabarGenerales); other parts read "Permitir seleccionar almacen" from it.
 CREATE TABLE AVI001GEN (
     Llave                           INT           NOT NULL AUTO_INCREMENT,

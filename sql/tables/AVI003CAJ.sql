@@ -2,7 +2,7 @@
 CREATE TABLE AVI003CAJ (
     Almacen                  INT          NOT NULL,
     Caja                     INT          NOT NULL,
-    -- Kept by 005_aviCajas (ucCajas) through evdeRia.clsMantCajas (sp_GrabarCaja, sp_RegrabarCaja); 022 and 007 read
+    -- Kept by aviCajas (ucCajas) through evdeRia.clsMantCajas (sp_GrabarCaja, sp_RegrabarCaja); 022 and 007 read
     -- "Imprimir ticket" (1 ticket, 0 note), "Impresion PPLB" and "Mostrar codigo de producto". Membretes are of
     -- AVI020MEM, leyendas of AVI021LEY; the three printers are listed by sp_ImpresorasAsignadasPorAlmacenYCaja.
     `Imprimir ticket`                   INT          NOT NULL DEFAULT 1,

@@ -1,5 +1,5 @@
--- State of a register for one operating day: its opening (sp_AbrirCaja, 002_aviAbrirCaja), top-ups and close
--- (sp_CerrarCaja, 052_aviCerrarCaja); read by evdeRia.clsConsCajas.ConsultaEstadoDeLaCaja (sp_ConsultaEstadoDeLaCaja).
+-- State of a register for one operating day: its opening (sp_AbrirCaja, aviAbrirCaja), top-ups and close
+-- (sp_CerrarCaja, aviCerrarCaja); read by evdeRia.clsConsCajas.ConsultaEstadoDeLaCaja (sp_ConsultaEstadoDeLaCaja).
 -- Dates and times are kept as the program sends them ('yyyy-MM-dd'; times as text, 'hh:mm:ss' or 'HH:mm:ss').
 CREATE TABLE AVI003EDC (
     Almacen                      INT            NOT NULL,

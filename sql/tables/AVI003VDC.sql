@@ -1,4 +1,4 @@
--- Cash vouchers (vales de caja) a register pays out: 034_aviValeDeCaja keeps them (evdeRia.clsMantValesDeCaja: sp_GrabarValeDeCaja,
+-- Cash vouchers (vales de caja) a register pays out: aviValeDeCaja keeps them (evdeRia.clsMantValesDeCaja: sp_GrabarValeDeCaja,
 -- sp_DatosValeDeCaja, sp_CancelarValeDeCaja sets Activo off); 061's closing report takes the active ones of the day out of the cash.
 CREATE TABLE AVI003VDC (
     Almacen               INT            NOT NULL,

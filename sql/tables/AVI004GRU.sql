@@ -1,4 +1,4 @@
--- Security groups (grupos) of users, kept by 004_aviAutGruposYUsuarios (ucAutGruposYUsuarios, frmGrupos) through
+-- Security groups (grupos) of users, kept by aviAutGruposYUsuarios (ucAutGruposYUsuarios, frmGrupos) through
 -- evdeRia.clsMantGrupos / clsConsGrupos. Group 1 "Administradores" is the one the control does not let delete.
 CREATE TABLE AVI004GRU (
     Grupo                    INT          NOT NULL AUTO_INCREMENT,

@@ -1,4 +1,4 @@
--- Product families (familias) within a department, kept by 058_aviFamilias through evdeRia.clsMantFamilias;
+-- Product families (familias) within a department, kept by aviFamilias through evdeRia.clsMantFamilias;
 -- 042's finder lists a department's families by Descripcion.
 CREATE TABLE AVI008FAM (
     Familia                  INT          NOT NULL AUTO_INCREMENT,

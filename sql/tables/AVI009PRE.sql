@@ -1,4 +1,4 @@
--- Product presentations (presentaciones), kept by 027_aviPresentaciones through evdeRia.clsMantPresentaciones;
+-- Product presentations (presentaciones), kept by aviPresentaciones through evdeRia.clsMantPresentaciones;
 -- 042's finder lists it by Descripcion.
 CREATE TABLE AVI009PRE (
     Presentacion                                INT          NOT NULL AUTO_INCREMENT,

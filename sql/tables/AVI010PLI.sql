@@ -1,6 +1,6 @@
 -- The taxes of a product in a price list (producto, lista de precios, impuestos): R retenido / T trasladado, the SAT
 -- tax code (ClaveImpuesto) and name, the key of its SAT rate (Porcentaje), the rate in percent (Tasa) and the amount
--- (a transfer in "Impuesto calculado", a retention in "Impuesto fijo"). Written by 059_clsCapturarPrecios
+-- (a transfer in "Impuesto calculado", a retention in "Impuesto fijo"). Written by clsCapturarPrecios
 -- (sp_RegrabarImpuestosPorLDP); a sale takes a product's taxes from it.
 CREATE TABLE AVI010PLI (
     Producto              VARCHAR(50)    NOT NULL,

@@ -1,6 +1,6 @@
 -- A product's price in each price list (producto en listas de precios), keyed by product and list: the difference
 -- against the base list, the final price with taxes, discount and its validity, points and quantity range.
--- Written by 059_clsCapturarPrecios (sp_RegrabarPrecioEnLDP) and read back per list and per product.
+-- Written by clsCapturarPrecios (sp_RegrabarPrecioEnLDP) and read back per list and per product.
 CREATE TABLE AVI010PLP (
     Producto                                    VARCHAR(50)    NOT NULL,
     Lista                                       INT            NOT NULL,

@@ -1,14 +1,14 @@
--- Products (productos), keyed by the product code; 054_clsBuscarP's ucBuscarP searches it by code, description
+-- Products (productos), keyed by the product code; clsBuscarP's ucBuscarP searches it by code, description
 -- and bar code (sp_ProductosPorProdDescYCodBarSC).
 CREATE TABLE AVI010PRO (
     Producto           VARCHAR(50)   NOT NULL,
     Descripcion        VARCHAR(100)  NOT NULL DEFAULT '',
     `Codigo de barras` VARCHAR(30)   NULL,
-    -- 020_clsFactura: SAT c_ClaveProdServ and c_ClaveUnidad of the product, and the SAT c_Moneda of its price (sp_DatosVentaDetalle).
+    -- clsFactura: SAT c_ClaveProdServ and c_ClaveUnidad of the product, and the SAT c_Moneda of its price (sp_DatosVentaDetalle).
     ClaveProdServ      VARCHAR(8)    NULL,
     ClaveUnidad        VARCHAR(3)    NULL,
     Moneda             CHAR(3)       NOT NULL DEFAULT 'MXN',
-    -- 012_quabeLio ucMantProductos33: the rest of the product master, as sp_DatosProducto hands it to the screen and
+    -- quabeLio ucMantProductos33: the rest of the product master, as sp_DatosProducto hands it to the screen and
     -- sp_RegrabarProducto, sp_GrabarProducto2 / 3 and sp_RegrabarFotografia keep it.
     DescClaveProdServ                          VARCHAR(1000) NULL,
     `Producto cancelado`                       BOOLEAN       NOT NULL DEFAULT 0,

@@ -1,4 +1,4 @@
--- Currency types (tipos de moneda), kept by 062_AviBancos ucTiposDeMoneda; sp_DatosPagos shows a payment's currency by Descripcion.
+-- Currency types (tipos de moneda), kept by AviBancos ucTiposDeMoneda; sp_DatosPagos shows a payment's currency by Descripcion.
 CREATE TABLE AVI011MON (
     `Tipo de moneda`  INT          NOT NULL,
     Descripcion       VARCHAR(60)  NOT NULL DEFAULT '',
@@ -27,7 +27,7 @@ CREATE TABLE AVI011MON (
     `Valor significativo`    BOOLEAN NOT NULL DEFAULT 0,
     Usuario                  VARCHAR(15) NULL,
     `Fecha de actualizacion` DATE NULL,
-    -- 020_clsFactura: SAT c_Moneda of the currency (sp_DatosMonedaExtranjeraDePago).
+    -- clsFactura: SAT c_Moneda of the currency (sp_DatosMonedaExtranjeraDePago).
     Clave                    CHAR(3)      NULL,
     PRIMARY KEY (`Tipo de moneda`)
 );

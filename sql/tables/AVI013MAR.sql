@@ -1,5 +1,5 @@
 -- Brands (marcas) of the products; 012's product screen offers them (sp_MarcasPorNombre). No part of the tree keeps
--- them yet (047_aviMarcas has lost its screen), so rows are added directly.
+-- them yet (aviMarcas has lost its screen), so rows are added directly.
 CREATE TABLE AVI013MAR (
     Marca                    INT          NOT NULL AUTO_INCREMENT,
     Descripcion              VARCHAR(60)  NOT NULL,

@@ -1,4 +1,4 @@
--- Taxes (impuestos): R retenido / T trasladado, name, description, percentage; kept by 060_elneTor (ucImpuestos)
+-- Taxes (impuestos): R retenido / T trasladado, name, description, percentage; kept by elneTor (ucImpuestos)
 -- through evdeRia.clsMantImpuestos; 042's finder lists it by Impuesto with key Llave.
 CREATE TABLE AVI015IMP (
     Llave                    INT          NOT NULL AUTO_INCREMENT,
@@ -8,7 +8,7 @@ CREATE TABLE AVI015IMP (
     Porcentaje               DOUBLE       NOT NULL DEFAULT 0,
     Usuario                  VARCHAR(15)  NULL,
     `Fecha de actualizacion` DATE         NULL,
-    -- 020_clsFactura: SAT c_Impuesto (001 ISR, 002 IVA, 003 IEPS) and c_TipoFactor of the tax, as its invoices carry them.
+    -- clsFactura: SAT c_Impuesto (001 ISR, 002 IVA, 003 IEPS) and c_TipoFactor of the tax, as its invoices carry them.
     ClaveImpuesto            CHAR(3)      NULL,
     TipoFactor               VARCHAR(6)   NOT NULL DEFAULT 'Tasa',
     PRIMARY KEY (Llave)

@@ -1,5 +1,5 @@
 -- Price-list percentages (porcentajes generales): a list's description, its percentage with the sign over the base list,
--- whether sales offer it as a price option and from what quantity; kept by 011_aviMantPorcGenerales through
+-- whether sales offer it as a price option and from what quantity; kept by aviMantPorcGenerales through
 -- evdeRia.clsMantPorcGenerales; 042's finder lists it by Descripcion. List 0 is the base list.
 CREATE TABLE AVI015PLP (
     Lista                           INT            NOT NULL,

@@ -1,4 +1,4 @@
--- Legends (leyendas) of tickets and documents: the title of each, kept by 010_aviLeyendas through
+-- Legends (leyendas) of tickets and documents: the title of each, kept by aviLeyendas through
 -- evdeRia.clsMantLeyendas; 042's finder lists it by Descripcion. Its lines are in AVI021REN.
 CREATE TABLE AVI021LEY (
     Leyenda                  INT          NOT NULL AUTO_INCREMENT,

@@ -1,4 +1,4 @@
--- The text lines (renglones) of a legend of AVI021LEY, numbered from 1 (010_aviLeyendas, evdeRia.clsMantLeyendas).
+-- The text lines (renglones) of a legend of AVI021LEY, numbered from 1 (aviLeyendas, evdeRia.clsMantLeyendas).
 CREATE TABLE AVI021REN (
     Leyenda                  INT          NOT NULL,
     Renglon                  INT          NOT NULL,

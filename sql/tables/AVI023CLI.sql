@@ -1,10 +1,10 @@
--- Customers (clientes): 049_brireBex keeps them; 036_garneLix's statement and sale (sp_DatosVenta) read their name, company and price list.
+-- Customers (clientes): brireBex keeps them; garneLix's statement and sale (sp_DatosVenta) read their name, company and price list.
 CREATE TABLE AVI023CLI (
     Cliente                      INT           NOT NULL,
     Nombre                       VARCHAR(100)  NOT NULL DEFAULT '',
     Empresa                      VARCHAR(100)  NULL,
     `Lista de precios asignada`  INT           NULL,
-    -- What 049_brireBex ucClientes keeps (sp_GrabarCliente, sp_RegrabarCliente, sp_DatosCliente) and 042's finder
+    -- What brireBex ucClientes keeps (sp_GrabarCliente, sp_RegrabarCliente, sp_DatosCliente) and 042's finder
     -- searches (by Nombre, or Telefono, showing Fotografia). Empresa then holds the company number (AVI023EMP).
     RFC                          VARCHAR(15)   NULL,
     RegimenDeCapital             VARCHAR(30)   NULL,
@@ -40,12 +40,12 @@ CREATE TABLE AVI023CLI (
     ExtensionDeLaFoto            VARCHAR(4)    NULL,
     Usuario                      VARCHAR(15)   NULL,
     `Fecha de actualizacion`     DATE          NULL,
-    -- 020_clsFactura: the customer's SAT c_UsoCFDI, written as Receptor UsoCFDI of its invoices.
+    -- clsFactura: the customer's SAT c_UsoCFDI, written as Receptor UsoCFDI of its invoices.
     UsoCFDI                      VARCHAR(4)    NULL,
-    -- 007_brariLia (sp_DatosCliente): 'M' for a company's 12-character RFC, 'F' for a person's 13, else ''; counted
+    -- brariLia (sp_DatosCliente): 'M' for a company's 12-character RFC, 'F' for a person's 13, else ''; counted
     -- without the hyphens that 049's Clientes keeps in it (XXXX-999999-XXX), as its VerificaTipoDePersonaSAT counts.
     PersonaFisicaOMoral          VARCHAR(1)    AS (CASE CHAR_LENGTH(REPLACE(TRIM(COALESCE(RFC, '')), '-', '')) WHEN 12 THEN 'M' WHEN 13 THEN 'F' ELSE '' END) VIRTUAL,
-    -- 022_clsVentas: the debt at which the register warns of it (yellow alarm) or denies credit (red), 0 for none
+    -- clsVentas: the debt at which the register warns of it (yellow alarm) or denies credit (red), 0 for none
     -- (sp_SaldoEnCreditoPorCliente).
     `Limite para notificacion de adeudo`  DECIMAL(18,2) NOT NULL DEFAULT 0,
     `Limite para negacion de credito`     DECIMAL(18,2) NOT NULL DEFAULT 0,

@@ -1,4 +1,4 @@
--- Documents handed in as payment of a sale. 029_aviBorraInformacion deletes its rows by Almacen, Caja, Operacion.
+-- Documents handed in as payment of a sale. aviBorraInformacion deletes its rows by Almacen, Caja, Operacion.
 CREATE TABLE AVI025DOC (
     Almacen    INT     NOT NULL,
     Caja       INT     NOT NULL,
@@ -10,7 +10,7 @@ CREATE TABLE AVI025DOC (
     Documento            VARCHAR(50)    NULL,
     Valor                DECIMAL(18,2)  NOT NULL DEFAULT 0,
     NumeroDeInstitucion  INT            NULL,
-    -- 038_syroLia: a document handed for a credit instalment (sp_GrabarPagoPorAbonoDocumentos) with the SPEI and account data that
+    -- syroLia: a document handed for a credit instalment (sp_GrabarPagoPorAbonoDocumentos) with the SPEI and account data that
     -- 020's CFDI payment complement writes (Pago RfcEmisorCtaOrd, CtaOrdenante, RfcEmisorCtaBen, CtaBeneficiario, TipoCadPago...).
     RFCEmisorCuentaOrdenante  VARCHAR(13)    NULL,
     CtaOrdenante              VARCHAR(50)    NULL,

@@ -1,4 +1,4 @@
--- Payments of a sale (Consecutivo 0 is the payment made at the register). 029_aviBorraInformacion lists and deletes them by Almacen, Caja, Operacion.
+-- Payments of a sale (Consecutivo 0 is the payment made at the register). aviBorraInformacion lists and deletes them by Almacen, Caja, Operacion.
 CREATE TABLE AVI025PAG (
     Almacen             INT            NOT NULL,
     Caja                INT            NOT NULL,

@@ -1,5 +1,5 @@
 -- The lines of a credit note of AVI027NDC, numbered by Consecutivo, each pointing at the sale line it returns (Almacen, Caja,
--- Operacion, Secuencia): what evdeRia.clsMantNotasDeCredito.GrabarDetalleNotaDeCredito saves (057_aviNotaDeCredito).
+-- Operacion, Secuencia): what evdeRia.clsMantNotasDeCredito.GrabarDetalleNotaDeCredito saves (aviNotaDeCredito).
 CREATE TABLE AVI027NDD (
     `Nota de credito`  INT            NOT NULL,
     Consecutivo        INT            NOT NULL,

@@ -1,4 +1,4 @@
--- Customs entries (pedimentos) of the lines of a sale, for the InformacionAduanera of its invoice (sp_DatosAduanaPorConcepto, 020_clsFactura).
+-- Customs entries (pedimentos) of the lines of a sale, for the InformacionAduanera of its invoice (sp_DatosAduanaPorConcepto, clsFactura).
 CREATE TABLE AVI028ADU (
     Almacen          INT          NOT NULL,
     Caja             INT          NOT NULL,

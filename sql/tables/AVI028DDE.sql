@@ -1,4 +1,4 @@
--- Delivery address of a sale (domicilio de entrega), at most one per sale: kept by 030_clsImprimirNota's frmDomicilioDeEntrega
+-- Delivery address of a sale (domicilio de entrega), at most one per sale: kept by clsImprimirNota's frmDomicilioDeEntrega
 -- through evdeRia.clsMantOpCaja (spRegrabarDomicilioDeEntrega, spBorrarDomicilioDeEntrega) and printed on the sales note.
 CREATE TABLE AVI028DDE (
     Almacen        INT           NOT NULL,

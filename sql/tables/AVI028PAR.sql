@@ -1,4 +1,4 @@
--- Parts of the lines of a sale, for the Parte nodes of its invoice (sp_DatosPartePorConcepto, 020_clsFactura); their customs
+-- Parts of the lines of a sale, for the Parte nodes of its invoice (sp_DatosPartePorConcepto, clsFactura); their customs
 -- entries are in AVI028PIA.
 CREATE TABLE AVI028PAR (
     Almacen           INT            NOT NULL,

@@ -1,4 +1,4 @@
--- Customs entries (pedimentos) of the parts of the lines of a sale (AVI028PAR), read by sp_DatosInformacionAduanaPorParte (020_clsFactura).
+-- Customs entries (pedimentos) of the parts of the lines of a sale (AVI028PAR), read by sp_DatosInformacionAduanaPorParte (clsFactura).
 CREATE TABLE AVI028PIA (
     Almacen    INT          NOT NULL,
     Caja       INT          NOT NULL,

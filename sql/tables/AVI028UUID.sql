@@ -1,5 +1,5 @@
 -- CFDIs that an invoice of a sale relates to (SAT c_TipoRelacion and UUID), written by evdeRia.clsMantOpCaja.UUIDsRelacionados
--- (sp_UUIDsRelacionados) and read for the invoice by sp_DatosUUIDRelacionados (020_clsFactura); Alm, Cja, Ope name the related sale.
+-- (sp_UUIDsRelacionados) and read for the invoice by sp_DatosUUIDRelacionados (clsFactura); Alm, Cja, Ope name the related sale.
 CREATE TABLE AVI028UUID (
     Almacen         INT          NOT NULL,
     Caja            INT          NOT NULL,

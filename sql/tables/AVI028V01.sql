@@ -1,4 +1,4 @@
--- Sales header (one row per operation of a warehouse and register); dates are text yyyy/MM/dd. 029_aviBorraInformacion lists and deletes it by Almacen, Caja, Operacion.
+-- Sales header (one row per operation of a warehouse and register); dates are text yyyy/MM/dd. aviBorraInformacion lists and deletes it by Almacen, Caja, Operacion.
 CREATE TABLE AVI028V01 (
     Almacen              INT          NOT NULL,
     Caja                 INT          NOT NULL,
@@ -15,7 +15,7 @@ CREATE TABLE AVI028V01 (
     `Total de impuestos retenidos`   DECIMAL(18,2)  NOT NULL DEFAULT 0,
     `Total de impuestos trasladados` DECIMAL(18,2)  NOT NULL DEFAULT 0,
     `Global de aportacion excenta`   DECIMAL(18,2)  NOT NULL DEFAULT 0,
-    -- 020_clsFactura: the invoice of the sale (folio above, series, date, CFDI version; sp_RegrabarVentaFacturada) and the CFDI 4.0
+    -- clsFactura: the invoice of the sale (folio above, series, date, CFDI version; sp_RegrabarVentaFacturada) and the CFDI 4.0
     -- header data it takes from the sale (SAT c_Exportacion; Periodicidad, Meses, Año of a global invoice).
     `Letra de factura`               VARCHAR(25)    NULL,
     `Fecha de factura`               VARCHAR(10)    NULL,
@@ -25,13 +25,13 @@ CREATE TABLE AVI028V01 (
     Periodicidad                     CHAR(2)        NULL,
     Meses                            CHAR(2)        NULL,
     `Año`                            CHAR(4)        NULL,
-    -- 025_aviCancTickets cancels and restores a sale (sp_CancelarDescancelarVenta, Movimiento 1/0); 061's closing report
+    -- aviCancTickets cancels and restores a sale (sp_CancelarDescancelarVenta, Movimiento 1/0); 061's closing report
     -- lists the cancelled ones apart (sp_CDCTicketsCancelados) and leaves them out of its totals.
     `Venta cancelada`                BOOLEAN        NOT NULL DEFAULT 0,
     -- Who cancelled or restored the sale last, and when (sp_CancelarDescancelarVenta).
     Usuario                          VARCHAR(15)    NULL,
     `Fecha de actualizacion`         DATE           NULL,
-    -- 022_clsVentas ucCaja: the seller's commission, the credit terms (down payment, number of payments) and the remarks
+    -- clsVentas ucCaja: the seller's commission, the credit terms (down payment, number of payments) and the remarks
     -- printed on the invoice (sp_RegrabarVendedorDeVenta, sp_RegrabarClienteDeVenta, sp_RegrabarObservacionesVenta).
     `Porcentaje de comision`         DECIMAL(18,4)  NOT NULL DEFAULT 0,
     `Importe de anticipo`            DECIMAL(18,2)  NOT NULL DEFAULT 0,

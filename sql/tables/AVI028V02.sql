@@ -1,4 +1,4 @@
--- Sales detail (one row per line of a sale); Fecha is the line's date as text yyyy/MM/dd, today unless given. 029_aviBorraInformacion filters its list by Fecha and deletes by Almacen, Caja, Operacion.
+-- Sales detail (one row per line of a sale); Fecha is the line's date as text yyyy/MM/dd, today unless given. aviBorraInformacion filters its list by Fecha and deletes by Almacen, Caja, Operacion.
 CREATE TABLE AVI028V02 (
     Almacen    INT          NOT NULL,
     Caja       INT          NOT NULL,

@@ -1,9 +1,9 @@
--- Collections (payments received) on a sale. 029_aviBorraInformacion deletes its rows by Almacen, Caja, Operacion.
+-- Collections (payments received) on a sale. aviBorraInformacion deletes its rows by Almacen, Caja, Operacion.
 CREATE TABLE AVI044COB (
     Almacen    INT     NOT NULL,
     Caja       INT     NOT NULL,
     Operacion  BIGINT  NOT NULL,
-    -- 007_brariLia: the instalments (abonos) of a credit of AVI043CXC, each due on its Fecha de cobro for its Importe del cobro,
+    -- brariLia: the instalments (abonos) of a credit of AVI043CXC, each due on its Fecha de cobro for its Importe del cobro,
     -- and what was paid on it, when, and on which invoice (sp_ConsultaPagosXCredito); their payments make the credit's Total cobrado.
     Credito               INT           NOT NULL DEFAULT 0,
     NumeroDeAbono         INT           NOT NULL DEFAULT 0,
@@ -14,7 +14,7 @@ CREATE TABLE AVI044COB (
     `Importe de abono`    DECIMAL(18,2) NOT NULL DEFAULT 0,
     `Letra de factura`    VARCHAR(25)   NULL,
     Factura               INT           NULL,
-    -- 038_syroLia ucCXCDiaria collects an instalment: who recorded it and when (sp_RegrabarCobroPorAbonoAlCredito), and the
+    -- syroLia ucCXCDiaria collects an instalment: who recorded it and when (sp_RegrabarCobroPorAbonoAlCredito), and the
     -- credit's balance before it (sp_ActualizaSaldoAnteriorEnCadaCobro), the ImpSaldoAnt of its CFDI payment complement.
     Usuario                   VARCHAR(15)   NULL,
     `Fecha de actualizacion`  DATE          NULL,

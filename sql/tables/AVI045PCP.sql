@@ -1,6 +1,6 @@
 -- Products of a supplier's account payable (productos de la cuenta por pagar), one row per line of the note or
 -- invoice, numbered by Secuencia from 1: the supplier's code and the local product it was matched with, and how
--- the purchase affected stock (Metodo de impacto 0 none, 1 added, 2 stock set to the quantity). 008_jalsaRa
+-- the purchase affected stock (Metodo de impacto 0 none, 1 added, 2 stock set to the quantity). jalsaRa
 -- ucCapturaDeProductos writes it (sp_ActualizarDetalleCXP) and shows it (sp_ObtenerInformacionDeProductosCXP).
 CREATE TABLE AVI045PCP (
     Proveedor                        INT            NOT NULL,

@@ -1,4 +1,4 @@
--- The addenda text of a CFDI 3.2 of a sale, read by sp_ConsultaDatoAdendas32 for its printed invoice (066_AviRptFact32).
+-- The addenda text of a CFDI 3.2 of a sale, read by sp_ConsultaDatoAdendas32 for its printed invoice (AviRptFact32).
 CREATE TABLE Adenda32 (
     Almacen      INT            NOT NULL,
     Caja         INT            NOT NULL,

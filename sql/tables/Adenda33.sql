@@ -1,4 +1,4 @@
--- The addenda text of a CFDI 3.3 of a sale, read by sp_ConsultaDatoAdendas33 when the printed invoice includes it (067_AviRptFact33,
+-- The addenda text of a CFDI 3.3 of a sale, read by sp_ConsultaDatoAdendas33 when the printed invoice includes it (AviRptFact33,
 -- for a customer with an addenda).
 CREATE TABLE Adenda33 (
     Almacen      INT            NOT NULL,

@@ -1,5 +1,5 @@
 -- The addenda text of a CFDI 4.0 of a sale, written by evdeRia.clsMantCFDI40.GrabarDatosAdenda40 (sp_GrabarDatosAdenda40) and read by
--- sp_ConsultaDatoAdendas40 when the printed invoice includes it (069_aviRptFact40).
+-- sp_ConsultaDatoAdendas40 when the printed invoice includes it (aviRptFact40).
 CREATE TABLE Adenda40 (
     Almacen      INT            NOT NULL,
     Caja         INT            NOT NULL,

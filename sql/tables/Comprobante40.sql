@@ -12,9 +12,9 @@ CREATE TABLE Comprobante40 (
     total             DECIMAL(18,2)  NOT NULL DEFAULT 0,
     Receptor_numero   INT            NULL,
     Complemento_UUID  VARCHAR(36)    NULL,
-    -- 020_clsFactura (clsFactura40.GenerarCFDI4_0): the rest of the stamped comprobante, by the parameter names of
+    -- clsFactura (clsFactura40.GenerarCFDI4_0): the rest of the stamped comprobante, by the parameter names of
     -- sp_RegrabarDatos{Comprobante,Emisor,Receptor,ComplementoTFD}40 and sp_GrabarInformacionGlobal40; read back by
-    -- sp_DatosComprobante40 and sp_ConsultaDatoComplemento40 for the printed invoice (069_aviRptFact40).
+    -- sp_DatosComprobante40 and sp_ConsultaDatoComplemento40 for the printed invoice (aviRptFact40).
     version                     VARCHAR(5)     NULL,
     sello                       TEXT           NULL,
     formaDePago                 VARCHAR(256)   NULL,
@@ -57,7 +57,7 @@ CREATE TABLE Comprobante40 (
     Complemento_selloSAT        TEXT           NULL,
     Complemento_CodigoQR        LONGBLOB       NULL,
     Complemento_CadenaOriginal  TEXT           NULL,
-    -- 006_aviCancelarFactura: the cancellation at the SAT (sp_CancelarFacturaGlobalEmitida: acuse date, c_MotivoCancelacion key,
+    -- aviCancelarFactura: the cancellation at the SAT (sp_CancelarFacturaGlobalEmitida: acuse date, c_MotivoCancelacion key,
     -- kind of cancellation from the acuse, reason text), listed by sp_ConsultaFacturasGlobalesPorAñoMes.
     Cancelada                   BOOLEAN        NOT NULL DEFAULT 0,
     FechaDeAcuse                VARCHAR(50)    NULL,

@@ -10,10 +10,10 @@ CREATE TABLE Comprobante40PPD (
     total             DECIMAL(18,2)  NOT NULL DEFAULT 0,
     Receptor_numero   INT            NULL,
     Complemento_UUID  VARCHAR(36)    NULL,
-    -- 055_aviReimprimirFactura: the number of the receipt's payment (NumeroDePago of the complement), printed on the reprint
+    -- aviReimprimirFactura: the number of the receipt's payment (NumeroDePago of the complement), printed on the reprint
     -- (sp_ConsultaComplementoPagosXCredito).
     NumeroDePago      INT            NOT NULL DEFAULT 0,
-    -- 038_syroLia (through 020 clsFactura40PPD): the rest of the stamped receipt, by the parameter names of
+    -- syroLia (through 020 clsFactura40PPD): the rest of the stamped receipt, by the parameter names of
     -- sp_Regrabar{Comprobante,Emisor,Receptor,ComplementoTFD}40PPD, and the payment complement's totals
     -- (sp_GrabarDatosComplementoPagoTotales40PPD); sp_RollBackFactura40PPD deletes it when the stamp fails.
     version                      VARCHAR(5)     NULL,

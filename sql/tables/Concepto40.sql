@@ -1,5 +1,5 @@
 -- The concepts of a CFDI 4.0 of a sale, one row per line (Secuencia), written by evdeRia.clsMantCFDI40.GrabarDatosConcepto40
--- (sp_GrabarDatosConcepto40, 020_clsFactura) and read by sp_ConsultaDatosConcepto40ACO for the printed invoice.
+-- (sp_GrabarDatosConcepto40, clsFactura) and read by sp_ConsultaDatosConcepto40ACO for the printed invoice.
 CREATE TABLE Concepto40 (
     Almacen           INT            NOT NULL,
     Caja              INT            NOT NULL,

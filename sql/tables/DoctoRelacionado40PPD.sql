@@ -1,6 +1,6 @@
 -- The document (the credit's sale invoice) a payment of a CFDI 4.0 receipt pays, with the balances before and after it
 -- (DoctoRelacionado of the payment complement 2.0), written by evdeRia.clsMantCFDI40PPD.GrabarDatosDoctoRelacionado40PPD
--- (sp_GrabarDatosDoctoRelacionado40PPD; 038_syroLia); Credito and NumeroDeAbono name the instalment whose receipt it is.
+-- (sp_GrabarDatosDoctoRelacionado40PPD; syroLia); Credito and NumeroDeAbono name the instalment whose receipt it is.
 CREATE TABLE DoctoRelacionado40PPD (
     Cliente         INT            NOT NULL,
     NumeroDePago    INT            NOT NULL,

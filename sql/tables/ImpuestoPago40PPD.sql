@@ -1,6 +1,6 @@
 -- Taxes of a payment of a CFDI 4.0 receipt: Nivel 'DR' for those of its related document (ImpuestosDR,
 -- sp_GrabarDatosImpuestosDRRT40PPD) and 'P' for the payment's own (ImpuestosP, sp_GrabarDatosImpuestosRPRT40PPD /
--- ...TPRT40PPD); TipoDeImpuesto R withheld / T transferred (evdeRia.clsMantCFDI40PPD; 038_syroLia).
+-- ...TPRT40PPD); TipoDeImpuesto R withheld / T transferred (evdeRia.clsMantCFDI40PPD; syroLia).
 CREATE TABLE ImpuestoPago40PPD (
     Cliente         INT            NOT NULL,
     NumeroDePago    INT            NOT NULL,

@@ -1,5 +1,5 @@
 -- The taxes of the concepts of a CFDI 4.0 of a sale: TipoDeImpuesto R (withheld) or T (transferred), written by
--- evdeRia.clsMantCFDI40.GrabarDatosImpuestosRT40 (sp_GrabarDatosImpuestosRT40, 020_clsFactura); read by sp_ConsultaDatosImpuestosTR40.
+-- evdeRia.clsMantCFDI40.GrabarDatosImpuestosRT40 (sp_GrabarDatosImpuestosRT40, clsFactura); read by sp_ConsultaDatosImpuestosTR40.
 CREATE TABLE ImpuestoRT40 (
     Almacen         INT            NOT NULL,
     Caja            INT            NOT NULL,

@@ -1,6 +1,6 @@
 -- The payments (Pago nodes of the payment complement 2.0) of a customer's CFDI 4.0 receipts, numbered per customer
 -- (NumeroDePago), written by evdeRia.clsMantCFDI40PPD.GrabarDatosComplementoPago40PPD (sp_GrabarDatosComplementoPago40PPD;
--- 038_syroLia); the documents each pays are in DoctoRelacionado40PPD and its taxes in ImpuestoPago40PPD.
+-- syroLia); the documents each pays are in DoctoRelacionado40PPD and its taxes in ImpuestoPago40PPD.
 CREATE TABLE Pago40PPD (
     Cliente                   INT            NOT NULL,
     NumeroDePago              INT            NOT NULL,

@@ -1,4 +1,4 @@
--- Discount of the RENMENO addenda of an invoice, one per invoice (an empty one when it has none); written by sp_RENMENORegistrarAddenda03 for 001_AddaRenmeno.
+-- Discount of the RENMENO addenda of an invoice, one per invoice (an empty one when it has none); written by sp_RENMENORegistrarAddenda03 for AddaRenmeno.
 CREATE TABLE RENMENODescuentos (
     Serie        VARCHAR(25)   NOT NULL,
     Folio        INT           NOT NULL,

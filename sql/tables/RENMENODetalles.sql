@@ -1,4 +1,4 @@
--- Lines of the RENMENO addenda of an invoice; written by sp_RENMENORegistrarAddenda02 for 001_AddaRenmeno.
+-- Lines of the RENMENO addenda of an invoice; written by sp_RENMENORegistrarAddenda02 for AddaRenmeno.
 CREATE TABLE RENMENODetalles (
     Serie            VARCHAR(25)    NOT NULL,
     Folio            INT            NOT NULL,

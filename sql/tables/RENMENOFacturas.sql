@@ -1,4 +1,4 @@
--- Header of the RENMENO addenda recorded for an invoice (Serie, Folio); written by sp_RENMENORegistrarAddenda for 001_AddaRenmeno.
+-- Header of the RENMENO addenda recorded for an invoice (Serie, Folio); written by sp_RENMENORegistrarAddenda for AddaRenmeno.
 CREATE TABLE RENMENOFacturas (
     Serie            VARCHAR(25)   NOT NULL,
     Folio            INT           NOT NULL,

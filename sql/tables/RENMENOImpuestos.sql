@@ -1,4 +1,4 @@
--- Taxes of the RENMENO addenda of an invoice, R (retenido) and T (trasladado) numbered together by Secuencia; written by sp_RENMENORegistrarAddenda04 for 001_AddaRenmeno.
+-- Taxes of the RENMENO addenda of an invoice, R (retenido) and T (trasladado) numbered together by Secuencia; written by sp_RENMENORegistrarAddenda04 for AddaRenmeno.
 CREATE TABLE RENMENOImpuestos (
     Serie           VARCHAR(25)  NOT NULL,
     Folio           INT          NOT NULL,

@@ -1,5 +1,5 @@
 -- The CFDIs a CFDI 4.0 of a sale relates to (SAT c_TipoRelacion, UUID), written by evdeRia.clsMantCFDI40.GrabarUUIDRelacionados40
--- (sp_GrabarUUIDRelacionados40, 020_clsFactura).
+-- (sp_GrabarUUIDRelacionados40, clsFactura).
 CREATE TABLE UUIDRelacionado40 (
     Almacen         INT          NOT NULL,
     Caja            INT          NOT NULL,

@@ -1,5 +1,5 @@
 -- The CFDIs a CFDI 4.0 payment receipt of a credit instalment relates to (SAT c_TipoRelacion, UUID), written by
--- evdeRia.clsMantCFDI40PPD.GrabarUUIDRelacionados40PPD (sp_GrabarUUIDRelacionados40PPD; 038_syroLia).
+-- evdeRia.clsMantCFDI40PPD.GrabarUUIDRelacionados40PPD (sp_GrabarUUIDRelacionados40PPD; syroLia).
 CREATE TABLE UUIDRelacionado40PPD (
     Credito         INT          NOT NULL,
     NumeroDeAbono   INT          NOT NULL,

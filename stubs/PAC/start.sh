@@ -8,7 +8,7 @@
 set -euo pipefail
 here=$(cd "$(dirname "$0")" && pwd)
 dir=${1:-${AVI_PAC_DIR:-/tmp/avi-pac}}
-export PAC_PORT=${PAC_PORT:-8085} PAC_XSLT=${PAC_XSLT:-$here/../../020_clsFactura/data}
+export PAC_PORT=${PAC_PORT:-8085} PAC_XSLT=${PAC_XSLT:-$here/../../clsFactura/data}
 mkdir -p "$dir"
 dir=$(cd "$dir" && pwd)
 export PAC_DIR=$dir

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Catálogos de bancos y de tipos de moneda (062_AviBancos) desde el menú: alta, búsqueda con el diálogo
+''' Catálogos de bancos y de tipos de moneda (AviBancos) desde el menú: alta, búsqueda con el diálogo
 ''' de búsqueda, cambio y baja; y las reglas de cada uno (descripción obligatoria, número inexistente,
 ''' número que sigue al mayor, moneda usada en pagos); la moneda hecha aquí lleva su clave del SAT al
 ''' producto y a sus precios en pesos.

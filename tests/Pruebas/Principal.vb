@@ -1,5 +1,5 @@
 ''' <summary>
-''' El inicio del programa (063_Principal): la ventana de acceso compara el usuario y su contraseña con los que guarda
+''' El inicio del programa (Principal): la ventana de acceso compara el usuario y su contraseña con los que guarda
 ''' Grupos y usuarios (004); el usuario sin contraseña elige una antes de entrar; la ventana principal le muestra las
 ''' entradas que su grupo tiene autorizadas y pasa su nombre a los controles.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Abrir caja (002_aviAbrirCaja), desde el menú Caja: el día de hoy (fecha del servidor) de la tienda y la caja
+''' Abrir caja (aviAbrirCaja), desde el menú Caja: el día de hoy (fecha del servidor) de la tienda y la caja
 ''' de la configuración, en la tabla AVI003EDC.
 ''' </summary>
 Public Class PruebasAbrirCaja

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Grupos, usuarios y autorizaciones (004_aviAutGruposYUsuarios), desde el menú Configuración: alta de
+''' Grupos, usuarios y autorizaciones (aviAutGruposYUsuarios), desde el menú Configuración: alta de
 ''' grupos (frmGrupos) y usuarios (frmUsuarios), cambio y baja de usuarios, baja de un grupo con lo suyo,
 ''' el árbol de autorizaciones y las contraseñas (frmAsignarPassword); el grupo Administradores y su
 ''' usuario Administrador no se dejan borrar.

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Borrar información de ventas (029_aviBorraInformacion.ucBorraInformacion): lista las ventas de contado
+''' Borrar información de ventas (aviBorraInformacion.ucBorraInformacion): lista las ventas de contado
 ''' sin factura y borra las marcadas de las siete tablas de la venta.
 ''' </summary>
 Public Class PruebasBorraInformacion

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Catálogo de cajas (005_aviCajas) desde el menú: alta, búsqueda con el diálogo de búsqueda, cambio y baja de una
+''' Catálogo de cajas (aviCajas) desde el menú: alta, búsqueda con el diálogo de búsqueda, cambio y baja de una
 ''' caja de la tienda de la configuración; asignación de cajeros; impresoras (diálogo de impresoras instaladas, la
 ''' cola PDF de CUPS), membretes y leyendas de cada documento.
 ''' </summary>

@@ -2,7 +2,7 @@ Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Windows.Forms
 
 ''' <summary>
-''' Cancelar tickets (025_aviCancTickets) desde el menú Ventas: en la caja 25 de la tienda de la configuración elige un
+''' Cancelar tickets (aviCancTickets) desde el menú Ventas: en la caja 25 de la tienda de la configuración elige un
 ''' ticket, lo muestra (las tablas que recibe el visor) y lo cancela o lo descancela: la venta queda marcada, los productos
 ''' vuelven a la existencia o salen de ella y el número de serie vendido cambia de estado. El reporte del ticket de 80 mm
 ''' (rptTicket.rpt, una de las plantillas de Reportes/) se busca en la carpeta actual: la del programa, como lo inicia iniciar.sh.

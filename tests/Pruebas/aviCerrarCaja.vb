@@ -1,5 +1,5 @@
 ''' <summary>
-''' Cerrar caja (052_aviCerrarCaja), desde el menú Caja. La tienda y la caja son las de la configuración;
+''' Cerrar caja (aviCerrarCaja), desde el menú Caja. La tienda y la caja son las de la configuración;
 ''' cada prueba deja su propio día de operación como lo deja la apertura de la caja (tabla AVI003EDC).
 ''' </summary>
 Public Class PruebasCerrarCaja

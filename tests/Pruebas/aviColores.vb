@@ -1,5 +1,5 @@
 ''' <summary>
-''' Catálogo de colores (035_aviColores) desde el menú: alta con color abreviado, búsqueda con el diálogo de
+''' Catálogo de colores (aviColores) desde el menú: alta con color abreviado, búsqueda con el diálogo de
 ''' búsqueda, cambio y baja; Cancelar relee el color de la base de datos y un color que ya no existe no se borra.
 ''' </summary>
 Public Class aviColores

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Consulta de precios (024_aviConsPrecios) desde el menú: el código escrito o el que se elige en el diálogo de
+''' Consulta de precios (aviConsPrecios) desde el menú: el código escrito o el que se elige en el diálogo de
 ''' productos (F2) muestra la descripción y los precios por lista; un código que no existe avisa.
 ''' </summary>
 Public Class ConsPrecios

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Catálogo de departamentos (032_aviDepartamentos) desde el menú: alta con observaciones, búsqueda con
+''' Catálogo de departamentos (aviDepartamentos) desde el menú: alta con observaciones, búsqueda con
 ''' el diálogo de búsqueda, cambio y baja; Cancelar descarta lo escrito; los mensajes de error.
 ''' </summary>
 Public Class aviDepartamentos

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Estadística de ventas (046_aviEstadisticaVtasPorFecha) desde el menú: las líneas vendidas de un producto en el almacén,
+''' Estadística de ventas (aviEstadisticaVtasPorFecha) desde el menú: las líneas vendidas de un producto en el almacén,
 ''' entre dos fechas del mismo año y sin las ventas canceladas, en una columna por mes; el producto se escribe o se elige
 ''' en el diálogo de productos.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Catálogo de familias (058_aviFamilias) desde el menú: cada familia pertenece al departamento que se
+''' Catálogo de familias (aviFamilias) desde el menú: cada familia pertenece al departamento que se
 ''' elige en el combo; alta, búsqueda con el diálogo de búsqueda, cambio y baja, y los errores al guardar.
 ''' </summary>
 Public Class aviFamilias

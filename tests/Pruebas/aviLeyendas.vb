@@ -1,5 +1,5 @@
 ''' <summary>
-''' Catálogo de leyendas (010_aviLeyendas) desde el menú: alta con sus renglones, búsqueda con el diálogo de
+''' Catálogo de leyendas (aviLeyendas) desde el menú: alta con sus renglones, búsqueda con el diálogo de
 ''' búsqueda, cambio y baja; y las ramas de la consulta, la validación, la cancelación y el borrado.
 ''' </summary>
 Public Class aviLeyendas

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Listas de precios (051_aviListasDePrecios) desde Catálogos → Listas de precios: los precios de un producto por
+''' Listas de precios (aviListasDePrecios) desde Catálogos → Listas de precios: los precios de un producto por
 ''' lista con los impuestos capturados en Catálogos → Productos, la gráfica de porcentajes generales, los productos de
 ''' una lista y la edición de un renglón con el diálogo de 018 (clsCapturaLDP.frmCapturaLDP).
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Porcentajes de listas de precios (011_aviMantPorcGenerales) desde el menú: alta y cambio con el signo
+''' Porcentajes de listas de precios (aviMantPorcGenerales) desde el menú: alta y cambio con el signo
 ''' aplicado al porcentaje, búsqueda con el diálogo de búsqueda, cambio cancelado y grabado, baja rechazada y hecha;
 ''' la lista 0, un número inexistente y una descripción vacía o en blanco se rechazan.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Notas de crédito (057_aviNotaDeCredito ucNotaDeCredito) desde el menú Facturación: una nota a un cliente por parte de una
+''' Notas de crédito (aviNotaDeCredito ucNotaDeCredito) desde el menú Facturación: una nota a un cliente por parte de una
 ''' factura timbrada suya, grabada y timbrada como CFDI 4.0 de egreso (020 clsNotaDeCredito40 ante stubs/PAC), con su PDF y su
 ''' XML guardados (021) e impresa (074); sin paquete de timbres (stubs/clsTimbres) se detiene en la revisión y se reversa. O
 ''' pagada con un vale de caja (034 dentro de frmValeDeCajaDesdeNDC), grabada y aplicada.

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Página web (013_aviPaginaWeb) desde el menú: el logotipo y las imágenes del carrusel se publican por FTP en el
+''' Página web (aviPaginaWeb) desde el menú: el logotipo y las imágenes del carrusel se publican por FTP en el
 ''' servidor de la página (stubs/FTP), y los productos especiales y los textos se registran en la base de datos; solo
 ''' se publica la pestaña cuya casilla "Publicar" está marcada.
 ''' </summary>

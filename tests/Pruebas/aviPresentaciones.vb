@@ -1,5 +1,5 @@
 ''' <summary>
-''' Catálogo de presentaciones (027_aviPresentaciones) desde el menú: alta con sus cuatro permisos, búsqueda con el
+''' Catálogo de presentaciones (aviPresentaciones) desde el menú: alta con sus cuatro permisos, búsqueda con el
 ''' diálogo de búsqueda, cambio y baja (contestar No al borrar la conserva); números vacíos o que no existen.
 ''' </summary>
 Public Class aviPresentaciones

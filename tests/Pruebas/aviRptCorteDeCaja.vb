@@ -2,7 +2,7 @@ Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Windows.Forms
 
 ''' <summary>
-''' Corte de caja (061_aviRptCorteDeCaja), desde el menú Reportes: con la tienda, la caja y la fecha elegidas
+''' Corte de caja (aviRptCorteDeCaja), desde el menú Reportes: con la tienda, la caja y la fecha elegidas
 ''' arma las tablas del reporte (DSCorteDeCaja) y se las entrega al visor. Cada prueba usa su propia tienda y su
 ''' propio día; el archivo del reporte se busca en la ruta de reportes de la tienda de la configuración: la carpeta del
 ''' programa, con las plantillas de Reportes/.

@@ -1,7 +1,7 @@
 Imports CrystalDecisions.CrystalReports.Engine
 
 ''' <summary>
-''' Reporte de compras (033_aviRptDeCompras), desde el menú Reportes: las cuentas por pagar de los proveedores 3301 y
+''' Reporte de compras (aviRptDeCompras), desde el menú Reportes: las cuentas por pagar de los proveedores 3301 y
 ''' 3302 en días propios de 2033; la plantilla del reporte es la de Reportes/, en la carpeta del programa, que la tienda
 ''' de la configuración tiene como ruta de reportes.
 ''' </summary>

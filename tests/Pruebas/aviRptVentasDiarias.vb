@@ -1,7 +1,7 @@
 Imports CrystalDecisions.CrystalReports.Engine
 
 ''' <summary>
-''' Reporte de ventas diarias (014_aviRptVentasDiarias), desde el menú Reportes. Las ventas de cada prueba son de la
+''' Reporte de ventas diarias (aviRptVentasDiarias), desde el menú Reportes. Las ventas de cada prueba son de la
 ''' tienda de la configuración en días propios de 2003; la plantilla del reporte es la de Reportes/, en la carpeta del
 ''' programa, que la tienda tiene como ruta de reportes.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Catálogo de tallas (037_aviTallas) desde el menú: alta, búsqueda con el diálogo de búsqueda,
+''' Catálogo de tallas (aviTallas) desde el menú: alta, búsqueda con el diálogo de búsqueda,
 ''' cambio y baja; una descripción vacía y un número vacío se rechazan.
 ''' </summary>
 Public Class aviTallas

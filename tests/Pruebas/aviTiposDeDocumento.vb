@@ -1,5 +1,5 @@
 ''' <summary>
-''' Catálogo de tipos de documento (023_aviTiposDeDocumento) desde el menú: alta, búsqueda con el
+''' Catálogo de tipos de documento (aviTiposDeDocumento) desde el menú: alta, búsqueda con el
 ''' diálogo de búsqueda, cambio y baja; lo que conserva el registro y los avisos de datos que faltan.
 ''' </summary>
 Public Class aviTiposDeDocumento

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Vales de caja (034_aviValeDeCaja) desde el menú Caja: emitir e imprimir, consultar, reimprimir y cancelar un vale
+''' Vales de caja (aviValeDeCaja) desde el menú Caja: emitir e imprimir, consultar, reimprimir y cancelar un vale
 ''' de la tienda y la caja de la configuración; el vale necesita concepto y no se cancela dos veces. La impresión va
 ''' a la cola PDF de CUPS.
 ''' </summary>

@@ -1,7 +1,7 @@
 Imports CrystalDecisions.CrystalReports.Engine
 
 ''' <summary>
-''' Reporte de existencias (026_belvaTra), desde el menú Reportes. Los productos de las pruebas (claves "E26...") tienen
+''' Reporte de existencias (belvaTra), desde el menú Reportes. Los productos de las pruebas (claves "E26...") tienen
 ''' existencias en la tienda de la configuración; la plantilla del reporte es la de Reportes/, en la carpeta del programa,
 ''' que la tienda tiene como ruta de reportes.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Catálogo de clientes (049_brireBex ucClientes) desde el menú: alta con su régimen fiscal, búsqueda, cambio y baja;
+''' Catálogo de clientes (brireBex ucClientes) desde el menú: alta con su régimen fiscal, búsqueda, cambio y baja;
 ''' las reglas del RFC; el domicilio por código postal (F1); sus cuentas bancarias; su estado de cuenta (036 ucEstadoDeCuenta
 ''' dentro de la ficha) y sus ventas facturadas.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Reporte de nota de crédito (056_briroVia): un programa aparte que recibe en la línea de órdenes
+''' Reporte de nota de crédito (briroVia): un programa aparte que recibe en la línea de órdenes
 ''' "ruta|almacen|caja|nota|servidor|base de datos|reimpresion|prefijo" y muestra la nota en el visor de reportes. Ninguna
 ''' parte del programa lo arranca y su ventana lee la línea de órdenes del proceso (y lo termina con End si falla), así que la
 ''' prueba llama, como lo hace la ventana, a clsRptNotaDeCredito con el servidor y la base de datos de la configuración.

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Reglas de impuestos de la captura de precios (059_clsCapturarPrecios), en la pestaña de precios de Catálogos →
+''' Reglas de impuestos de la captura de precios (clsCapturarPrecios), en la pestaña de precios de Catálogos →
 ''' Productos: el precio final de la lista 0 se escribe y luego se marca la casilla Incluir del impuesto.
 ''' </summary>
 Public Class CapturarPrecios

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Los CFDI 3.3 y 3.2 de 020_clsFactura: la factura 3.3 de la caja (clsFactura33, con la versión 3.3 que la caja recibe del ajuste
+''' Los CFDI 3.3 y 3.2 de clsFactura: la factura 3.3 de la caja (clsFactura33, con la versión 3.3 que la caja recibe del ajuste
 ''' VersionFactura), el comprobante de traslado de una cotización (clsTraslado33, como la caja lo llama), la factura 3.2
 ''' (clsFactura.GenerarCFDI3_2), la reimpresión de una factura 3.3 en Facturación → Reimprimir facturas (055 → 067) y el
 ''' comprobante de pago 3.3 de un abono (clsFactura33PPD, como lo llama Cobranza diaria). El PAC (stubs/PAC) revisa cada sello con

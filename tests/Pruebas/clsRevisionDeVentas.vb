@@ -1,5 +1,5 @@
 ''' <summary>
-''' Revisión de ventas (031_clsRevisionDeVentas.ucRevisionDeVentas), desde el menú Ventas: lista las ventas (o sus
+''' Revisión de ventas (clsRevisionDeVentas.ucRevisionDeVentas), desde el menú Ventas: lista las ventas (o sus
 ''' productos) de la tienda de la configuración por día, rango o mes y caja, y borra las que se marcan.
 ''' </summary>
 Public Class PruebasRevisionDeVentas

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Catálogo de impuestos (060_elneTor) desde el menú: alta, búsqueda con el diálogo de búsqueda,
+''' Catálogo de impuestos (elneTor) desde el menú: alta, búsqueda con el diálogo de búsqueda,
 ''' cambio y baja; el tipo se guarda como R (Retenido) o T (Trasladado); los datos incompletos y las
 ''' llaves inexistentes se rechazan; Cancelar y contestar No al borrar conservan lo guardado.
 ''' </summary>

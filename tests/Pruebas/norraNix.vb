@@ -1,5 +1,5 @@
 ''' <summary>
-''' Catálogo de almacenes (003_norraNix), desde el menú Configuración: búsqueda y cambio de los datos de
+''' Catálogo de almacenes (norraNix), desde el menú Configuración: búsqueda y cambio de los datos de
 ''' las pestañas, alta, baja, las reglas de captura, las cuentas bancarias y el archivo .pfx del SAT.
 ''' </summary>
 Public Class norraNix

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Catálogo de productos (012_quabeLio) desde el menú: alta de un código, captura y grabación, consulta,
+''' Catálogo de productos (quabeLio) desde el menú: alta de un código, captura y grabación, consulta,
 ''' cambio, copia y baja; búsqueda con el diálogo de productos, precios por lista, kit, fotografía y números de serie.
 ''' </summary>
 Public Class MantProductos

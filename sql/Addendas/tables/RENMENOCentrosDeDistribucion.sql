@@ -1,4 +1,4 @@
--- Distribution centres of the RENMENO addenda; ID goes to the addenda as the delivery plant, "Sociedad SAP" picks the localities (database Addendas; 001_AddaRenmeno).
+-- Distribution centres of the RENMENO addenda; ID goes to the addenda as the delivery plant, "Sociedad SAP" picks the localities (database Addendas; AddaRenmeno).
 CREATE TABLE RENMENOCentrosDeDistribucion (
     ID                    VARCHAR(50)   NOT NULL,
     CentroDeDistribucion  VARCHAR(100)  NOT NULL,

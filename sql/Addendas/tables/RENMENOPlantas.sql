@@ -1,4 +1,4 @@
--- Plants of the RENMENO customer by Sociedad SAP and locality, with address and accounts-payable contacts (database Addendas; 001_AddaRenmeno).
+-- Plants of the RENMENO customer by Sociedad SAP and locality, with address and accounts-payable contacts (database Addendas; AddaRenmeno).
 CREATE TABLE RENMENOPlantas (
     Secuencia        INT           NOT NULL AUTO_INCREMENT,
     `Sociedad SAP`   VARCHAR(4)    NOT NULL,

@@ -1,4 +1,4 @@
--- Currencies of the RENMENO addenda with their exchange rate (database Addendas); listed by spRENMENOObtenerTiposDeMoneda for 001_AddaRenmeno.
+-- Currencies of the RENMENO addenda with their exchange rate (database Addendas); listed by spRENMENOObtenerTiposDeMoneda for AddaRenmeno.
 CREATE TABLE RENMENOTiposDeMoneda (
     TipoMoneda    VARCHAR(10)    NOT NULL,
     Descripcion   VARCHAR(60)    NOT NULL,

@@ -1,4 +1,4 @@
--- Supplier types of the RENMENO addenda, with the default purchase-order and Referencia1 texts and what to do with them (database Addendas; 001_AddaRenmeno).
+-- Supplier types of the RENMENO addenda, with the default purchase-order and Referencia1 texts and what to do with them (database Addendas; AddaRenmeno).
 CREATE TABLE RENMENOTiposDeProveedor (
     TipoDeProveedor      VARCHAR(10)   NOT NULL,
     Descripcion          VARCHAR(60)   NOT NULL,

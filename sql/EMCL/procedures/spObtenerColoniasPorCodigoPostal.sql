@@ -1,5 +1,5 @@
 -- The colonias of one postal code with their state, municipality and locality, by name
--- (evdeRia.clsConsColonias.BuscarColoniasPorCP for 028_bridaTra.frmBuscarPorCP). The caller passes the code
+-- (evdeRia.clsConsColonias.BuscarColoniasPorCP for bridaTra.frmBuscarPorCP). The caller passes the code
 -- as a number turned into text, so "01000" arrives as "1000": it is padded back to five digits.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE spObtenerColoniasPorCodigoPostal(IN CodigoPostal VARCHAR(5))

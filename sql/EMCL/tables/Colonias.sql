@@ -1,5 +1,5 @@
 -- Neighbourhoods (colonias) with their postal code, municipality and locality (EMCL); searched by postal code
--- through spObtenerColoniasPorCodigoPostal (evdeRia.clsConsColonias.BuscarColoniasPorCP, 028_bridaTra.frmBuscarPorCP).
+-- through spObtenerColoniasPorCodigoPostal (evdeRia.clsConsColonias.BuscarColoniasPorCP, bridaTra.frmBuscarPorCP).
 CREATE TABLE Colonias (
     Colonia      INT          NOT NULL AUTO_INCREMENT,
     Pais         VARCHAR(2)   NOT NULL,

@@ -1,5 +1,5 @@
 -- States by country (catalogue database EMCL: estados, municipios, colonias, localidades); read by
--- spObtenerColoniasPorCodigoPostal for 028_bridaTra.frmBuscarPorCP.
+-- spObtenerColoniasPorCodigoPostal for bridaTra.frmBuscarPorCP.
 CREATE TABLE Estados (
     Pais   VARCHAR(2)   NOT NULL,
     Estado VARCHAR(2)   NOT NULL,

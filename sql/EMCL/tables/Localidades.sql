@@ -1,4 +1,4 @@
--- Localities (towns) by state (EMCL); read by spObtenerColoniasPorCodigoPostal (028_bridaTra.frmBuscarPorCP).
+-- Localities (towns) by state (EMCL); read by spObtenerColoniasPorCodigoPostal (bridaTra.frmBuscarPorCP).
 CREATE TABLE Localidades (
     Estado    VARCHAR(2)   NOT NULL,
     Localidad VARCHAR(2)   NOT NULL,

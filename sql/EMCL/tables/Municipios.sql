@@ -1,4 +1,4 @@
--- Municipalities by state (EMCL); read by spObtenerColoniasPorCodigoPostal (028_bridaTra.frmBuscarPorCP).
+-- Municipalities by state (EMCL); read by spObtenerColoniasPorCodigoPostal (bridaTra.frmBuscarPorCP).
 CREATE TABLE Municipios (
     Estado    VARCHAR(2)   NOT NULL,
     Municipio VARCHAR(3)   NOT NULL,

@@ -1,2 +1,0 @@
-' Los módulos de estructuras del CFDI son Friend; 008_jalsaRa lee con ellos el XML de las facturas de sus proveedores.
-<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("jalsaRa")>
