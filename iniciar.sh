@@ -2,7 +2,7 @@
 # Starts the program: builds it, starts MariaDB and the SQL Server stand-in (stubs/SqlServer), the PDF
 # printer (stubs/Impresora), the mail server (stubs/Correo), the PAC stand-in (stubs/PAC) and the FTP server (stubs/FTP), and opens
 # the main window (under Xvfb when there is no display) in its own folder, where the report templates and the
-# modules it starts by name (022's quotation printer) are.
+# modules it starts by name (clsVentas's quotation printer) are.
 set -euo pipefail
 cd "$(dirname "$0")"
 stubs/SqlServer/start.sh

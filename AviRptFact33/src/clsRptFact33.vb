@@ -16,7 +16,7 @@ Public Class clsRptFact33
     Private oMantCFDI33 As New evdeRia.clsMantCFDI33
 
     ''' <summary>
-    ''' Si GenerarReporteDeFactura33 muestra el PDF que genera: la reimpresión (055) lo pide; el timbrado (020) solo pide su nombre
+    ''' Si GenerarReporteDeFactura33 muestra el PDF que genera: la reimpresión (aviReimprimirFactura) lo pide; el timbrado (clsFactura) solo pide su nombre
     ''' y su ruta.
     ''' </summary>
     Public Property MostrarPDF As Boolean

@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Acceso al sistema: pide el usuario (su perfil en Grupos y usuarios) y su contraseña y los compara con el usuario
-''' guardado. Un usuario sin contraseña (nuevo, o con la contraseña reseteada) elige una con la ventana de 004 antes de
+''' guardado. Un usuario sin contraseña (nuevo, o con la contraseña reseteada) elige una con la ventana de aviAutGruposYUsuarios antes de
 ''' entrar. Al aceptar quedan el usuario que entró y su grupo.
 ''' </summary>
 Public Class frmAcceso
@@ -38,7 +38,7 @@ Public Class frmAcceso
         rs.Close()
 
         If Existe AndAlso Password = "" Then
-            ' La ventana de contraseñas de 004 lee el servidor y la base de datos que recibe su control.
+            ' La ventana de contraseñas de aviAutGruposYUsuarios lee el servidor y la base de datos que recibe su control.
             Dim ucGrupos As New aviAutGruposYUsuarios.ucAutGruposYUsuarios With {.Servidor = Servidor, .BaseDeDatos = BaseDeDatos}
             ucGrupos.Dispose()
             MsgBox("El usuario no tiene contraseña: asigne una para entrar.", MsgBoxStyle.Information, "ACCESO AL SISTEMA")

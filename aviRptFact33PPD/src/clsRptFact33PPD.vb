@@ -13,7 +13,7 @@ Public Class clsRptFact33PPD
     Private oMantAlmacenes As New evdeRia.clsMantAlmacenes
 
     ''' <summary>
-    ''' Si GenerarReporteDeFactura33PPD muestra el PDF que genera: la reimpresión (055) lo pide; el timbrado (020) solo pide
+    ''' Si GenerarReporteDeFactura33PPD muestra el PDF que genera: la reimpresión (aviReimprimirFactura) lo pide; el timbrado (clsFactura) solo pide
     ''' su nombre y su ruta.
     ''' </summary>
     Public Property MostrarPDF As Boolean

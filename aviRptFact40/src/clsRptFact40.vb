@@ -16,7 +16,7 @@ Public Class clsRptFact40
     Private oMantCFDI40 As New evdeRia.clsMantCFDI40
 
     ''' <summary>
-    ''' Si GenerarReporteDeFactura40 muestra el PDF que genera: la reimpresión (055) lo pide; el timbrado (020) solo pide su nombre
+    ''' Si GenerarReporteDeFactura40 muestra el PDF que genera: la reimpresión (aviReimprimirFactura) lo pide; el timbrado (clsFactura) solo pide su nombre
     ''' y su ruta.
     ''' </summary>
     Public Property MostrarPDF As Boolean

@@ -12,7 +12,7 @@ Public Class clsRptFact40PPD
     Private oFacturar As New evdeRia.clsFacturacion
 
     ''' <summary>
-    ''' Si GenerarReporteDeFactura40PPD muestra el PDF que genera: la reimpresión (055) lo pide; el timbrado (020) solo pide
+    ''' Si GenerarReporteDeFactura40PPD muestra el PDF que genera: la reimpresión (aviReimprimirFactura) lo pide; el timbrado (clsFactura) solo pide
     ''' su nombre y su ruta.
     ''' </summary>
     Public Property MostrarPDF As Boolean

@@ -14,7 +14,7 @@ Public Class ucValeDeCaja
     Private pNombreDeUsuario As String = ""
 
     ''' <summary>
-    ''' Raised once a new voucher is saved and printed, with its number (frmValeDeCajaDesdeNDC of 057).
+    ''' Raised once a new voucher is saved and printed, with its number (frmValeDeCajaDesdeNDC of aviNotaDeCredito).
     ''' </summary>
     Public Event ValeDeCajaGrabado(ByVal ValeDeCaja As Int64)
 

@@ -143,10 +143,10 @@ Public Class ucAbonosYProductos
     End Sub
 
     ''' <summary>
-    ''' Cobra el abono del renglón elegido como la Cobranza diaria (038 syroLia.ucCXCDiaria) cobra el de la fecha que se
-    ''' pulsa, con sus mismos métodos: revisa que sea el primero sin pagar, lo cobra con el diálogo de pago de 019 y, si el
+    ''' Cobra el abono del renglón elegido como la Cobranza diaria (syroLia.ucCXCDiaria) cobra el de la fecha que se
+    ''' pulsa, con sus mismos métodos: revisa que sea el primero sin pagar, lo cobra con el diálogo de pago de clsCapturarPago y, si el
     ''' pago se registró, imprime lo que se elija (comprobante, nota o complemento de pago de la factura, que se timbra con
-    ''' el paquete de timbres). 038 usa este ensamblado (frmSeleccionDeImpresion), así que se crea por su nombre. Después se
+    ''' el paquete de timbres). syroLia usa este ensamblado (frmSeleccionDeImpresion), así que se crea por su nombre. Después se
     ''' vuelven a leer los abonos.
     ''' </summary>
     Private Sub btnPagar_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnPagar.Click

@@ -1,9 +1,9 @@
 ''' <summary>
-''' CFDI 3.3 de una venta (022 ucCaja.GenerarFactura con la version "3.3", TipoDeComprobante "I") y, con
+''' CFDI 3.3 de una venta (clsVentas ucCaja.GenerarFactura con la version "3.3", TipoDeComprobante "I") y, con
 ''' TipoDeComprobante "T", el comprobante de traslado de una cotizacion (clsTraslado33). Sigue los pasos de
 ''' clsFactura40 con el modelo de mdlCFDI3_3: el paquete de timbres, los datos (clsFacturacion), el armado
 ''' (mdlArmarYRegistrarLaFactura33 o mdlArmarYRegistrarTraslado33), el XML, el sello con la cadena original
-''' de la 3.3, el timbrado del PAC, el registro en las tablas de la 3.3 (clsMantCFDI33) y el PDF (067).
+''' de la 3.3, el timbrado del PAC, el registro en las tablas de la 3.3 (clsMantCFDI33) y el PDF (AviRptFact33).
 ''' </summary>
 Public Class clsFactura33
     Private RAU As String = ""

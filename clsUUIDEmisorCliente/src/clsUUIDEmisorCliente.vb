@@ -9,7 +9,7 @@ Public Class clsUUIDEmisorCliente
     Private pBaseDeDatos As String = ""
     Private pReceptor As Integer = 0
     ''' <summary>
-    ''' 009 relates sales invoices and sets no VentaOAbono, so a sale ("V") is the default.
+    ''' aviFacturarVenta relates sales invoices and sets no VentaOAbono, so a sale ("V") is the default.
     ''' </summary>
     Private pVentaOAbono As String = "V"
     Private pResultado As Boolean = False

@@ -114,7 +114,7 @@ Partial Public Class ucCaja
     End Sub
 
     ''' <summary>
-    ''' El producto maneja números de serie: como en el cotizador, se escoge el de la pieza que se vende (076 frmNumDeSerie) y
+    ''' El producto maneja números de serie: como en el cotizador, se escoge el de la pieza que se vende (clsNumDeSerie frmNumDeSerie) y
     ''' queda en su renglón, para grabarse con él; una serie que ya está en otro renglón de la venta no se acepta. Devuelve si
     ''' quedó una.
     ''' </summary>
@@ -290,7 +290,7 @@ Partial Public Class ucCaja
         If IsNumeric(txtCotizacion.Text) AndAlso CLng(txtCotizacion.Text) > 0 Then CargaCotizacionAVenta()
     End Sub
 
-    ''' <summary>Busca una cotización (017) y la carga como si se hubiera tecleado su número.</summary>
+    ''' <summary>Busca una cotización (clsBuscarCotizacion) y la carga como si se hubiera tecleado su número.</summary>
     Private Sub btnBuscarCotizacion_Click(sender As Object, e As EventArgs) Handles btnBuscarCotizacion.Click
         Dim frm As New frmBuscarCotizacion
         With frm.UcBuscarCotizacion1
@@ -467,7 +467,7 @@ Partial Public Class ucCaja
 
         clsRegistrarProductoSP.Revisar(oMantPagos.GrabarPago(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, 0, Total, Nothing, pPagoInicial, pImporteMN,
                                                              pImporteEnVales, pTotalME, pSumaDeDocumentos, pSumaDeNDC, pCambio, 0, pCaja, pFechaDePago, pHoraDePago, pMetodoDePago), "EL PAGO")
-        ' El pago lleva en pesos toda la moneda extranjera; cada renglón del diálogo (columnas gdm_ de 019: moneda, nombre,
+        ' El pago lleva en pesos toda la moneda extranjera; cada renglón del diálogo (columnas gdm_ de clsCapturarPago: moneda, nombre,
         ' importe, tipo de cambio y valor en pesos) queda además por su cuenta, numerado, para la factura.
         For x As Integer = 0 To UBound(pMonedaExtranjera, 2)
             clsRegistrarProductoSP.Revisar(oMantPagos.GrabarPagoMonedaExtranjera(pBaseDeDatos, pServidor, pAlmacen, pCaja, Operacion, 0, x + 1, pMonedaExtranjera(0, x),
@@ -525,7 +525,7 @@ Partial Public Class ucCaja
 
     ''' <summary>
     ''' Graba los documentos (cheques, tarjetas, transferencias) con que se pagó la venta, que GrabarPago ya sumó. Sus columnas
-    ''' son las del grid de documentos del diálogo de pago (gd_ de 019): 0-6 fecha y hora de la operación, clave SPEI, tipo de
+    ''' son las del grid de documentos del diálogo de pago (gd_ de clsCapturarPago): 0-6 fecha y hora de la operación, clave SPEI, tipo de
     ''' cadena, certificado, cadena y sello del pago; 7 documento, 8 forma de pago; 10-15 número y nombre del banco emisor,
     ''' nombre, RFC, tipo de cuenta y cuenta del ordenante; 16-23 lo mismo del receptor, concepto e IVA; 27 su valor en pesos.
     ''' </summary>
@@ -544,7 +544,7 @@ Partial Public Class ucCaja
 
     ''' <summary>
     ''' Abre la cuenta por cobrar de la venta a crédito con los abonos que calculó el diálogo de pago (Pagos: número, fecha de
-    ''' cobro e importe de cada uno), como la leen Cuentas por cobrar (007) y la Cobranza diaria (038); el primero, si hubo pago
+    ''' cobro e importe de cada uno), como la leen Cuentas por cobrar (brariLia) y la Cobranza diaria (syroLia); el primero, si hubo pago
     ''' inicial, es ese pago, ya abonado con la venta.
     ''' </summary>
     Private Sub GrabarCredito(ByVal Operacion As Long, ByVal Total As Decimal)

@@ -131,7 +131,7 @@ Partial Public Class ucCotizador
         txtCliente.Focus()
     End Sub
 
-    ''' <summary>Busca una cotización (017) y la carga como si se hubiera tecleado su número.</summary>
+    ''' <summary>Busca una cotización (clsBuscarCotizacion) y la carga como si se hubiera tecleado su número.</summary>
     Private Sub btnBuscarCotizacion_Click(sender As Object, e As EventArgs) Handles btnBuscarCotizacion.Click
         Dim frm As New frmBuscarCotizacion
         With frm.UcBuscarCotizacion1

@@ -242,7 +242,7 @@ Public Class ucEstadoDeCuenta
 
     ''' <summary>
     ''' Imprime el estado de cuenta que se muestra (los cuatro saldos y el detalle) en la impresora predeterminada, llevado
-    ''' al ancho de la hoja por mdlImpresion (030) como las notas y los tickets.
+    ''' al ancho de la hoja por mdlImpresion (clsImprimirNota) como las notas y los tickets.
     ''' </summary>
     Private Sub btnImprimir_Click(sender As Object, e As EventArgs) Handles btnImprimir.Click
         Dim Lineas As New List(Of String)

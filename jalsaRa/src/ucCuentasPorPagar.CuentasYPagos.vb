@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 
 ''' <summary>
 ''' Las cuentas por pagar de un proveedor: por pagar, pagadas, sobre-pagadas y canceladas, con el
-''' calendario de pagos de la cuenta elegida, donde se paga (039) o se restaura un pago; Nuevo captura
+''' calendario de pagos de la cuenta elegida, donde se paga (clsCapturarPagoCXP) o se restaura un pago; Nuevo captura
 ''' una compra del proveedor, Modifica cambia la cuenta elegida y el botón de la cuenta la muestra, en
 ''' una ventana con ucCapturaDeProductos. Una cuenta se cancela, se reactiva o, cancelada, se borra.
 ''' </summary>
@@ -157,7 +157,7 @@ Partial Public Class ucCuentasPorPagar
     End Sub
 
     ''' <summary>
-    ''' Pagar registra, en la ventana de captura de pagos (039), el primer pago no realizado de la
+    ''' Pagar registra, en la ventana de captura de pagos (clsCapturarPagoCXP), el primer pago no realizado de la
     ''' cuenta por su importe programado; Cancelar restaura como no realizado un pago hecho. Los pagos
     ''' de una cuenta cancelada no se tocan.
     ''' </summary>

@@ -1,4 +1,4 @@
--- Saves the general data and payment plan of a supplier's account (evdeRia.clsMantCXP.ActualizarCXP, 008
+-- Saves the general data and payment plan of a supplier's account (evdeRia.clsMantCXP.ActualizarCXP, jalsaRa
 -- ucCapturaDeProductos); Fecha is the day the capture was first saved. Status row: Resultado 'OK' / 'NOK'
 -- (no such account, or the error in "Codigo de error"); Llave is the account.
 DELIMITER //

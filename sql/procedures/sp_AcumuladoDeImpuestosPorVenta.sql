@@ -1,5 +1,5 @@
 -- The taxes of a sale added up by tax (AVI028IRT with AVI015IMP; DSDatosParaFacturar40PPD, table AcumuladoDeImpuestos, from which
--- 020 tells whether the receipt's related document carries taxes): type (R withheld / T transferred), name, SAT c_Impuesto and
+-- clsFactura tells whether the receipt's related document carries taxes): type (R withheld / T transferred), name, SAT c_Impuesto and
 -- c_TipoFactor, rate, base and tax amount, and the sale's exchange rate: the one its stamped CFDI 4.0 invoice keeps, as
 -- sp_DatosVenta40PPD gives it (1 without one).
 DELIMITER //

@@ -1,6 +1,6 @@
--- After an instalment is paid (evdeRia.clsMantPagos.AjusteDeAbonosPorImporteDiferente; 038 ucCXCDiaria): when less than was due
+-- After an instalment is paid (evdeRia.clsMantPagos.AjusteDeAbonosPorImporteDiferente; syroLia ucCXCDiaria): when less than was due
 -- was paid, the instalment is left due for what was paid and the shortfall goes to the next instalment ("El faltante se
--- agregará al siguiente abono", 019's capture), or to a new one due on the same date when it was the last. Status row:
+-- agregará al siguiente abono", clsCapturarPago's capture), or to a new one due on the same date when it was the last. Status row:
 -- Resultado 'OK' or 'NOK' with "Codigo de error"; Llave is the instalment that took the shortfall (0 when there was none).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_AjusteDeAbonosPorImporteDiferente(IN Credito INT, IN NumeroDeAbono INT, IN Usuario CHAR(15))

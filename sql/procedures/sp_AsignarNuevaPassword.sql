@@ -1,4 +1,4 @@
--- Stores a user's new password as the program sends it (evdeRia.clsMantUsuarios.AsignarNuevaContraseña, 004
+-- Stores a user's new password as the program sends it (evdeRia.clsMantUsuarios.AsignarNuevaContraseña, aviAutGruposYUsuarios
 -- frmAsignarPassword). Status row: Resultado 'OK', or 'NOK' with the reason in "Codigo de error"; Llave is the user.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_AsignarNuevaPassword(IN Usuario INT, IN Grupo INT, IN Password VARCHAR(4000))

@@ -1,5 +1,5 @@
 -- The whole option tree with what one group is authorised for (evdeRia.clsConsAutorizaciones.ConsultaAutorizacionesPorGrupo):
--- Text, Relationship (depth), Opcion and Autorizado, parents before children, as 004's tree reads them.
+-- Text, Relationship (depth), Opcion and Autorizado, parents before children, as aviAutGruposYUsuarios's tree reads them.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_AutorizacionesPorGrupo(IN Grupo INT)
 BEGIN

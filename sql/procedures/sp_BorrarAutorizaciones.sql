@@ -1,4 +1,4 @@
--- Deletes every authorisation of a group, first step of deleting it in 004 (evdeRia.clsMantAutorizaciones.BorrarAutorizaciones).
+-- Deletes every authorisation of a group, first step of deleting it in aviAutGruposYUsuarios (evdeRia.clsMantAutorizaciones.BorrarAutorizaciones).
 -- Status row: Resultado 'OK' (also when it had none), or 'NOK' with the reason in "Codigo de error"; Llave is the group.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarAutorizaciones(IN Grupo INT)

@@ -1,4 +1,4 @@
--- Deletes a supplier's account with its products, taxes and payment calendar (evdeRia.clsMantCXP.BorrarCuentaCXP, 008
+-- Deletes a supplier's account with its products, taxes and payment calendar (evdeRia.clsMantCXP.BorrarCuentaCXP, jalsaRa
 -- ucCapturaDeProductos when a capture is abandoned). Status row: Resultado 'OK' / 'NOK' with the error in
 -- "Codigo de error"; Llave is the account.
 DELIMITER //

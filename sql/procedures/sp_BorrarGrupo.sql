@@ -1,4 +1,4 @@
--- Deletes a group, last step of deleting it in 004 (evdeRia.clsMantGrupos.BorrarGrupo). Status row: Resultado 'OK',
+-- Deletes a group, last step of deleting it in aviAutGruposYUsuarios (evdeRia.clsMantGrupos.BorrarGrupo). Status row: Resultado 'OK',
 -- or 'NOK' with the reason in "Codigo de error" (no such group); Llave is the group.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarGrupo(IN Grupo INT)

@@ -1,5 +1,5 @@
 -- Deletes a price list with the prices and taxes of every product in it (evdeRia.clsMantListasDePrecios.
--- BorrarListaDePrecios, the "Borrar" column of 012's list grid). Status row: Resultado 'OK', or 'ERROR' with the
+-- BorrarListaDePrecios, the "Borrar" column of quabeLio's list grid). Status row: Resultado 'OK', or 'ERROR' with the
 -- reason in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarListaDePrecios(IN Lista INT)

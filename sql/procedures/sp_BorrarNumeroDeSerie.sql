@@ -1,4 +1,4 @@
--- Deletes one serial number of a product (evdeRia.clsMantNumDeSerie.BorrarNumeroDeSerie, from 012's product screen);
+-- Deletes one serial number of a product (evdeRia.clsMantNumDeSerie.BorrarNumeroDeSerie, from quabeLio's product screen);
 -- the return value is the number of rows deleted.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarNumeroDeSerie(IN Producto VARCHAR(50), IN Registro INT, OUT RETURN_VALUE INT)

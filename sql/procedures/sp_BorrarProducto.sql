@@ -1,5 +1,5 @@
 -- Deletes a product with its prices and taxes per list, its stock, kit and serial numbers (evdeRia.clsMantProductos.
--- BorrarProductos, 012's product screen). Status row: Resultado 'OK', or 'ERROR' with the reason in "Codigo de error".
+-- BorrarProductos, quabeLio's product screen). Status row: Resultado 'OK', or 'ERROR' with the reason in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarProducto(IN Producto VARCHAR(50))
 BEGIN

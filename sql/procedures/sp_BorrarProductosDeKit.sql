@@ -1,5 +1,5 @@
 -- Removes every product of a kit in a store before the kit is saved again (evdeRia.clsMantProductos.BorrarProductosDeKit,
--- 012's product screen). Status row: Resultado 'OK'.
+-- quabeLio's product screen). Status row: Resultado 'OK'.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarProductosDeKit(IN Almacen INT, IN Producto VARCHAR(50))
 BEGIN

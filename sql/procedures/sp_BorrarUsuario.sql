@@ -1,4 +1,4 @@
--- Deletes a user of a group (evdeRia.clsMantUsuarios.BorrarUsuario, 004). Status row: Resultado 'OK', or 'NOK' with the
+-- Deletes a user of a group (evdeRia.clsMantUsuarios.BorrarUsuario, aviAutGruposYUsuarios). Status row: Resultado 'OK', or 'NOK' with the
 -- reason in "Codigo de error" (no such user in that group); Llave is the user.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarUsuario(IN Usuario INT, IN Grupo INT)

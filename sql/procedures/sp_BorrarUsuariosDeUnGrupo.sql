@@ -1,4 +1,4 @@
--- Deletes every user of a group, second step of deleting it in 004 (evdeRia.clsMantUsuarios.BorrarUsuariosDeUnGrupo).
+-- Deletes every user of a group, second step of deleting it in aviAutGruposYUsuarios (evdeRia.clsMantUsuarios.BorrarUsuariosDeUnGrupo).
 -- Status row: Resultado 'OK' (also when it had none), or 'NOK' with the reason in "Codigo de error"; Llave is the group.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarUsuariosDeUnGrupo(IN Grupo INT)

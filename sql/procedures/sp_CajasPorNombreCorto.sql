@@ -1,5 +1,5 @@
 -- The registers of one store by number (evdeRia.clsConsCajas.ConsultaCajasPorNombreCorto: the till combos of
--- aviCancTickets, clsRevisionDeVentas and aviReimprimirFactura show "CAJA 007" and keep Caja); no row when it has none.
+-- aviCancTickets, clsRevisionDeVentas and aviReimprimirFactura show "CAJA brariLia" and keep Caja); no row when it has none.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_CajasPorNombreCorto(IN Almacen INT)
 BEGIN

@@ -1,5 +1,5 @@
 -- Marks the CFDI of a sale (Almacen, Caja, Operacion, Consecutivo) cancelled at the SAT, with the acuse date, the SAT reason
--- key, the kind of cancellation from the acuse and the reason text (evdeRia.clsMantFacturas.CancelarFacturaEmitida; 007
+-- key, the kind of cancellation from the acuse and the reason text (evdeRia.clsMantFacturas.CancelarFacturaEmitida; brariLia
 -- ucCuentasPorCobrar cancels a paid credit's invoice). Status row: Resultado 'OK', or 'ERROR' with the message in
 -- "Codigo de error" (also when no such invoice).
 DELIMITER //

@@ -1,4 +1,4 @@
--- The folio and series the next credit note of a store takes (evdeRia.clsMantAlmacenes.ConsecutivoNotasDeCreditoNivelAlmacen, 020
+-- The folio and series the next credit note of a store takes (evdeRia.clsMantAlmacenes.ConsecutivoNotasDeCreditoNivelAlmacen, clsFactura
 -- clsNotaDeCredito40); the store's counter moves only when the note is stamped (sp_IncrementaConsecutivoDeNotasDeCredito). Status row:
 -- Resultado 'OK' with the folio in Llave and the series in Serie, or 'NOK' when the store does not exist.
 DELIMITER //

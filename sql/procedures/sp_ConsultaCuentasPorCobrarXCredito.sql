@@ -1,4 +1,4 @@
--- One credit (evdeRia.clsFacturacion.DSDatosParaFacturar33PPD / 40PPD, table DatosCredito of 020's payment receipts): the sale it
+-- One credit (evdeRia.clsFacturacion.DSDatosParaFacturar33PPD / 40PPD, table DatosCredito of clsFactura's payment receipts): the sale it
 -- comes from (Almacen, Caja, Operacion), its customer and terms. No row when it does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaCuentasPorCobrarXCredito(IN Credito INT)

@@ -1,5 +1,5 @@
 -- The general settings row (evdeRia.clsMantProductos.DSDatosGeneralesYCombosDeProductos, table "Parametros"):
--- 012's product screen reads "Utilizar margen de utilidad".
+-- quabeLio's product screen reads "Utilizar margen de utilidad".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaParametrosGenerales()
 BEGIN

@@ -1,5 +1,5 @@
 -- The products that make up a kit in a store (evdeRia.clsMantProductos.ConsultaProductosDeKit; "Kit" table of the
--- AVI5m service for 012's product screen).
+-- AVI5m service for quabeLio's product screen).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaProductosDeKit(IN Almacen INT, IN Producto VARCHAR(50))
 BEGIN

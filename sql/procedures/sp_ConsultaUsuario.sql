@@ -1,4 +1,4 @@
--- One user by its profile name, the name it enters with (evdeRia.clsConsUsuarios.ConsultaUsuario; 063's access window
+-- One user by its profile name, the name it enters with (evdeRia.clsConsUsuarios.ConsultaUsuario; Principal's access window
 -- compares the password and takes the group); no row when it does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaUsuario(IN Usuario VARCHAR(20))

@@ -1,5 +1,5 @@
 -- Gives a product made as a copy of another the other's prices and taxes in every list (evdeRia.clsMantProductos.
--- CopiarPreciosDelProducto, from 012's frmGrabaEnSP when a copied product is saved): the rows of ProductoAnterior in
+-- CopiarPreciosDelProducto, from quabeLio's frmGrabaEnSP when a copied product is saved): the rows of ProductoAnterior in
 -- AVI010PLP and AVI010PLI are written for ProductoNuevo, replacing those it has in the same places.
 -- Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error".
 DELIMITER //

@@ -1,5 +1,5 @@
 -- The lines of a quotation with the SAT keys of their products (evdeRia.clsFacturacion.DSDatosParaTraslado, table CotizacionDetalle:
--- the concepts of 020's CFDI 3.3 transfer voucher). Precio unitario is without taxes; Importe de descuento is per unit; Moneda is the
+-- the concepts of clsFactura's CFDI 3.3 transfer voucher). Precio unitario is without taxes; Importe de descuento is per unit; Moneda is the
 -- line's currency (the product's, else MXN).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosCotizacionDetalle(IN Almacen INT, IN Operacion BIGINT)

@@ -1,5 +1,5 @@
 -- The taxes of the lines of a quotation with their SAT keys (evdeRia.clsFacturacion.DSDatosParaTraslado, table CotizacionImpuestos of
--- 020's transfer voucher): Tipo de impuesto R (withheld) or T (transferred), Tasa in percent, and the c_TipoFactor of the store's tax
+-- clsFactura's transfer voucher): Tipo de impuesto R (withheld) or T (transferred), Tasa in percent, and the c_TipoFactor of the store's tax
 -- of that key, type and rate (Tasa when there is none).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosCotizacionDetalleImpuestos(IN Almacen INT, IN Operacion BIGINT)

@@ -1,5 +1,5 @@
 -- The stored files of the payment receipts of a credit: PDF, XML and cancellation XML with their names, all of them when NumeroDeAbono
--- is 0 (aviRptFact33PPD, DescargarArchivosDeFacturas33PPD, for 055's reprint).
+-- is 0 (aviRptFact33PPD, DescargarArchivosDeFacturas33PPD, for aviReimprimirFactura's reprint).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosFacturaPDFyXMLPPD(IN Credito INT, IN NumeroDeAbono INT)
 BEGIN

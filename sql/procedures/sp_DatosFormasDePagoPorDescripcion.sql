@@ -1,5 +1,5 @@
 -- Forms of payment by description, with the SAT columns, for the payment combos
--- (evdeRia.clsMantFormasDePago.ConsultaFormasDePagoPorDescripcion: 039 ucCapturaDePagoCXP, 019 ucCapturaDePago).
+-- (evdeRia.clsMantFormasDePago.ConsultaFormasDePagoPorDescripcion: clsCapturarPagoCXP ucCapturaDePagoCXP, clsCapturarPago ucCapturaDePago).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosFormasDePagoPorDescripcion()
 BEGIN

@@ -1,4 +1,4 @@
--- The foreign currency handed in a payment of a sale, a row per line of 019's dialog (AVI025PME): amount, SAT c_Moneda,
+-- The foreign currency handed in a payment of a sale, a row per line of clsCapturarPago's dialog (AVI025PME): amount, SAT c_Moneda,
 -- exchange rate and its value in pesos (evdeRia.clsFacturacion.DSDatosParaFacturar, table MonedasDePago of clsFactura);
 -- no row when none was.
 DELIMITER //

@@ -1,4 +1,4 @@
--- The foreign currency handed for an instalment, a row per line of 019's dialog (AVI025PME of the instalment's payment), as
+-- The foreign currency handed for an instalment, a row per line of clsCapturarPago's dialog (AVI025PME of the instalment's payment), as
 -- sp_DatosMonedaExtranjeraDePago gives it for a sale (DSDatosParaFacturar40PPD, table MonedasDePago): amount, SAT c_Moneda,
 -- exchange rate, value in pesos, decimals; no row when none was.
 DELIMITER //

@@ -1,4 +1,4 @@
--- The taxes of each line of a credit note (table NdCImpuestos of evdeRia.clsFacturacion.DSDatosParaNotaDeCredito40, 020
+-- The taxes of each line of a credit note (table NdCImpuestos of evdeRia.clsFacturacion.DSDatosParaNotaDeCredito40, clsFactura
 -- clsNotaDeCredito40): per line (Consecutivo), the taxes of the credited invoice (ImpuestoRT40 of its UUID in Comprobante40) in the
 -- share that the line's Importe is of the invoice's total, grouped by tax and rate; Tasa as a percentage.
 DELIMITER //

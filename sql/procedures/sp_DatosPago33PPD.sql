@@ -1,6 +1,6 @@
 -- The payment of an instalment (AVI025PAG row of the credit's sale, Consecutivo = the instalment) for its CFDI 3.3 receipt
 -- (DSDatosParaFacturar33PPD, table DatosPago): when, how much in cash, vouchers and documents, and the total paid less the change.
--- A payment received is paid in one exhibition (Metodo de Pago PUE), so 020 takes its c_FormaPago from the largest amount.
+-- A payment received is paid in one exhibition (Metodo de Pago PUE), so clsFactura takes its c_FormaPago from the largest amount.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosPago33PPD(IN Credito INT, IN NumeroDeAbono INT)
 BEGIN

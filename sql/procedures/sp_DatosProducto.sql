@@ -1,5 +1,5 @@
 -- One product with its stock in the given store (no stock columns filled without a store): the "Productos" table of
--- the AVI5m service (stubs/AVI5m, read by 012's product screen and 024) and evdeRia.clsMantProductos.ConsultaDatosProducto.
+-- the AVI5m service (stubs/AVI5m, read by quabeLio's product screen and aviConsPrecios) and evdeRia.clsMantProductos.ConsultaDatosProducto.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosProducto(IN Producto VARCHAR(50), IN Almacen INT)
 BEGIN

@@ -1,4 +1,4 @@
--- One product without its stock (evdeRia.clsMantProductos.DatosProductoSinExistencia): 012's product screen reads
+-- One product without its stock (evdeRia.clsMantProductos.DatosProductoSinExistencia): quabeLio's product screen reads
 -- the name of a related product from it and asks whether a code is already taken.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosProductoSinExistencia(IN Producto VARCHAR(50))

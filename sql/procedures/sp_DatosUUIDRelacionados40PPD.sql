@@ -1,4 +1,4 @@
--- The CFDIs the receipt of an instalment relates to (DSDatosParaFacturar40PPD, table UUIDRelacionados): those 038's
+-- The CFDIs the receipt of an instalment relates to (DSDatosParaFacturar40PPD, table UUIDRelacionados): those syroLia's
 -- ucCXCDiaria wrote for the credit's sale just before (sp_UUIDsRelacionados): TipoDeRelacion and UUID; no row when none.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosUUIDRelacionados40PPD(IN Credito INT, IN NumeroDeAbono INT)

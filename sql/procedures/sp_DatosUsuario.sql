@@ -1,4 +1,4 @@
--- One user by number (evdeRia.clsMantUsuarios.DatosUsuario; 004 fills frmUsuarios from it); no row when it does not exist.
+-- One user by number (evdeRia.clsMantUsuarios.DatosUsuario; aviAutGruposYUsuarios fills frmUsuarios from it); no row when it does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosUsuario(IN Usuario INT)
 BEGIN

@@ -1,5 +1,5 @@
 -- Every family with its department, ordered by description (evdeRia.clsConsFamilias.ConsultaFamiliasPorNombre;
--- 012's product screen offers those of the chosen department).
+-- quabeLio's product screen offers those of the chosen department).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_FamiliasPorNombre()
 BEGIN

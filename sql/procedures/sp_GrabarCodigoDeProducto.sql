@@ -1,4 +1,4 @@
--- Registers a new product code with no other data yet (evdeRia.clsMantProductos.GrabarCodigoDeProducto, through 012's
+-- Registers a new product code with no other data yet (evdeRia.clsMantProductos.GrabarCodigoDeProducto, through quabeLio's
 -- frmGrabaEnSP); the screen saves the rest with sp_RegrabarProducto. Status row: Resultado 'OK', or 'ERROR' with
 -- the reason in "Codigo de error"; Llave is the product.
 DELIMITER //

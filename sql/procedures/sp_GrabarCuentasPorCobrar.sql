@@ -1,5 +1,5 @@
 -- Opens the credit (receivable) of a sale sold on credit at the register (evdeRia.clsMantCXC.GrabaCuentasPorCobrar; clsVentas
--- ucCaja.RegistrarVenta with what 019's payment dialog handed): the customer, its number among the customer's credits, the
+-- ucCaja.RegistrarVenta with what clsCapturarPago's payment dialog handed): the customer, its number among the customer's credits, the
 -- purchase order, how many instalments (the down payment counts as one) from which date, and the sale's total. PeriodoDeTiempo
 -- is the days between instalments that the dialog gives; the credit keeps the period (AVI014PDT) of that length, as brariLia
 -- reads it. The down payment and what is collected are its instalments (sp_GrabarCobros), so PagoInicial, TotalCobrado, Usuario

@@ -1,6 +1,6 @@
 -- A payment (Pago node of the complement Pagos 1.0) of a customer's CFDI 3.3 payment receipt (evdeRia.clsMantCFDI33PPD.
--- GrabarDatosComplementoPago33PPD, 020 clsFactura33PPD): date and hour, SAT c_FormaPago, currency and rate, amount, operation
--- number, accounts and SPEI chain. It takes the customer's next payment number, which 020 hands to the document it pays. Status
+-- GrabarDatosComplementoPago33PPD, clsFactura clsFactura33PPD): date and hour, SAT c_FormaPago, currency and rate, amount, operation
+-- number, accounts and SPEI chain. It takes the customer's next payment number, which clsFactura hands to the document it pays. Status
 -- row: Resultado 'OK' with NumeroDePago, or 'ERROR' with the message in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosComplementoPago33PPD(IN Cliente INT, IN FechaDelPago CHAR(10), IN HoraDelPago CHAR(8), IN FormaDePagop CHAR(2),

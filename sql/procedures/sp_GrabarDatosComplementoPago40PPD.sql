@@ -1,6 +1,6 @@
 -- A payment (Pago node of the payment complement 2.0) of a customer's CFDI 4.0 receipt (evdeRia.clsMantCFDI40PPD.
--- GrabarDatosComplementoPago40PPD, 020 clsFactura40PPD): date and hour, SAT c_FormaPago, currency and rate, amount, operation
--- number, accounts and SPEI chain. It takes the customer's next payment number, which 020 hands to the document and taxes that
+-- GrabarDatosComplementoPago40PPD, clsFactura clsFactura40PPD): date and hour, SAT c_FormaPago, currency and rate, amount, operation
+-- number, accounts and SPEI chain. It takes the customer's next payment number, which clsFactura hands to the document and taxes that
 -- hang off it. Status row: Resultado 'OK' with NumeroDePago, or 'ERROR' with the message in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosComplementoPago40PPD(IN Cliente INT, IN FechaDelPago CHAR(10), IN HoraDelPago CHAR(8), IN FormaDePagop CHAR(2),

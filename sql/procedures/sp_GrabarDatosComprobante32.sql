@@ -1,4 +1,4 @@
--- Starts the record of a stamped CFDI 3.2 of a sale (evdeRia.clsMantCFDI32.GrabarDatosComprobante32, 020 clsFactura.GenerarCFDI3_2,
+-- Starts the record of a stamped CFDI 3.2 of a sale (evdeRia.clsMantCFDI32.GrabarDatosComprobante32, clsFactura.GenerarCFDI3_2,
 -- TipoDeFactura "S"): what an earlier record of the same comprobante held goes, and its header row is made; the sp_Regrabar...32 and
 -- sp_Grabar...32 calls fill it. Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error".
 DELIMITER //

@@ -1,4 +1,4 @@
--- The concept of the CFDI 3.3 payment receipt of an instalment (evdeRia.clsMantCFDI33PPD.GrabarDatosConcepto33PPD, 020
+-- The concept of the CFDI 3.3 payment receipt of an instalment (evdeRia.clsMantCFDI33PPD.GrabarDatosConcepto33PPD, clsFactura
 -- clsFactura33PPD). Status row as sp_GrabarDatosComprobante33PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosConcepto33PPD(IN Credito INT, IN NumeroDeAbono INT, IN Secuencia INT,

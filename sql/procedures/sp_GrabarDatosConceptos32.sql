@@ -1,4 +1,4 @@
--- One concept of a CFDI 3.2 of a sale (evdeRia.clsMantCFDI32.GrabarDatosConceptos32, 020 clsFactura.GenerarCFDI3_2). Status row as
+-- One concept of a CFDI 3.2 of a sale (evdeRia.clsMantCFDI32.GrabarDatosConceptos32, clsFactura.GenerarCFDI3_2). Status row as
 -- sp_GrabarDatosComprobante32.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosConceptos32(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,

@@ -1,4 +1,4 @@
--- The document a payment of a CFDI 3.3 payment receipt pays (evdeRia.clsMantCFDI33PPD.GrabarDatosDoctoRelacionado33PPD, 020
+-- The document a payment of a CFDI 3.3 payment receipt pays (evdeRia.clsMantCFDI33PPD.GrabarDatosDoctoRelacionado33PPD, clsFactura
 -- clsFactura33PPD): the sale invoice's UUID, series and folio, currency and rate, SAT c_MetodoPago, balance before, amount paid and
 -- balance after; the receipt of the instalment (Credito, NumeroDeAbono) keeps the payment's number. Status row: Resultado 'OK', or
 -- 'ERROR' with the message in "Codigo de error".

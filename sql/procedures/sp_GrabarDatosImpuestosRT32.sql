@@ -1,4 +1,4 @@
--- One tax of a concept of a CFDI 3.2 of a sale (evdeRia.clsMantCFDI32.GrabarDatosImpuestosRT32, 020 clsFactura.GenerarCFDI3_2):
+-- One tax of a concept of a CFDI 3.2 of a sale (evdeRia.clsMantCFDI32.GrabarDatosImpuestosRT32, clsFactura.GenerarCFDI3_2):
 -- TipoDeImpuesto R (rate 0) or T with its rate. Status row as sp_GrabarDatosComprobante32.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosImpuestosRT32(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,

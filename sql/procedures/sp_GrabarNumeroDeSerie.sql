@@ -1,5 +1,5 @@
 -- Registers a serial number of a product with its supplier and purchase invoice, or with Registro changes that one
--- (evdeRia.clsMantNumDeSerie.GrabaNumeroDeSerie / RegrabaNumeroDeSerie, from 012's product screen); the return value
+-- (evdeRia.clsMantNumDeSerie.GrabaNumeroDeSerie / RegrabaNumeroDeSerie, from quabeLio's product screen); the return value
 -- is the number's Registro.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarNumeroDeSerie(IN Producto VARCHAR(50), IN Registro INT, IN Serie VARCHAR(50), IN Proveedor INT,

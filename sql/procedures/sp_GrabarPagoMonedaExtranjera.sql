@@ -1,5 +1,5 @@
 -- Records a foreign currency handed in the payment of a sale (evdeRia.clsMantPagos.GrabarPagoMonedaExtranjera; clsVentas
--- ucCaja.RegistrarVenta, one per currency line of 019's payment dialog, after sp_GrabarPago, which took the pesos of them all):
+-- ucCaja.RegistrarVenta, one per currency line of clsCapturarPago's payment dialog, after sp_GrabarPago, which took the pesos of them all):
 -- line Secuencia of the payment (AVI025PME), Importe in the currency whose SAT code (AVI011MON.Clave) or, lacking one, number
 -- is Moneda, at TipoDeCambio, worth ValorMXN pesos. A line recorded again replaces the one it had.
 -- Status row: Resultado 'OK' or 'NOK' with "Codigo de error"; Llave is Secuencia.

@@ -1,4 +1,4 @@
--- Adds a document (card, cheque, transfer) handed for an instalment (evdeRia.clsMantPagos.GrabarPagoPorAbonoDocumentos; 038
+-- Adds a document (card, cheque, transfer) handed for an instalment (evdeRia.clsMantPagos.GrabarPagoPorAbonoDocumentos; syroLia
 -- ucCXCDiaria, after sp_GrabarPagoPorAbonoAlCredito): a row of AVI025DOC on the instalment's payment (SAT c_FormaPago, issuing
 -- bank, document, value, its currency and rate, the receiving bank and the SPEI / account data of the payment complement); its
 -- value in pesos (Valor at TipoDeCambio when given) is kept and adds to the payment's documents and total, and the change and the

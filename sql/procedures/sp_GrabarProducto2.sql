@@ -1,5 +1,5 @@
 -- Saves a product's similar products, subproduct, SAT currency, notes and cancelled flag (evdeRia.clsMantProductos.
--- GrabarDatosProducto2, through 012's frmGrabaEnSP). Status row: Resultado 'OK', or 'ERROR' with the reason in
+-- GrabarDatosProducto2, through quabeLio's frmGrabaEnSP). Status row: Resultado 'OK', or 'ERROR' with the reason in
 -- "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarProducto2(IN Producto VARCHAR(50), IN SubProducto VARCHAR(50), IN ProductoSimilar1 VARCHAR(50),

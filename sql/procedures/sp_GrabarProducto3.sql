@@ -1,5 +1,5 @@
 -- Saves whether a product takes serial numbers, its suggested-price method and factors, supplier, and who changed it
--- and when (evdeRia.clsMantProductos.GrabarDatosProducto3, through 012's frmGrabaEnSP). Status row: Resultado 'OK',
+-- and when (evdeRia.clsMantProductos.GrabarDatosProducto3, through quabeLio's frmGrabaEnSP). Status row: Resultado 'OK',
 -- or 'ERROR' with the reason in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarProducto3(IN Producto VARCHAR(50), IN ManejaNumerosDeSerie BOOLEAN, IN ProductoSimilar1 VARCHAR(50),

@@ -1,4 +1,4 @@
--- Adds a product with its quantity to a kit in a store (evdeRia.clsMantProductos.GrabarProductoDeKit, 012's product
+-- Adds a product with its quantity to a kit in a store (evdeRia.clsMantProductos.GrabarProductoDeKit, quabeLio's product
 -- screen). Status row: Resultado 'OK', or 'ERROR' with the reason in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarProductoDeKit(IN Almacen INT, IN Producto VARCHAR(50), IN ProductoDeKit VARCHAR(50), IN CantidadDeProductos DOUBLE)

@@ -1,4 +1,4 @@
--- One CFDI that the CFDI 3.3 payment receipt of an instalment relates to (evdeRia.clsMantCFDI33PPD.GrabarUUIDRelacionados33PPD, 020
+-- One CFDI that the CFDI 3.3 payment receipt of an instalment relates to (evdeRia.clsMantCFDI33PPD.GrabarUUIDRelacionados33PPD, clsFactura
 -- clsFactura33PPD). Status row as sp_GrabarDatosComprobante33PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarUUIDRelacionados33PPD(IN Credito INT, IN NumeroDeAbono INT, IN Secuencia INT,

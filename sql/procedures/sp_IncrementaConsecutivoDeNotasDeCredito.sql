@@ -1,4 +1,4 @@
--- Moves the credit-note counter of a store once its note is stamped (evdeRia.clsMantAlmacenes.IncrementaConsecutivoNotasDeCredito, 020
+-- Moves the credit-note counter of a store once its note is stamped (evdeRia.clsMantAlmacenes.IncrementaConsecutivoNotasDeCredito, clsFactura
 -- clsNotaDeCredito40). Status row: Resultado 'OK' with the folio taken in Llave, or 'NOK' when the store does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_IncrementaConsecutivoDeNotasDeCredito(IN Almacen INT, IN Caja INT)

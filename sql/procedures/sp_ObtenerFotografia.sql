@@ -1,4 +1,4 @@
--- A product's photo and its extension (evdeRia.clsMantProductos.ObtenerFotografia: 012's product screen, 022's sales).
+-- A product's photo and its extension (evdeRia.clsMantProductos.ObtenerFotografia: quabeLio's product screen, clsVentas's sales).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ObtenerFotografia(IN Producto VARCHAR(50))
 BEGIN

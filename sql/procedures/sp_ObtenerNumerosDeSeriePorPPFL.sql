@@ -1,5 +1,5 @@
 -- The serial numbers of a product that came with one purchase invoice: product, supplier, invoice and its letter
--- (evdeRia.clsMantNumDeSerie.ObtenerNumerosDeSeriePorPPFL; 012's product screen lists them after registering one
+-- (evdeRia.clsMantNumDeSerie.ObtenerNumerosDeSeriePorPPFL; quabeLio's product screen lists them after registering one
 -- with the supplier and invoice filled), in the columns of sp_ObtenerNumerosDeSeriePorProducto.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ObtenerNumerosDeSeriePorPPFL(IN Producto VARCHAR(50), IN Proveedor INT, IN Factura INT,

@@ -1,5 +1,5 @@
 -- The serial numbers of a product (evdeRia.clsMantNumDeSerie.ObtenerNumerosDeSeriePorProducto; "Series" table of the
--- AVI5m service for 012's product screen).
+-- AVI5m service for quabeLio's product screen).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ObtenerNumerosDeSeriePorProducto(IN Producto VARCHAR(50))
 BEGIN

@@ -1,5 +1,5 @@
 -- Products whose code or bar code starts with the search text, or whose description holds it ("%" joins words),
--- ordered by description (evdeRia.clsConsProductos.ConsultaProductosPorProdDescYCodBarSC, read by 054's ucBuscarP).
+-- ordered by description (evdeRia.clsConsProductos.ConsultaProductosPorProdDescYCodBarSC, read by clsBuscarP's ucBuscarP).
 -- The text arrives as NChar(58), padded with spaces, hence the TRIM.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ProductosPorProdDescYCodBarSC(IN CadenaDeBusqueda VARCHAR(58))

@@ -1,5 +1,5 @@
 -- Records whether a group is authorised for one option (evdeRia.clsMantAutorizaciones.RegrabarAutorizaciones, one call
--- per node of 004's tree). Status row: Resultado 'OK', or 'NOK' with the reason in "Codigo de error"; Llave is the option.
+-- per node of aviAutGruposYUsuarios's tree). Status row: Resultado 'OK', or 'NOK' with the reason in "Codigo de error"; Llave is the option.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarAutorizaciones(IN Grupo INT, IN Opcion INT, IN Autorizado INT)
 BEGIN

@@ -1,4 +1,4 @@
--- Saves one scheduled payment of a supplier's account (evdeRia.clsMantCXP.RegrabarCalendarioDePagosParaProveedor, 008
+-- Saves one scheduled payment of a supplier's account (evdeRia.clsMantCXP.RegrabarCalendarioDePagosParaProveedor, jalsaRa
 -- ucCapturaDeProductos). Status row: Resultado 'OK' / 'NOK' with the error in "Codigo de error"; Llave is the payment.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarCalendarioDePagosParaProveedor(IN Proveedor INT, IN Cuenta INT, IN NumeroDePago INT,

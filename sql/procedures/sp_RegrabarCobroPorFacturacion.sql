@@ -1,5 +1,5 @@
 -- Writes on an instalment the series and folio of the payment receipt stamped for it (evdeRia.clsMantCXC.RegrabarAbonoFacturado,
--- clsFactura 33PPD / 40PPD); with them 038's ucCXCDiaria counts an instalment of an invoiced credit as paid. Status row:
+-- clsFactura 33PPD / 40PPD); with them syroLia's ucCXCDiaria counts an instalment of an invoiced credit as paid. Status row:
 -- Resultado 'OK', or 'NOK' when the instalment does not exist; Llave is the instalment number.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarCobroPorFacturacion(IN Credito INT, IN NumeroDeAbono INT, IN LetraDeFactura CHAR(25), IN Factura INT)

@@ -1,5 +1,5 @@
 -- The stamp (TimbreFiscalDigital 1.0), the QR image and the stamp's cadena original of a CFDI 3.2 of a sale
--- (evdeRia.clsMantCFDI32.RegrabarDatosComplemento32, 020 clsFactura). Status row as sp_RegrabarDatosComprobante32.
+-- (evdeRia.clsMantCFDI32.RegrabarDatosComplemento32, clsFactura). Status row as sp_RegrabarDatosComprobante32.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosComplemento32(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,
     IN version VARCHAR(5), IN UUID VARCHAR(36), IN FechaTimbrado VARCHAR(19), IN selloCFD TEXT, IN noCertificadoSAT VARCHAR(50),

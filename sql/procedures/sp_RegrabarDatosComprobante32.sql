@@ -1,4 +1,4 @@
--- The header data of a CFDI 3.2 of a sale (evdeRia.clsMantCFDI32.RegrabarDatosComprobante32, 020 clsFactura.GenerarCFDI3_2). The
+-- The header data of a CFDI 3.2 of a sale (evdeRia.clsMantCFDI32.RegrabarDatosComprobante32, clsFactura.GenerarCFDI3_2). The
 -- store's invoice counter moves up to the folio recorded, as the 3.2 generator takes its folio (sp_ConsecutivoDeFacturaNivelAlmacen)
 -- without moving it. Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error".
 DELIMITER //

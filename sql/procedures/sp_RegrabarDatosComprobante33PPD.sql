@@ -1,4 +1,4 @@
--- The header data of the CFDI 3.3 payment receipt of an instalment (evdeRia.clsMantCFDI33PPD.RegrabarDatosComprobante33PPD, 020
+-- The header data of the CFDI 3.3 payment receipt of an instalment (evdeRia.clsMantCFDI33PPD.RegrabarDatosComprobante33PPD, clsFactura
 -- clsFactura33PPD). The invoice counter of the credit's store moves up to the folio recorded, as the receipt takes its folio
 -- (sp_ConsecutivoDeFacturaNivelAlmacen) without moving it. Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error".
 DELIMITER //

@@ -1,4 +1,4 @@
--- The issuer of a CFDI 3.2 of a sale with its fiscal address (evdeRia.clsMantCFDI32.RegrabarDatosEmisor32, 020 clsFactura).
+-- The issuer of a CFDI 3.2 of a sale with its fiscal address (evdeRia.clsMantCFDI32.RegrabarDatosEmisor32, clsFactura).
 -- Status row as sp_RegrabarDatosComprobante32.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosEmisor32(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,

@@ -1,4 +1,4 @@
--- The issuer of the CFDI 3.3 payment receipt of an instalment (evdeRia.clsMantCFDI33PPD.RegrabarDatosEmisor33PPD, 020
+-- The issuer of the CFDI 3.3 payment receipt of an instalment (evdeRia.clsMantCFDI33PPD.RegrabarDatosEmisor33PPD, clsFactura
 -- clsFactura33PPD). Status row as sp_RegrabarDatosComprobante33PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosEmisor33PPD(IN Credito INT, IN NumeroDeAbono INT, IN Emisor_numero INT,

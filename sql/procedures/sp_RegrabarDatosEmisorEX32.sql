@@ -1,4 +1,4 @@
--- The place where a CFDI 3.2 of a sale was issued (ExpedidoEn; evdeRia.clsMantCFDI32.RegrabarDatosEmisorEX32, 020 clsFactura).
+-- The place where a CFDI 3.2 of a sale was issued (ExpedidoEn; evdeRia.clsMantCFDI32.RegrabarDatosEmisorEX32, clsFactura).
 -- Status row as sp_RegrabarDatosComprobante32.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosEmisorEX32(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,

@@ -1,5 +1,5 @@
 -- The fiscal regimes of the issuer of a CFDI 3.2 of a sale, joined by commas (evdeRia.clsMantCFDI32.RegrabarDatosEmisorRF32,
--- 020 clsFactura). Status row as sp_RegrabarDatosComprobante32.
+-- clsFactura). Status row as sp_RegrabarDatosComprobante32.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosEmisorRF32(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,
     IN Regimen VARCHAR(4000))

@@ -1,5 +1,5 @@
 -- Saves a product's shelf, minimum and maximum stock and quantity on hand in a store, adding its row when it has
--- none (evdeRia.clsMantExistencias.RegrabarDatosExistencia, through 012's frmGrabaEnSP). Status row: Resultado 'OK',
+-- none (evdeRia.clsMantExistencias.RegrabarDatosExistencia, through quabeLio's frmGrabaEnSP). Status row: Resultado 'OK',
 -- or 'ERROR' with the reason in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosExistencia(IN Almacen INT, IN Producto VARCHAR(50), IN Anaquel VARCHAR(10),

@@ -1,4 +1,4 @@
--- The receiver of a CFDI 3.2 of a sale with its address (evdeRia.clsMantCFDI32.RegrabarDatosReceptor32, 020 clsFactura). Status
+-- The receiver of a CFDI 3.2 of a sale with its address (evdeRia.clsMantCFDI32.RegrabarDatosReceptor32, clsFactura). Status
 -- row as sp_RegrabarDatosComprobante32.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosReceptor32(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,

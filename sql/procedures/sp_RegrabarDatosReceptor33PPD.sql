@@ -1,4 +1,4 @@
--- The receiver of the CFDI 3.3 payment receipt of an instalment (evdeRia.clsMantCFDI33PPD.RegrabarDatosReceptor33PPD, 020
+-- The receiver of the CFDI 3.3 payment receipt of an instalment (evdeRia.clsMantCFDI33PPD.RegrabarDatosReceptor33PPD, clsFactura
 -- clsFactura33PPD). Status row as sp_RegrabarDatosComprobante33PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosReceptor33PPD(IN Credito INT, IN NumeroDeAbono INT, IN Receptor_numero INT,

@@ -1,4 +1,4 @@
--- The withheld and transferred tax totals of a CFDI 3.2 of a sale (evdeRia.clsMantCFDI32.RegrabarDatosTotalImpuestos32, 020
+-- The withheld and transferred tax totals of a CFDI 3.2 of a sale (evdeRia.clsMantCFDI32.RegrabarDatosTotalImpuestos32, clsFactura
 -- clsFactura). Status row as sp_RegrabarDatosComprobante32.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosTotalImpuestos32(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,

@@ -1,5 +1,5 @@
 -- Replaces (or, with no photo, removes) a product's photo and its file extension (evdeRia.clsMantProductos.
--- RegrabarFotografia, through 012's frmGrabaEnSP). Status row: Resultado 'OK', or 'ERROR' with the reason in
+-- RegrabarFotografia, through quabeLio's frmGrabaEnSP). Status row: Resultado 'OK', or 'ERROR' with the reason in
 -- "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarFotografia(IN Producto VARCHAR(50), IN Fotografia LONGBLOB, IN ExtensionDeLaFoto VARCHAR(4))

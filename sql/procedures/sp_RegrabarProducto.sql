@@ -1,6 +1,6 @@
 -- Saves a product's general data: name, SAT key, bar code, kit flag, presentation and unit, brand, department and
 -- family, model, colour, size, subproduct, list price, five discounts and unit cost (evdeRia.clsMantProductos.
--- RegrabarDatosProducto, through 012's frmGrabaEnSP). Status row: Resultado 'OK', or 'ERROR' with the reason in
+-- RegrabarDatosProducto, through quabeLio's frmGrabaEnSP). Status row: Resultado 'OK', or 'ERROR' with the reason in
 -- "Codigo de error"; Llave is the product.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarProducto(IN Producto VARCHAR(50), IN Descripcion VARCHAR(100), IN ClaveProdServ VARCHAR(8),

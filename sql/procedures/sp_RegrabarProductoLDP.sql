@@ -1,10 +1,10 @@
 -- Rewrites a product's price in one list from the price-list row dialog (evdeRia.clsMantListasDePrecios.
--- RegrabarProductoLDP, called by 018 frmCapturaLDP when 051 ucListasDePrecios edits a row): price, discount %, taxes,
+-- RegrabarProductoLDP, called by clsCapturaLDP frmCapturaLDP when aviListasDePrecios ucListasDePrecios edits a row): price, discount %, taxes,
 -- free contribution, "until stock runs out", the discount's validity (yyyy-MM-dd text, empty for none), points and the
 -- update date; the difference against the base list and the quantity range stay as they are. The product's taxes in
--- that list (AVI010PLI, where 051 and 059 read them) take the new totals, each tax in proportion to its rate
+-- that list (AVI010PLI, where aviListasDePrecios and clsCapturarPrecios read them) take the new totals, each tax in proportion to its rate
 -- among those of its kind. ActualizarEnCascada and AplicarPorcentaje are taken but not acted on: no caller sends a
--- cascade (018's _AplicarCascada is never set).
+-- cascade (clsCapturaLDP's _AplicarCascada is never set).
 -- Status row: Resultado 'OK', or 'NOK' with the message in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarProductoLDP(IN ActualizarEnCascada BOOLEAN, IN AplicarPorcentaje CHAR(1),

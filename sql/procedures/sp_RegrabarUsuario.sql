@@ -1,4 +1,4 @@
--- Changes a user's group, name shown (Perfil), full name and location (evdeRia.clsMantUsuarios.RegrabarUsuario, 004
+-- Changes a user's group, name shown (Perfil), full name and location (evdeRia.clsMantUsuarios.RegrabarUsuario, aviAutGruposYUsuarios
 -- frmUsuarios). Status row: Resultado 'OK', or 'NOK' with the reason in "Codigo de error"; Llave is the user.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarUsuario(IN Usuario INT, IN Grupo INT, IN Perfil VARCHAR(15), IN Nombre VARCHAR(100), IN Ubicacion VARCHAR(100))

@@ -1,4 +1,4 @@
--- Resets a user's password: it is left empty (NULL) (evdeRia.clsMantUsuarios.ResetearContraseña, 004). Status row:
+-- Resets a user's password: it is left empty (NULL) (evdeRia.clsMantUsuarios.ResetearContraseña, aviAutGruposYUsuarios). Status row:
 -- Resultado 'OK', or 'NOK' with the reason in "Codigo de error" (no such user in that group); Llave is the user.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ResetearPassword(IN Usuario INT, IN Grupo INT)

@@ -1,4 +1,4 @@
--- Undoes a payment made on a scheduled supplier payment (evdeRia.clsMantCXP.RestaurarPagoDeUnaCuentaDeUnProveedor, 008
+-- Undoes a payment made on a scheduled supplier payment (evdeRia.clsMantCXP.RestaurarPagoDeUnaCuentaDeUnProveedor, jalsaRa
 -- ucCuentasPorPagar): the instalment is left as scheduled, with nothing paid. Status row: Resultado 'OK', or 'NOK' (no such
 -- scheduled payment, or the error in "Codigo de error"); Llave is the payment number.
 DELIMITER //

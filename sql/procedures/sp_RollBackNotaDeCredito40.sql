@@ -1,4 +1,4 @@
--- Undoes a credit note whose CFDI 4.0 could not be made (evdeRia.clsFacturacion.DSReversarNotaDeCredito40 through 020
+-- Undoes a credit note whose CFDI 4.0 could not be made (evdeRia.clsFacturacion.DSReversarNotaDeCredito40 through clsFactura
 -- clsNotaDeCredito40.ReversarNotaDeCredito40, called by aviNotaDeCredito): the note, its lines and whatever of its CFDI was saved go,
 -- unless it was stamped. Status row: Resultado 'OK', or 'NOK' with the reason in "Codigo de error".
 DELIMITER //

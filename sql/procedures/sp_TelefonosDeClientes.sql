@@ -1,4 +1,4 @@
--- Every customer's phone, for the phone search of 042's finder (evdeRia.clsMantClientes.TelefonosDeClientes).
+-- Every customer's phone, for the phone search of clsBuscar's finder (evdeRia.clsMantClientes.TelefonosDeClientes).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_TelefonosDeClientes()
 BEGIN

@@ -1,5 +1,5 @@
 -- The lines of a letterhead (AVI020REN) printed at the head of a register's ticket or voucher (evdeRia.clsDatosTicket
--- .DatosTicketEncabezado; 034's clsImprimirVDC with the register's "Membrete de vale de caja"), in order. Caja is sent
+-- .DatosTicketEncabezado; aviValeDeCaja's clsImprimirVDC with the register's "Membrete de vale de caja"), in order. Caja is sent
 -- by the reader; the letterhead alone decides the lines.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_TicketEncabezado(IN Caja INT, IN Membrete INT)

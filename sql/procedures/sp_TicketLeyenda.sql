@@ -1,5 +1,5 @@
 -- The lines of a legend (AVI021REN) printed at the foot of a register's ticket or voucher (evdeRia.clsDatosTicket
--- .DatosTicketLeyenda; 034's clsImprimirVDC with the register's "Leyenda de vale de caja"), in order. Caja is sent by
+-- .DatosTicketLeyenda; aviValeDeCaja's clsImprimirVDC with the register's "Leyenda de vale de caja"), in order. Caja is sent by
 -- the reader; the legend alone decides the lines.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_TicketLeyenda(IN Caja INT, IN Leyenda INT)

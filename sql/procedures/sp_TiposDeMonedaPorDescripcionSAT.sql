@@ -1,6 +1,6 @@
 -- The currency types ordered by description with their SAT currency (Moneda, from AVI011MON.Clave), its decimals and
 -- variation (SAT c_Moneda) and the exchange rates under both names that callers read ("TdeM" table of
--- evdeRia.clsMantProductos.DSDatosGeneralesYCombosDeProductos and clsConsTpoDeMoneda: 012 and 024).
+-- evdeRia.clsMantProductos.DSDatosGeneralesYCombosDeProductos and clsConsTpoDeMoneda: quabeLio and aviConsPrecios).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_TiposDeMonedaPorDescripcionSAT()
 BEGIN

@@ -1,5 +1,5 @@
--- The cashiers assigned to a register, by name (evdeRia.clsMantCajeros.UsuariosAsignadosAUnaCaja: 005 ucCajas lists
--- Perfil and keeps Grupo and Usuario; 061 lists Perfil and keeps Usuario).
+-- The cashiers assigned to a register, by name (evdeRia.clsMantCajeros.UsuariosAsignadosAUnaCaja: aviCajas ucCajas lists
+-- Perfil and keeps Grupo and Usuario; aviRptCorteDeCaja lists Perfil and keeps Usuario).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_UsuariosAsignadosAUnaCaja(IN Almacen INT, IN Caja INT)
 BEGIN

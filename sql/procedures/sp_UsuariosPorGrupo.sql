@@ -1,4 +1,4 @@
--- The users of one group ordered by number (evdeRia.clsConsUsuarios.UsuariosPorGrupo; 004 lists Perfil, keeps Usuario).
+-- The users of one group ordered by number (evdeRia.clsConsUsuarios.UsuariosPorGrupo; aviAutGruposYUsuarios lists Perfil, keeps Usuario).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_UsuariosPorGrupo(IN Grupo INT)
 BEGIN

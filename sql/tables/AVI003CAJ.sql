@@ -2,7 +2,7 @@
 CREATE TABLE AVI003CAJ (
     Almacen                  INT          NOT NULL,
     Caja                     INT          NOT NULL,
-    -- Kept by aviCajas (ucCajas) through evdeRia.clsMantCajas (sp_GrabarCaja, sp_RegrabarCaja); 022 and 007 read
+    -- Kept by aviCajas (ucCajas) through evdeRia.clsMantCajas (sp_GrabarCaja, sp_RegrabarCaja); clsVentas and brariLia read
     -- "Imprimir ticket" (1 ticket, 0 note), "Impresion PPLB" and "Mostrar codigo de producto". Membretes are of
     -- AVI020MEM, leyendas of AVI021LEY; the three printers are listed by sp_ImpresorasAsignadasPorAlmacenYCaja.
     `Imprimir ticket`                   INT          NOT NULL DEFAULT 1,
@@ -30,7 +30,7 @@ CREATE TABLE AVI003CAJ (
     `Letra de facturas`                 VARCHAR(10)  NULL,
     `Consecutivo de facturas`           INT          NOT NULL DEFAULT 0,
     `Usar consecutivo general`          BOOLEAN      NOT NULL DEFAULT 1,
-    -- What 042's finder lists for a register (ucCajas searches the registers of one store by it).
+    -- What clsBuscar's finder lists for a register (ucCajas searches the registers of one store by it).
     Descripcion                         VARCHAR(20)  AS (CONCAT('Caja numero: ', LPAD(Caja, 3, '0'))) VIRTUAL,
     PRIMARY KEY (Almacen, Caja)
 );

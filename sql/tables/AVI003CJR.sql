@@ -1,5 +1,5 @@
 -- Cashiers (cajeros) assigned to a register of AVI003CAJ: users of AVI004USU by group and number. Kept by
--- aviCajas (ucCajas) through evdeRia.clsMantCajeros; 061 lists them for the register's cash count.
+-- aviCajas (ucCajas) through evdeRia.clsMantCajeros; aviRptCorteDeCaja lists them for the register's cash count.
 CREATE TABLE AVI003CJR (
     Almacen                  INT          NOT NULL,
     Caja                     INT          NOT NULL,

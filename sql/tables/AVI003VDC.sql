@@ -1,5 +1,5 @@
 -- Cash vouchers (vales de caja) a register pays out: aviValeDeCaja keeps them (evdeRia.clsMantValesDeCaja: sp_GrabarValeDeCaja,
--- sp_DatosValeDeCaja, sp_CancelarValeDeCaja sets Activo off); 061's closing report takes the active ones of the day out of the cash.
+-- sp_DatosValeDeCaja, sp_CancelarValeDeCaja sets Activo off); aviRptCorteDeCaja's closing report takes the active ones of the day out of the cash.
 CREATE TABLE AVI003VDC (
     Almacen               INT            NOT NULL,
     Caja                  INT            NOT NULL,

@@ -1,7 +1,7 @@
 -- Options of the program's menu that a group may be authorised for, as the tree of aviAutGruposYUsuarios
 -- shows them (sp_AutorizacionesPorGrupo): Relationship is the depth (0 = root, never saved), and ordering by Opcion
 -- puts every parent before its children. The rows are the groups and entries of Principal's menu, by their
--- texts; a part that joins the menu adds its entry here. 063 shows a user the entries its group is authorised for;
+-- texts; a part that joins the menu adds its entry here. Principal shows a user the entries its group is authorised for;
 -- the group Administradores (1) starts with all of them.
 CREATE TABLE AVI004OPC (
     Opcion                   INT           NOT NULL,

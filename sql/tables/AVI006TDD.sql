@@ -1,5 +1,5 @@
 -- Document types, kept by aviTiposDeDocumento through evdeRia.clsMantTiposDeDocumento (Char parameters,
--- hence CHAR columns); 042's finder lists it by Descripcion, keyed by Documento; norraNix lists it by name.
+-- hence CHAR columns); clsBuscar's finder lists it by Descripcion, keyed by Documento; norraNix lists it by name.
 CREATE TABLE AVI006TDD (
     Documento                INT       NOT NULL AUTO_INCREMENT,
     Descripcion              CHAR(60)  NOT NULL,

@@ -1,4 +1,4 @@
--- Departments (departamentos), kept by aviDepartamentos through evdeRia.clsMantDepartamentos; 042's finder lists it by Descripcion.
+-- Departments (departamentos), kept by aviDepartamentos through evdeRia.clsMantDepartamentos; clsBuscar's finder lists it by Descripcion.
 CREATE TABLE AVI007DEP (
     Departamento             INT          NOT NULL AUTO_INCREMENT,
     Descripcion              VARCHAR(60)  NOT NULL,

@@ -1,5 +1,5 @@
 -- Product families (familias) within a department, kept by aviFamilias through evdeRia.clsMantFamilias;
--- 042's finder lists a department's families by Descripcion.
+-- clsBuscar's finder lists a department's families by Descripcion.
 CREATE TABLE AVI008FAM (
     Familia                  INT          NOT NULL AUTO_INCREMENT,
     Departamento             INT          NOT NULL,

@@ -1,5 +1,5 @@
 -- Product presentations (presentaciones), kept by aviPresentaciones through evdeRia.clsMantPresentaciones;
--- 042's finder lists it by Descripcion.
+-- clsBuscar's finder lists it by Descripcion.
 CREATE TABLE AVI009PRE (
     Presentacion                                INT          NOT NULL AUTO_INCREMENT,
     Descripcion                                 VARCHAR(60)  NOT NULL,

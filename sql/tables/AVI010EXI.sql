@@ -1,5 +1,5 @@
 -- A product's stock in each store (existencias): shelf, minimum and maximum stock and the quantity on hand.
--- Kept by evdeRia.clsMantExistencias (sp_RegrabarDatosExistencia, from 012's product screen); sp_DatosProducto
+-- Kept by evdeRia.clsMantExistencias (sp_RegrabarDatosExistencia, from quabeLio's product screen); sp_DatosProducto
 -- shows the store's row with the product.
 CREATE TABLE AVI010EXI (
     Almacen                  INT          NOT NULL,

@@ -1,5 +1,5 @@
 -- The products that make up a kit in a store, with their quantities (evdeRia.clsMantProductos: sp_GrabarProductoDeKit,
--- sp_BorrarProductosDeKit, sp_ConsultaProductosDeKit), kept from 012's product screen.
+-- sp_BorrarProductosDeKit, sp_ConsultaProductosDeKit), kept from quabeLio's product screen.
 CREATE TABLE AVI010KIT (
     Almacen                  INT          NOT NULL,
     Producto                 VARCHAR(50)  NOT NULL,

@@ -1,5 +1,5 @@
 -- Serial numbers of a product (numeros de serie), with the purchase invoice they came with and whether the piece
--- was sold, returned or cancelled (evdeRia.clsMantNumDeSerie; 012's product screen lists them).
+-- was sold, returned or cancelled (evdeRia.clsMantNumDeSerie; quabeLio's product screen lists them).
 CREATE TABLE AVI010SER (
     Registro            INT          NOT NULL AUTO_INCREMENT,
     Producto            VARCHAR(50)  NOT NULL,

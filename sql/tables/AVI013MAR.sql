@@ -1,4 +1,4 @@
--- Brands (marcas) of the products; 012's product screen offers them (sp_MarcasPorNombre). No part of the tree keeps
+-- Brands (marcas) of the products; quabeLio's product screen offers them (sp_MarcasPorNombre). No part of the tree keeps
 -- them yet (aviMarcas has lost its screen), so rows are added directly.
 CREATE TABLE AVI013MAR (
     Marca                    INT          NOT NULL AUTO_INCREMENT,

@@ -1,5 +1,5 @@
 -- Forms of payment (formas de pago): the SAT c_FormaPago catalogue, keyed by its number, with the description the
--- payment screens show (039's rule tests "EFECTIVO") and the SAT columns that clsProcGenerales.LlenarComboFormaDePago
+-- payment screens show (clsCapturarPagoCXP's rule tests "EFECTIVO") and the SAT columns that clsProcGenerales.LlenarComboFormaDePago
 -- reads (sp_DatosFormasDePagoPorDescripcion). Bancarizado: 1 yes, 0 no.
 CREATE TABLE AVI014FDP (
     FormaDePago         INT           NOT NULL,

@@ -1,4 +1,4 @@
--- Suppliers (proveedores); 012's product screen offers them (sp_ProveedoresPorNombre). No screen of the tree keeps
+-- Suppliers (proveedores); quabeLio's product screen offers them (sp_ProveedoresPorNombre). No screen of the tree keeps
 -- them yet: sp_GrabarProveedor adds one (README).
 CREATE TABLE AVI014PRV (
     Proveedor                INT           NOT NULL AUTO_INCREMENT,
@@ -7,5 +7,5 @@ CREATE TABLE AVI014PRV (
     `Fecha de actualizacion` DATE          NULL,
     PRIMARY KEY (Proveedor)
 );
--- 041's payment matrix reads the supplier's kind of person (sp_DatosProveedor), told by the length of the RFC.
+-- fendaRex's payment matrix reads the supplier's kind of person (sp_DatosProveedor), told by the length of the RFC.
 ALTER TABLE AVI014PRV ADD COLUMN IF NOT EXISTS RFC VARCHAR(15) NULL;

@@ -1,5 +1,5 @@
 -- Taxes (impuestos): R retenido / T trasladado, name, description, percentage; kept by elneTor (ucImpuestos)
--- through evdeRia.clsMantImpuestos; 042's finder lists it by Impuesto with key Llave.
+-- through evdeRia.clsMantImpuestos; clsBuscar's finder lists it by Impuesto with key Llave.
 CREATE TABLE AVI015IMP (
     Llave                    INT          NOT NULL AUTO_INCREMENT,
     `Tipo de impuesto`       CHAR(1)      NOT NULL,

@@ -1,6 +1,6 @@
 -- Price-list percentages (porcentajes generales): a list's description, its percentage with the sign over the base list,
 -- whether sales offer it as a price option and from what quantity; kept by aviMantPorcGenerales through
--- evdeRia.clsMantPorcGenerales; 042's finder lists it by Descripcion. List 0 is the base list.
+-- evdeRia.clsMantPorcGenerales; clsBuscar's finder lists it by Descripcion. List 0 is the base list.
 CREATE TABLE AVI015PLP (
     Lista                           INT            NOT NULL,
     Descripcion                     VARCHAR(100)   NOT NULL,

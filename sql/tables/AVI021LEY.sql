@@ -1,5 +1,5 @@
 -- Legends (leyendas) of tickets and documents: the title of each, kept by aviLeyendas through
--- evdeRia.clsMantLeyendas; 042's finder lists it by Descripcion. Its lines are in AVI021REN.
+-- evdeRia.clsMantLeyendas; clsBuscar's finder lists it by Descripcion. Its lines are in AVI021REN.
 CREATE TABLE AVI021LEY (
     Leyenda                  INT          NOT NULL AUTO_INCREMENT,
     Descripcion              VARCHAR(60)  NOT NULL,

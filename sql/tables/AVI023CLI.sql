@@ -4,7 +4,7 @@ CREATE TABLE AVI023CLI (
     Nombre                       VARCHAR(100)  NOT NULL DEFAULT '',
     Empresa                      VARCHAR(100)  NULL,
     `Lista de precios asignada`  INT           NULL,
-    -- What brireBex ucClientes keeps (sp_GrabarCliente, sp_RegrabarCliente, sp_DatosCliente) and 042's finder
+    -- What brireBex ucClientes keeps (sp_GrabarCliente, sp_RegrabarCliente, sp_DatosCliente) and clsBuscar's finder
     -- searches (by Nombre, or Telefono, showing Fotografia). Empresa then holds the company number (AVI023EMP).
     RFC                          VARCHAR(15)   NULL,
     RegimenDeCapital             VARCHAR(30)   NULL,
@@ -43,7 +43,7 @@ CREATE TABLE AVI023CLI (
     -- clsFactura: the customer's SAT c_UsoCFDI, written as Receptor UsoCFDI of its invoices.
     UsoCFDI                      VARCHAR(4)    NULL,
     -- brariLia (sp_DatosCliente): 'M' for a company's 12-character RFC, 'F' for a person's 13, else ''; counted
-    -- without the hyphens that 049's Clientes keeps in it (XXXX-999999-XXX), as its VerificaTipoDePersonaSAT counts.
+    -- without the hyphens that brireBex's Clientes keeps in it (XXXX-999999-XXX), as its VerificaTipoDePersonaSAT counts.
     PersonaFisicaOMoral          VARCHAR(1)    AS (CASE CHAR_LENGTH(REPLACE(TRIM(COALESCE(RFC, '')), '-', '')) WHEN 12 THEN 'M' WHEN 13 THEN 'F' ELSE '' END) VIRTUAL,
     -- clsVentas: the debt at which the register warns of it (yellow alarm) or denies credit (red), 0 for none
     -- (sp_SaldoEnCreditoPorCliente).

@@ -11,7 +11,7 @@ CREATE TABLE AVI025DOC (
     Valor                DECIMAL(18,2)  NOT NULL DEFAULT 0,
     NumeroDeInstitucion  INT            NULL,
     -- syroLia: a document handed for a credit instalment (sp_GrabarPagoPorAbonoDocumentos) with the SPEI and account data that
-    -- 020's CFDI payment complement writes (Pago RfcEmisorCtaOrd, CtaOrdenante, RfcEmisorCtaBen, CtaBeneficiario, TipoCadPago...).
+    -- clsFactura's CFDI payment complement writes (Pago RfcEmisorCtaOrd, CtaOrdenante, RfcEmisorCtaBen, CtaBeneficiario, TipoCadPago...).
     RFCEmisorCuentaOrdenante  VARCHAR(13)    NULL,
     CtaOrdenante              VARCHAR(50)    NULL,
     RfcEmisorCtaBen           VARCHAR(13)    NULL,
@@ -20,7 +20,7 @@ CREATE TABLE AVI025DOC (
     CertPago                  VARCHAR(1000)  NULL,
     CadPago                   VARCHAR(1000)  NULL,
     SelloPago                 VARCHAR(1000)  NULL,
-    -- The document's currency and rate (Valor is in pesos) and the receiving bank, as 019's payment dialog hands them.
+    -- The document's currency and rate (Valor is in pesos) and the receiving bank, as clsCapturarPago's payment dialog hands them.
     Moneda                    CHAR(3)        NULL,
     TipoDeCambio              DOUBLE         NULL,
     InstitucionReceptora      VARCHAR(3)     NULL,

@@ -17,7 +17,7 @@ CREATE TABLE AVI025PAG (
     `Importe en documentos`            DECIMAL(18,2)  NOT NULL DEFAULT 0,
     `Importe en documentos internos`   DECIMAL(18,2)  NOT NULL DEFAULT 0,
     -- When a payment was taken, as sp_GrabarPago / sp_RegrabarPago / sp_GrabarPagoPorAbonoAlCredito receive it ('yyyy-MM-dd',
-    -- 'HH:mm:ss'); 061's closing report counts the payments on credits (Consecutivo above 0) by it.
+    -- 'HH:mm:ss'); aviRptCorteDeCaja's closing report counts the payments on credits (Consecutivo above 0) by it.
     `Fecha del pago`                   VARCHAR(10)    NULL,
     `Hora del pago`                    VARCHAR(8)     NULL,
     PRIMARY KEY (Almacen, Caja, Operacion, Consecutivo)

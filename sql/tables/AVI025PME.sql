@@ -1,4 +1,4 @@
--- The foreign-currency lines of a payment, one per line of 019's payment dialog (sp_GrabarPagoMonedaExtranjera for a sale,
+-- The foreign-currency lines of a payment, one per line of clsCapturarPago's payment dialog (sp_GrabarPagoMonedaExtranjera for a sale,
 -- sp_GrabarPagoPorAbonoME for an instalment, numbered by Secuencia): the currency, the amount in it, its rate and its value in
 -- pesos. The payment (AVI025PAG) holds the pesos of them all in "Importe en moneda extranjera"; the invoice and the payment
 -- receipt read the lines (sp_DatosMonedaExtranjeraDePago, ...40PPD). They go with the payment.

@@ -1,6 +1,6 @@
 -- Credit notes (notas de credito): the header that evdeRia.clsMantNotasDeCredito.GrabarDatosNotaDeCredito saves (aviNotaDeCredito),
 -- the sale it comes from when there is one, whether it was cancelled, and where it was applied (sp_AplicarNotaDeCredito: a
--- sale, or 0s when 057 pays it out as a cash voucher); 057 finds it through 042's finder by Descripcion.
+-- sale, or 0s when aviNotaDeCredito pays it out as a cash voucher); aviNotaDeCredito finds it through clsBuscar's finder by Descripcion.
 -- Its lines are in AVI027NDD; clsImprimirNotaDeCredito prints both (sp_DatosNotaDeCredito).
 CREATE TABLE AVI027NDC (
     `Nota de credito`    INT            NOT NULL AUTO_INCREMENT,

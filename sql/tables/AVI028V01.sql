@@ -25,7 +25,7 @@ CREATE TABLE AVI028V01 (
     Periodicidad                     CHAR(2)        NULL,
     Meses                            CHAR(2)        NULL,
     `Año`                            CHAR(4)        NULL,
-    -- aviCancTickets cancels and restores a sale (sp_CancelarDescancelarVenta, Movimiento 1/0); 061's closing report
+    -- aviCancTickets cancels and restores a sale (sp_CancelarDescancelarVenta, Movimiento 1/0); aviRptCorteDeCaja's closing report
     -- lists the cancelled ones apart (sp_CDCTicketsCancelados) and leaves them out of its totals.
     `Venta cancelada`                BOOLEAN        NOT NULL DEFAULT 0,
     -- Who cancelled or restored the sale last, and when (sp_CancelarDescancelarVenta).

@@ -1,4 +1,4 @@
--- Colours (colores), kept by aviColores through evdeRia.clsMantColores; 042's finder lists it by Descripcion.
+-- Colours (colores), kept by aviColores through evdeRia.clsMantColores; clsBuscar's finder lists it by Descripcion.
 CREATE TABLE AVI039COL (
     Color                    INT          NOT NULL AUTO_INCREMENT,
     Descripcion              VARCHAR(60)  NOT NULL,

@@ -1,6 +1,6 @@
 -- Payment calendar of an account payable (calendario de pagos a proveedores): one row per scheduled payment of a supplier's
--- account, and how it was paid. 008 writes it (sp_RegrabarCalendarioDePagosParaProveedor), 041 reads it
--- (sp_ConsultaPagosXCuenta), 039 records a payment (sp_RegrabarPagoRealizado).
+-- account, and how it was paid. jalsaRa writes it (sp_RegrabarCalendarioDePagosParaProveedor), fendaRex reads it
+-- (sp_ConsultaPagosXCuenta), clsCapturarPagoCXP records a payment (sp_RegrabarPagoRealizado).
 CREATE TABLE AVI045CDP (
     Proveedor                 INT            NOT NULL,
     Cuenta                    INT            NOT NULL,

@@ -1,5 +1,5 @@
 -- Supplier bills (cuentas por pagar): one row per purchase account of a supplier, a note or an invoice with its totals;
--- dates are text yyyy-MM-dd. aviRptDeCompras lists them (sp_RDCComprasXFecha, sp_RDCComprasXProveedor); 008 is to keep them
+-- dates are text yyyy-MM-dd. aviRptDeCompras lists them (sp_RDCComprasXFecha, sp_RDCComprasXProveedor); jalsaRa is to keep them
 -- (sp_ActualizarCuentasPorPagar, sp_ObtenerInformacionCXPDatosGenerales, not written yet) under these column names.
 -- Its payment plan is AVI045CDP.
 CREATE TABLE AVI045CXP (

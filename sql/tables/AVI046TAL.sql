@@ -1,4 +1,4 @@
--- Sizes (tallas), kept by aviTallas through evdeRia.clsMantTallas; 042's finder lists it by Descripcion.
+-- Sizes (tallas), kept by aviTallas through evdeRia.clsMantTallas; clsBuscar's finder lists it by Descripcion.
 CREATE TABLE AVI046TAL (
     Talla                    INT          NOT NULL AUTO_INCREMENT,
     Descripcion              VARCHAR(60)  NOT NULL,

@@ -2,7 +2,7 @@
 -- evdeRia.clsMantCFDI32: sp_GrabarDatosComprobante32 makes the row and sp_RegrabarDatos{Comprobante,Emisor,EmisorEX,EmisorRF,
 -- Receptor,TotalImpuestos,Complemento}32 fill it, by their parameter names (EmisorDF_ the issuer's fiscal address, EmisorEX_ the
 -- place of issue, Regimen the issuer's regimes joined by commas). Read back by sp_DatosComprobante32 and sp_ConsultaDatoComplemento32
--- for the printed invoice (AviRptFact32), and by 055's list of invoiced sales.
+-- for the printed invoice (AviRptFact32), and by aviReimprimirFactura's list of invoiced sales.
 CREATE TABLE Comprobante32 (
     Almacen                     INT            NOT NULL,
     Caja                        INT            NOT NULL,

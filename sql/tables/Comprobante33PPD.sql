@@ -1,7 +1,7 @@
--- The CFDI 3.3 payment receipt (complement Pagos 1.0) of an instalment of a credit (syroLia Cobranza diaria through 020
+-- The CFDI 3.3 payment receipt (complement Pagos 1.0) of an instalment of a credit (syroLia Cobranza diaria through clsFactura
 -- clsFactura33PPD and evdeRia.clsMantCFDI33PPD): sp_GrabarDatosComprobante33PPD makes the row and
 -- sp_Regrabar{Comprobante,Emisor,Receptor,ComplementoTFD}33PPD fill it, by their parameter names; NumeroDePago is the payment of
--- the complement (sp_GrabarDatosDoctoRelacionado33PPD). sp_RollBackFactura33PPD deletes it when the stamp fails; 055 lists its UUID
+-- the complement (sp_GrabarDatosDoctoRelacionado33PPD). sp_RollBackFactura33PPD deletes it when the stamp fails; aviReimprimirFactura lists its UUID
 -- (sp_ConsultaComplementoPagosXCredito).
 CREATE TABLE Comprobante33PPD (
     Credito                      INT            NOT NULL,

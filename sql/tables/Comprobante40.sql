@@ -1,6 +1,6 @@
 -- CFDI 4.0 of a sale (one row per comprobante of an operation), written by evdeRia.clsMantCFDI40's sp_GrabarDatosComprobante40
 -- and sp_Regrabar{Comprobante,Emisor,Receptor,ComplementoTFD}40 (columns after their parameters: Receptor_numero, Complemento_UUID).
--- 044's UUID picker lists it by receiver (sp_FacturasPorEmisorYReceptor).
+-- clsUUIDEmisorCliente's UUID picker lists it by receiver (sp_FacturasPorEmisorYReceptor).
 CREATE TABLE Comprobante40 (
     Almacen           INT            NOT NULL,
     Caja              INT            NOT NULL,

@@ -1,6 +1,6 @@
 -- CFDI 4.0 of a payment on a credit sale (one row per Credito and NumeroDeAbono), written by evdeRia.clsMantCFDI40PPD's
 -- sp_GrabarDatosComprobante40PPD and sp_Regrabar{Comprobante,Emisor,Receptor,ComplementoTFD}40PPD.
--- 044's UUID picker lists it by receiver (sp_FacturasPorEmisorYReceptorPPD).
+-- clsUUIDEmisorCliente's UUID picker lists it by receiver (sp_FacturasPorEmisorYReceptorPPD).
 CREATE TABLE Comprobante40PPD (
     Credito           INT            NOT NULL,
     NumeroDeAbono     INT            NOT NULL,
@@ -13,7 +13,7 @@ CREATE TABLE Comprobante40PPD (
     -- aviReimprimirFactura: the number of the receipt's payment (NumeroDePago of the complement), printed on the reprint
     -- (sp_ConsultaComplementoPagosXCredito).
     NumeroDePago      INT            NOT NULL DEFAULT 0,
-    -- syroLia (through 020 clsFactura40PPD): the rest of the stamped receipt, by the parameter names of
+    -- syroLia (through clsFactura clsFactura40PPD): the rest of the stamped receipt, by the parameter names of
     -- sp_Regrabar{Comprobante,Emisor,Receptor,ComplementoTFD}40PPD, and the payment complement's totals
     -- (sp_GrabarDatosComplementoPagoTotales40PPD); sp_RollBackFactura40PPD deletes it when the stamp fails.
     version                      VARCHAR(5)     NULL,

@@ -1,5 +1,5 @@
 -- CFDI 4.0 of a credit note (egreso, one row per AVI027NDC note), written by evdeRia.clsMantNDC40's sp_GrabarDatosComprobanteNDC40 and
--- sp_Regrabar{DatosComprobante,DatosEmisor,DatosReceptor,DatosComplementoTFD}NDC40 and sp_GrabarInformacionGlobalNDC40 (020
+-- sp_Regrabar{DatosComprobante,DatosEmisor,DatosReceptor,DatosComplementoTFD}NDC40 and sp_GrabarInformacionGlobalNDC40 (clsFactura
 -- clsNotaDeCredito40, from aviNotaDeCredito); columns after their parameters. sp_DatosComplementoNotaDeCredito reads it back.
 CREATE TABLE ComprobanteNDC40 (
     NotaDeCredito               INT            NOT NULL,

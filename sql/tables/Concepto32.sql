@@ -1,5 +1,5 @@
 -- The concepts of a CFDI 3.2 of a sale, one row per line (Secuencia), written by evdeRia.clsMantCFDI32.GrabarDatosConceptos32
--- (sp_GrabarDatosConceptos32, 020 clsFactura) and read by sp_ConsultaDatosConcepto32ACO for the printed invoice.
+-- (sp_GrabarDatosConceptos32, clsFactura) and read by sp_ConsultaDatosConcepto32ACO for the printed invoice.
 CREATE TABLE Concepto32 (
     Almacen           INT            NOT NULL,
     Caja              INT            NOT NULL,

@@ -1,4 +1,4 @@
--- The concept of a CFDI 4.0 payment receipt of a credit instalment (020 writes one: "Pago", 84111506, ACT), written by
+-- The concept of a CFDI 4.0 payment receipt of a credit instalment (clsFactura writes one: "Pago", 84111506, ACT), written by
 -- evdeRia.clsMantCFDI40PPD.GrabarDatosConcepto40PPD (sp_GrabarDatosConcepto40PPD; syroLia).
 CREATE TABLE Concepto40PPD (
     Credito        INT            NOT NULL,

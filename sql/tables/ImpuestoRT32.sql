@@ -1,5 +1,5 @@
 -- The taxes of the concepts of a CFDI 3.2 of a sale: TipoDeImpuesto R (withheld) or T (transferred), written by
--- evdeRia.clsMantCFDI32.GrabarDatosImpuestosRT32 (sp_GrabarDatosImpuestosRT32, 020 clsFactura); read by sp_ConsultaDatosImpuestosTR32.
+-- evdeRia.clsMantCFDI32.GrabarDatosImpuestosRT32 (sp_GrabarDatosImpuestosRT32, clsFactura); read by sp_ConsultaDatosImpuestosTR32.
 CREATE TABLE ImpuestoRT32 (
     Almacen         INT            NOT NULL,
     Caja            INT            NOT NULL,

@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# Stand-in mail server for the test mail of 043 (frmPruebaEnvioDeCorreo): Debian's msmtpd (package msmtp-mta)
+# Stand-in mail server for the test mail of AviParametrosGenerales (frmPruebaEnvioDeCorreo): Debian's msmtpd (package msmtp-mta)
 # on loopback, asking for one account, keeping each mail it receives as a file in <folder>/buzon.
 # Usage: stubs/Correo/start.sh [folder]  (default $AVI_CORREO_DIR or /tmp/avi-correo). Settings: SMTP_PORT (2525),
 # SMTP_USUARIO / SMTP_PASSWORD (avi@localhost / avi). The screen then takes server 127.0.0.1, that port, user

@@ -1,4 +1,4 @@
-' Plain stand-in for the report renderer's viewer control, written from the designers and code of 014, 025, 026, 033, 056 and 061: it shows, one tab a table, the data the report it is given holds.
+' Plain stand-in for the report renderer's viewer control, written from the designers and code of aviRptVentasDiarias, aviCancTickets, belvaTra, aviRptDeCompras, briroVia and aviRptCorteDeCaja: it shows, one tab a table, the data the report it is given holds.
 Imports System.Windows.Forms
 Imports CrystalDecisions.ReportSource
 

@@ -1,4 +1,4 @@
-' Plain stand-in for the report renderer's engine, written from its callers (014, 025, 026, 033, 056, 061): a ReportDocument keeps the template name and the data it is handed; no template is read; ExportToDisk writes the data it holds to a plain PDF (EscritorPDF.vb).
+' Plain stand-in for the report renderer's engine, written from its callers (aviRptVentasDiarias, aviCancTickets, belvaTra, aviRptDeCompras, briroVia, aviRptCorteDeCaja): a ReportDocument keeps the template name and the data it is handed; no template is read; ExportToDisk writes the data it holds to a plain PDF (EscritorPDF.vb).
 Imports System.Collections.ObjectModel
 Imports CrystalDecisions.ReportSource
 Imports CrystalDecisions.Shared
@@ -35,7 +35,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
             _Datos = dataSet
         End Sub
 
-        ''' <summary>Lets go of the data it was handed, and its subreports' (014, 025 and 061 close the report they replace).</summary>
+        ''' <summary>Lets go of the data it was handed, and its subreports' (aviRptVentasDiarias, aviCancTickets and aviRptCorteDeCaja close the report they replace).</summary>
         Public Sub Close()
             _Datos = Nothing
             mSubreportes.Clear()
@@ -108,7 +108,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
 
     End Class
 
-    ''' <summary>Base of a typed report (056 rptNotaDeCred): the resource names it overrides and its definitions.</summary>
+    ''' <summary>Base of a typed report (briroVia rptNotaDeCred): the resource names it overrides and its definitions.</summary>
     Public Class ReportClass
         Inherits ReportDocument
 

@@ -1,4 +1,4 @@
-' Working stand-in for the Chart control of System.Windows.Forms.DataVisualization.Charting (Mono ships the assembly with its members unimplemented); written from this program's callers (046, 051, 059), not from the maker's library.
+' Working stand-in for the Chart control of System.Windows.Forms.DataVisualization.Charting (Mono ships the assembly with its members unimplemented); written from this program's callers (aviEstadisticaVtasPorFecha, aviListasDePrecios, clsCapturarPrecios), not from the maker's library.
 '
 ' It draws what the callers build: column series of points (X in order, Y the value, AxisLabel under the column,
 ' the value above it when IsValueShownAsLabel), in the first chart area, as the series of a chart are drawn when

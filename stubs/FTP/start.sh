@@ -1,5 +1,5 @@
 #!/usr/bin/env bash
-# FTP server of the web site for 013 (logo and slider images of ucPaginaWeb): Debian's pure-ftpd (package
+# FTP server of the web site for aviPaginaWeb (logo and slider images of ucPaginaWeb): Debian's pure-ftpd (package
 # pure-ftpd) on loopback, with one virtual account whose files land in <folder>/sitio (the site's folder
 # images/ is made there). Usage: stubs/FTP/start.sh [folder]  (default $AVI_FTP_DIR or /tmp/avi-ftp).
 # Settings: FTP_PORT (2121), FTP_USUARIO / FTP_PASSWORD (avi / avi). The program then takes ServidorFTPWeb

@@ -1,4 +1,4 @@
-' Stand-in written from its callers in 006 and 020: turns the PEM private key text into the RSA key XML that they load, handing the parsing on to BouncyCastle.
+' Stand-in written from its callers in aviCancelarFactura and clsFactura: turns the PEM private key text into the RSA key XML that they load, handing the parsing on to BouncyCastle.
 Imports System.Security.Cryptography
 Imports Org.BouncyCastle.Asn1
 Imports Org.BouncyCastle.Asn1.Pkcs

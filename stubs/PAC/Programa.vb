@@ -1,4 +1,4 @@
-' Stand-in for the PAC stamping and cancellation web services: serves on a loopback port the SOAP operations that 020's proxies call and keeps the record of the UUIDs it stamped.
+' Stand-in for the PAC stamping and cancellation web services: serves on a loopback port the SOAP operations that clsFactura's proxies call and keeps the record of the UUIDs it stamped.
 Imports System.Threading
 
 ''' <summary>

@@ -2,7 +2,7 @@
 # Stand-in for the PAC stamping and cancellation web services: builds and starts it, and waits until it answers.
 # Usage: stubs/PAC/start.sh [folder]   (folder: record of stamped UUIDs, the stand-in's certificate, log; default
 # $AVI_PAC_DIR or /tmp/avi-pac). Settings: PAC_PORT (8085); PAC_XSLT, the folder with cadenaoriginal_3_2 / 3_3 /
-# 4_0.xslt that checks each Sello (default 020's data folder; without it the Sello is checked only against the
+# 4_0.xslt that checks each Sello (default clsFactura's data folder; without it the Sello is checked only against the
 # certificate's key size). The program's settings then name http://127.0.0.1:8085/timbrado.asmx (both stamping
 # proxies) and http://127.0.0.1:8085/cancelacion.asmx. Stop with stop.sh [folder].
 set -euo pipefail

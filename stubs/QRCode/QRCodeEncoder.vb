@@ -1,4 +1,4 @@
-' Hand-on to the NuGet package QRCoder: the QR encoder that 020 (clsGeneraCodigoQR33, clsGeneraLeeCodigoQR) calls to draw the invoice's QR code.
+' Hand-on to the NuGet package QRCoder: the QR encoder that clsFactura (clsGeneraCodigoQR33, clsGeneraLeeCodigoQR) calls to draw the invoice's QR code.
 Imports System.Drawing
 Imports System.Text
 Imports QRCoder

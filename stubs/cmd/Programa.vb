@@ -1,4 +1,4 @@
-' Plain stand-in for Windows' command interpreter (cmd.exe): "cmd /c archivo.bat" runs the lines that 003's key and certificate handlers write (@echo off, cd\, cd "<carpeta>", one command) with this machine's programs (Debian's openssl).
+' Plain stand-in for Windows' command interpreter (cmd.exe): "cmd /c archivo.bat" runs the lines that norraNix's key and certificate handlers write (@echo off, cd\, cd "<carpeta>", one command) with this machine's programs (Debian's openssl).
 Module Programa
 
     ''' <summary>

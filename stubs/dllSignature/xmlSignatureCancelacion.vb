@@ -1,4 +1,4 @@
-' Stand-in written from its caller in 020 (clsGenerarCancelacion40.GenerarCancelacionMultipleCFDI40): builds the batch cancellation request and signs it with the PFX through the framework's SignedXml (the PFX is opened with BouncyCastle).
+' Stand-in written from its caller in clsFactura (clsGenerarCancelacion40.GenerarCancelacionMultipleCFDI40): builds the batch cancellation request and signs it with the PFX through the framework's SignedXml (the PFX is opened with BouncyCastle).
 Imports System.IO
 Imports System.Security.Cryptography
 Imports System.Security.Cryptography.X509Certificates
@@ -28,7 +28,7 @@ Namespace dllSignature
             Dim archivo As String = RAU & "CancelacionM" & Format(Fecha, "yyyyMMdd") & Format(Fecha, "HHmmss") & ".xml"
             Try
                 ' BouncyCastle reads the PFX that Mono can't (AES-protected, as openssl 3 writes them, or
-                ' with the trailing byte that 003 stores after the file).
+                ' with the trailing byte that norraNix stores after the file).
                 Dim almacen As Pkcs12Store = New Pkcs12StoreBuilder().Build()
                 almacen.Load(New MemoryStream(archivoPFX), contraseniaPFX.ToCharArray())
                 Dim nombre As String = almacen.Aliases.First(Function(a) almacen.IsKeyEntry(a))

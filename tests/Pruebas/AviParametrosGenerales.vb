@@ -2,7 +2,7 @@ Imports System.IO
 Imports AviParametrosGenerales
 
 ''' <summary>
-''' Parámetros generales (043): grabar los parámetros y el servidor de correo, y la prueba de envío de
+''' Parámetros generales (AviParametrosGenerales): grabar los parámetros y el servidor de correo, y la prueba de envío de
 ''' correo por el servidor de stubs/Correo (puerto, usuario y contraseña de SMTP_PORT, SMTP_USUARIO y
 ''' SMTP_PASSWORD; buzón en AVI_CORREO_DIR).
 ''' </summary>

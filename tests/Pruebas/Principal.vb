@@ -1,6 +1,6 @@
 ''' <summary>
 ''' El inicio del programa (Principal): la ventana de acceso compara el usuario y su contraseña con los que guarda
-''' Grupos y usuarios (004); el usuario sin contraseña elige una antes de entrar; la ventana principal le muestra las
+''' Grupos y usuarios (aviAutGruposYUsuarios); el usuario sin contraseña elige una antes de entrar; la ventana principal le muestra las
 ''' entradas que su grupo tiene autorizadas y pasa su nombre a los controles.
 ''' </summary>
 Public Class PruebasPrincipal
@@ -37,7 +37,7 @@ Public Class PruebasPrincipal
         Dim Caja = CInt(Mensajes.Last().Split(" "c).Last())
         Assert.Equal("CAJERO63", ValorDe("SELECT Usuario FROM AVI003CAJ WHERE Almacen = @p0 AND Caja = @p1", Almacen, Caja))
 
-        ' Sin contraseña (reseteada en Grupos y usuarios) elige una con la ventana de 004 y entra.
+        ' Sin contraseña (reseteada en Grupos y usuarios) elige una con la ventana de aviAutGruposYUsuarios y entra.
         ValorDe("UPDATE AVI004USU SET Password = NULL WHERE Perfil = 'CAJERO63'")
         CuandoSeAbra(Of aviAutGruposYUsuarios.frmAsignarPassword)(
             Sub(f)

@@ -9,9 +9,9 @@ Public Module Timbrado
     Private LlavePEM As Byte(), CertificadoTxt As Byte()
 
     ''' <summary>
-    ''' Lo que .NET hace con el App.config del programa al usar los servicios del PAC de 020. Las pruebas no tienen
+    ''' Lo que .NET hace con el App.config del programa al usar los servicios del PAC de clsFactura. Las pruebas no tienen
     ''' ensamblado de entrada y Mono (1) lee los appSettings, una vez que un proxy SOAP carga System.Web, de
-    ''' "System.Web.dll.config" en la carpeta de las pruebas, y (2) busca los ajustes de aplicación de 020 (las
+    ''' "System.Web.dll.config" en la carpeta de las pruebas, y (2) busca los ajustes de aplicación de clsFactura (las
     ''' direcciones del PAC) junto a System.dll, quedándose con los de fábrica.
     ''' </summary>
     Public Sub ApuntarAlPAC()
@@ -37,7 +37,7 @@ Public Module Timbrado
     End Sub
 
     ''' <summary>
-    ''' Una venta de 116.00 al cliente genérico en la tienda de la configuración, facturada y timbrada con 020
+    ''' Una venta de 116.00 al cliente genérico en la tienda de la configuración, facturada y timbrada con clsFactura
     ''' (clsFactura40.GenerarCFDI4_0, o clsFactura33.GenerarCFDI3_3 con la Version 3.3) con lo que la tienda tenga guardado
     ''' y un paquete que se quita al terminar. Con un Descuento, el producto de 100.00 lo lleva y el IVA es sobre el resto.
     ''' Devuelve el archivo XML de la factura.

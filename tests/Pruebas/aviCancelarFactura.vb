@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Cancelar facturas globales (aviCancelarFactura ucCancelarFacturaGlobal) desde el menú Facturación: lista las facturas
 ''' globales de un año y periodo, y cancela las marcadas ante el PAC (stubs/PAC) con el motivo de frmMotivo. Las facturas se
-''' timbran antes con 020 (clsFactura40.GenerarCFDI4_0) en la tienda de la configuración, para su cliente genérico; el
+''' timbran antes con clsFactura (clsFactura40.GenerarCFDI4_0) en la tienda de la configuración, para su cliente genérico; el
 ''' paquete de timbres (stubs/clsTimbres) solo existe mientras la prueba lo pone.
 ''' </summary>
 Public Class PruebasCancelarFactura

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Listas de precios (aviListasDePrecios) desde Catálogos → Listas de precios: los precios de un producto por
 ''' lista con los impuestos capturados en Catálogos → Productos, la gráfica de porcentajes generales, los productos de
-''' una lista y la edición de un renglón con el diálogo de 018 (clsCapturaLDP.frmCapturaLDP).
+''' una lista y la edición de un renglón con el diálogo de clsCapturaLDP (clsCapturaLDP.frmCapturaLDP).
 ''' </summary>
 Public Class aviListasDePrecios
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Búsqueda de claves de producto y servicio del SAT (048) desde el catálogo de productos (012): el botón Clave SAT
+''' Búsqueda de claves de producto y servicio del SAT (clsBuscarCodProdSAT) desde el catálogo de productos (quabeLio): el botón Clave SAT
 ''' de un producto en captura abre frmBuscarClaveProductoSAT, y la clave elegida queda en el producto.
 ''' </summary>
 Public Class BuscarCodProdSAT

@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Los CFDI 3.3 y 3.2 de clsFactura: la factura 3.3 de la caja (clsFactura33, con la versión 3.3 que la caja recibe del ajuste
 ''' VersionFactura), el comprobante de traslado de una cotización (clsTraslado33, como la caja lo llama), la factura 3.2
-''' (clsFactura.GenerarCFDI3_2), la reimpresión de una factura 3.3 en Facturación → Reimprimir facturas (055 → 067) y el
+''' (clsFactura.GenerarCFDI3_2), la reimpresión de una factura 3.3 en Facturación → Reimprimir facturas (aviReimprimirFactura → AviRptFact33) y el
 ''' comprobante de pago 3.3 de un abono (clsFactura33PPD, como lo llama Cobranza diaria). El PAC (stubs/PAC) revisa cada sello con
 ''' la cadena original de su versión; solo la prueba pone el paquete de timbres.
 ''' </summary>
@@ -32,7 +32,7 @@ Public Class PruebasFactura
         Return Operacion
     End Function
 
-    ''' <summary>Una venta facturada y timbrada con la 3.3 por 020 (Timbrado.FacturaTimbrada): el UUID de su factura y su operación.</summary>
+    ''' <summary>Una venta facturada y timbrada con la 3.3 por clsFactura (Timbrado.FacturaTimbrada): el UUID de su factura y su operación.</summary>
     Private Shared Function Factura33Timbrada() As (UUID As String, Operacion As Long)
         Dim UUID = Text.RegularExpressions.Regex.Match(IO.File.ReadAllText(FacturaTimbrada("3.3")), " UUID=""([^""]+)""").Groups(1).Value
         Return (UUID, CLng(ValorDe("SELECT Operacion FROM Comprobante33 WHERE Complemento_UUID = @p0", UUID)))
@@ -137,7 +137,7 @@ Public Class PruebasFactura
         Dim XML = XMLGuardado(Operacion)
         Assert.Contains("version=""3.2""", XML)
         Assert.Contains("UUID=""" & UUID & """", XML)
-        ' 066 muestra la factura con el visor de PDF.
+        ' AviRptFact32 muestra la factura con el visor de PDF.
         Dim PDF = CStr(ValorDe("SELECT [Ruta archivo de facturas PDF] FROM AVI002ALM WHERE Almacen = @p0", Almacen)) & "AAA010101AAA_factura_" &
                   Replace(Mid(CStr(Comprobante32("fecha")), 1, 10), "-", "") & "_" & CStr(Comprobante32("serie")) & CStr(Comprobante32("folio")) & ".pdf"
         Assert.True(PruebasReimprimirFactura.SeMuestra(PDF))
@@ -184,7 +184,7 @@ Public Class PruebasFactura
         Dim NombrePDF = "", ArchivoPDF = "", NombreXML = "", ArchivoXML = "", Codigo = "", Mensaje = ""
         PonerPaquete()
         Try
-            ' Como Cobranza diaria (038) lo llama para el abono de una venta facturada con la 3.3.
+            ' Como Cobranza diaria (syroLia) lo llama para el abono de una venta facturada con la 3.3.
             Call New clsFactura.clsFactura33PPD().GenerarCFDI33PPD(Ajustes("Servidor"), Ajustes("BaseDeDatos"), Credito, 1, "P", False,
                                                                  NombrePDF, ArchivoPDF, NombreXML, ArchivoXML, False, Codigo, Mensaje)
         Finally

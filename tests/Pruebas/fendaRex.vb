@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Pagos a proveedores (fendaRex ucCXPDiaria) desde el menú Cuentas por pagar: la matriz de los abonos
-''' programados (AVI045CDP) por cuenta y fecha, y el pago de un abono con el diálogo de 039. Cada prueba usa
+''' programados (AVI045CDP) por cuenta y fecha, y el pago de un abono con el diálogo de clsCapturarPagoCXP. Cada prueba usa
 ''' proveedores nuevos y fechas propias.
 ''' </summary>
 Public Class PruebasCXPDiaria

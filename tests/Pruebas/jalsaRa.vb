@@ -3,8 +3,8 @@ Imports CrystalDecisions.CrystalReports.Engine
 ''' <summary>
 ''' Captura de compras (jalsaRa) desde el menú Cuentas por pagar: las cuentas de un proveedor
 ''' (ucCuentasPorPagar) y, en su ventana, la captura de una nota o de una factura leída de su CFDI
-''' (ucCapturaDeProductos) con su calendario de pagos; la matriz de pagos (041) y el reporte de compras
-''' (033) leen lo capturado. Cada prueba usa un proveedor nuevo.
+''' (ucCapturaDeProductos) con su calendario de pagos; la matriz de pagos (fendaRex) y el reporte de compras
+''' (aviRptDeCompras) leen lo capturado. Cada prueba usa un proveedor nuevo.
 ''' </summary>
 Public Class PruebasCapturaDeCompras
 

@@ -1,4 +1,4 @@
--- Classes of a group: evdeRia.clsConsCatSAT.DSConsultaClasesPorDivisionYGrupo (048's cboGrupos).
+-- Classes of a group: evdeRia.clsConsCatSAT.DSConsultaClasesPorDivisionYGrupo (clsBuscarCodProdSAT's cboGrupos).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaClasesPorDivisionYGrupo(IN Division CHAR(2), IN Grupo CHAR(2))
 BEGIN

@@ -1,4 +1,4 @@
--- Divisions of a type, P (products) or S (services): evdeRia.clsConsCatSAT.DSConsultaDivisionesPorTipo (048's cboTipos).
+-- Divisions of a type, P (products) or S (services): evdeRia.clsConsCatSAT.DSConsultaDivisionesPorTipo (clsBuscarCodProdSAT's cboTipos).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDivisionesPorTipo(IN Tipo CHAR(1))
 BEGIN

@@ -1,4 +1,4 @@
--- Groups of a division: evdeRia.clsConsCatSAT.DSConsultaGruposPorDivision (048's cboDivisiones).
+-- Groups of a division: evdeRia.clsConsCatSAT.DSConsultaGruposPorDivision (clsBuscarCodProdSAT's cboDivisiones).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaGruposPorDivision(IN Division CHAR(2))
 BEGIN

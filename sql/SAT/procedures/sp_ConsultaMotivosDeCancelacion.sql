@@ -1,4 +1,4 @@
--- The SAT reasons for cancelling a CFDI, by key: evdeRia.clsConsCatSAT.DSConsultaMotivosDeCancelacion (table "MdC" of 006's
+-- The SAT reasons for cancelling a CFDI, by key: evdeRia.clsConsCatSAT.DSConsultaMotivosDeCancelacion (table "MdC" of aviCancelarFactura's
 -- frmMotivo, keys MotivoCancelacion).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaMotivosDeCancelacion()

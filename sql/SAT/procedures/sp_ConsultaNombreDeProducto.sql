@@ -1,5 +1,5 @@
 -- The description of a SAT product or service key (evdeRia.clsConsCatSAT.DSConsultaNombreDeProducto, table
--- "ProductoSAT"): 012's product screen shows it beside a key typed by hand.
+-- "ProductoSAT"): quabeLio's product screen shows it beside a key typed by hand.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaNombreDeProducto(IN ClaveProd VARCHAR(8))
 BEGIN

@@ -1,4 +1,4 @@
--- Keys of a class, the class itself first: evdeRia.clsConsCatSAT.DSConsultaSubClasesPorDivisionGrupoYClase (048's cboClases).
+-- Keys of a class, the class itself first: evdeRia.clsConsCatSAT.DSConsultaSubClasesPorDivisionGrupoYClase (clsBuscarCodProdSAT's cboClases).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaSubClasesPorDivisionGrupoYClase(IN Division CHAR(2), IN Grupo CHAR(2), IN Clase CHAR(2))
 BEGIN

@@ -1,5 +1,5 @@
 -- Keys whose description holds Texto (words joined by %), one page of PageSize rows; PageCount gives the
--- number of pages: evdeRia.clsConsCatSAT.DSConsultaSubClasesPorTexto (048's text search and paging).
+-- number of pages: evdeRia.clsConsCatSAT.DSConsultaSubClasesPorTexto (clsBuscarCodProdSAT's text search and paging).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaSubClasesPorTexto(IN PageSize INT, IN PageNumber INT, OUT PageCount INT, IN Texto VARCHAR(1000))
 BEGIN

@@ -1,5 +1,5 @@
 -- Types of relation the registers offer, by description: evdeRia.clsConsCatSAT.DSConsUsoCFDIPersFoMyTDRVisibleEnCajas
--- (table "TipoDeRelacionSAT" of 045's ucSeleccionDeImpresion, keys TipoDeRelacion).
+-- (table "TipoDeRelacionSAT" of valvoTra's ucSeleccionDeImpresion, keys TipoDeRelacion).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaTiposDeRelacionVisibleEnCajas()
 BEGIN

@@ -1,5 +1,5 @@
 -- Uses of CFDI open to a natural person (PersonaFoM 'F') or a company ('M'), by description, with the preselected one:
--- evdeRia.clsConsCatSAT.DSConsUsoCFDIPersFoMyTDRVisibleEnCajas (table "UsoCFDISAT" of 045's ucSeleccionDeImpresion).
+-- evdeRia.clsConsCatSAT.DSConsUsoCFDIPersFoMyTDRVisibleEnCajas (table "UsoCFDISAT" of valvoTra's ucSeleccionDeImpresion).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaUsoCFDIPersonaFoM(IN PersonaFoM CHAR(1))
 BEGIN

@@ -1,6 +1,6 @@
 -- SAT product and service keys (c_ClaveProdServ) with their classification: type (P products, S services),
 -- division, group, class and subclass. A division row has Gpo '00', a group row Cla '00', a class row SbC '00'.
--- Browsed and searched by 048's ucBuscarCodProdSAT through evdeRia.clsConsCatSAT. Sample rows of the public catalogue.
+-- Browsed and searched by clsBuscarCodProdSAT's ucBuscarCodProdSAT through evdeRia.clsConsCatSAT. Sample rows of the public catalogue.
 CREATE TABLE SATClaveProdServ (
     ClaveProdServ CHAR(8)       NOT NULL,
     Tipo          CHAR(1)       NOT NULL,

@@ -1,4 +1,4 @@
--- SAT units of measure (c_ClaveUnidad); 012's product screen offers them through sp_UnidadDeMedidaPorNombreSAT.
+-- SAT units of measure (c_ClaveUnidad); quabeLio's product screen offers them through sp_UnidadDeMedidaPorNombreSAT.
 -- Some rows of the public catalogue.
 CREATE TABLE SATClaveUnidad (
     ClaveUnidad  VARCHAR(3)    NOT NULL,

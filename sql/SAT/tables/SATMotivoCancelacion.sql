@@ -1,4 +1,4 @@
--- SAT reasons for cancelling a CFDI (c_MotivoCancelacion); sp_ConsultaMotivosDeCancelacion feeds 006's frmMotivo.
+-- SAT reasons for cancelling a CFDI (c_MotivoCancelacion); sp_ConsultaMotivosDeCancelacion feeds aviCancelarFactura's frmMotivo.
 CREATE TABLE SATMotivoCancelacion (
     MotivoCancelacion  VARCHAR(2)    NOT NULL,
     Descripcion        VARCHAR(200)  NOT NULL,

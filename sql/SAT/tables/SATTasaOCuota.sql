@@ -1,6 +1,6 @@
 -- SAT rates or quotas of taxes (c_TasaOCuota), numbered by Llave: fixed or range, lowest and highest value in percent,
 -- the tax code (001 ISR, 002 IVA, 003 IEPS) and name, factor, whether it applies to transfers and/or retentions, and
--- local or federal. sp_ConsultaDatosImpuestos lists them for the price capture (059) and product capture (008) grids.
+-- local or federal. sp_ConsultaDatosImpuestos lists them for the price capture (clsCapturarPrecios) and product capture (jalsaRa) grids.
 CREATE TABLE SATTasaOCuota (
     Llave              INT          NOT NULL,
     `Rango o fijo`     VARCHAR(5)   NOT NULL,

@@ -1,5 +1,5 @@
 -- SAT uses of a CFDI (c_UsoCFDI): whether a natural person (PersonaFisica) or a company (PersonaMoral) may use it,
--- and the one the registers preselect (Predeterminado). sp_ConsultaUsoCFDIPersonaFoM feeds 045's ucSeleccionDeImpresion.
+-- and the one the registers preselect (Predeterminado). sp_ConsultaUsoCFDIPersonaFoM feeds valvoTra's ucSeleccionDeImpresion.
 CREATE TABLE SATUsoCFDI (
     UsoCFDI         VARCHAR(4)    NOT NULL,
     Descripcion     VARCHAR(200)  NOT NULL,
