@@ -1,4 +1,4 @@
-' Impresión del vale de caja (ucValeDeCaja.ReimprimirValeDeCaja): la clase que la parte llama y ninguna carpeta trae.
+' Impresión del vale de caja (ucValeDeCaja.ReimprimirValeDeCaja).
 ''' <summary>
 ''' Imprime un vale de caja en la impresora predeterminada: el membrete y la leyenda que la caja tiene para los vales
 ''' de caja (AVI003CAJ, evdeRia.clsDatosTicket) y los datos del vale (evdeRia.clsMantValesDeCaja).
