@@ -1,4 +1,0 @@
-Partial Class ucCapturaDeProductos
-    Inherits System.Windows.Forms.UserControl
-
-End Class
