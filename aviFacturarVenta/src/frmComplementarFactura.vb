@@ -544,7 +544,7 @@ Public Class frmComplementarFactura
         Return Resultado
     End Function
 #End Region
-    Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles pbTipoDeRelacion.Click
+    Private Sub pbTipoDeRelacion_Click(sender As Object, e As EventArgs) Handles pbTipoDeRelacion.Click
         MsgBox("En caso de que la factura que se va a generar tenga relacion con facturas anteriores," &
                vbCrLf &
                "Especifique el tipo de relación y dé clic en el botón agregar [+]. " & vbCrLf & vbCrLf &
@@ -555,11 +555,11 @@ Public Class frmComplementarFactura
                "USO DEL CAMPO [A PARTIR DE:]")
     End Sub
 
-    Private Sub PictureBox1_MouseHover(sender As Object, e As EventArgs) Handles pbTipoDeRelacion.MouseHover
+    Private Sub pbTipoDeRelacion_MouseHover(sender As Object, e As EventArgs) Handles pbTipoDeRelacion.MouseHover
         Cursor = Cursors.Hand
     End Sub
 
-    Private Sub PictureBox1_MouseLeave(sender As Object, e As EventArgs) Handles pbTipoDeRelacion.MouseLeave
+    Private Sub pbTipoDeRelacion_MouseLeave(sender As Object, e As EventArgs) Handles pbTipoDeRelacion.MouseLeave
         Cursor = Cursors.Default
     End Sub
 
