@@ -261,7 +261,7 @@ Public Class ucRevisionDeVentas
     ''' <summary>
     ''' From here on, text changes in the combos update pAlmacen and Caja.
     ''' </summary>
-    Private Sub ucFacturaGlobal_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ucRevisionDeVentas_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Cargando = False
     End Sub
 
