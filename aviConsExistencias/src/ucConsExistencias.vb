@@ -1,4 +1,4 @@
-' Stock enquiry control, shown by clsVentas frmConsultarExistencias (F4 at the register).
+' Stock enquiry control, shown by clsVentas.frmConsultarExistencias (F4 at the register).
 ''' <summary>
 ''' Consulta de existencias: el host da Servidor, BaseDeDatos, Almacen y NombreDeUsuario y llama InicializarControl; se
 ''' teclea el código del producto y Enter muestra su descripción y, en el almacén, su existencia, su stock mínimo y máximo

@@ -1,4 +1,4 @@
-' Product search by words control, shown by clsVentas frmBuscarPorProducto (from the quotations screen when a code is not found).
+' Product search by words control, shown by clsVentas.frmBuscarPorProducto (from the quotations screen when a code is not found).
 ''' <summary>
 ''' Busca productos por código, descripción o código de barras con las palabras dadas: el host da Servidor, BaseDeDatos,
 ''' NombreDeUsuario y CadenaDeBusqueda y llama BuscarRegistros; Aceptar (Enter o doble clic en un renglón) deja el código

@@ -1,5 +1,5 @@
 ''' <summary>
-''' CFDI 3.3 de una venta (clsVentas ucCaja.GenerarFactura con la version "3.3", TipoDeComprobante "I") y, con
+''' CFDI 3.3 de una venta (clsVentas.ucCaja.GenerarFactura con la version "3.3", TipoDeComprobante "I") y, con
 ''' TipoDeComprobante "T", el comprobante de traslado de una cotizacion (clsTraslado33). Sigue los pasos de
 ''' clsFactura40 con el modelo de mdlCFDI3_3: el paquete de timbres, los datos (clsFacturacion), el armado
 ''' (mdlArmarYRegistrarLaFactura33 o mdlArmarYRegistrarTraslado33), el XML, el sello con la cadena original

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Comprobante de traslado CFDI 3.3 (clsVentas ucCaja.GenerarFactura con una version distinta de 3.2, 3.3 y 4.0,
+''' Comprobante de traslado CFDI 3.3 (clsVentas.ucCaja.GenerarFactura con una version distinta de 3.2, 3.3 y 4.0,
 ''' TipoDeComprobante "T"): el mismo sellado, timbrado, registro y PDF que la factura 3.3 de clsFactura33, con
 ''' los datos de la cotizacion (clsFacturacion.DSDatosParaTraslado) armados por mdlArmarYRegistrarTraslado33.
 ''' </summary>

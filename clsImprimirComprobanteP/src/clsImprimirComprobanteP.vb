@@ -1,5 +1,5 @@
-' Impresión del comprobante de pago de un crédito, la que piden clsVentas ucCaja.GenerarComprobanteDePago y
-' syroLia ucCXCDiaria.GenerarComprobanteDePago.
+' Impresión del comprobante de pago de un crédito, la que piden clsVentas.ucCaja.GenerarComprobanteDePago y
+' syroLia.ucCXCDiaria.GenerarComprobanteDePago.
 ''' <summary>
 ''' Imprime en la impresora predeterminada, en papel de ticket, el comprobante de los pagos de un crédito: el membrete y la
 ''' leyenda de la caja de la venta (AVI003CAJ, evdeRia.clsDatosTicket), el cliente (evdeRia.clsMantOpCaja.DatosVenta), el último

@@ -1,4 +1,4 @@
-' Impresión de la nota de crédito, la que piden aviNotaDeCredito ucNotaDeCredito.ImprimirNotaDeCredito y clsCapturarPago ucCapturaDePago al
+' Impresión de la nota de crédito, la que piden aviNotaDeCredito.ucNotaDeCredito.ImprimirNotaDeCredito y clsCapturarPago.ucCapturaDePago al
 ' crear una.
 ''' <summary>
 ''' Imprime una nota de crédito en hoja, en la impresora predeterminada: el membrete y la leyenda que el almacén tiene para

@@ -1,4 +1,4 @@
-' Impresión del ticket de una venta, la que pide clsVentas ucCaja.GenerarTicket.
+' Impresión del ticket de una venta, la que pide clsVentas.ucCaja.GenerarTicket.
 ''' <summary>
 ''' Imprime el ticket de una venta en la impresora predeterminada, en papel de 58 u 80 mm: el membrete y la leyenda de la
 ''' caja (AVI003CAJ, evdeRia.clsDatosTicket), la venta con sus renglones (evdeRia.clsMantOpCaja.DatosVenta), sus totales

@@ -1,4 +1,4 @@
-' Serial-number picker control, shown by clsVentas frmNumDeSerie (from the quotations screen).
+' Serial-number picker control, shown by clsVentas.frmNumDeSerie (from the quotations screen).
 ''' <summary>
 ''' Selección del número de serie de un producto: el host da Servidor, BaseDeDatos, Producto y NombreDeUsuario y muestra
 ''' el control; la lista trae los números de serie del producto que no se han vendido ni cancelado. Aceptar (Enter o doble

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Muestra la búsqueda de cotizaciones (clsBuscarCotizacion ucBuscarCotizacion) para la caja y el cotizador; se oculta al aceptar una o con
+''' Muestra la búsqueda de cotizaciones (clsBuscarCotizacion.ucBuscarCotizacion) para la caja y el cotizador; se oculta al aceptar una o con
 ''' Escape, y quien la abrió lee la escogida de UcBuscarCotizacion1.
 ''' </summary>
 Public Class frmBuscarCotizacion

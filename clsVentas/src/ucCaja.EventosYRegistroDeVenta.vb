@@ -114,7 +114,7 @@ Partial Public Class ucCaja
     End Sub
 
     ''' <summary>
-    ''' El producto maneja números de serie: como en el cotizador, se escoge el de la pieza que se vende (clsNumDeSerie frmNumDeSerie) y
+    ''' El producto maneja números de serie: como en el cotizador, se escoge el de la pieza que se vende (frmNumDeSerie, con el control de clsNumDeSerie) y
     ''' queda en su renglón, para grabarse con él; una serie que ya está en otro renglón de la venta no se acepta. Devuelve si
     ''' quedó una.
     ''' </summary>

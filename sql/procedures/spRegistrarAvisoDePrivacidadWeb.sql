@@ -1,7 +1,7 @@
 -- Saves the web site's privacy notice: the "aviso de privacidad", "datos personales recabados" and "derechos ARCO"
 -- texts (seven blocks each, AVI050WEB row Id), and empties their two lists (AVI050DPR, AVI050ARC), which the caller
 -- then fills item by item. Status row Resultado 'OK', or 'NOK' with the message in "Codigo de error"
--- (evdeRia.clsMantProductos.RegistrarAvisoDePrivacidadWeb, from aviPaginaWeb ucPaginaWeb).
+-- (evdeRia.clsMantProductos.RegistrarAvisoDePrivacidadWeb, from aviPaginaWeb.ucPaginaWeb).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE spRegistrarAvisoDePrivacidadWeb(IN Id INT,
     IN ADP1 TEXT, IN ADP2 TEXT, IN ADP3 TEXT, IN ADP4 TEXT, IN ADP5 TEXT, IN ADP6 TEXT, IN ADP7 TEXT,

@@ -1,6 +1,6 @@
 -- Saves the web site's four special products (AVI050WEB row Id) and who set them; an empty place is NULL.
 -- Status row Resultado 'OK', or 'NOK' with the message in "Codigo de error" (evdeRia.clsMantProductos
--- .RegistrarProductosEspecialesWeb, from aviPaginaWeb ucPaginaWeb).
+-- .RegistrarProductosEspecialesWeb, from aviPaginaWeb.ucPaginaWeb).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE spRegistrarProductosEspecialesWeb(IN Id INT, IN Producto1 VARCHAR(50), IN Producto2 VARCHAR(50),
     IN Producto3 VARCHAR(50), IN Producto4 VARCHAR(50), IN Usuario VARCHAR(15))

@@ -1,7 +1,7 @@
 -- Saves the web site's "quiénes somos" and "oportunidades" texts (seven blocks each, AVI050WEB row Id) and empties
 -- the opportunities list (AVI050OPO), which the caller then fills with spRegistrarElementoOportunidadesWeb.
 -- Status row Resultado 'OK', or 'NOK' with the message in "Codigo de error" (evdeRia.clsMantProductos
--- .RegistrarQuienesSomosYOportunidadesWeb, from aviPaginaWeb ucPaginaWeb).
+-- .RegistrarQuienesSomosYOportunidadesWeb, from aviPaginaWeb.ucPaginaWeb).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE spRegistrarQuienesSomosYOportunidadesWeb(IN Id INT,
     IN QS1 TEXT, IN QS2 TEXT, IN QS3 TEXT, IN QS4 TEXT, IN QS5 TEXT, IN QS6 TEXT, IN QS7 TEXT,

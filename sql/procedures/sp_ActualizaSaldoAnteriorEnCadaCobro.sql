@@ -1,5 +1,5 @@
 -- Refreshes, after a payment, the balance the credit had before each of its instalments (evdeRia.clsMantCXC.
--- ActualizaSaldoAnteriorEnCadaCobro; syroLia ucCXCDiaria): the credit's total less what was paid on the instalments before it; the
+-- ActualizaSaldoAnteriorEnCadaCobro; syroLia.ucCXCDiaria): the credit's total less what was paid on the instalments before it; the
 -- CFDI payment complement writes it as ImpSaldoAnt. Status row: Resultado 'OK' or 'NOK' with "Codigo de error"; Llave is the credit.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ActualizaSaldoAnteriorEnCadaCobro(IN Credito INT)

@@ -1,5 +1,5 @@
 -- Keeps the use of CFDI (SAT c_UsoCFDI) chosen for a customer's invoice as his own (evdeRia.clsMantClientes.ActualizaUsoCFDIxCliente;
--- clsVentas ucCaja when another use is picked for the invoice, syroLia ucCXCDiaria with a payment complement). Status
+-- clsVentas.ucCaja when another use is picked for the invoice, syroLia.ucCXCDiaria with a payment complement). Status
 -- row: Resultado 'OK', or 'NOK' when the customer does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ActualizaUsoCFDIxCliente(IN Cliente INT, IN UsoCFDI CHAR(4))

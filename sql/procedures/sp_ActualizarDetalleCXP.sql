@@ -1,4 +1,4 @@
--- Saves one product line of a supplier's account (evdeRia.clsMantCXP.ActualizarDetalleCXP, jalsaRa ucCapturaDeProductos)
+-- Saves one product line of a supplier's account (evdeRia.clsMantCXP.ActualizarDetalleCXP, jalsaRa.ucCapturaDeProductos)
 -- and brings the account's totals up to date from its lines, as the capture shows them: Sub total the sum of
 -- quantity x unit price, Total a pagar that plus transferred minus retained taxes. Status row: Resultado 'OK' / 'NOK'
 -- with the error in "Codigo de error"; Llave is the line.

@@ -1,4 +1,4 @@
--- Stock of a purchased product in a store (evdeRia.clsMantCXP.ActualizarExistenciaCXP, jalsaRa ucCapturaDeProductos):
+-- Stock of a purchased product in a store (evdeRia.clsMantCXP.ActualizarExistenciaCXP, jalsaRa.ucCapturaDeProductos):
 -- MetodoDeImpacto 1 adds Cantidad to the stock, 2 sets the stock to Cantidad (a stock taken as 0 plus the purchase).
 -- Status row: Resultado 'OK' / 'NOK' with the error in "Codigo de error"; Llave is the product.
 DELIMITER //

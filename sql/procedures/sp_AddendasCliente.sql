@@ -1,5 +1,5 @@
 -- The addenda a customer's invoices carry (evdeRia.clsMantClientes.DSInformacionGeneralCliente, table "AddendasXCliente"
--- that brireBex ucClientes ticks in its addenda grid).
+-- that brireBex.ucClientes ticks in its addenda grid).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_AddendasCliente(IN Cliente INT)
 BEGIN

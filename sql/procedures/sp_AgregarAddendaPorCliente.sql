@@ -1,4 +1,4 @@
--- Gives a customer an addenda (evdeRia.clsMantPEMCL.AgregarAddendaPorCliente, brireBex ucClientes). Status row: Resultado 'OK'.
+-- Gives a customer an addenda (evdeRia.clsMantPEMCL.AgregarAddendaPorCliente, brireBex.ucClientes). Status row: Resultado 'OK'.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_AgregarAddendaPorCliente(IN Addenda INT, IN Cliente INT)
 BEGIN

@@ -1,4 +1,4 @@
--- After an instalment is paid (evdeRia.clsMantPagos.AjusteDeAbonosPorImporteDiferente; syroLia ucCXCDiaria): when less than was due
+-- After an instalment is paid (evdeRia.clsMantPagos.AjusteDeAbonosPorImporteDiferente; syroLia.ucCXCDiaria): when less than was due
 -- was paid, the instalment is left due for what was paid and the shortfall goes to the next instalment ("El faltante se
 -- agregará al siguiente abono", clsCapturarPago's capture), or to a new one due on the same date when it was the last. Status row:
 -- Resultado 'OK' or 'NOK' with "Codigo de error"; Llave is the instalment that took the shortfall (0 when there was none).

@@ -1,4 +1,4 @@
--- Assigns a user as cashier of a register (evdeRia.clsMantCajeros.AsignarCajeroACaja, aviCajas ucCajas); assigning one
+-- Assigns a user as cashier of a register (evdeRia.clsMantCajeros.AsignarCajeroACaja, aviCajas.ucCajas); assigning one
 -- already assigned changes nothing. Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_AsignarCajeroACaja(IN Almacen INT, IN Caja INT, IN Grupo INT, IN Usuario INT)

@@ -1,4 +1,4 @@
--- Banks by name, for the bank combos (evdeRia.clsConsBancos.ConsultaBancosPorNombre, brireBex frmAgregarCuentasFinancieras).
+-- Banks by name, for the bank combos (evdeRia.clsConsBancos.ConsultaBancosPorNombre, brireBex.frmAgregarCuentasFinancieras).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BancosPorNombre()
 BEGIN

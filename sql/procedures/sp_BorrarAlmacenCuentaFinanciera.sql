@@ -1,4 +1,4 @@
--- Deletes one bank account of a store (evdeRia.clsMantAlmacenes.BorrarCuentaFinanciera, norraNix ucAlmacen).
+-- Deletes one bank account of a store (evdeRia.clsMantAlmacenes.BorrarCuentaFinanciera, norraNix.ucAlmacen).
 -- Status row: Resultado 'OK', or 'NOK' when the store has no such account.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarAlmacenCuentaFinanciera(IN Almacen INT, IN Registro INT)

@@ -1,4 +1,4 @@
--- Deletes a register and its cashier assignments (evdeRia.clsMantCajas.BorrarCaja, aviCajas ucCajas). Status row:
+-- Deletes a register and its cashier assignments (evdeRia.clsMantCajas.BorrarCaja, aviCajas.ucCajas). Status row:
 -- Resultado 'OK', or 'NOK' with the reason in "Codigo de error" (no such register); Llave is the register.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarCaja(IN Almacen INT, IN Caja INT)

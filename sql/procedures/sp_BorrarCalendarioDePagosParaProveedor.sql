@@ -1,5 +1,5 @@
 -- Deletes the payment calendar of a supplier's account before it is saved again (evdeRia.clsMantCXP.
--- BorrarCalendarioDePagosParaProveedor, jalsaRa ucCapturaDeProductos). Status row: Resultado 'OK'; Llave is the account.
+-- BorrarCalendarioDePagosParaProveedor, jalsaRa.ucCapturaDeProductos). Status row: Resultado 'OK'; Llave is the account.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarCalendarioDePagosParaProveedor(IN Proveedor INT, IN Cuenta INT)
 BEGIN

@@ -1,4 +1,4 @@
--- Deletes a customer with its bank accounts and addenda (evdeRia.clsMantClientes.BorrarCliente, brireBex ucClientes).
+-- Deletes a customer with its bank accounts and addenda (evdeRia.clsMantClientes.BorrarCliente, brireBex.ucClientes).
 -- Status row: Resultado 'OK', or 'NOK' when the customer does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarCliente(IN Cliente INT)

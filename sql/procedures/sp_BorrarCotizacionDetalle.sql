@@ -1,5 +1,5 @@
 -- Removes one line of a quotation with its taxes and brings the quotation's totals down (evdeRia.clsMantCotizaciones.
--- BorrarCotizacionDetalle; clsVentas ucCotizador when a line is deleted or modified). Status row: Resultado 'OK', or
+-- BorrarCotizacionDetalle; clsVentas.ucCotizador when a line is deleted or modified). Status row: Resultado 'OK', or
 -- 'NOK' with "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarCotizacionDetalle(IN Almacen INT, IN Operacion BIGINT, IN Producto VARCHAR(50), IN Secuencia INT)

@@ -1,4 +1,4 @@
--- Deletes one bank account of a customer (evdeRia.clsMantClientes.BorrarCuentaFinanciera, brireBex ucClientes).
+-- Deletes one bank account of a customer (evdeRia.clsMantClientes.BorrarCuentaFinanciera, brireBex.ucClientes).
 -- Status row: Resultado 'OK', or 'NOK' when the customer has no such account.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarCuentaFinanciera(IN Cliente INT, IN Registro INT)

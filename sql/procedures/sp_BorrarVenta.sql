@@ -1,5 +1,5 @@
 -- Removes a sale that was being captured, with its lines, taxes and payments, and gives what its lines took back to the
--- store's stock (AVI010EXI) (evdeRia.clsMantOpCaja.BorrarVenta; clsVentas ucCaja, Cancelar). Status row: Resultado
+-- store's stock (AVI010EXI) (evdeRia.clsMantOpCaja.BorrarVenta; clsVentas.ucCaja, Cancelar). Status row: Resultado
 -- 'OK', or 'NOK' with "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarVenta(IN Almacen INT, IN Caja INT, IN Operacion BIGINT)

@@ -1,5 +1,5 @@
 -- Removes one line of a sale with its taxes, gives its quantity back to the store's stock (AVI010EXI), and brings the
--- sale's totals down to the lines left (evdeRia.clsMantOpCaja.BorrarVentaDetalle; clsVentas ucCaja when a line is
+-- sale's totals down to the lines left (evdeRia.clsMantOpCaja.BorrarVentaDetalle; clsVentas.ucCaja when a line is
 -- deleted or modified). Status row: Resultado 'OK', or 'NOK' with "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarVentaDetalle(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Producto VARCHAR(50), IN Secuencia INT)

@@ -1,5 +1,5 @@
 -- Marks a global CFDI 4.0 invoice (Serie, Folio) cancelled at the SAT, with the acuse date, the SAT reason key, the kind of
--- cancellation and the reason text (evdeRia.clsMantFacturas.CancelarFacturaGlobalEmitida; aviCancelarFactura ucCancelarFacturaGlobal).
+-- cancellation and the reason text (evdeRia.clsMantFacturas.CancelarFacturaGlobalEmitida; aviCancelarFactura.ucCancelarFacturaGlobal).
 -- Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error" (also when no such invoice).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_CancelarFacturaGlobalEmitida(IN Serie VARCHAR(25), IN Folio VARCHAR(40), IN FechaDeAcuse VARCHAR(50),

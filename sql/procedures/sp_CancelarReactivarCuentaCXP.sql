@@ -1,5 +1,5 @@
 -- Cancels (Estatus 1) or reactivates (Estatus 0) a supplier's account (evdeRia.clsMantCXP.CancelarReactivarCuentaCXP,
--- jalsaRa ucCuentasPorPagar). Status row: Resultado 'OK', or 'NOK' (no such account, another Estatus, or the error in
+-- jalsaRa.ucCuentasPorPagar). Status row: Resultado 'OK', or 'NOK' (no such account, another Estatus, or the error in
 -- "Codigo de error"); Llave is the account.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_CancelarReactivarCuentaCXP(IN Proveedor INT, IN Cuenta INT, IN Estatus INT, IN Usuario VARCHAR(15),

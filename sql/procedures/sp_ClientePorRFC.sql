@@ -1,4 +1,4 @@
--- The customer that has an RFC, compared without hyphens (evdeRia.clsMantClientes.ClientePorRFC; brireBex ucClientes
+-- The customer that has an RFC, compared without hyphens (evdeRia.clsMantClientes.ClientePorRFC; brireBex.ucClientes
 -- refuses a second customer with the same RFC). No row when none has it.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ClientePorRFC(IN RFC VARCHAR(15))

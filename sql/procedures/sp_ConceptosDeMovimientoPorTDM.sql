@@ -1,5 +1,5 @@
 -- The movement concepts of one movement type by name (evdeRia.clsConsConcDeMovto.ConsultaConceptosPorTipoDeMovimiento,
--- norraNix ucAlmacen's concept combos).
+-- norraNix.ucAlmacen's concept combos).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConceptosDeMovimientoPorTDM(IN TipoDeMovimiento INT)
 BEGIN

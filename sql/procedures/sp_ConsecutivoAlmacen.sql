@@ -1,4 +1,4 @@
--- The number the next store gets, in Almacen (evdeRia.clsMantAlmacenes.ConsecutivoAlmacenes, norraNix ucAlmacen's Nuevo).
+-- The number the next store gets, in Almacen (evdeRia.clsMantAlmacenes.ConsecutivoAlmacenes, norraNix.ucAlmacen's Nuevo).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsecutivoAlmacen()
 BEGIN

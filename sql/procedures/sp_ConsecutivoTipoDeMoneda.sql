@@ -1,5 +1,5 @@
 -- The highest currency-type number, in "Tipo de moneda"; no row while there is none
--- (evdeRia.clsMantTpoDeMoneda.ConsecutivoTipoDeMoneda; AviBancos ucTiposDeMoneda adds one for a new currency).
+-- (evdeRia.clsMantTpoDeMoneda.ConsecutivoTipoDeMoneda; AviBancos.ucTiposDeMoneda adds one for a new currency).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsecutivoTipoDeMoneda()
 BEGIN

@@ -1,4 +1,4 @@
--- A store's bank accounts with the bank's name (evdeRia.clsMantAlmacenes.ConsultaCuentasFinancieras, norraNix ucAlmacen).
+-- A store's bank accounts with the bank's name (evdeRia.clsMantAlmacenes.ConsultaCuentasFinancieras, norraNix.ucAlmacen).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaAlmacenCuentasFinancieras(IN Almacen INT)
 BEGIN

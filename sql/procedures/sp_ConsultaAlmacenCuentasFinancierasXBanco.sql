@@ -1,4 +1,4 @@
--- A store's bank accounts at one bank (evdeRia.clsMantAlmacenes.ConsultaCuentasFinancierasXBanco; clsCapturarPago ucCapturaDePago's
+-- A store's bank accounts at one bank (evdeRia.clsMantAlmacenes.ConsultaCuentasFinancierasXBanco; clsCapturarPago.ucCapturaDePago's
 -- receiving account combo reads Banco and Cuenta).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaAlmacenCuentasFinancierasXBanco(IN Almacen INT, IN Banco VARCHAR(3))

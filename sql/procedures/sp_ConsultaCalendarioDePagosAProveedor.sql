@@ -1,5 +1,5 @@
 -- The payment calendar of a supplier's account with the names of the form of payment and bank
--- (evdeRia.clsMantCXP.ObtenerInformacionDePagosCXP, jalsaRa ucCapturaDeProductos).
+-- (evdeRia.clsMantCXP.ObtenerInformacionDePagosCXP, jalsaRa.ucCapturaDeProductos).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaCalendarioDePagosAProveedor(IN Proveedor INT, IN Cuenta INT)
 BEGIN

@@ -1,4 +1,4 @@
--- A customer's bank accounts with the bank's name (evdeRia.clsMantClientes.ConsultaCuentasFinancieras, brireBex ucClientes).
+-- A customer's bank accounts with the bank's name (evdeRia.clsMantClientes.ConsultaCuentasFinancieras, brireBex.ucClientes).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaCuentasFinancieras(IN Cliente INT)
 BEGIN

@@ -1,4 +1,4 @@
--- A customer's bank accounts at one bank (evdeRia.clsMantClientes.ConsultaCuentasFinancierasXBanco; clsCapturarPago ucCapturaDePago's
+-- A customer's bank accounts at one bank (evdeRia.clsMantClientes.ConsultaCuentasFinancierasXBanco; clsCapturarPago.ucCapturaDePago's
 -- paying account combo reads Banco and Cuenta).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaCuentasFinancierasXBanco(IN Cliente INT, IN Banco VARCHAR(3))

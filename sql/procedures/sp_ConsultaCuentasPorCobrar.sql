@@ -1,4 +1,4 @@
--- A customer's credits (evdeRia.clsMantCXC.ConsultaCuentasPorCobrar; brariLia ucCuentasPorCobrar): TipoDeRegistro '-' those
+-- A customer's credits (evdeRia.clsMantCXC.ConsultaCuentasPorCobrar; brariLia.ucCuentasPorCobrar): TipoDeRegistro '-' those
 -- with a balance to collect, '=' those paid off, '+' those paid beyond their total. Total cobrado is what the instalments
 -- (AVI044COB) paid; the invoice (series, folio, version, currency, RFCs, UUID and its cancellation) is the sale's CFDI 4.0.
 DELIMITER //

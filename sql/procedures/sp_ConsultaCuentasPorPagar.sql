@@ -1,4 +1,4 @@
--- The saved accounts of a supplier of one kind (evdeRia.clsMantCXP.ConsultaCuentasPorPagar, jalsaRa ucCuentasPorPagar):
+-- The saved accounts of a supplier of one kind (evdeRia.clsMantCXP.ConsultaCuentasPorPagar, jalsaRa.ucCuentasPorPagar):
 -- TipoDeRegistro '-' with a balance to pay, '=' paid, '+' overpaid, of the standing accounts, and 'C' the cancelled ones.
 -- Total pagado is the sum of the payments of its calendar; Saldo = Total a pagar - Anticipo - Total pagado. An account whose capture was not saved has no Fecha.
 DELIMITER //

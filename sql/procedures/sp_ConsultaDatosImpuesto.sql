@@ -1,4 +1,4 @@
--- One tax by its key (evdeRia.clsMantImpuestos.ConsultaDatosImpuesto, read by elneTor ucImpuestos).
+-- One tax by its key (evdeRia.clsMantImpuestos.ConsultaDatosImpuesto, read by elneTor.ucImpuestos).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatosImpuesto(IN Llave INT)
 BEGIN

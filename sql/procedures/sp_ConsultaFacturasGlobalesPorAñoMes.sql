@@ -1,5 +1,5 @@
 -- The stamped global CFDI 4.0 invoices (InformacionGlobal: Año and Meses, 01-12 a month, 13-18 a two-month period) of one
--- year and period, with their cancellation (evdeRia.clsConsFacturas.ConsultaFacturasGlobalesPorAñoMes; aviCancelarFactura ucCancelarFacturaGlobal).
+-- year and period, with their cancellation (evdeRia.clsConsFacturas.ConsultaFacturasGlobalesPorAñoMes; aviCancelarFactura.ucCancelarFacturaGlobal).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE `sp_ConsultaFacturasGlobalesPorAñoMes`(IN `Año` VARCHAR(4), IN Mes VARCHAR(2))
 BEGIN

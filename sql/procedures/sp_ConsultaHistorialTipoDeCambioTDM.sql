@@ -1,8 +1,8 @@
--- One currency type with its exchange rates, found by what its callers send: the SAT code (Clave) that clsCapturarPago ucCapturaDePago,
--- aviListasDePrecios ucListasDePrecios (the product's currency as quabeLio stores it) and clsFactura send, or the number that AviBancos ucTiposDeMoneda sends
+-- One currency type with its exchange rates, found by what its callers send: the SAT code (Clave) that clsCapturarPago.ucCapturaDePago,
+-- aviListasDePrecios.ucListasDePrecios (the product's currency as quabeLio stores it) and clsFactura send, or the number that AviBancos.ucTiposDeMoneda sends
 -- (evdeRia.clsMantTpoDeMoneda.ConsultaDatosTipoDeMoneda, clsConsTpoDeMoneda.ConsultaDatosTiposDeMoneda,
 -- clsFacturacion.DSDatosParaFacturar); no row when none fits. The last columns repeat the rates under the names that clsCapturarPago
--- ucCapturaDePago, aviListasDePrecios ucListasDePrecios and clsFactura's invoice read, with the decimals of its SAT currency.
+-- ucCapturaDePago, aviListasDePrecios.ucListasDePrecios and clsFactura's invoice read, with the decimals of its SAT currency.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaHistorialTipoDeCambioTDM(IN TipoDeMoneda VARCHAR(3))
 BEGIN

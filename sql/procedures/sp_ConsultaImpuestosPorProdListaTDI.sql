@@ -1,5 +1,5 @@
 -- The taxes of one kind (R/T) that a product carries in a list, blank places left out (evdeRia.clsMantImpuestos.
--- ConsultaImpuestosPorProdListaTDI): clsCapturarPrecios ucCapturarPrecios marks them in its tax grids by ClaveImpuesto and the
+-- ConsultaImpuestosPorProdListaTDI): clsCapturarPrecios.ucCapturarPrecios marks them in its tax grids by ClaveImpuesto and the
 -- rate's key (Porcentaje, also as LlaveToC).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaImpuestosPorProdListaTDI(IN Producto VARCHAR(50), IN Lista INT, IN TipoDeImpuesto VARCHAR(1))

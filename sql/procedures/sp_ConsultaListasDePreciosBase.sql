@@ -1,5 +1,5 @@
 -- The price lists (their percentage with its sign over the base list, AVI015PLP), all or only those shown as a price option
--- (evdeRia.clsMantListasDePrecios.ConsultaListasDePreciosBase; brireBex ucClientes lists them to assign one to a customer).
+-- (evdeRia.clsMantListasDePrecios.ConsultaListasDePreciosBase; brireBex.ucClientes lists them to assign one to a customer).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaListasDePreciosBase(IN SoloOpcionesDePrecio INT)
 BEGIN

@@ -1,6 +1,6 @@
 -- The products that have a price in one list (evdeRia.clsMantListasDePrecios.ConsultaListasDePreciosPorLista), with
--- the columns of aviListasDePrecios ucListasDePrecios's grid: "Precio menos descuento" is the price less the discount % and
--- "Precio final" that plus the free contribution, as clsCapturaLDP frmCapturaLDP computes it. The taxes are those kept for the
+-- the columns of aviListasDePrecios.ucListasDePrecios's grid: "Precio menos descuento" is the price less the discount % and
+-- "Precio final" that plus the free contribution, as clsCapturaLDP.frmCapturaLDP computes it. The taxes are those kept for the
 -- product and list in AVI010PLI, as sp_ConsultaListasDePreciosPorProducto answers them.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaListasDePreciosPorLista(IN ListaDePrecios INT)

@@ -1,6 +1,6 @@
 -- The price lists of a product (evdeRia.clsMantListasDePrecios.ConsultaListasDePreciosPorProducto): with Todas every
 -- list of AVI015PLP, with the product's difference and price where it has one (else 0), otherwise only the lists
--- where the product has a price; no rows for a code that AVI010PRO does not hold. Read by clsCapturarPrecios ucCapturarPrecios
+-- where the product has a price; no rows for a code that AVI010PRO does not hold. Read by clsCapturarPrecios.ucCapturarPrecios
 -- (statistics chart), quabeLio and aviListasDePrecios (list grids).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaListasDePreciosPorProducto(IN Producto VARCHAR(50), IN Todas BOOLEAN)
@@ -9,9 +9,9 @@ BEGIN
            COALESCE(l.`Diferencia en relacion a lista base`, 0) AS `Diferencia en relacion a lista base`,
            COALESCE(l.`Precio de venta`, 0) AS `Precio de venta`, COALESCE(l.Descuento, 0) AS Descuento,
            -- aviListasDePrecios's grid: the product, the price less the discount %, the taxes, the free contribution, "Precio final"
-           -- (price less the discount plus the contribution, as clsCapturaLDP frmCapturaLDP computes it) and the discount's validity.
+           -- (price less the discount plus the contribution, as clsCapturaLDP.frmCapturaLDP computes it) and the discount's validity.
            -- The taxes are those kept for the product and list in AVI010PLI (clsCapturarPrecios saves them there, as
-           -- sp_ConsultaListasDePreciosPorProductoYLista reads them), else those clsCapturaLDP frmCapturaLDP keeps in AVI010PLP.
+           -- sp_ConsultaListasDePreciosPorProductoYLista reads them), else those clsCapturaLDP.frmCapturaLDP keeps in AVI010PLP.
            TRIM(Producto) AS Producto,
            ROUND(IF(l.Descuento > 0, l.`Precio de venta` - l.`Precio de venta` * l.Descuento / 100,
                     COALESCE(l.`Precio de venta`, 0)), 6) AS `Precio menos descuento`,

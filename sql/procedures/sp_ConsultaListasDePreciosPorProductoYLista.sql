@@ -1,5 +1,5 @@
 -- A product's price in one list (evdeRia.clsMantListasDePrecios.ConsultaListasDePreciosPorProductoYLista, read by
--- clsCapturarPrecios ucCapturarPrecios); no row when the product has no price there. Porcentaje is the list's percentage with its
+-- clsCapturarPrecios.ucCapturarPrecios); no row when the product has no price there. Porcentaje is the list's percentage with its
 -- sign, as sp_PorcGeneralesPorNumero answers it (aviMantPorcGenerales keeps it already negative for the sign '-');
 -- the taxes are those saved for the product and list (AVI010PLI); "Precio final" is the price less the discount and
 -- "Precio menos impuestos" that less the taxes. The code arrives as Char(50), padded with spaces, hence the TRIM.

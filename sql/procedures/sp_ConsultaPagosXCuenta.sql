@@ -1,5 +1,5 @@
 -- The payment calendar of one supplier's account, in payment-number order (evdeRia.clsMantCXP.ConsultaPagosXCuenta,
--- fendaRex ucCXPDiaria: finds the clicked instalment and refuses to skip an unpaid one).
+-- fendaRex.ucCXPDiaria: finds the clicked instalment and refuses to skip an unpaid one).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaPagosXCuenta(IN Proveedor INT, IN Cuenta INT)
 BEGIN

@@ -1,5 +1,5 @@
 -- A VIEW, not a procedure (kept here because create.sh loads procedures/ after tables/): each quotation line with its
--- header, customer name (Nombre) and seller name. clsBuscarCotizacion ucBuscarCotizacion selects from it with its
+-- header, customer name (Nombre) and seller name. clsBuscarCotizacion.ucBuscarCotizacion selects from it with its
 -- own SQL text (DISTINCT Top 100 ... where [Operacion cancelada] = 0, filtered by Vendedor, Cliente and Fecha).
 CREATE OR REPLACE VIEW sp_CotizacionesYCotizacionesDetalleDatosCompletos AS
 SELECT c.Almacen, c.Operacion, c.`Fecha de cotizacion`, c.`Hora de cotizacion`,

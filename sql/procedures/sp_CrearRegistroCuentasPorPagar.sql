@@ -1,5 +1,5 @@
 -- Opens a new account payable of a supplier, numbered after the supplier's last one (evdeRia.clsMantCXP.CrearRegistro,
--- jalsaRa ucCapturaDeProductos on a new capture). Status row: Resultado 'OK' and the account in Llave, or 'NOK' with the
+-- jalsaRa.ucCapturaDeProductos on a new capture). Status row: Resultado 'OK' and the account in Llave, or 'NOK' with the
 -- message in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_CrearRegistroCuentasPorPagar(IN Proveedor INT, IN Usuario VARCHAR(15), IN FechaDeActualizacion VARCHAR(10))

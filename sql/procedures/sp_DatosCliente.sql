@@ -1,5 +1,5 @@
 -- One customer with the names of its company, colonia, locality, municipality and state (evdeRia.clsMantClientes:
--- ConsultaDatosClientes and DSInformacionGeneralCliente, read by brireBex ucClientes and ucConsultaInformacion).
+-- ConsultaDatosClientes and DSInformacionGeneralCliente, read by brireBex.ucClientes and ucConsultaInformacion).
 -- Municipality and state names come from the postal catalogue (EMCL); the country is handed as its code. No row when it does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosCliente(IN Cliente INT)

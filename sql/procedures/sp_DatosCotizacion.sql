@@ -1,5 +1,5 @@
 -- A quotation that is not cancelled, one row per line carrying its header, seller's name and commission (table Cotizacion of
--- evdeRia.clsMantCotizaciones.DSDatosCotizacion; clsVentas clsCargarCotizacion puts it on the screen of the register or
+-- evdeRia.clsMantCotizaciones.DSDatosCotizacion; clsVentas.clsCargarCotizacion puts it on the screen of the register or
 -- of the quotations; table Cotizacion of clsFacturacion.DSDatosParaTraslado, the header of clsFactura's transfer voucher). A quotation
 -- without lines gives one row with its header and blank lines. No row when it does not exist.
 DELIMITER //

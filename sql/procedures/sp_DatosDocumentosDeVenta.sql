@@ -1,5 +1,5 @@
 -- The documents (cheques, cards, transfers) handed in for all payments of one sale, by payment Consecutivo and
--- Secuencia (evdeRia.clsMantPagos.DatosDocumentosDeVenta; garneLix ucPagos filters them by Consecutivo).
+-- Secuencia (evdeRia.clsMantPagos.DatosDocumentosDeVenta; garneLix.ucPagos filters them by Consecutivo).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosDocumentosDeVenta(IN Almacen INT, IN Caja INT, IN Operacion BIGINT)
 BEGIN

@@ -1,5 +1,5 @@
 -- Forms of payment by description, with the SAT columns, for the payment combos
--- (evdeRia.clsMantFormasDePago.ConsultaFormasDePagoPorDescripcion: clsCapturarPagoCXP ucCapturaDePagoCXP, clsCapturarPago ucCapturaDePago).
+-- (evdeRia.clsMantFormasDePago.ConsultaFormasDePagoPorDescripcion: clsCapturarPagoCXP.ucCapturaDePagoCXP, clsCapturarPago.ucCapturaDePago).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosFormasDePagoPorDescripcion()
 BEGIN

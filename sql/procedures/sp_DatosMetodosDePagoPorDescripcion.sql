@@ -1,5 +1,5 @@
 -- Methods of payment by description, with the default one (evdeRia.clsMantMetodosDePago.ConsultaMetodosDePagoPorDescripcion;
--- clsCapturarPago ucCapturaDePago's cboMetodoDePago, where index 0 is PPD).
+-- clsCapturarPago.ucCapturaDePago's cboMetodoDePago, where index 0 is PPD).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosMetodosDePagoPorDescripcion()
 BEGIN

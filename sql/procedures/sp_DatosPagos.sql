@@ -1,5 +1,5 @@
 -- The payments of one sale, by Consecutivo, with the currency's description (evdeRia.clsMantPagos.DatosPagos;
--- garneLix ucPagos fills its "Pagos" table with it).
+-- garneLix.ucPagos fills its "Pagos" table with it).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosPagos(IN Almacen INT, IN Caja INT, IN Operacion BIGINT)
 BEGIN

@@ -1,6 +1,6 @@
 -- One product for a sale, by its code or, with PorCodigoDeBarras, by its bar code: the product with the flags of its
 -- presentation (fractions, changing quantity, amount or description) and the presentation as its unit (tables Producto
--- and ProductoXCDB of the AVI5m service's DSDatosProductoVenta, read by clsVentas ucCaja / ucCotizador). No row when
+-- and ProductoXCDB of the AVI5m service's DSDatosProductoVenta, read by clsVentas.ucCaja / ucCotizador). No row when
 -- it does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosProductoVenta(IN Producto VARCHAR(50), IN PorCodigoDeBarras BOOLEAN)

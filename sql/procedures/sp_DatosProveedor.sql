@@ -1,4 +1,4 @@
--- One supplier by number (evdeRia.clsMantProveedores.ConsultaDatosProveedores, fendaRex ucCXPDiaria before a payment).
+-- One supplier by number (evdeRia.clsMantProveedores.ConsultaDatosProveedores, fendaRex.ucCXPDiaria before a payment).
 -- PersonaFisicaOMoral: 'M' for a 12-character RFC, 'F' for 13, else ''.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosProveedor(IN Proveedor INT)

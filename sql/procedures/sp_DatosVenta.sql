@@ -1,5 +1,5 @@
 -- One sale: a row per line, each carrying the header, customer and seller (evdeRia.clsMantOpCaja.DatosVenta,
--- shown by garneLix ucVenta; table Venta of evdeRia.clsFacturacion.DSDatosParaFacturar, whose first row gives clsFactura
+-- shown by garneLix.ucVenta; table Venta of evdeRia.clsFacturacion.DSDatosParaFacturar, whose first row gives clsFactura
 -- the invoice already made and the CFDI header data). No row when the sale does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DatosVenta(IN Almacen INT, IN Caja INT, IN Operacion BIGINT)

@@ -1,4 +1,4 @@
--- Takes a cashier off a register (evdeRia.clsMantCajeros.DesasignarCajeroDeCaja, aviCajas ucCajas). Status row:
+-- Takes a cashier off a register (evdeRia.clsMantCajeros.DesasignarCajeroDeCaja, aviCajas.ucCajas). Status row:
 -- Resultado 'OK', or 'NOK' with the reason in "Codigo de error" (not assigned); Llave is the user.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_DesasignarCajeroDeCaja(IN Almacen INT, IN Caja INT, IN Grupo INT, IN Usuario INT)

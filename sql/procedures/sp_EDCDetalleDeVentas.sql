@@ -1,4 +1,4 @@
--- Customer statement (evdeRia.clsEstadoDeCuenta.EstadoDeCuentaPorCliente, shown by garneLix ucEstadoDeCuenta):
+-- Customer statement (evdeRia.clsEstadoDeCuenta.EstadoDeCuentaPorCliente, shown by garneLix.ucEstadoDeCuenta):
 -- a row per sale of the customer from FechaDesde to FechaHasta, with its charge, its payments (what they kept, less the change given back) and what is left.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_EDCDetalleDeVentas(IN Cliente INT, IN FechaDesde VARCHAR(10), IN FechaHasta VARCHAR(10))

@@ -1,4 +1,4 @@
--- Customer statement (evdeRia.clsEstadoDeCuenta.EstadoDeCuentaPorCliente, shown by garneLix ucEstadoDeCuenta):
+-- Customer statement (evdeRia.clsEstadoDeCuenta.EstadoDeCuentaPorCliente, shown by garneLix.ucEstadoDeCuenta):
 -- one row with the charges, payments and balance of the customer's sales from FechaDesde to FechaHasta.
 -- A sale charges its total (amount, taxes and exempt contribution, as ucVenta adds them) and is credited with what its payments (AVI025PAG) kept: paid less the change given back.
 -- Dates arrive as yyyy-MM-dd (or yyyy/MM/dd).

@@ -1,4 +1,4 @@
--- Takes every addenda off a customer (evdeRia.clsMantPEMCL.EliminarAddendasPorCliente, brireBex ucClientes before it adds
+-- Takes every addenda off a customer (evdeRia.clsMantPEMCL.EliminarAddendasPorCliente, brireBex.ucClientes before it adds
 -- back the ticked ones). Status row: Resultado 'OK'.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_EliminarAddendasPorCliente(IN Cliente INT)

@@ -1,4 +1,4 @@
--- Companies by name, for the company combos (evdeRia.clsMantEmpresas.ConsultaEmpresasPorNombre, brireBex ucClientes).
+-- Companies by name, for the company combos (evdeRia.clsMantEmpresas.ConsultaEmpresasPorNombre, brireBex.ucClientes).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_EmpresasPorNombre()
 BEGIN

@@ -1,5 +1,5 @@
 -- One page (PageSize rows, page PageNumber from 1) of the stamped CFDI 4.0 invoices of a receiver, newest first, and the
--- number of pages in PageCount (evdeRia.clsFacturacion.DSFacturasPorEmisorYReceptor; clsUUIDEmisorCliente frmUUIDEmisorCliente, "V").
+-- number of pages in PageCount (evdeRia.clsFacturacion.DSFacturasPorEmisorYReceptor; clsUUIDEmisorCliente.frmUUIDEmisorCliente, "V").
 -- Almacen and Caja go out as text: the picker compares those grid cells with "" before keeping them.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_FacturasPorEmisorYReceptor(IN PageSize INT, IN PageNumber INT, OUT PageCount INT, IN Receptor INT)

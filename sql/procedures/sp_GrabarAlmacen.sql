@@ -1,5 +1,5 @@
 -- Adds a store with its number, user and date; its data follow through sp_GrabarAlmacenParte1..9
--- (evdeRia.clsMantAlmacenes.GrabarAlmacen, norraNix ucAlmacen). Status row: Resultado 'OK' and the number in Llave,
+-- (evdeRia.clsMantAlmacenes.GrabarAlmacen, norraNix.ucAlmacen). Status row: Resultado 'OK' and the number in Llave,
 -- or 'ERROR' with the message in "Codigo de error" (the number is taken, ...).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarAlmacen(IN Almacen INT, IN Usuario VARCHAR(15), IN FechaDeActualizacion VARCHAR(10))

@@ -1,4 +1,4 @@
--- Adds a bank account to a store (evdeRia.clsMantAlmacenes.GrabarCuentaFinanciera, norraNix frmAgregarCuentasFinancieras).
+-- Adds a bank account to a store (evdeRia.clsMantAlmacenes.GrabarCuentaFinanciera, norraNix.frmAgregarCuentasFinancieras).
 -- Status row: Resultado 'OK' and the account's number in Registro.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarAlmacenCuentaFinanciera(IN Almacen INT, IN Banco VARCHAR(3), IN RFC VARCHAR(13), IN Cuenta VARCHAR(50))

@@ -1,4 +1,4 @@
--- Rewrites a store's name, address, phones, web, e-mail, active and issuer-only flags, start date, user and date (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte1, norraNix ucAlmacen).
+-- Rewrites a store's name, address, phones, web, e-mail, active and issuer-only flags, start date, user and date (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte1, norraNix.ucAlmacen).
 -- Status row: Resultado 'OK', or 'NOK' when the store does not exist. FechaDeActualizacion is a date that SqlClient
 -- writes as text in the program's culture (es-MX: dd/MM/yyyy).
 DELIMITER //

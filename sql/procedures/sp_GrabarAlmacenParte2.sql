@@ -1,4 +1,4 @@
--- Rewrites a store's document numbers and series (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte2, norraNix ucAlmacen).
+-- Rewrites a store's document numbers and series (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte2, norraNix.ucAlmacen).
 -- Status row: Resultado 'OK', or 'NOK' when the store does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarAlmacenParte2(IN Almacen INT, IN ConsecutivoDeCotizaciones DOUBLE,

@@ -1,4 +1,4 @@
--- Rewrites a store's report folders, invoice forms, user groups, points, price-change authorisation and quotation format (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte3, norraNix ucAlmacen).
+-- Rewrites a store's report folders, invoice forms, user groups, points, price-change authorisation and quotation format (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte3, norraNix.ucAlmacen).
 -- Status row: Resultado 'OK', or 'NOK' when the store does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarAlmacenParte3(IN Almacen INT, IN RutaDeReportes VARCHAR(100),

@@ -1,4 +1,4 @@
--- Rewrites a store's product entry and exit movements and the customer discount flags (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte4, norraNix ucAlmacen).
+-- Rewrites a store's product entry and exit movements and the customer discount flags (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte4, norraNix.ucAlmacen).
 -- Status row: Resultado 'OK', or 'NOK' when the store does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarAlmacenParte4(IN Almacen INT, IN TipoDeMovimientoParaEntradaDeProductos INT,

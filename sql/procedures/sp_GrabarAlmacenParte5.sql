@@ -1,4 +1,4 @@
--- Rewrites a store's sale and sale-cancellation movements and the password for deleting in the register (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte5, norraNix ucAlmacen).
+-- Rewrites a store's sale and sale-cancellation movements and the password for deleting in the register (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte5, norraNix.ucAlmacen).
 -- Status row: Resultado 'OK', or 'NOK' when the store does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarAlmacenParte5(IN Almacen INT, IN TipoDeMovimientoParaSalidaPorVenta INT,

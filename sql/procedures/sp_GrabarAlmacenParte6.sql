@@ -1,4 +1,4 @@
--- Rewrites a store's physical-inventory movements (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte6, norraNix ucAlmacen).
+-- Rewrites a store's physical-inventory movements (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte6, norraNix.ucAlmacen).
 -- Status row: Resultado 'OK', or 'NOK' when the store does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarAlmacenParte6(IN Almacen INT,

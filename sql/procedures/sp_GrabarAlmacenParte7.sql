@@ -1,4 +1,4 @@
--- Rewrites a store's transfer movements (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte7, norraNix ucAlmacen).
+-- Rewrites a store's transfer movements (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte7, norraNix.ucAlmacen).
 -- Status row: Resultado 'OK', or 'NOK' when the store does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarAlmacenParte7(IN Almacen INT, IN TipoDeMovimientoParaSalidaPorTraspaso INT,

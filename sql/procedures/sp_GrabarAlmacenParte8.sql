@@ -1,4 +1,4 @@
--- Rewrites a store's quotation and credit-note letterheads and legends, method of inventory, printers and decimals (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte8, norraNix ucAlmacen).
+-- Rewrites a store's quotation and credit-note letterheads and legends, method of inventory, printers and decimals (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte8, norraNix.ucAlmacen).
 -- Status row: Resultado 'OK', or 'NOK' when the store does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarAlmacenParte8(IN Almacen INT, IN MembreteDeCotizaciones INT,

@@ -1,4 +1,4 @@
--- Rewrites a store's invoicing folders, CSD key, certificate and PFX, fiscal regime and generic customer (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte9, norraNix ucAlmacen).
+-- Rewrites a store's invoicing folders, CSD key, certificate and PFX, fiscal regime and generic customer (evdeRia.clsMantAlmacenes.RegrabarAlmacenParte9, norraNix.ucAlmacen).
 -- Status row: Resultado 'OK', or 'NOK' when the store does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarAlmacenParte9(IN Almacen INT, IN RutaDeUtilerias VARCHAR(254),

@@ -1,5 +1,5 @@
 -- Adds a register to a store; the database gives the next number of that store (evdeRia.clsMantCajas.GrabarDatosCaja,
--- aviCajas ucCajas). Status row: Resultado 'OK' and the new register in Llave, or 'ERROR' with the message in "Codigo de error".
+-- aviCajas.ucCajas). Status row: Resultado 'OK' and the new register in Llave, or 'ERROR' with the message in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarCaja(IN Almacen INT, IN ImprimirTicket INT, IN Membrete INT, IN Leyenda INT, IN MembreteDeNotaDeCredito INT,
     IN LeyendaDeNotaDeCredito INT, IN MembreteDeValeDeCaja INT, IN LeyendaDeValeDeCaja INT, IN MembreteDeCotizacion INT,

@@ -1,4 +1,4 @@
--- Adds a customer with the next free number (evdeRia.clsMantClientes.GrabarCliente, brireBex ucClientes); answers
+-- Adds a customer with the next free number (evdeRia.clsMantClientes.GrabarCliente, brireBex.ucClientes); answers
 -- Resultado 'OK' and the number in Cliente. No host customer (0) is kept as none.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarCliente(IN RFC VARCHAR(15), IN Nombre VARCHAR(254), IN RegimenDeCapital VARCHAR(30),

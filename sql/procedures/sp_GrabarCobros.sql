@@ -1,4 +1,4 @@
--- Adds an instalment to a credit (evdeRia.clsMantCXC.GrabarCobros; clsVentas ucCaja.RegistrarVenta, one per instalment of
+-- Adds an instalment to a credit (evdeRia.clsMantCXC.GrabarCobros; clsVentas.ucCaja.RegistrarVenta, one per instalment of
 -- clsCapturarPago's schedule after sp_GrabarCuentasPorCobrar): due on FechaDeCobro (yyyy-MM-dd, as syroLia compares it) for
 -- ImporteDelCobro, and what was paid on it (the down payment, paid with the sale: amount, date and hour), with the invoice it
 -- was paid on, who recorded it and when. The customer is the credit's. Status row: Resultado 'OK' or 'NOK' with "Codigo de

@@ -1,5 +1,5 @@
 -- Opens a new quotation in a store: the header with the next quotation number of the store, today's date and time and the
--- user (evdeRia.clsMantCotizaciones.GrabarCotizacion; clsVentas ucCotizador with the first line of a quotation). Status
+-- user (evdeRia.clsMantCotizaciones.GrabarCotizacion; clsVentas.ucCotizador with the first line of a quotation). Status
 -- row: Resultado 'OK' with the number in Operacion, or 'NOK' with "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarCotizacion(IN Almacen INT, IN Usuario VARCHAR(15))

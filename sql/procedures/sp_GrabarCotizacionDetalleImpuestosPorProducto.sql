@@ -1,5 +1,5 @@
 -- Writes one tax of a line of a quotation (evdeRia.clsMantCotizaciones.GrabarDetalleDeImpuestosPorProducto, through
--- clsVentas clsRegistrarProductoSP.ProcesarCotizacion). Status row: Resultado 'OK', or 'NOK' with "Codigo de error".
+-- clsVentas.clsRegistrarProductoSP.ProcesarCotizacion). Status row: Resultado 'OK', or 'NOK' with "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarCotizacionDetalleImpuestosPorProducto(IN Almacen INT, IN Operacion BIGINT, IN Secuencia INT,
     IN Base DOUBLE, IN TipoDeImpuesto CHAR(1), IN Impuesto VARCHAR(50), IN Tasa DOUBLE, IN Importe DOUBLE, IN ClaveImpuesto VARCHAR(3),

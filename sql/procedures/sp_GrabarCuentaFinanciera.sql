@@ -1,4 +1,4 @@
--- Adds a bank account to a customer (evdeRia.clsMantClientes.GrabarCuentaFinanciera, brireBex frmAgregarCuentasFinancieras).
+-- Adds a bank account to a customer (evdeRia.clsMantClientes.GrabarCuentaFinanciera, brireBex.frmAgregarCuentasFinancieras).
 -- Status row: Resultado 'OK' and the account's number in Registro.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarCuentaFinanciera(IN Cliente INT, IN Banco VARCHAR(3), IN RFC VARCHAR(13), IN Cuenta VARCHAR(50))

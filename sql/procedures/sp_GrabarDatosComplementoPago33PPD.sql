@@ -1,5 +1,5 @@
 -- A payment (Pago node of the complement Pagos 1.0) of a customer's CFDI 3.3 payment receipt (evdeRia.clsMantCFDI33PPD.
--- GrabarDatosComplementoPago33PPD, clsFactura clsFactura33PPD): date and hour, SAT c_FormaPago, currency and rate, amount, operation
+-- GrabarDatosComplementoPago33PPD, clsFactura.clsFactura33PPD): date and hour, SAT c_FormaPago, currency and rate, amount, operation
 -- number, accounts and SPEI chain. It takes the customer's next payment number, which clsFactura hands to the document it pays. Status
 -- row: Resultado 'OK' with NumeroDePago, or 'ERROR' with the message in "Codigo de error".
 DELIMITER //

@@ -1,5 +1,5 @@
 -- A payment (Pago node of the payment complement 2.0) of a customer's CFDI 4.0 receipt (evdeRia.clsMantCFDI40PPD.
--- GrabarDatosComplementoPago40PPD, clsFactura clsFactura40PPD): date and hour, SAT c_FormaPago, currency and rate, amount, operation
+-- GrabarDatosComplementoPago40PPD, clsFactura.clsFactura40PPD): date and hour, SAT c_FormaPago, currency and rate, amount, operation
 -- number, accounts and SPEI chain. It takes the customer's next payment number, which clsFactura hands to the document and taxes that
 -- hang off it. Status row: Resultado 'OK' with NumeroDePago, or 'ERROR' with the message in "Codigo de error".
 DELIMITER //

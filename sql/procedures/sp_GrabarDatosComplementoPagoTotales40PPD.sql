@@ -1,5 +1,5 @@
 -- The totals of the payment complement 2.0 of a CFDI 4.0 receipt of a credit instalment (evdeRia.clsMantCFDI40PPD.
--- GrabarDatosComplementoPagoTotales40PPD, clsFactura clsFactura40PPD). Status row as sp_GrabarDatosComprobante40PPD.
+-- GrabarDatosComplementoPagoTotales40PPD, clsFactura.clsFactura40PPD). Status row as sp_GrabarDatosComprobante40PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosComplementoPagoTotales40PPD(IN Credito INT, IN NumeroDeAbono INT, IN TotalRetencionesIVA DOUBLE,
     IN TotalRetencionesISR DOUBLE, IN TotalRetencionesIEPS DOUBLE, IN TotalTrasladosBaseIVA16 DOUBLE, IN TotalTrasladosImpuestoIVA16 DOUBLE,

@@ -1,4 +1,4 @@
--- Starts the record of a stamped CFDI 3.3 of a sale or transfer (evdeRia.clsMantCFDI33.GrabarDatosComprobante33, clsFactura clsFactura33):
+-- Starts the record of a stamped CFDI 3.3 of a sale or transfer (evdeRia.clsMantCFDI33.GrabarDatosComprobante33, clsFactura.clsFactura33):
 -- what an earlier record of the same comprobante held goes, and its header row is made; the sp_Regrabar...33 and sp_Grabar...33
 -- calls fill it. Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error".
 DELIMITER //

@@ -1,5 +1,5 @@
 -- Starts the record of the stamped CFDI 3.3 payment receipt of an instalment (evdeRia.clsMantCFDI33PPD.GrabarDatosComprobante33PPD,
--- clsFactura clsFactura33PPD): what an earlier record of it held goes, and its header row is made. Status row: Resultado 'OK', or 'ERROR'
+-- clsFactura.clsFactura33PPD): what an earlier record of it held goes, and its header row is made. Status row: Resultado 'OK', or 'ERROR'
 -- with the message in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosComprobante33PPD(IN Credito INT, IN NumeroDeAbono INT)

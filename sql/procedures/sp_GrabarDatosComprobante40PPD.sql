@@ -1,5 +1,5 @@
 -- Starts the record of a stamped CFDI 4.0 payment receipt of a credit instalment (evdeRia.clsMantCFDI40PPD.GrabarDatosComprobante40PPD,
--- clsFactura clsFactura40PPD; syroLia): what an earlier record of the same instalment held goes (its concept, relations, and the
+-- clsFactura.clsFactura40PPD; syroLia): what an earlier record of the same instalment held goes (its concept, relations, and the
 -- payments with their documents and taxes), and its header row is made; the sp_Regrabar...40PPD and sp_Grabar...40PPD calls fill it.
 -- Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error".
 DELIMITER //

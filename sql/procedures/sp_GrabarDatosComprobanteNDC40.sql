@@ -1,4 +1,4 @@
--- Starts the record of the stamped CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.GrabarDatosComprobanteNDC40, clsFactura clsNotaDeCredito40):
+-- Starts the record of the stamped CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.GrabarDatosComprobanteNDC40, clsFactura.clsNotaDeCredito40):
 -- what an earlier record of the same note held goes, and its header row is made; the sp_Regrabar...NDC40 and sp_Grabar...NDC40 calls
 -- fill it. Status row: Resultado 'OK', or 'ERROR' with the message in "Codigo de error".
 DELIMITER //

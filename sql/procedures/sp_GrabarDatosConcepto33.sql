@@ -1,4 +1,4 @@
--- One concept of a CFDI 3.3 of a sale (evdeRia.clsMantCFDI33.GrabarDatosConcepto33, clsFactura clsFactura33). Status row as
+-- One concept of a CFDI 3.3 of a sale (evdeRia.clsMantCFDI33.GrabarDatosConcepto33, clsFactura.clsFactura33). Status row as
 -- sp_GrabarDatosComprobante33.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosConcepto33(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,

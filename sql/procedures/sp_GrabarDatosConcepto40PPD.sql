@@ -1,5 +1,5 @@
 -- A concept of a CFDI 4.0 payment receipt of a credit instalment (evdeRia.clsMantCFDI40PPD.GrabarDatosConcepto40PPD,
--- clsFactura clsFactura40PPD). Status row as sp_GrabarDatosComprobante40PPD.
+-- clsFactura.clsFactura40PPD). Status row as sp_GrabarDatosComprobante40PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosConcepto40PPD(IN Credito INT, IN NumeroDeAbono INT, IN Secuencia INT, IN ClaveProdServ VARCHAR(8),
     IN Cantidad DOUBLE, IN ClaveUnidad VARCHAR(5), IN Descripcion VARCHAR(1000), IN ValorUnitario DOUBLE, IN Importe DOUBLE, IN ObjetoImp VARCHAR(2))

@@ -1,4 +1,4 @@
--- One concept of the CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.GrabarDatosConceptoNDC40, clsFactura clsNotaDeCredito40). Status row as
+-- One concept of the CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.GrabarDatosConceptoNDC40, clsFactura.clsNotaDeCredito40). Status row as
 -- sp_GrabarDatosComprobanteNDC40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosConceptoNDC40(IN NotaDeCredito INT,

@@ -1,4 +1,4 @@
--- The document a payment of a CFDI 4.0 receipt pays (evdeRia.clsMantCFDI40PPD.GrabarDatosDoctoRelacionado40PPD, clsFactura clsFactura40PPD):
+-- The document a payment of a CFDI 4.0 receipt pays (evdeRia.clsMantCFDI40PPD.GrabarDatosDoctoRelacionado40PPD, clsFactura.clsFactura40PPD):
 -- the sale invoice's UUID, series and folio, currency and equivalence, balance before, amount paid, balance after and SAT
 -- c_ObjetoImp; the receipt of the instalment (Credito, NumeroDeAbono) keeps the payment's number. Status row as
 -- sp_GrabarDatosComprobante40PPD.

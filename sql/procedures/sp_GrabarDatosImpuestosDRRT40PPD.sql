@@ -1,5 +1,5 @@
 -- Records a tax (withheld R or transferred T) of the document a payment of a CFDI 4.0 receipt pays (ImpuestosDR; evdeRia.clsMantCFDI40PPD.GrabarDatosImpuestosDRRT40PPD,
--- clsFactura clsFactura40PPD) in ImpuestoPago40PPD, Nivel 'DR': base, SAT c_Impuesto name and key, c_TipoFactor, rate, amount and
+-- clsFactura.clsFactura40PPD) in ImpuestoPago40PPD, Nivel 'DR': base, SAT c_Impuesto name and key, c_TipoFactor, rate, amount and
 -- percentage. Status row as sp_GrabarDatosComprobante40PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosImpuestosDRRT40PPD(IN Cliente INT, IN NumeroDePago INT, IN Secuencia INT, IN Base DOUBLE,

@@ -1,4 +1,4 @@
--- One tax of a concept of the CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.GrabarDatosImpuestosNDCRT40, clsFactura clsNotaDeCredito40):
+-- One tax of a concept of the CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.GrabarDatosImpuestosNDCRT40, clsFactura.clsNotaDeCredito40):
 -- TipoDeImpuesto R or T. Status row as sp_GrabarDatosComprobanteNDC40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosImpuestosNDCRT40(IN NotaDeCredito INT,

@@ -1,5 +1,5 @@
 -- Records a withheld tax of a payment of a CFDI 4.0 receipt (ImpuestosP RetencionP; evdeRia.clsMantCFDI40PPD.GrabarDatosImpuestosRPRT40PPD,
--- clsFactura clsFactura40PPD) in ImpuestoPago40PPD, Nivel 'P': SAT c_Impuesto name and key, amount and percentage. Status row as
+-- clsFactura.clsFactura40PPD) in ImpuestoPago40PPD, Nivel 'P': SAT c_Impuesto name and key, amount and percentage. Status row as
 -- sp_GrabarDatosComprobante40PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosImpuestosRPRT40PPD(IN Cliente INT, IN NumeroDePago INT, IN Secuencia INT, IN TipoDeImpuesto CHAR(1),

@@ -1,4 +1,4 @@
--- One tax of a concept of a CFDI 3.3 of a sale (evdeRia.clsMantCFDI33.GrabarDatosImpuestosRT33, clsFactura clsFactura33): TipoDeImpuesto
+-- One tax of a concept of a CFDI 3.3 of a sale (evdeRia.clsMantCFDI33.GrabarDatosImpuestosRT33, clsFactura.clsFactura33): TipoDeImpuesto
 -- R or T. Status row as sp_GrabarDatosComprobante33.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosImpuestosRT33(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,

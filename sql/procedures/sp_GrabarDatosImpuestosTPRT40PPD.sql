@@ -1,5 +1,5 @@
 -- Records a transferred tax of a payment of a CFDI 4.0 receipt (ImpuestosP TrasladoP; evdeRia.clsMantCFDI40PPD.GrabarDatosImpuestosTPRT40PPD,
--- clsFactura clsFactura40PPD) in ImpuestoPago40PPD, Nivel 'P': base, SAT c_Impuesto name and key, c_TipoFactor, rate, amount and
+-- clsFactura.clsFactura40PPD) in ImpuestoPago40PPD, Nivel 'P': base, SAT c_Impuesto name and key, c_TipoFactor, rate, amount and
 -- percentage. Status row as sp_GrabarDatosComprobante40PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarDatosImpuestosTPRT40PPD(IN Cliente INT, IN NumeroDePago INT, IN Secuencia INT, IN Base DOUBLE,

@@ -1,5 +1,5 @@
 -- Adds a document (cheque, card, transfer) handed in a payment of a sale (evdeRia.clsMantPagos.GrabarDocumentoDePago;
--- clsVentas ucCaja.RegistrarVenta, one per document of clsCapturarPago's payment dialog, after sp_GrabarPago has counted their sum):
+-- clsVentas.ucCaja.RegistrarVenta, one per document of clsCapturarPago's payment dialog, after sp_GrabarPago has counted their sum):
 -- a row of AVI025DOC after the payment's others, with its SAT c_FormaPago (two digits, as clsFactura writes it in the CFDI), the
 -- issuing bank's name and number, the document and its value, the receiving bank's number (the dialog's Institución) and the
 -- SPEI / account data of the payment complement. The fields AVI025DOC has no column for (operation date and hour, SPEI key,

@@ -1,4 +1,4 @@
--- Stores the PDF, XML and extra XML of an invoice in FacturaPDFyXML (clsLevantaPDFXML frmLevantarPDFyXMLSP process I through evdeRia clsMantCFDI32/33/40.GrabarPDFyXML3x/40, clsMantNDC40.GrabarPDFyXML40).
+-- Stores the PDF, XML and extra XML of an invoice in FacturaPDFyXML (clsLevantaPDFXML.frmLevantarPDFyXMLSP process I through evdeRia.clsMantCFDI32/33/40.GrabarPDFyXML3x/40, clsMantNDC40.GrabarPDFyXML40).
 -- A name or file sent as NULL keeps what is stored (a cancellation sends only its XML). Status row: Resultado 'OK', or
 -- 'ERROR' with the message in "Codigo de error".
 DELIMITER //

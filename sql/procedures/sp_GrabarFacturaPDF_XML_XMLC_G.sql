@@ -1,4 +1,4 @@
--- Stores the PDF, XML and extra XML of a global invoice in FacturaPDFyXMLG (clsLevantaPDFXML frmLevantarPDFyXMLSP process G through evdeRia clsMantCFDI33G/40G, clsMantCFDI40.GrabarPDFyXML40G).
+-- Stores the PDF, XML and extra XML of a global invoice in FacturaPDFyXMLG (clsLevantaPDFXML.frmLevantarPDFyXMLSP process G through evdeRia.clsMantCFDI33G/40G, clsMantCFDI40.GrabarPDFyXML40G).
 -- A name or file sent as NULL keeps what is stored (a cancellation sends only its XML). Status row: Resultado 'OK', or
 -- 'ERROR' with the message in "Codigo de error".
 DELIMITER //

@@ -1,4 +1,4 @@
--- Stores the PDF, XML and extra XML of a payment receipt in FacturaPDFyXMLPPD (clsLevantaPDFXML frmLevantarPDFyXMLSP process P through evdeRia clsMantCFDI33PPD/40PPD.GrabarPDFyXML33PPD/40PPD).
+-- Stores the PDF, XML and extra XML of a payment receipt in FacturaPDFyXMLPPD (clsLevantaPDFXML.frmLevantarPDFyXMLSP process P through evdeRia.clsMantCFDI33PPD/40PPD.GrabarPDFyXML33PPD/40PPD).
 -- A name or file sent as NULL keeps what is stored (a cancellation sends only its XML). Status row: Resultado 'OK', or
 -- 'ERROR' with the message in "Codigo de error".
 DELIMITER //

@@ -1,4 +1,4 @@
--- Adds a group; the database gives the number (evdeRia.clsMantGrupos.GrabarGrupo, aviAutGruposYUsuarios frmGrupos). Status row:
+-- Adds a group; the database gives the number (evdeRia.clsMantGrupos.GrabarGrupo, aviAutGruposYUsuarios.frmGrupos). Status row:
 -- Resultado 'OK' and the new number in Llave, or 'NOK' with the reason in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarGrupo(IN Descripcion VARCHAR(60))

@@ -1,4 +1,4 @@
--- The InformacionGlobal of the CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.GrabarInformacionGlobalNDC40, clsFactura clsNotaDeCredito40).
+-- The InformacionGlobal of the CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.GrabarInformacionGlobalNDC40, clsFactura.clsNotaDeCredito40).
 -- Status row as sp_GrabarDatosComprobanteNDC40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarInformacionGlobalNDC40(IN NotaDeCredito INT,

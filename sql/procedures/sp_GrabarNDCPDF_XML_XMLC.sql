@@ -1,4 +1,4 @@
--- Stores the PDF, XML and extra XML of a credit note in NDCPDFyXML (clsLevantaPDFXML frmLevantarPDFyXMLSP process E through evdeRia clsMantCFDI33.GrabarNDCPDFyXML33, clsMantCFDI40.GrabarNDCPDFyXML40).
+-- Stores the PDF, XML and extra XML of a credit note in NDCPDFyXML (clsLevantaPDFXML.frmLevantarPDFyXMLSP process E through evdeRia.clsMantCFDI33.GrabarNDCPDFyXML33, clsMantCFDI40.GrabarNDCPDFyXML40).
 -- A name or file sent as NULL keeps what is stored (a cancellation sends only its XML). Status row: Resultado 'OK', or
 -- 'ERROR' with the message in "Codigo de error".
 DELIMITER //

@@ -1,4 +1,4 @@
--- Records the payment taken at the register for a sale (evdeRia.clsMantPagos.GrabarPago; clsVentas ucCaja.RegistrarVenta
+-- Records the payment taken at the register for a sale (evdeRia.clsMantPagos.GrabarPago; clsVentas.ucCaja.RegistrarVenta
 -- with Consecutivo 0): what was due, what was handed in cash, vouchers, foreign currency, documents and credit notes, and
 -- the change; a payment taken again replaces it. MetodoDePago (SAT PUE / PPD) is not kept: sp_DatosPago gives it from the
 -- sale. Status row: Resultado 'OK', or 'NOK' with "Codigo de error".

@@ -1,4 +1,4 @@
--- Records the payment of an instalment (evdeRia.clsMantPagos.GrabarPagoPorAbonoAlCredito; syroLia ucCXCDiaria): the payment row of
+-- Records the payment of an instalment (evdeRia.clsMantPagos.GrabarPagoPorAbonoAlCredito; syroLia.ucCXCDiaria): the payment row of
 -- the credit's sale in AVI025PAG (Consecutivo = the instalment number; a payment taken again replaces it, with its foreign
 -- currency and documents) with what was due, the cash and vouchers handed and the change; the instalment gets what was paid on
 -- it, at most what was due. The currency and documents come after through sp_GrabarPagoPorAbonoME / ...Documentos. MetodoDePago

@@ -1,4 +1,4 @@
--- Adds the foreign currency handed for an instalment (evdeRia.clsMantPagos.GrabarPagoPorAbonoME; syroLia ucCXCDiaria, after
+-- Adds the foreign currency handed for an instalment (evdeRia.clsMantPagos.GrabarPagoPorAbonoME; syroLia.ucCXCDiaria, after
 -- sp_GrabarPagoPorAbonoAlCredito, one per currency line of clsCapturarPago's payment dialog): the next line of the instalment's payment
 -- (AVI025PME), Importe in the currency whose SAT code (AVI011MON.Clave) or, lacking one, number is Moneda, at TipoDeCambio,
 -- worth ValorMXN pesos, which the payment row adds to its foreign currency and total paid, as the register's sale keeps them;

@@ -1,4 +1,4 @@
--- One CFDI that a CFDI 3.3 of a sale relates to (evdeRia.clsMantCFDI33.GrabarUUIDRelacionados33, clsFactura clsFactura33). Status row as
+-- One CFDI that a CFDI 3.3 of a sale relates to (evdeRia.clsMantCFDI33.GrabarUUIDRelacionados33, clsFactura.clsFactura33). Status row as
 -- sp_GrabarDatosComprobante33.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarUUIDRelacionados33(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,

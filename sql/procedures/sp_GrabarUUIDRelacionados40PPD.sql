@@ -1,5 +1,5 @@
 -- A CFDI that a CFDI 4.0 payment receipt of a credit instalment relates to (evdeRia.clsMantCFDI40PPD.GrabarUUIDRelacionados40PPD,
--- clsFactura clsFactura40PPD): its place in the list, SAT c_TipoRelacion and UUID. Status row as sp_GrabarDatosComprobante40PPD.
+-- clsFactura.clsFactura40PPD): its place in the list, SAT c_TipoRelacion and UUID. Status row as sp_GrabarDatosComprobante40PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarUUIDRelacionados40PPD(IN Credito INT, IN NumeroDeAbono INT, IN Secuencia INT, IN TipoDeRelacion VARCHAR(2),
     IN UUID VARCHAR(50))

@@ -1,4 +1,4 @@
--- One invoice that the CFDI 4.0 of a credit note relates to (evdeRia.clsMantNDC40.GrabarUUIDRelacionadosNDC40, clsFactura clsNotaDeCredito40).
+-- One invoice that the CFDI 4.0 of a credit note relates to (evdeRia.clsMantNDC40.GrabarUUIDRelacionadosNDC40, clsFactura.clsNotaDeCredito40).
 -- Status row as sp_GrabarDatosComprobanteNDC40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarUUIDRelacionadosNDC40(IN NotaDeCredito INT,

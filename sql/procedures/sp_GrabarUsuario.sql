@@ -1,4 +1,4 @@
--- Adds a user to a group; the database gives the number (evdeRia.clsMantUsuarios.GrabarUsuario, aviAutGruposYUsuarios frmUsuarios).
+-- Adds a user to a group; the database gives the number (evdeRia.clsMantUsuarios.GrabarUsuario, aviAutGruposYUsuarios.frmUsuarios).
 -- Status row: Resultado 'OK' and the new number in Llave, or 'NOK' with the reason in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_GrabarUsuario(IN Grupo INT, IN Perfil VARCHAR(15), IN Nombre VARCHAR(100), IN Ubicacion VARCHAR(100))

@@ -1,5 +1,5 @@
 -- Opens a new sale at a register: the header with the next operation number of the store and register, today's date
--- and time and the cashier (evdeRia.clsMantOpCaja.GrabarVenta; clsVentas ucCaja asks for it with the first line of a
+-- and time and the cashier (evdeRia.clsMantOpCaja.GrabarVenta; clsVentas.ucCaja asks for it with the first line of a
 -- sale, or when a quotation becomes a sale). The number is today's yyyyMMdd and a four-digit count (brariLia reads the
 -- sale's date from its first eight digits), or the register's last number plus one when that is higher. Status row:
 -- Resultado 'OK' with the number in Operacion, or 'NOK' with "Codigo de error".

@@ -1,6 +1,6 @@
 -- Writes one line of a sale, adding it or replacing the one with its sequence, and brings the sale's totals up to its
 -- lines: amount without taxes, discount, taxes and exempt contribution of the lines whose value counts (Valor
--- significativo) (evdeRia.clsMantOpCaja.GrabarVentaDetalle, through clsVentas clsRegistrarProductoSP.ProcesarVenta).
+-- significativo) (evdeRia.clsMantOpCaja.GrabarVentaDetalle, through clsVentas.clsRegistrarProductoSP.ProcesarVenta).
 -- PrecioUnitario is without taxes, PrecioUnitarioCImp with them; the line keeps the currency it is sold in (TipoDeMoneda),
 -- the product's SAT keys are read from the product itself. The line takes its quantity out of the store's stock
 -- (AVI010EXI), and a line written again gives back what it took, as a cancelled sale gives its lines back

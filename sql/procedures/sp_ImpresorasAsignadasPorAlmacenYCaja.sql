@@ -1,5 +1,5 @@
 -- The printers of a register, one row per kind of print that the register keeps (tickets, notes, invoices), with
--- the register's choice where it has one (evdeRia.clsMantImpresoras.ListaDeImpresorasAsignadas, aviCajas ucCajas); a
+-- the register's choice where it has one (evdeRia.clsMantImpresoras.ListaDeImpresorasAsignadas, aviCajas.ucCajas); a
 -- register not yet saved gets the kinds with no printer.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ImpresorasAsignadasPorAlmacenYCaja(IN Almacen INT, IN Caja INT)

@@ -1,5 +1,5 @@
 -- The invoices (type I, Comprobante40) that the lines of a credit note credit, by their UUID (table FOrigenI of
--- evdeRia.clsFacturacion.DSDatosParaNotaDeCredito40, clsFactura clsNotaDeCredito40: the first row's Moneda, TipoCambio and Decimales,
+-- evdeRia.clsFacturacion.DSDatosParaNotaDeCredito40, clsFactura.clsNotaDeCredito40: the first row's Moneda, TipoCambio and Decimales,
 -- two for the currencies these invoices use).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_InformacionFacturasOrigenTipoI(IN NotaDeCredito INT)

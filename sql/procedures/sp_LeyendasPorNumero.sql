@@ -1,4 +1,4 @@
--- All legends by number (evdeRia.clsConsLeyendas.ConsultaLeyendasPorNumero; aviCajas ucCajas fills its legend combos).
+-- All legends by number (evdeRia.clsConsLeyendas.ConsultaLeyendasPorNumero; aviCajas.ucCajas fills its legend combos).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_LeyendasPorNumero()
 BEGIN

@@ -1,5 +1,5 @@
 -- Every price list with its general percentage, the sign applied (evdeRia.clsMantListasDePrecios.
--- ConsultaListasDePreciosCaracteristicasGenerales): aviListasDePrecios ucListasDePrecios fills its list combo by Lista and charts Porcentaje.
+-- ConsultaListasDePreciosCaracteristicasGenerales): aviListasDePrecios.ucListasDePrecios fills its list combo by Lista and charts Porcentaje.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ListaDePreciosCaracteristicasGenerales()
 BEGIN

@@ -1,4 +1,4 @@
--- All letterheads by number (evdeRia.clsConsMembretes.ConsultaMembretesPorNumero; aviCajas ucCajas fills its letterhead combos).
+-- All letterheads by number (evdeRia.clsConsMembretes.ConsultaMembretesPorNumero; aviCajas.ucCajas fills its letterhead combos).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_MembretesPorNumero()
 BEGIN

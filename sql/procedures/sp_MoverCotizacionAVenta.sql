@@ -1,6 +1,6 @@
 -- Makes a quotation of the store the sale Operacion of the register (opened by sp_GrabarVenta): its customer, seller and
 -- lines, with their taxes (as the taxes of the catalogue, AVI015IMP, with their kind, SAT key and rate), and the sale's
--- totals (evdeRia.clsMantOpCaja.MoverCotizacionAVenta; clsVentas ucCaja when a quotation is loaded); the lines take
+-- totals (evdeRia.clsMantOpCaja.MoverCotizacionAVenta; clsVentas.ucCaja when a quotation is loaded); the lines take
 -- their quantities out of the store's stock (AVI010EXI), as sp_GrabarVentaDetalle does. The quotation stays.
 -- Status row: Resultado 'OK', or 'NOK' with "Codigo de error".
 DELIMITER //

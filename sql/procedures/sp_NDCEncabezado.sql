@@ -1,5 +1,5 @@
 -- The lines of the letterhead (AVI020REN) that a register (AVI003CAJ) has for credit notes, "Membrete de nota de credito",
--- in order: table Membrete of briroVia clsRptNotaDeCredito.DSNotaDeCredito, the report's header (rptEncabezadoNDC).
+-- in order: table Membrete of briroVia.clsRptNotaDeCredito.DSNotaDeCredito, the report's header (rptEncabezadoNDC).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_NDCEncabezado(IN Almacen INT, IN Caja INT)
 BEGIN

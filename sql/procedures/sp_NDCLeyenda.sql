@@ -1,5 +1,5 @@
 -- The lines of the legend (AVI021REN) that a register (AVI003CAJ) has for credit notes, "Leyenda de nota de credito",
--- in order: table Leyenda of briroVia clsRptNotaDeCredito.DSNotaDeCredito, the report's foot (rptLeyendaNDC).
+-- in order: table Leyenda of briroVia.clsRptNotaDeCredito.DSNotaDeCredito, the report's foot (rptLeyendaNDC).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_NDCLeyenda(IN Almacen INT, IN Caja INT)
 BEGIN

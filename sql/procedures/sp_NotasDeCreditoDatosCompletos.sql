@@ -1,5 +1,5 @@
 -- One credit note (AVI027NDC) with its customer (AVI023CLI) and a row per line (AVI027NDD), or the header alone when it has
--- no lines: table Detalle of briroVia clsRptNotaDeCredito.DSNotaDeCredito, the body of the printed note. Almacen and
+-- no lines: table Detalle of briroVia.clsRptNotaDeCredito.DSNotaDeCredito, the body of the printed note. Almacen and
 -- Caja are the register that prints it (its letterhead and legend: sp_NDCEncabezado, sp_NDCLeyenda); AVI027NDC numbers the
 -- notes of every store, so the number alone finds it. No row when the note does not exist.
 DELIMITER //

@@ -1,5 +1,5 @@
 -- The taxes of the lines of a supplier's account, by line (evdeRia.clsMantCXP.ObtenerInformacionDeImpuestosPorNotaCXP,
--- jalsaRa ucCapturaDeProductos).
+-- jalsaRa.ucCapturaDeProductos).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ObtenerInformacionDeImpuestosPorCuentaCXP(IN Proveedor INT, IN Cuenta INT)
 BEGIN

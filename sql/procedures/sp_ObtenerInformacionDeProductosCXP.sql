@@ -1,5 +1,5 @@
 -- The product lines of a supplier's account in order, each with its total (quantity x unit price)
--- (evdeRia.clsMantCXP.ObtenerInformacionDeProductosCXP, jalsaRa ucCapturaDeProductos).
+-- (evdeRia.clsMantCXP.ObtenerInformacionDeProductosCXP, jalsaRa.ucCapturaDeProductos).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ObtenerInformacionDeProductosCXP(IN Proveedor INT, IN Cuenta INT)
 BEGIN

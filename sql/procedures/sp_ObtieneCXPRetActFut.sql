@@ -1,4 +1,4 @@
--- Accounts payable summary for a date (evdeRia.clsMantCXP.DSInformacionDeCXP table "Resumen", ConsultaAdeudosRHF; fendaRex ucCXPDiaria):
+-- Accounts payable summary for a date (evdeRia.clsMantCXP.DSInformacionDeCXP table "Resumen", ConsultaAdeudosRHF; fendaRex.ucCXPDiaria):
 -- unpaid scheduled amounts before, on and after Fecha (yyyy-MM-dd). An instalment is paid when it has an amount and a date of payment;
 -- a cancelled account (AVI045CXP.Estatus 1) owes nothing.
 DELIMITER //

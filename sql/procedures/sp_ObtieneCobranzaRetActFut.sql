@@ -1,4 +1,4 @@
--- Receivables summary for a date (evdeRia.clsMantCXC.DSInformacionDeCobranza table "Resumen"; syroLia ucCXCDiaria): what is still
+-- Receivables summary for a date (evdeRia.clsMantCXC.DSInformacionDeCobranza table "Resumen"; syroLia.ucCXCDiaria): what is still
 -- owed on pending instalments due before, on and after Fecha (yyyy-MM-dd). An instalment is pending until it is paid (amount
 -- and date of payment) and, when the credit's sale was invoiced (CFDI version), its payment complement is issued (series and
 -- folio), as syroLia's ObtenerInformacionDeAbono counts it.

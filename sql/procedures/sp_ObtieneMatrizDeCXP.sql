@@ -1,4 +1,4 @@
--- Accounts payable matrix (evdeRia.clsMantCXP.DSInformacionDeCXP table "Matriz", fendaRex ucCXPDiaria): one row per supplier
+-- Accounts payable matrix (evdeRia.clsMantCXP.DSInformacionDeCXP table "Matriz", fendaRex.ucCXPDiaria): one row per supplier
 -- account with unpaid instalments: Proveedor, Nombre, Cuenta, Saldo insoluto (unpaid total), Importe de abono and Operacion
 -- (amount and number of the next unpaid instalment), then one column per date with an unpaid instalment, named by the date
 -- (yyyy-MM-dd) and holding it where the account owes on that date, else ''. Fecha is the caller's date; every date is listed.

@@ -1,4 +1,4 @@
--- Receivables matrix (evdeRia.clsMantCXC.DSInformacionDeCobranza table "Matriz"; syroLia ucCXCDiaria): one row per credit with
+-- Receivables matrix (evdeRia.clsMantCXC.DSInformacionDeCobranza table "Matriz"; syroLia.ucCXCDiaria): one row per credit with
 -- pending instalments (pending as in sp_ObtieneCobranzaRetActFut): Cliente, Nombre, Credito, Saldo insoluto (what the credit
 -- still owes), Importe de abono (due on its next pending instalment), the CFDI version, series and folio of the sale's invoice
 -- ('' when not invoiced), then one column per date with a pending instalment, named by the date (yyyy-MM-dd) and holding it

@@ -1,4 +1,4 @@
--- Periods of time by name, with their days (evdeRia.clsConsPerTiempo.ConsultaPeriodosDeTiempoPorNombre; clsCapturarPago ucCapturaDePago).
+-- Periods of time by name, with their days (evdeRia.clsConsPerTiempo.ConsultaPeriodosDeTiempoPorNombre; clsCapturarPago.ucCapturaDePago).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_PeriodosDeTiempoPorNombre()
 BEGIN

@@ -1,5 +1,5 @@
 -- Every price-list percentage by list number, with its sign applied to Porcentaje (evdeRia.clsMantPorcGenerales.
--- ConsultaPorcGeneralesPorNumero): clsCapturarPrecios ucCapturarPrecios gives a product one row per list and charts the percentages.
+-- ConsultaPorcGeneralesPorNumero): clsCapturarPrecios.ucCapturarPrecios gives a product one row per list and charts the percentages.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_PorcGeneralesPorNumero()
 BEGIN

@@ -1,5 +1,5 @@
 -- The prices of a product for a sale, by list (tables LDP and LDPXPL of the AVI5m service's DSDatosProductoVenta, read by
--- clsVentas mdlProcesosGenerales.ArmaEstructuraParaMostrarPrecioDeVenta): every list where it has a price when
+-- clsVentas.mdlProcesosGenerales.ArmaEstructuraParaMostrarPrecioDeVenta): every list where it has a price when
 -- Cliente is null, else only the list assigned to that customer. The price includes the taxes.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_PreciosDelProductoParaVenta(IN Producto VARCHAR(50), IN Cliente INT)

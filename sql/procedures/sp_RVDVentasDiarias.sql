@@ -1,6 +1,6 @@
 -- Daily sales report (aviRptVentasDiarias: DSVentasDiarias.DSVentas, table "Reporte"): a row per sale of the store
 -- from FechaDesde to FechaHasta (yyyy/MM/dd), of one register and one customer or of all (0), invoiced (Facturadas 1:
--- a Numero de Factura), not invoiced (0) or both (2). Total as the sale shows it (garneLix ucVenta): amount plus taxes and
+-- a Numero de Factura), not invoiced (0) or both (2). Total as the sale shows it (garneLix.ucVenta): amount plus taxes and
 -- exempt contribution.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RVDVentasDiarias(IN Almacen INT, IN Caja INT, IN FechaDesde VARCHAR(10), IN FechaHasta VARCHAR(10),

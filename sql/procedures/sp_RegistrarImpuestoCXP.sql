@@ -1,4 +1,4 @@
--- Saves one tax of a line of a supplier's invoice (evdeRia.clsMantCXP.RegistrarImpuestosCXP, jalsaRa ucCapturaDeProductos,
+-- Saves one tax of a line of a supplier's invoice (evdeRia.clsMantCXP.RegistrarImpuestosCXP, jalsaRa.ucCapturaDeProductos,
 -- from the invoice's CFDI). Status row: Resultado 'OK' / 'NOK' with the error in "Codigo de error"; Llave is the line.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegistrarImpuestoCXP(IN Proveedor INT, IN Cuenta INT, IN Secuencia INT, IN Registro INT,

@@ -1,4 +1,4 @@
--- Rewrites the settings of one register (evdeRia.clsMantCajas.RegrabarDatosCaja, aviCajas ucCajas). Status row: Resultado 'OK',
+-- Rewrites the settings of one register (evdeRia.clsMantCajas.RegrabarDatosCaja, aviCajas.ucCajas). Status row: Resultado 'OK',
 -- or 'NOK' with the reason in "Codigo de error" (no such register); Llave is the register.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarCaja(IN Almacen INT, IN Caja INT, IN ImprimirTicket INT, IN Membrete INT, IN Leyenda INT, IN MembreteDeNotaDeCredito INT,

@@ -1,4 +1,4 @@
--- Changes a customer's data (evdeRia.clsMantClientes.RegrabarDatosCliente, brireBex ucClientes). Status row:
+-- Changes a customer's data (evdeRia.clsMantClientes.RegrabarDatosCliente, brireBex.ucClientes). Status row:
 -- Resultado 'OK', or 'NOK' when the customer does not exist. No host customer (0) is kept as none.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarCliente(IN Cliente INT, IN RFC VARCHAR(15), IN Nombre VARCHAR(254), IN Empresa INT,

@@ -1,4 +1,4 @@
--- Keeps (or clears, with NULL) a customer's photograph (evdeRia.clsMantClientes.RegrabarFotografia, brireBex ucClientes).
+-- Keeps (or clears, with NULL) a customer's photograph (evdeRia.clsMantClientes.RegrabarFotografia, brireBex.ucClientes).
 -- Status row: Resultado 'OK', or 'NOK' when the customer does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarClienteFotografia(IN Cliente INT, IN Fotografia LONGBLOB, IN ExtensionDeLaFoto VARCHAR(4))

@@ -1,5 +1,5 @@
 -- Marks an instalment of a credit as collected on a date and hour, by a user (evdeRia.clsMantPagos.RegrabarCobroPorAbonoAlCredito;
--- syroLia ucCXCDiaria, first step of a payment). Status row: Resultado 'OK', or 'NOK' (no such instalment, or an error in
+-- syroLia.ucCXCDiaria, first step of a payment). Status row: Resultado 'OK', or 'NOK' (no such instalment, or an error in
 -- "Codigo de error"); Llave is the instalment number.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarCobroPorAbonoAlCredito(IN Credito INT, IN NumeroDeAbono INT, IN FechaDeAbono VARCHAR(10),

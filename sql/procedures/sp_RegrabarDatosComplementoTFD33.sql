@@ -1,5 +1,5 @@
 -- The stamp (TimbreFiscalDigital), the QR image and the stamp's cadena original of a CFDI 3.3 of a sale
--- (evdeRia.clsMantCFDI33.RegrabarDatosComplementoTFD33, clsFactura clsFactura33). Status row as sp_GrabarDatosComprobante33.
+-- (evdeRia.clsMantCFDI33.RegrabarDatosComplementoTFD33, clsFactura.clsFactura33). Status row as sp_GrabarDatosComprobante33.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosComplementoTFD33(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,
     IN version VARCHAR(5), IN UUID VARCHAR(36), IN FechaTimbrado VARCHAR(19), IN RfcProvCertif VARCHAR(13), IN Leyenda VARCHAR(1000),

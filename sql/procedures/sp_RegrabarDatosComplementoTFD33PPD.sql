@@ -1,5 +1,5 @@
 -- The stamp (TimbreFiscalDigital), the QR image and the stamp's cadena original of the CFDI 3.3 payment receipt of an instalment
--- (evdeRia.clsMantCFDI33PPD.RegrabarDatosComplementoTFD33PPD, clsFactura clsFactura33PPD). Status row as sp_RegrabarDatosComprobante33PPD.
+-- (evdeRia.clsMantCFDI33PPD.RegrabarDatosComplementoTFD33PPD, clsFactura.clsFactura33PPD). Status row as sp_RegrabarDatosComprobante33PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosComplementoTFD33PPD(IN Credito INT, IN NumeroDeAbono INT, IN version VARCHAR(5),
     IN UUID VARCHAR(36), IN FechaTimbrado VARCHAR(19), IN RfcProvCertif VARCHAR(13), IN Leyenda VARCHAR(1000), IN selloCFD TEXT,

@@ -1,5 +1,5 @@
 -- The stamp (TimbreFiscalDigital), the QR image and the stamp's cadena original of a CFDI 4.0 payment receipt of a credit instalment
--- (evdeRia.clsMantCFDI40PPD.RegrabarDatosComplementoTFD40PPD, clsFactura clsFactura40PPD). Status row as sp_GrabarDatosComprobante40PPD.
+-- (evdeRia.clsMantCFDI40PPD.RegrabarDatosComplementoTFD40PPD, clsFactura.clsFactura40PPD). Status row as sp_GrabarDatosComprobante40PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosComplementoTFD40PPD(IN Credito INT, IN NumeroDeAbono INT, IN version VARCHAR(5), IN UUID VARCHAR(36),
     IN FechaTimbrado VARCHAR(19), IN RfcProvCertif VARCHAR(13), IN Leyenda VARCHAR(1000), IN selloCFD TEXT, IN noCertificadoSAT VARCHAR(50),

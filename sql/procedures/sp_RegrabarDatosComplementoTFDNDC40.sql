@@ -1,5 +1,5 @@
 -- The stamp (TimbreFiscalDigital), the QR image and the stamp's cadena original of the CFDI 4.0 of a credit note
--- (evdeRia.clsMantNDC40.RegrabarDatosComplementoTFDNDC40, clsFactura clsNotaDeCredito40). Status row as sp_GrabarDatosComprobanteNDC40.
+-- (evdeRia.clsMantNDC40.RegrabarDatosComplementoTFDNDC40, clsFactura.clsNotaDeCredito40). Status row as sp_GrabarDatosComprobanteNDC40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosComplementoTFDNDC40(IN NotaDeCredito INT,
     IN version VARCHAR(5),

@@ -1,4 +1,4 @@
--- The header data of a CFDI 3.3 of a sale or transfer (evdeRia.clsMantCFDI33.RegrabarDatosComprobante33, clsFactura clsFactura33). Status
+-- The header data of a CFDI 3.3 of a sale or transfer (evdeRia.clsMantCFDI33.RegrabarDatosComprobante33, clsFactura.clsFactura33). Status
 -- row as sp_GrabarDatosComprobante33.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosComprobante33(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,

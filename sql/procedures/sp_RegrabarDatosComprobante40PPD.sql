@@ -1,5 +1,5 @@
 -- The header data of a CFDI 4.0 payment receipt of a credit instalment (evdeRia.clsMantCFDI40PPD.RegrabarDatosComprobante40PPD,
--- clsFactura clsFactura40PPD). Status row as sp_GrabarDatosComprobante40PPD.
+-- clsFactura.clsFactura40PPD). Status row as sp_GrabarDatosComprobante40PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosComprobante40PPD(IN Credito INT, IN NumeroDeAbono INT, IN version VARCHAR(5), IN serie VARCHAR(25),
     IN folio BIGINT, IN fecha VARCHAR(19), IN sello TEXT, IN formaDePago VARCHAR(256), IN noCertificado VARCHAR(20), IN Certificado TEXT,

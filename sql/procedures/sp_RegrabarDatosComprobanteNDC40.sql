@@ -1,4 +1,4 @@
--- The header data of the CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.RegrabarDatosComprobanteNDC40, clsFactura clsNotaDeCredito40).
+-- The header data of the CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.RegrabarDatosComprobanteNDC40, clsFactura.clsNotaDeCredito40).
 -- Status row as sp_GrabarDatosComprobanteNDC40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosComprobanteNDC40(IN NotaDeCredito INT,

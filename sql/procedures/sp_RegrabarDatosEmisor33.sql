@@ -1,4 +1,4 @@
--- The issuer of a CFDI 3.3 of a sale (evdeRia.clsMantCFDI33.RegrabarDatosEmisor33, clsFactura clsFactura33). Status row as
+-- The issuer of a CFDI 3.3 of a sale (evdeRia.clsMantCFDI33.RegrabarDatosEmisor33, clsFactura.clsFactura33). Status row as
 -- sp_GrabarDatosComprobante33.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosEmisor33(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,

@@ -1,5 +1,5 @@
 -- The issuer of a CFDI 4.0 payment receipt of a credit instalment (evdeRia.clsMantCFDI40PPD.RegrabarDatosEmisor40PPD,
--- clsFactura clsFactura40PPD). Status row as sp_GrabarDatosComprobante40PPD.
+-- clsFactura.clsFactura40PPD). Status row as sp_GrabarDatosComprobante40PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosEmisor40PPD(IN Credito INT, IN NumeroDeAbono INT, IN Emisor_numero INT, IN Emisor_rfc VARCHAR(13),
     IN Emisor_nombre VARCHAR(256), IN Emisor_FacAtrAdquiriente VARCHAR(10), IN Emisor_RegimenFiscal VARCHAR(3))

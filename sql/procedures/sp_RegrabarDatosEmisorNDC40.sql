@@ -1,4 +1,4 @@
--- The issuer of the CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.RegrabarDatosEmisorNDC40, clsFactura clsNotaDeCredito40). Status row as
+-- The issuer of the CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.RegrabarDatosEmisorNDC40, clsFactura.clsNotaDeCredito40). Status row as
 -- sp_GrabarDatosComprobanteNDC40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosEmisorNDC40(IN NotaDeCredito INT,

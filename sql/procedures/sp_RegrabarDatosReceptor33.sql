@@ -1,4 +1,4 @@
--- The receiver of a CFDI 3.3 of a sale (evdeRia.clsMantCFDI33.RegrabarDatosReceptor33, clsFactura clsFactura33): customer number, RFC,
+-- The receiver of a CFDI 3.3 of a sale (evdeRia.clsMantCFDI33.RegrabarDatosReceptor33, clsFactura.clsFactura33): customer number, RFC,
 -- name, country (ResidenciaFiscal), foreign tax id and SAT c_UsoCFDI. Status row as sp_GrabarDatosComprobante33.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosReceptor33(IN Almacen INT, IN Caja INT, IN Operacion BIGINT, IN Consecutivo INT,

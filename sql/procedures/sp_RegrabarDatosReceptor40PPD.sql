@@ -1,5 +1,5 @@
 -- The receiver of a CFDI 4.0 payment receipt of a credit instalment (evdeRia.clsMantCFDI40PPD.RegrabarDatosReceptor40PPD,
--- clsFactura clsFactura40PPD); Receptor_numero is the customer that clsUUIDEmisorCliente's picker lists it by. Status row as sp_GrabarDatosComprobante40PPD.
+-- clsFactura.clsFactura40PPD); Receptor_numero is the customer that clsUUIDEmisorCliente's picker lists it by. Status row as sp_GrabarDatosComprobante40PPD.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosReceptor40PPD(IN Credito INT, IN NumeroDeAbono INT, IN Receptor_numero INT, IN Receptor_rfc VARCHAR(13),
     IN Receptor_nombre VARCHAR(256), IN Receptor_pais VARCHAR(50), IN Receptor_NumRegIdTrib VARCHAR(40), IN Receptor_UsoCFDI VARCHAR(4))

@@ -1,4 +1,4 @@
--- The receiver of the CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.RegrabarDatosReceptorNDC40, clsFactura clsNotaDeCredito40). Status row as
+-- The receiver of the CFDI 4.0 of a credit note (evdeRia.clsMantNDC40.RegrabarDatosReceptorNDC40, clsFactura.clsNotaDeCredito40). Status row as
 -- sp_GrabarDatosComprobanteNDC40.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarDatosReceptorNDC40(IN NotaDeCredito INT,

@@ -1,5 +1,5 @@
 -- Writes one tax of a product in a list, by kind (R/T) and sequence, adding the row or replacing it; a blank one
--- clears that place (evdeRia.clsMantImpuestos.RegrabarImpuestosPorLDP, called by clsCapturarPrecios ucCapturarPrecios when saving).
+-- clears that place (evdeRia.clsMantImpuestos.RegrabarImpuestosPorLDP, called by clsCapturarPrecios.ucCapturarPrecios when saving).
 -- Status row: Resultado 'OK', or 'NOK' with the message in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarImpuestosPorLDP(IN Producto VARCHAR(50), IN Lista INT, IN Secuencia INT,

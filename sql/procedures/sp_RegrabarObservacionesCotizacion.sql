@@ -1,4 +1,4 @@
--- Sets the remarks of a quotation (evdeRia.clsMantCotizaciones.RegrabarObservacionesCotizacion; clsVentas ucCotizador
+-- Sets the remarks of a quotation (evdeRia.clsMantCotizaciones.RegrabarObservacionesCotizacion; clsVentas.ucCotizador
 -- when it is registered). Status row: Resultado 'OK', or 'NOK' when it does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarObservacionesCotizacion(IN Almacen INT, IN Operacion BIGINT, IN Observaciones VARCHAR(254))

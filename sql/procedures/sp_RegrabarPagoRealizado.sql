@@ -1,4 +1,4 @@
--- Records how a scheduled supplier payment was paid (evdeRia.clsMantCXP.RegrabarPagoRealizado, from clsCapturarPagoCXP ucCapturaDePagoCXP).
+-- Records how a scheduled supplier payment was paid (evdeRia.clsMantCXP.RegrabarPagoRealizado, from clsCapturarPagoCXP.ucCapturaDePagoCXP).
 -- Status row: Resultado 'OK', or 'NOK' (no such scheduled payment, or an error in "Codigo de error"); Llave is the payment number.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarPagoRealizado(IN Proveedor INT, IN Cuenta INT, IN NumeroDePago INT, IN FormaDePago INT,

@@ -1,5 +1,5 @@
 -- Changes a price-list percentage (evdeRia.clsMantPorcGenerales.RegrabarPorcGenerales); as when it was added
--- (aviMantPorcGenerales ucMantPorcGenerales.GrabarRegistro), a positive percentage with the sign '-' is kept negative.
+-- (aviMantPorcGenerales.ucMantPorcGenerales.GrabarRegistro), a positive percentage with the sign '-' is kept negative.
 -- Status row: Resultado 'OK', or 'ERROR' with the reason in "Codigo de error"; Llave is the list.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarPorcGenerales(IN Lista INT, IN Descripcion VARCHAR(100), IN Porcentaje DOUBLE,

@@ -1,5 +1,5 @@
 -- Writes a product's price in one list, adding the row or replacing it (evdeRia.clsMantListasDePrecios.
--- RegrabarPrecioEnLDP, called by clsCapturarPrecios ucCapturarPrecios for every list when saving). Dates come as yyyy-MM-dd or
+-- RegrabarPrecioEnLDP, called by clsCapturarPrecios.ucCapturarPrecios for every list when saving). Dates come as yyyy-MM-dd or
 -- dd/MM/yyyy text, empty for none. Status row: Resultado 'OK', or 'NOK' with the message in "Codigo de error".
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_RegrabarPrecioEnLDP(IN Producto VARCHAR(50), IN Lista INT,

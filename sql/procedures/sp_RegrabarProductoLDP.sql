@@ -1,5 +1,5 @@
 -- Rewrites a product's price in one list from the price-list row dialog (evdeRia.clsMantListasDePrecios.
--- RegrabarProductoLDP, called by clsCapturaLDP frmCapturaLDP when aviListasDePrecios ucListasDePrecios edits a row): price, discount %, taxes,
+-- RegrabarProductoLDP, called by clsCapturaLDP.frmCapturaLDP when aviListasDePrecios.ucListasDePrecios edits a row): price, discount %, taxes,
 -- free contribution, "until stock runs out", the discount's validity (yyyy-MM-dd text, empty for none), points and the
 -- update date; the difference against the base list and the quantity range stay as they are. The product's taxes in
 -- that list (AVI010PLI, where aviListasDePrecios and clsCapturarPrecios read them) take the new totals, each tax in proportion to its rate

@@ -1,5 +1,5 @@
 -- Undoes what was recorded for the CFDI 3.3 payment receipt of a credit instalment when stamping it fails (evdeRia.clsRollBackFactura
--- .RollBackFactura33PPD; clsFactura clsFactura33PPD and syroLia ucCXCDiaria): the receipt with its concept, relations, payments and documents,
+-- .RollBackFactura33PPD; clsFactura.clsFactura33PPD and syroLia.ucCXCDiaria): the receipt with its concept, relations, payments and documents,
 -- and the series and folio written on the instalment. The payment of the instalment stays. Status row: Resultado 'OK', or 'NOK' with
 -- the message in "Codigo de error".
 DELIMITER //

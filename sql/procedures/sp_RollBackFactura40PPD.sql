@@ -1,5 +1,5 @@
 -- Undoes what was recorded for the CFDI 4.0 payment receipt of a credit instalment when stamping it fails (evdeRia.clsRollBackFactura
--- .RollBackFactura40PPD; clsFactura clsFactura40PPD and syroLia ucCXCDiaria): the receipt with its concept, relations, payments, documents and
+-- .RollBackFactura40PPD; clsFactura.clsFactura40PPD and syroLia.ucCXCDiaria): the receipt with its concept, relations, payments, documents and
 -- taxes, and the series and folio written on the instalment. The payment of the instalment stays. Status row: Resultado 'OK', or
 -- 'NOK' with the message in "Codigo de error".
 DELIMITER //

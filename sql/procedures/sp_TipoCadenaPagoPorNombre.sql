@@ -1,4 +1,4 @@
--- Types of payment chain by name (evdeRia.clsConsTpoCadenaPago.ConsultaTCPPorNombre; clsCapturarPago ucCapturaDePago).
+-- Types of payment chain by name (evdeRia.clsConsTpoCadenaPago.ConsultaTCPPorNombre; clsCapturarPago.ucCapturaDePago).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_TipoCadenaPagoPorNombre()
 BEGIN

@@ -1,4 +1,4 @@
--- All document types by name (evdeRia.clsConsTpoDeDocto.ConsultaDocumentosPorNombre, norraNix ucAlmacen's document combos).
+-- All document types by name (evdeRia.clsConsTpoDeDocto.ConsultaDocumentosPorNombre, norraNix.ucAlmacen's document combos).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_TipoDeDocumentoPorNombre()
 BEGIN

@@ -1,4 +1,4 @@
--- Relates the invoice of a sale to another CFDI (evdeRia.clsMantOpCaja.UUIDsRelacionados; clsVentas ucCaja before
+-- Relates the invoice of a sale to another CFDI (evdeRia.clsMantOpCaja.UUIDsRelacionados; clsVentas.ucCaja before
 -- invoicing, one call per CFDI picked, Consecutivo its place in the list): the SAT c_TipoRelacion, the related sale Alm, Cja,
 -- Ope and its UUID; the place is replaced when written again. Status row: Resultado 'OK', or 'NOK' with "Codigo de error".
 DELIMITER //

@@ -1,4 +1,4 @@
--- The cashiers assigned to a register, by name (evdeRia.clsMantCajeros.UsuariosAsignadosAUnaCaja: aviCajas ucCajas lists
+-- The cashiers assigned to a register, by name (evdeRia.clsMantCajeros.UsuariosAsignadosAUnaCaja: aviCajas.ucCajas lists
 -- Perfil and keeps Grupo and Usuario; aviRptCorteDeCaja lists Perfil and keeps Usuario).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_UsuariosAsignadosAUnaCaja(IN Almacen INT, IN Caja INT)

@@ -1,4 +1,4 @@
--- The users not assigned to a register, by name (evdeRia.clsMantCajeros.UsuariosParaAsignarAUnaCaja, aviCajas ucCajas).
+-- The users not assigned to a register, by name (evdeRia.clsMantCajeros.UsuariosParaAsignarAUnaCaja, aviCajas.ucCajas).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_UsuariosParaAsignarAUnaCaja(IN Almacen INT, IN Caja INT)
 BEGIN

@@ -1,4 +1,4 @@
--- One user with the name of its group (evdeRia.clsMantCajeros.UsuariosPorGrupoYUsuario: aviCajas ucCajas shows the group,
+-- One user with the name of its group (evdeRia.clsMantCajeros.UsuariosPorGrupoYUsuario: aviCajas.ucCajas shows the group,
 -- its name and the user's location); no row when it does not exist.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_UsuariosPorGrupoYUsuario(IN Grupo INT, IN Usuario INT)

@@ -1,5 +1,5 @@
 -- A customer's sales, invoiced ones (Facturadas = 1: a Numero de Factura) or those without invoice (0), newest first
--- (evdeRia.clsMantOpCaja.DatosVentasDiariasXClienteFacturadas; brireBex ucClientes' invoices tab).
+-- (evdeRia.clsMantOpCaja.DatosVentasDiariasXClienteFacturadas; brireBex.ucClientes' invoices tab).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_VentasPorClienteConOSinFactura(IN Cliente INT, IN Facturadas INT)
 BEGIN

@@ -1,4 +1,4 @@
--- Invoiced sales to reprint (aviReimprimirFactura ucReimprimirFactura, evdeRia.clsMantOpCaja.DatosVentasDiariasXFechaClienteFacturadas):
+-- Invoiced sales to reprint (aviReimprimirFactura.ucReimprimirFactura, evdeRia.clsMantOpCaja.DatosVentasDiariasXFechaClienteFacturadas):
 -- the sales of the store from FechaDesde to FechaHasta (yyyy/MM/dd), of one register and one customer or of all (0), invoiced
 -- (Facturadas 1: a Numero de Factura), not invoiced (0) or both (2), as sp_RVDVentasDiarias; with the CFDI version, series and folio
 -- of the invoice, its payment method and UUID (Comprobante40 or Comprobante33, or the UUID of Comprobante32; without one, PPD

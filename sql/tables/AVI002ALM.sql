@@ -2,10 +2,10 @@
 CREATE TABLE AVI002ALM (
     Almacen                  INT          NOT NULL,
     Nombre                   VARCHAR(60)  NULL,
-    -- Read by brireBex ucClientes.InicializarControl: where log files go, and whether customers earn points.
+    -- Read by brireBex.ucClientes.InicializarControl: where log files go, and whether customers earn points.
     `Ruta de utilerias`          VARCHAR(254) NULL,
     `Manejar sistema de puntos`  BOOLEAN      NOT NULL DEFAULT 0,
-    -- What norraNix ucAlmacen keeps (evdeRia.clsMantAlmacenes: sp_GrabarAlmacen, sp_GrabarAlmacenParte1..9) and shows
+    -- What norraNix.ucAlmacen keeps (evdeRia.clsMantAlmacenes: sp_GrabarAlmacen, sp_GrabarAlmacenParte1..9) and shows
     -- again from sp_DatosAlmacen. Invoicing reads the SAT columns under these names (NombreKey, archivoKey, NoCertificado, ...).
     Logotipo                     LONGBLOB      NULL,
     Extension                    VARCHAR(4)    NULL,

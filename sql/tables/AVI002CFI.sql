@@ -1,4 +1,4 @@
--- Bank accounts (cuentas financieras) of a store: norraNix frmAgregarCuentasFinancieras adds them, ucAlmacen lists and
+-- Bank accounts (cuentas financieras) of a store: norraNix.frmAgregarCuentasFinancieras adds them, ucAlmacen lists and
 -- deletes them (evdeRia.clsMantAlmacenes: sp_GrabarAlmacenCuentaFinanciera, sp_ConsultaAlmacenCuentasFinancieras,
 -- sp_BorrarAlmacenCuentaFinanciera).
 CREATE TABLE AVI002CFI (

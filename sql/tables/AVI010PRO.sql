@@ -8,7 +8,7 @@ CREATE TABLE AVI010PRO (
     ClaveProdServ      VARCHAR(8)    NULL,
     ClaveUnidad        VARCHAR(3)    NULL,
     Moneda             CHAR(3)       NOT NULL DEFAULT 'MXN',
-    -- quabeLio ucMantProductos33: the rest of the product master, as sp_DatosProducto hands it to the screen and
+    -- quabeLio.ucMantProductos33: the rest of the product master, as sp_DatosProducto hands it to the screen and
     -- sp_RegrabarProducto, sp_GrabarProducto2 / 3 and sp_RegrabarFotografia keep it.
     DescClaveProdServ                          VARCHAR(1000) NULL,
     `Producto cancelado`                       BOOLEAN       NOT NULL DEFAULT 0,

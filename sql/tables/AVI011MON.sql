@@ -1,4 +1,4 @@
--- Currency types (tipos de moneda), kept by AviBancos ucTiposDeMoneda; sp_DatosPagos shows a payment's currency by Descripcion.
+-- Currency types (tipos de moneda), kept by AviBancos.ucTiposDeMoneda; sp_DatosPagos shows a payment's currency by Descripcion.
 CREATE TABLE AVI011MON (
     `Tipo de moneda`  INT          NOT NULL,
     Descripcion       VARCHAR(60)  NOT NULL DEFAULT '',

@@ -1,4 +1,4 @@
--- Banks (instituciones financieras), kept by AviBancos ucBancos through evdeRia.clsMantBancos; clsBuscar's finder lists it by Descripcion.
+-- Banks (instituciones financieras), kept by AviBancos.ucBancos through evdeRia.clsMantBancos; clsBuscar's finder lists it by Descripcion.
 CREATE TABLE AVI012BAN (
     Banco                       INT          NOT NULL AUTO_INCREMENT,
     Descripcion                 VARCHAR(40)  NOT NULL,

@@ -1,5 +1,5 @@
 -- Methods of payment (SAT c_MetodoPago): PUE one payment, PPD instalments or deferred; Predeterminado marks the one the
--- payment screen (clsCapturarPago ucCapturaDePago) starts with (sp_DatosMetodosDePagoPorDescripcion).
+-- payment screen (clsCapturarPago.ucCapturaDePago) starts with (sp_DatosMetodosDePagoPorDescripcion).
 CREATE TABLE AVI014MDP (
     MetodoDePago    CHAR(3)      NOT NULL,
     Descripcion     VARCHAR(60)  NOT NULL,

@@ -1,4 +1,4 @@
--- Periods of time for credit instalments, with their length in days (clsCapturarPago ucCapturaDePago's "Pagar cada:",
+-- Periods of time for credit instalments, with their length in days (clsCapturarPago.ucCapturaDePago's "Pagar cada:",
 -- sp_PeriodosDeTiempoPorNombre).
 CREATE TABLE AVI014PDT (
     Periodo                INT          NOT NULL,

@@ -1,4 +1,4 @@
--- Bank accounts (cuentas financieras) of a customer: brireBex frmAgregarCuentasFinancieras adds them, ucClientes lists
+-- Bank accounts (cuentas financieras) of a customer: brireBex.frmAgregarCuentasFinancieras adds them, ucClientes lists
 -- and deletes them (evdeRia.clsMantClientes: sp_GrabarCuentaFinanciera, sp_ConsultaCuentasFinancieras, sp_BorrarCuentaFinanciera).
 CREATE TABLE AVI023CFI (
     Registro  INT          NOT NULL AUTO_INCREMENT,

@@ -4,7 +4,7 @@ CREATE TABLE AVI023CLI (
     Nombre                       VARCHAR(100)  NOT NULL DEFAULT '',
     Empresa                      VARCHAR(100)  NULL,
     `Lista de precios asignada`  INT           NULL,
-    -- What brireBex ucClientes keeps (sp_GrabarCliente, sp_RegrabarCliente, sp_DatosCliente) and clsBuscar's finder
+    -- What brireBex.ucClientes keeps (sp_GrabarCliente, sp_RegrabarCliente, sp_DatosCliente) and clsBuscar's finder
     -- searches (by Nombre, or Telefono, showing Fotografia). Empresa then holds the company number (AVI023EMP).
     RFC                          VARCHAR(15)   NULL,
     RegimenDeCapital             VARCHAR(30)   NULL,

@@ -1,5 +1,5 @@
 -- Quotations header (cotizaciones; one row per operation of a warehouse); dates are text yyyy/MM/dd, as in the sales
--- header AVI028V01. clsVentas ucCotizador keeps them through evdeRia.clsMantCotizaciones (sp_GrabarCotizacion gives
+-- header AVI028V01. clsVentas.ucCotizador keeps them through evdeRia.clsMantCotizaciones (sp_GrabarCotizacion gives
 -- the number; sp_RegrabarClienteDeCotizacion, sp_RegrabarVendedorDeCotizacion, sp_RegrabarObservacionesCotizacion);
 -- clsBuscarCotizacion searches them through the view sp_CotizacionesYCotizacionesDetalleDatosCompletos.
 CREATE TABLE AVI028C01 (

@@ -1,6 +1,6 @@
 -- Quotations detail (one row per line of a quotation, AVI028C01); Fecha is the line's date as text yyyy/MM/dd, today
 -- unless given, as in the sales detail AVI028V02. Columns after the parameters of evdeRia.clsMantCotizaciones'
--- sp_GrabarCotizacionDetalle (clsVentas ucCotizador); clsBuscarCotizacion filters its search by Fecha.
+-- sp_GrabarCotizacionDetalle (clsVentas.ucCotizador); clsBuscarCotizacion filters its search by Fecha.
 CREATE TABLE AVI028C02 (
     Almacen                              INT            NOT NULL,
     Operacion                            BIGINT         NOT NULL,

@@ -1,5 +1,5 @@
 -- Taxes withheld (R) and transferred (T) by line of a quotation (AVI028C02): name, rate, SAT key and rate key, the amount
--- they are taken on and the tax amount. clsVentas ucCotizador writes them (sp_GrabarCotizacionDetalleImpuestosPorProducto)
+-- they are taken on and the tax amount. clsVentas.ucCotizador writes them (sp_GrabarCotizacionDetalleImpuestosPorProducto)
 -- and reads them back with the quotation (sp_DatosCotizacionImpuestos); a quotation made a sale takes them along.
 CREATE TABLE AVI028CIT (
     Almacen             INT            NOT NULL,

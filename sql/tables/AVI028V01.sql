@@ -31,7 +31,7 @@ CREATE TABLE AVI028V01 (
     -- Who cancelled or restored the sale last, and when (sp_CancelarDescancelarVenta).
     Usuario                          VARCHAR(15)    NULL,
     `Fecha de actualizacion`         DATE           NULL,
-    -- clsVentas ucCaja: the seller's commission, the credit terms (down payment, number of payments) and the remarks
+    -- clsVentas.ucCaja: the seller's commission, the credit terms (down payment, number of payments) and the remarks
     -- printed on the invoice (sp_RegrabarVendedorDeVenta, sp_RegrabarClienteDeVenta, sp_RegrabarObservacionesVenta).
     `Porcentaje de comision`         DECIMAL(18,4)  NOT NULL DEFAULT 0,
     `Importe de anticipo`            DECIMAL(18,2)  NOT NULL DEFAULT 0,

@@ -3,7 +3,7 @@ CREATE TABLE AVI043CXC (
     Almacen    INT     NOT NULL,
     Caja       INT     NOT NULL,
     Operacion  BIGINT  NOT NULL,
-    -- brariLia ucCuentasPorCobrar lists a customer's credits (sp_ConsultaCuentasPorCobrar): the credit, its number among
+    -- brariLia.ucCuentasPorCobrar lists a customer's credits (sp_ConsultaCuentasPorCobrar): the credit, its number among
     -- the customer's, the purchase order, how many instalments every how long (AVI014PDT) from which date, and the total.
     Credito               INT           NOT NULL AUTO_INCREMENT,
     CreditoCliente        INT           NOT NULL DEFAULT 1,

@@ -14,7 +14,7 @@ CREATE TABLE AVI044COB (
     `Importe de abono`    DECIMAL(18,2) NOT NULL DEFAULT 0,
     `Letra de factura`    VARCHAR(25)   NULL,
     Factura               INT           NULL,
-    -- syroLia ucCXCDiaria collects an instalment: who recorded it and when (sp_RegrabarCobroPorAbonoAlCredito), and the
+    -- syroLia.ucCXCDiaria collects an instalment: who recorded it and when (sp_RegrabarCobroPorAbonoAlCredito), and the
     -- credit's balance before it (sp_ActualizaSaldoAnteriorEnCadaCobro), the ImpSaldoAnt of its CFDI payment complement.
     Usuario                   VARCHAR(15)   NULL,
     `Fecha de actualizacion`  DATE          NULL,

@@ -23,11 +23,11 @@ CREATE TABLE AVI045CXP (
     `Fecha de actualizacion`  DATE           NULL,
     PRIMARY KEY (Proveedor, Cuenta)
 );
--- jalsaRa ucCapturaDeProductos: the payment plan of the account (sp_ActualizarCuentasPorPagar keeps it,
+-- jalsaRa.ucCapturaDeProductos: the payment plan of the account (sp_ActualizarCuentasPorPagar keeps it,
 -- sp_ObtenerInformacionCXPDatosGenerales hands it back). An account opened by sp_CrearRegistroCuentasPorPagar has
 -- no Fecha until its capture is saved.
 ALTER TABLE AVI045CXP ADD COLUMN IF NOT EXISTS `Cantidad de pagos` INT NOT NULL DEFAULT 1;
 ALTER TABLE AVI045CXP ADD COLUMN IF NOT EXISTS `Periodo de tiempo` INT NULL;
 ALTER TABLE AVI045CXP ADD COLUMN IF NOT EXISTS `A partir de` VARCHAR(10) NULL;
--- jalsaRa ucCuentasPorPagar: 1 when the account was cancelled (sp_CancelarReactivarCuentaCXP), 0 while it stands.
+-- jalsaRa.ucCuentasPorPagar: 1 when the account was cancelled (sp_CancelarReactivarCuentaCXP), 0 while it stands.
 ALTER TABLE AVI045CXP ADD COLUMN IF NOT EXISTS Estatus INT NOT NULL DEFAULT 0;

@@ -1,6 +1,6 @@
 -- Taxes of the lines of a supplier's invoice (impuestos de la cuenta por pagar), as its CFDI carries them: kind
 -- (T trasladado, R retenido), the line's Secuencia, SAT tax code, rate (0.160000), amount, base and factor.
--- jalsaRa ucCapturaDeProductos writes them (sp_RegistrarImpuestoCXP) and reads them back
+-- jalsaRa.ucCapturaDeProductos writes them (sp_RegistrarImpuestoCXP) and reads them back
 -- (sp_ObtenerInformacionDeImpuestosPorCuentaCXP).
 CREATE TABLE AVI045ICP (
     Proveedor           INT            NOT NULL,

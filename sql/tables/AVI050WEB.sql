@@ -1,6 +1,6 @@
 -- The web site's general content (datos generales de la página web), one row with Id 1: its four special products,
 -- the "quiénes somos y oportunidades", privacy notice (aviso de privacidad, datos personales recabados, derechos ARCO)
--- and contact-and-footer texts. Written by aviPaginaWeb ucPaginaWeb through evdeRia.clsMantProductos
+-- and contact-and-footer texts. Written by aviPaginaWeb.ucPaginaWeb through evdeRia.clsMantProductos
 -- (spRegistrarProductosEspecialesWeb, spRegistrarQuienesSomosYOportunidadesWeb, spRegistrarAvisoDePrivacidadWeb,
 -- spRegistrarContactoYPieDePaginaWeb).
 CREATE TABLE AVI050WEB (

@@ -1,4 +1,4 @@
--- CFDI 3.2 of a sale (one row per comprobante of an operation), written by clsFactura clsFactura.GenerarCFDI3_2 through
+-- CFDI 3.2 of a sale (one row per comprobante of an operation), written by clsFactura.clsFactura.GenerarCFDI3_2 through
 -- evdeRia.clsMantCFDI32: sp_GrabarDatosComprobante32 makes the row and sp_RegrabarDatos{Comprobante,Emisor,EmisorEX,EmisorRF,
 -- Receptor,TotalImpuestos,Complemento}32 fill it, by their parameter names (EmisorDF_ the issuer's fiscal address, EmisorEX_ the
 -- place of issue, Regimen the issuer's regimes joined by commas). Read back by sp_DatosComprobante32 and sp_ConsultaDatoComplemento32

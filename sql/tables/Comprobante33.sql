@@ -1,5 +1,5 @@
 -- CFDI 3.3 of a sale (one row per comprobante of an operation; also the transfer voucher "T" of a quotation), written by
--- clsFactura clsFactura33 through evdeRia.clsMantCFDI33: sp_GrabarDatosComprobante33 makes the row and
+-- clsFactura.clsFactura33 through evdeRia.clsMantCFDI33: sp_GrabarDatosComprobante33 makes the row and
 -- sp_Regrabar{Comprobante,Emisor,Receptor,ComplementoTFD}33 fill it, by their parameter names. Read back by sp_DatosComprobante33
 -- and sp_ConsultaDatoComplemento33 for the printed invoice (AviRptFact33), and by aviReimprimirFactura's list of invoiced sales.
 CREATE TABLE Comprobante33 (

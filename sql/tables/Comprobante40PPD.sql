@@ -13,7 +13,7 @@ CREATE TABLE Comprobante40PPD (
     -- aviReimprimirFactura: the number of the receipt's payment (NumeroDePago of the complement), printed on the reprint
     -- (sp_ConsultaComplementoPagosXCredito).
     NumeroDePago      INT            NOT NULL DEFAULT 0,
-    -- syroLia (through clsFactura clsFactura40PPD): the rest of the stamped receipt, by the parameter names of
+    -- syroLia (through clsFactura.clsFactura40PPD): the rest of the stamped receipt, by the parameter names of
     -- sp_Regrabar{Comprobante,Emisor,Receptor,ComplementoTFD}40PPD, and the payment complement's totals
     -- (sp_GrabarDatosComplementoPagoTotales40PPD); sp_RollBackFactura40PPD deletes it when the stamp fails.
     version                      VARCHAR(5)     NULL,

@@ -1,5 +1,5 @@
 -- The concepts of a CFDI 3.3 of a sale, one row per line (Secuencia), written by evdeRia.clsMantCFDI33.GrabarDatosConcepto33
--- (sp_GrabarDatosConcepto33, clsFactura clsFactura33) and read by sp_ConsultaDatosConcepto33ACO for the printed invoice.
+-- (sp_GrabarDatosConcepto33, clsFactura.clsFactura33) and read by sp_ConsultaDatosConcepto33ACO for the printed invoice.
 CREATE TABLE Concepto33 (
     Almacen           INT            NOT NULL,
     Caja              INT            NOT NULL,

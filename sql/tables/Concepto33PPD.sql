@@ -1,5 +1,5 @@
 -- The concept ("Pago") of a CFDI 3.3 payment receipt, written by evdeRia.clsMantCFDI33PPD.GrabarDatosConcepto33PPD
--- (sp_GrabarDatosConcepto33PPD, clsFactura clsFactura33PPD).
+-- (sp_GrabarDatosConcepto33PPD, clsFactura.clsFactura33PPD).
 CREATE TABLE Concepto33PPD (
     Credito           INT            NOT NULL,
     NumeroDeAbono     INT            NOT NULL,

@@ -1,5 +1,5 @@
 -- The concepts of the CFDI 4.0 of a credit note, one row per line (Secuencia), written by evdeRia.clsMantNDC40.GrabarDatosConceptoNDC40
--- (sp_GrabarDatosConceptoNDC40, clsFactura clsNotaDeCredito40).
+-- (sp_GrabarDatosConceptoNDC40, clsFactura.clsNotaDeCredito40).
 CREATE TABLE ConceptoNDC40 (
     NotaDeCredito     INT            NOT NULL,
     Secuencia         INT            NOT NULL,

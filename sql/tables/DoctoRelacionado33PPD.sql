@@ -1,5 +1,5 @@
 -- The document (the sale's CFDI 3.3 invoice) a payment of a CFDI 3.3 payment receipt pays (sp_GrabarDatosDoctoRelacionado33PPD,
--- clsFactura clsFactura33PPD), by the customer's payment number and by the instalment (Credito, NumeroDeAbono) of the receipt.
+-- clsFactura.clsFactura33PPD), by the customer's payment number and by the instalment (Credito, NumeroDeAbono) of the receipt.
 CREATE TABLE DoctoRelacionado33PPD (
     Cliente         INT            NOT NULL,
     NumeroDePago    INT            NOT NULL,

@@ -1,5 +1,5 @@
 -- Files of a payment receipt (CFDI with payment complement): PDF, XML and extra (cancellation) XML with their names, one row
--- per Credito and NumeroDeAbono; written by sp_GrabarFacturaPDF_XML_XMLC_PPD (clsLevantaPDFXML clsLevantaPDFyXMLPPD, evdeRia clsMantCFDI33PPD/40PPD).
+-- per Credito and NumeroDeAbono; written by sp_GrabarFacturaPDF_XML_XMLC_PPD (clsLevantaPDFXML.clsLevantaPDFyXMLPPD, evdeRia.clsMantCFDI33PPD/40PPD).
 CREATE TABLE FacturaPDFyXMLPPD (
     Credito         INT           NOT NULL,
     NumeroDeAbono   INT           NOT NULL,

@@ -1,5 +1,5 @@
 -- The taxes of the concepts of a CFDI 3.3 of a sale: TipoDeImpuesto R (withheld) or T (transferred), written by
--- evdeRia.clsMantCFDI33.GrabarDatosImpuestosRT33 (sp_GrabarDatosImpuestosRT33, clsFactura clsFactura33); read by sp_ConsultaDatosImpuestosTR33.
+-- evdeRia.clsMantCFDI33.GrabarDatosImpuestosRT33 (sp_GrabarDatosImpuestosRT33, clsFactura.clsFactura33); read by sp_ConsultaDatosImpuestosTR33.
 CREATE TABLE ImpuestoRT33 (
     Almacen         INT            NOT NULL,
     Caja            INT            NOT NULL,

@@ -1,5 +1,5 @@
 -- The taxes of the concepts of the CFDI 4.0 of a credit note: TipoDeImpuesto R (withheld) or T (transferred), written by
--- evdeRia.clsMantNDC40.GrabarDatosImpuestosNDCRT40 (sp_GrabarDatosImpuestosNDCRT40, clsFactura clsNotaDeCredito40).
+-- evdeRia.clsMantNDC40.GrabarDatosImpuestosNDCRT40 (sp_GrabarDatosImpuestosNDCRT40, clsFactura.clsNotaDeCredito40).
 CREATE TABLE ImpuestoRTNDC40 (
     NotaDeCredito   INT            NOT NULL,
     Secuencia       INT            NOT NULL,

@@ -1,5 +1,5 @@
 -- The payments (Pago nodes of the complement Pagos 1.0) of a customer's CFDI 3.3 payment receipts, numbered per customer
--- (sp_GrabarDatosComplementoPago33PPD, clsFactura clsFactura33PPD); their documents are in DoctoRelacionado33PPD.
+-- (sp_GrabarDatosComplementoPago33PPD, clsFactura.clsFactura33PPD); their documents are in DoctoRelacionado33PPD.
 CREATE TABLE Pago33PPD (
     Cliente                   INT            NOT NULL,
     NumeroDePago              INT            NOT NULL,

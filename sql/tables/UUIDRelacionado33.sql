@@ -1,5 +1,5 @@
 -- The CFDIs a CFDI 3.3 of a sale relates to (SAT c_TipoRelacion, UUID), written by evdeRia.clsMantCFDI33.GrabarUUIDRelacionados33
--- (sp_GrabarUUIDRelacionados33, clsFactura clsFactura33).
+-- (sp_GrabarUUIDRelacionados33, clsFactura.clsFactura33).
 CREATE TABLE UUIDRelacionado33 (
     Almacen         INT          NOT NULL,
     Caja            INT          NOT NULL,

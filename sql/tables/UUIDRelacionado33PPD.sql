@@ -1,5 +1,5 @@
 -- The CFDIs a CFDI 3.3 payment receipt relates to (SAT c_TipoRelacion, UUID), written by evdeRia.clsMantCFDI33PPD.
--- GrabarUUIDRelacionados33PPD (sp_GrabarUUIDRelacionados33PPD, clsFactura clsFactura33PPD).
+-- GrabarUUIDRelacionados33PPD (sp_GrabarUUIDRelacionados33PPD, clsFactura.clsFactura33PPD).
 CREATE TABLE UUIDRelacionado33PPD (
     Credito         INT          NOT NULL,
     NumeroDeAbono   INT          NOT NULL,

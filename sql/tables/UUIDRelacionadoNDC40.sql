@@ -1,5 +1,5 @@
 -- The invoices a CFDI 4.0 credit note relates to (SAT c_TipoRelacion, UUID), written by evdeRia.clsMantNDC40.GrabarUUIDRelacionadosNDC40
--- (sp_GrabarUUIDRelacionadosNDC40, clsFactura clsNotaDeCredito40).
+-- (sp_GrabarUUIDRelacionadosNDC40, clsFactura.clsNotaDeCredito40).
 CREATE TABLE UUIDRelacionadoNDC40 (
     NotaDeCredito   INT          NOT NULL,
     Secuencia       INT          NOT NULL,

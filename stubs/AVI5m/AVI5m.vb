@@ -30,7 +30,7 @@ Namespace TWSsyralor
         End Function
 
         ''' <summary>
-        ''' Lo que la venta de un producto a un cliente necesita (clsVentas ucCotizador): tablas Producto (buscado por su
+        ''' Lo que la venta de un producto a un cliente necesita (clsVentas.ucCotizador): tablas Producto (buscado por su
         ''' código) y ProductoXCDB (por su código de barras), LDP (sus precios en todas las listas), LDPXPL (su precio
         ''' en la lista asignada al cliente), TDM (el valor de venta de su moneda), Impuestos (los de cada lista) y
         ''' Series; sin filas cuando el producto no existe.

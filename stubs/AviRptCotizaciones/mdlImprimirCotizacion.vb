@@ -1,5 +1,5 @@
 ' Working stand-in for the quotation printing module (AviRptCotizaciones.exe), outside code that the tree doesn't hold: the
-' program that clsVentas ucCotizador.GenerarCotizacion runs through the row "ExeDeCotizaciones" of AVI000EXE. It reads the
+' program that clsVentas.ucCotizador.GenerarCotizacion runs through the row "ExeDeCotizaciones" of AVI000EXE. It reads the
 ' quotation through evdeRia.clsMantCotizaciones and prints it to the default printer with clsImprimirNota's mdlImpresion.
 ''' <summary>
 ''' Recibe en la línea de órdenes "ruta|servidor|base de datos|caja|almacen|cotizacion|", con "|prefijo" al final cuando el

@@ -108,7 +108,7 @@ Namespace CrystalDecisions.CrystalReports.Engine
 
     End Class
 
-    ''' <summary>Base of a typed report (briroVia rptNotaDeCred): the resource names it overrides and its definitions.</summary>
+    ''' <summary>Base of a typed report (briroVia.rptNotaDeCred): the resource names it overrides and its definitions.</summary>
     Public Class ReportClass
         Inherits ReportDocument
 

@@ -1,4 +1,4 @@
-' Plain stand-in for the report renderer's shared types that briroVia rptNotaDeCred.vb and the invoice reports (AviRptFact32 ... briroVia40) name.
+' Plain stand-in for the report renderer's shared types that briroVia.rptNotaDeCred.vb and the invoice reports (AviRptFact32 ... briroVia40) name.
 Namespace CrystalDecisions.Shared
 
     ''' <summary>A parameter of a template; the callers only pass it on.</summary>

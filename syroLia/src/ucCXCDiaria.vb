@@ -415,7 +415,7 @@ Public Class ucCXCDiaria
     ''' collection, record the payment, then foreign currencies and documents; each step runs only
     ''' when the previous one answered "OK". Results are copied into the p fields only when
     ''' TotalDelPago is above zero, so a zero capture leaves them and CodigoDeFin untouched. Public, as are
-    ''' ObtenerInformacionDeAbono and RegistrarElPagoDelAbono: Cuentas por cobrar (brariLia ucAbonosYProductos) pays the
+    ''' ObtenerInformacionDeAbono and RegistrarElPagoDelAbono: Cuentas por cobrar (brariLia.ucAbonosYProductos) pays the
     ''' instalment chosen there through them.
     ''' </summary>
     Public Sub MuestraLaVentanaDeRegistroDePago(Cliente As Integer, Credito As Integer, NumeroDeAbono As Integer, TotalAPagar As Decimal, Almacen As Integer, Caja As Integer, Operacion As Long, ByRef CodigoDeFin As Object)

@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Text.RegularExpressions
 
 ''' <summary>
-''' Imprimir del cotizador (clsVentas ucCotizador.GenerarCotizacion): corre el módulo que nombra el renglón "ExeDeCotizaciones" de
+''' Imprimir del cotizador (clsVentas.ucCotizador.GenerarCotizacion): corre el módulo que nombra el renglón "ExeDeCotizaciones" de
 ''' AVI000EXE (stubs/AviRptCotizaciones, junto al programa), que imprime la cotización en la cola PDF de CUPS. Parte de
 ''' PruebasVentas (clsVentas.vb), de la que usa los productos y la pantalla de cotizaciones.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Cancelar facturas globales (aviCancelarFactura ucCancelarFacturaGlobal) desde el menú Facturación: lista las facturas
+''' Cancelar facturas globales (aviCancelarFactura.ucCancelarFacturaGlobal) desde el menú Facturación: lista las facturas
 ''' globales de un año y periodo, y cancela las marcadas ante el PAC (stubs/PAC) con el motivo de frmMotivo. Las facturas se
 ''' timbran antes con clsFactura (clsFactura40.GenerarCFDI4_0) en la tienda de la configuración, para su cliente genérico; el
 ''' paquete de timbres (stubs/clsTimbres) solo existe mientras la prueba lo pone.

@@ -1,6 +1,6 @@
 ''' <summary>
-''' Notas de crédito (aviNotaDeCredito ucNotaDeCredito) desde el menú Facturación: una nota a un cliente por parte de una
-''' factura timbrada suya, grabada y timbrada como CFDI 4.0 de egreso (clsFactura clsNotaDeCredito40 ante stubs/PAC), con su PDF y su
+''' Notas de crédito (aviNotaDeCredito.ucNotaDeCredito) desde el menú Facturación: una nota a un cliente por parte de una
+''' factura timbrada suya, grabada y timbrada como CFDI 4.0 de egreso (clsFactura.clsNotaDeCredito40 ante stubs/PAC), con su PDF y su
 ''' XML guardados (clsLevantaPDFXML) e impresa (clsImprimirNotaDeCredito); sin paquete de timbres (stubs/clsTimbres) se detiene en la revisión y se reversa. O
 ''' pagada con un vale de caja (aviValeDeCaja dentro de frmValeDeCajaDesdeNDC), grabada y aplicada.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Reimprimir facturas (aviReimprimirFactura ucReimprimirFactura) desde el menú Facturación: lista las ventas facturadas
+''' Reimprimir facturas (aviReimprimirFactura.ucReimprimirFactura) desde el menú Facturación: lista las ventas facturadas
 ''' de la caja, las fechas y el cliente, reimprime la factura (aviRptFact40 genera su PDF; AviRptFact33/aviRptFact40 bajan el PDF y el XML guardados) y
 ''' el comprobante de pago de un abono de una venta PPD (aviRptFact40PPD), y muestra cada PDF con el visor de PDF del sistema (xpdf, por
 ''' xdg-open). Las facturas se ponen con ValorDe en días propios de 2005, cada prueba con su cliente; los PDF quedan en una

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Cuentas por cobrar (brariLia ucCuentasPorCobrar) desde el menú: se elige un cliente con el diálogo de búsqueda o por
+''' Cuentas por cobrar (brariLia.ucCuentasPorCobrar) desde el menú: se elige un cliente con el diálogo de búsqueda o por
 ''' su número y se listan sus créditos por cobrar, pagados y sobrepagados, con sus totales; Pagar muestra los abonos y los
 ''' productos del crédito (frmAbonosYProductos), donde se paga un abono, y al cerrarse vuelve a leer los créditos.
 ''' </summary>

@@ -1,6 +1,6 @@
 ''' <summary>
-''' Catálogo de clientes (brireBex ucClientes) desde el menú: alta con su régimen fiscal, búsqueda, cambio y baja;
-''' las reglas del RFC; el domicilio por código postal (F1); sus cuentas bancarias; su estado de cuenta (garneLix ucEstadoDeCuenta
+''' Catálogo de clientes (brireBex.ucClientes) desde el menú: alta con su régimen fiscal, búsqueda, cambio y baja;
+''' las reglas del RFC; el domicilio por código postal (F1); sus cuentas bancarias; su estado de cuenta (garneLix.ucEstadoDeCuenta
 ''' dentro de la ficha) y sus ventas facturadas.
 ''' </summary>
 Public Class Clientes

@@ -1,5 +1,5 @@
 ''' <summary>
-''' El diálogo de pago (clsCapturarPago ucCapturaDePago) con moneda extranjera y documentos: una venta de Ventas → Caja
+''' El diálogo de pago (clsCapturarPago.ucCapturaDePago) con moneda extranjera y documentos: una venta de Ventas → Caja
 ''' pagada en parte con dos monedas (una hecha en Catálogos → Tipos de moneda), cada una en su renglón; el renglón de moneda
 ''' extranjera que se quita, la institución receptora que se escoge en el cobro de un abono (Cuentas por cobrar → Cobranza
 ''' diaria) y se graba con el pago, con las monedas del abono en su renglón cada una y en pesos en el pago; y el precio en

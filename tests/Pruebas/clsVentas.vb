@@ -1,5 +1,5 @@
 ''' <summary>
-''' La caja (clsVentas ucCaja) y el cotizador (ucCotizador) desde el menú Ventas: la captura de productos con sus precios e
+''' La caja (clsVentas.ucCaja) y el cotizador (ucCotizador) desde el menú Ventas: la captura de productos con sus precios e
 ''' impuestos (el servicio AVI5m), el cobro con el diálogo de pago de clsCapturarPago, el ticket, la factura 4.0 de clsFactura y las cotizaciones
 ''' que se guardan, se vuelven a abrir y se hacen venta. Cada prueba hace sus propios productos y clientes.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Pagos a proveedores (fendaRex ucCXPDiaria) desde el menú Cuentas por pagar: la matriz de los abonos
+''' Pagos a proveedores (fendaRex.ucCXPDiaria) desde el menú Cuentas por pagar: la matriz de los abonos
 ''' programados (AVI045CDP) por cuenta y fecha, y el pago de un abono con el diálogo de clsCapturarPagoCXP. Cada prueba usa
 ''' proveedores nuevos y fechas propias.
 ''' </summary>

@@ -1,5 +1,5 @@
 ''' <summary>
-''' El estado de cuenta del cliente (garneLix ucEstadoDeCuenta) dentro de la ficha de clientes (brireBex, Catálogos →
+''' El estado de cuenta del cliente (garneLix.ucEstadoDeCuenta) dentro de la ficha de clientes (brireBex, Catálogos →
 ''' Clientes, pestaña Estado de cuenta): desde un renglón se abren la venta (frmVenta) y sus pagos (frmPagos), y el estado
 ''' se imprime en la impresora predeterminada (la cola PDF). Los saldos los prueba brireBex.vb.
 ''' </summary>

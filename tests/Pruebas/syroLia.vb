@@ -1,5 +1,5 @@
 ''' <summary>
-''' Cobranza diaria (syroLia ucCXCDiaria) desde el menú Cuentas por cobrar: la matriz de los abonos pendientes de los
+''' Cobranza diaria (syroLia.ucCXCDiaria) desde el menú Cuentas por cobrar: la matriz de los abonos pendientes de los
 ''' créditos (AVI043CXC / AVI044COB) por fecha, y el cobro de un abono con el diálogo de pago de clsCapturarPago, la elección de impresión
 ''' (frmSeleccionDeImpresion) y el comprobante, la nota o el complemento de pago CFDI de clsFactura. Cada prueba usa clientes nuevos
 ''' y fechas propias.

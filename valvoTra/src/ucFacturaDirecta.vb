@@ -1,5 +1,5 @@
 ''' <summary>
-''' Ventana para decidir si se imprime la factura directa (clsVentas frmImprimirFacturaDirecta): 0 = sin
+''' Ventana para decidir si se imprime la factura directa (clsVentas.frmImprimirFacturaDirecta): 0 = sin
 ''' impresión, 1 = imprimir. Igual que ucSeleccionDeImpresion, deja la respuesta y avisa al host.
 ''' </summary>
 Public Class ucFacturaDirecta

@@ -1,4 +1,4 @@
--- SAT export keys (evdeRia.clsConsCatSAT.DSConsultaExportacion, table "Exportacion"; clsCapturarPago ucCapturaDePago's cboExportacion).
+-- SAT export keys (evdeRia.clsConsCatSAT.DSConsultaExportacion, table "Exportacion"; clsCapturarPago.ucCapturaDePago's cboExportacion).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatosExportacion()
 BEGIN

@@ -1,5 +1,5 @@
 -- The SAT tax rates of one kind, R retention or T transfer (all with an empty kind), for the tax grids of the price
--- capture (clsCapturarPrecios ucCapturarPrecios) and product capture (jalsaRa) (evdeRia.clsMantImpuestos.ConsultaDatosImpuestos, SAT
+-- capture (clsCapturarPrecios.ucCapturarPrecios) and product capture (jalsaRa) (evdeRia.clsMantImpuestos.ConsultaDatosImpuestos, SAT
 -- database). Porcentaje carries the rate's key, ValorMaximo its rate in percent.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatosImpuestos(IN TipoDeImpuesto CHAR(1))

@@ -1,4 +1,4 @@
--- SAT periodicities (evdeRia.clsConsCatSAT.DSConsultaPeriodicidad, table "Periodicidad"; clsCapturarPago ucCapturaDePago's cboPeriodicidad).
+-- SAT periodicities (evdeRia.clsConsCatSAT.DSConsultaPeriodicidad, table "Periodicidad"; clsCapturarPago.ucCapturaDePago's cboPeriodicidad).
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaDatosPeriodicidad()
 BEGIN

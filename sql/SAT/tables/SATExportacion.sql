@@ -1,4 +1,4 @@
--- SAT c_Exportacion (CFDI 4.0), for clsCapturarPago ucCapturaDePago's "Exportación" combo (sp_ConsultaDatosExportacion).
+-- SAT c_Exportacion (CFDI 4.0), for clsCapturarPago.ucCapturaDePago's "Exportación" combo (sp_ConsultaDatosExportacion).
 CREATE TABLE SATExportacion (
     Exportacion  CHAR(2)       NOT NULL,
     Descripcion  VARCHAR(100)  NOT NULL,

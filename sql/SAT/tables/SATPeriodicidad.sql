@@ -1,4 +1,4 @@
--- SAT c_Periodicidad (global invoice), for clsCapturarPago ucCapturaDePago's "Periodicidad" combo (sp_ConsultaDatosPeriodicidad).
+-- SAT c_Periodicidad (global invoice), for clsCapturarPago.ucCapturaDePago's "Periodicidad" combo (sp_ConsultaDatosPeriodicidad).
 CREATE TABLE SATPeriodicidad (
     Periodicidad  CHAR(2)      NOT NULL,
     Descripcion   VARCHAR(30)  NOT NULL,

@@ -1,5 +1,5 @@
 -- SAT fiscal regimes (c_RegimenFiscal), with whether a natural person (PersonaFisica) or a company (PersonaMoral) may have it.
--- brireBex ucClientes picks a customer's regime from it through clsBuscar's finder (dbo.SATRegimenFiscal, by Descripcion).
+-- brireBex.ucClientes picks a customer's regime from it through clsBuscar's finder (dbo.SATRegimenFiscal, by Descripcion).
 CREATE TABLE SATRegimenFiscal (
     RegimenFiscal  INT           NOT NULL,
     Descripcion    VARCHAR(200)  NOT NULL,

@@ -1,5 +1,5 @@
 -- SAT types of relation between CFDI (c_TipoRelacion), with whether the registers offer it (VisibleEnCajas).
--- sp_ConsultaTiposDeRelacionVisibleEnCajas feeds valvoTra's ucSeleccionDeImpresion (syroLia ucCXCDiaria's payment invoice).
+-- sp_ConsultaTiposDeRelacionVisibleEnCajas feeds valvoTra's ucSeleccionDeImpresion (syroLia.ucCXCDiaria's payment invoice).
 CREATE TABLE SATTipoDeRelacion (
     TipoDeRelacion  VARCHAR(2)    NOT NULL,
     Descripcion     VARCHAR(200)  NOT NULL,
