@@ -1677,6 +1677,11 @@ Public Class clsGenerarCancelacion40
         Catch ex As Exception
         End Try
 
+        Try
+            File.Delete((RAU & "CancelacionG" & Folio & Serie.Trim & ".xml"))
+        Catch ex As Exception
+        End Try
+
     End Sub
 
     ''' <summary>

@@ -95,6 +95,9 @@ Public Class PruebasCancelarFactura
         Dim Acuse = Text.Encoding.UTF8.GetString(CType(ValorDe("SELECT XMLCancelacion FROM FacturaPDFyXMLG WHERE Serie = @p0 AND Folio = @p1",
                                                                  Factura.Serie, Factura.Folio), Byte()))
         Assert.Contains("UUID=""" & Factura.UUID & """ Estatus=""201""", Acuse)
+        ' La solicitud, que lleva la llave de la tienda, no se queda en su carpeta de utilerías.
+        Assert.False(IO.File.Exists(CStr(ValorDe("SELECT [Ruta de utilerias] FROM AVI002ALM WHERE Almacen = @p0", CInt(Ajustes("Almacen")))) &
+                                    "CancelacionG" & Factura.Folio & Factura.Serie & ".xml"))
         ' La lista se vuelve a leer: la factura aparece cancelada, con su motivo.
         Dim Fila = Ctl(Of DataGridView)(uc, "dgvFacturas").Rows.Cast(Of DataGridViewRow)().First(Function(r) CStr(r.Cells("UUID").Value) = Factura.UUID)
         Assert.True(CBool(Fila.Cells("Cancelada").Value))
