@@ -679,6 +679,7 @@ Public Class clsGenerarCancelacion40
             ' Any code or message stops the method here, after the stamp was counted. The response
             ' file stays in RAU and is not stored in the database.
             bAParametros = ""
+            BorrarArchivosGenerados(NombreKey, NombreCer, Folio, Serie)
             Return bAParametros
         End If
 
@@ -1187,6 +1188,7 @@ Public Class clsGenerarCancelacion40
         ' 5.2 Grabar el PDF y XML en la base de datos
         If CodError.Trim > "" Or MsgError.Trim > "" Then
             bAParametros = ""
+            BorrarArchivosGeneradosM(NombreKey, NombreCer, Fecha)
             Return bAParametros
         End If
 

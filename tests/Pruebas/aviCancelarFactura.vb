@@ -2,7 +2,8 @@
 ''' Cancelar facturas globales (aviCancelarFactura.ucCancelarFacturaGlobal) desde el menú Facturación: lista las facturas
 ''' globales de un año y periodo, y cancela las marcadas ante el PAC (stubs/PAC) con el motivo de frmMotivo. Las facturas se
 ''' timbran antes con clsFactura (clsFactura40.GenerarCFDI4_0) en la tienda de la configuración, para su cliente genérico; el
-''' paquete de timbres (stubs/clsTimbres) solo existe mientras la prueba lo pone.
+''' paquete de timbres (stubs/clsTimbres) solo existe mientras la prueba lo pone. La cancelación de una sola factura
+''' (clsFactura.clsGenerarCancelacion40.GenerarCancelacionCFDI40) se llama como clase.
 ''' </summary>
 Public Class PruebasCancelarFactura
 
@@ -142,6 +143,25 @@ Public Class PruebasCancelarFactura
         Assert.False(Cancelada("G", CStr(Folio)))
         ' La llave de la tienda no se queda escrita en su carpeta de utilerías.
         Assert.False(IO.File.Exists(CStr(ValorDe("SELECT [Ruta de utilerias] FROM AVI002ALM WHERE Almacen = @p0", CInt(Ajustes("Almacen")))) & "llave.pem"))
+    End Sub
+
+    <Fact>
+    Public Sub UnaSolaFacturaQueElPACNoConoceNoSeCancelaYNoDejaLaLlave()
+        ' Por clsFactura.clsGenerarCancelacion40.GenerarCancelacionCFDI40, la cancelación de una sola factura.
+        PrepararLaTiendaParaTimbrar()
+        Dim Almacen = CInt(Ajustes("Almacen")), Tipo = "", Codigo = "", Mensaje = ""
+        Dim Utilerias = CStr(ValorDe("SELECT [Ruta de utilerias] FROM AVI002ALM WHERE Almacen = @p0", Almacen))
+        PonerPaquete()
+        Try
+            Call New clsFactura.clsGenerarCancelacion40().GenerarCancelacionCFDI40(Ajustes("Servidor"), Ajustes("BaseDeDatos"), Almacen, CInt(Ajustes("Caja")), 1, 0,
+                "AAA010101AAA", "XAXX010101000", Format(Now, "yyyy-MM-ddTHH:mm:ss"), Guid.NewGuid().ToString().ToUpper(), 50D, 1, "A", "02", "", False,
+                Tipo, Codigo, Mensaje)
+        Finally
+            QuitarPaquete()
+        End Try
+        Assert.Equal("205", Codigo)
+        Assert.False(IO.File.Exists(Utilerias & "llave.pem"))
+        Assert.False(IO.File.Exists(Utilerias & "Cancelacion1A.xml"))
     End Sub
 
     <Fact>
