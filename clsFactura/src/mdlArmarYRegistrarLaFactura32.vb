@@ -70,7 +70,7 @@ Module mdlArmarYRegistrarLaFactura32
         If intError = 0 Then
             ' Folio and series are obtained first. If that fails, the result is 7 and none of the
             ' other sections are loaded.
-            intError = CargaInformacionDelComprobante(BDD, SRV, dsInformacion, Comprobante, TipoDeComprobante, MsgError)
+            intError = CargaInformacionDelComprobante(BDD, SRV, dsInformacion, Comprobante, TipoDeComprobante, Consecutivo, MsgError)
             If intError = 0 Then
                 '==========================================================================================
                 '=================================        EMISOR        ===================================
@@ -118,7 +118,7 @@ Module mdlArmarYRegistrarLaFactura32
         Return intError
 
     End Function
-    Private Function CargaInformacionDelComprobante(ByVal BDD As String, ByVal SRV As String, ByVal dsInformacion As DataSet, ByRef Comprobante As mdlCFDI3_2.Comprobante3_2, ByVal TipoDeComprobante As String, ByRef MsgError As String) As Integer
+    Private Function CargaInformacionDelComprobante(ByVal BDD As String, ByVal SRV As String, ByVal dsInformacion As DataSet, ByRef Comprobante As mdlCFDI3_2.Comprobante3_2, ByVal TipoDeComprobante As String, ByVal Consecutivo As Integer, ByRef MsgError As String) As Integer
         Dim intError As Integer = 0
         Dim NumCtaPago As Object = "NO IDENTIFICADA"
         Dim TipoCambio As Decimal = 1D
@@ -131,7 +131,6 @@ Module mdlArmarYRegistrarLaFactura32
         Dim SerieD As Object = Nothing
         Dim FechaD As Object = Nothing
         Dim MontoD As Object = Nothing
-        Dim Consecutivo As Integer = 0
 
 
         ' This assumes Venta has at least one row, since Rows(0) throws on an empty table. Only
@@ -144,7 +143,7 @@ Module mdlArmarYRegistrarLaFactura32
             Comprobante.folio = FolioFact
             Comprobante.fecha = Replace(dsInformacion.Tables("Venta").Rows(0)("Fecha de venta").ToString.Trim(), "/", "-") & "T" & dsInformacion.Tables("Venta").Rows(0)("Hora de venta").ToString.Trim
             Comprobante.sello = ""
-            ' ObtenerFormaDePago gets zero here because Consecutivo is still at its initial value.
+            ' ObtenerFormaDePago gets the Consecutivo the caller passed to ArmarYRegistrarLaFactura32.
             Comprobante.formaDePago = ObtenerFormaDePago(dsInformacion.Tables("Venta").Rows(0)("Numero de pagos"), Consecutivo)
 
             Comprobante.noCertificado = dsInformacion.Tables("Almacen").Rows(0)("NoCertificado").ToString.Trim

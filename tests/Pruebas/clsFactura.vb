@@ -145,6 +145,31 @@ Public Class PruebasFactura
     End Sub
 
     <Fact>
+    Public Sub LaFactura32DeUnaParcialidadDiceCualEs()
+        PrepararLaTiendaParaTimbrar()
+        ValorDe("UPDATE AVI002ALM SET Calle = 'REFORMA', Pais = 'MEXICO', RegimenFiscal = 'REGIMEN GENERAL DE LEY' WHERE Almacen = @p0", Almacen)
+        ' Una venta de 116.00 al cliente genérico en tres pagos; se factura el segundo, con su consecutivo.
+        Dim Operacion = CLng(ValorDe("SELECT COALESCE(MAX(Operacion), 0) + 1 FROM AVI028V01 WHERE Almacen = @p0 AND Caja = @p1", Almacen, Caja))
+        ValorDe("INSERT INTO AVI028V01 (Almacen, Caja, Operacion, [Fecha de venta], [Hora de venta], Cliente, [Global de importe de venta], " &
+                "[Total de impuestos trasladados], [Numero de pagos]) VALUES (@p0, @p1, @p2, DATE_FORMAT(CURDATE(), '%Y/%m/%d'), '10:30:00', @p3, 100, 16, 3)",
+                Almacen, Caja, Operacion, CInt(Ajustes("ClienteGenerico")))
+        ValorDe("INSERT INTO AVI028V02 (Almacen, Caja, Operacion, Secuencia, Producto, Descripcion, Cantidad, Unidad, [Precio unitario], " &
+                "[Precio unitario con impuestos], [Importe de venta], [Importe de venta con impuestos], [Impuestos trasladados]) " &
+                "VALUES (@p0, @p1, @p2, 1, 'P006', 'PRODUCTO 006', 1, 'PIEZA', 100, 116, 100, 116, 16)", Almacen, Caja, Operacion)
+        ValorDe("INSERT INTO AVI028IRT (Almacen, Caja, Operacion, Secuencia, Llave, Base, Importe) VALUES (@p0, @p1, @p2, 1, @p3, 100, 16)", Almacen, Caja, Operacion, IVA16())
+        Dim Codigo = "", Mensaje = ""
+        PonerPaquete()
+        Try
+            Call New clsFactura.clsFactura().GenerarCFDI3_2(Ajustes("Servidor"), Ajustes("BaseDeDatos"), Almacen, Caja, Operacion, 2, "ingreso", False, False, Codigo, Mensaje)
+        Finally
+            QuitarPaquete()
+        End Try
+        Assert.Equal("", Codigo & Mensaje)
+        Assert.Equal("Parcialidad 2 de 3", ValorDe("SELECT formaDePago FROM Comprobante32 WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 2",
+                                                   Almacen, Caja, Operacion))
+    End Sub
+
+    <Fact>
     Public Sub ReimprimirFacturasReimprimeUnaFactura33ConLoQueQuedoGrabado()
         PrepararLaTiendaParaTimbrar()
         Dim f = Factura33Timbrada()
