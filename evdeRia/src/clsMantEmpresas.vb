@@ -36,7 +36,7 @@ Public Class clsMantEmpresas
         BaseDeDatos = BdD
         Server = Srvr
         PrepararConexion(oCnn)
-        PrepararComandoPA(oCnn, oCmm, "sp_DatosEmpresa")
+        PrepararComandoPA(oCnn, oCmm, "sp_RegrabarEmpresa")
         ' Unlike the department methods, every value here passes through ValidaNulosCampoN or
         ' ValidaNulosCampoA before it is bound.
         oCmm.Parameters.Add("@Empresa", SqlDbType.Int).Value = oProcGenerales.ValidaNulosCampoN(Empresa, False)
