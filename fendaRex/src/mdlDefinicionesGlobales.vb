@@ -14,7 +14,7 @@ Module mdlDefinicionesGlobales
     Public Const MascaraMoneda As String = "$###,###,###,##0.00"
     Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
     ''' <summary>
-    ''' hh is a 12-hour clock with no AM/PM marker, so 13:05:00 prints as 01:05:00.
+    ''' HH is a 24-hour clock, so 13:05:00 prints as 13:05:00.
     ''' </summary>
-    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraHoraHMS As String = "HH:mm:ss"
 End Module
