@@ -12,7 +12,7 @@ Module mdlDefinicionesGlobales
     Public Const MascaraCantidad As String = "###,###,###,##0.000"
     Public Const MascaraMoneda As String = "$###,###,###,##0.00"
     Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
-    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraHoraHMS As String = "HH:mm:ss"
     Public Const MascaraPuntos As String = "###,###,###,##0.00"
 
     ''' <summary>

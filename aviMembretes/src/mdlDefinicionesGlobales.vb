@@ -9,6 +9,6 @@ Module mdlDefinicionesGlobales
     Public Const MascaraMoneda As String = "$###,###,###,##0.00"
 
     Public Const MascaraFechaAMD As String = "yyyy-MM-dd"
-    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraHoraHMS As String = "HH:mm:ss"
 
 End Module

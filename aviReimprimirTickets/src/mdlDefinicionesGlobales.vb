@@ -9,9 +9,9 @@ Module mdlDefinicionesGlobales
     Public Const MascaraFechaAMDD As String = "yyyy/MM/dd"
     Public Const CeroPesos As String = "$0.00"
     ''' <summary>
-    ''' hh is the 12-hour hour, so 15:04:05 formats as 03:04:05.
+    ''' HH is the 24-hour hour, so 15:04:05 formats as 15:04:05.
     ''' </summary>
-    Public Const MascaraHoraHMS As String = "hh:mm:ss"
+    Public Const MascaraHoraHMS As String = "HH:mm:ss"
     Public pAlmacen As Integer = 0
     Public pBaseDeDatos As String = ""
     Public pServidor As String = ""
