@@ -303,6 +303,7 @@ Public Class ucBancos
     End Sub
 
     Private Sub ControlesEnOperacion()
+        tbBanco.Enabled = False
         tbInstitucion.Enabled = False
 
         chbEmisorNDC.Enabled = False

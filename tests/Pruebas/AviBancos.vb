@@ -67,6 +67,8 @@ Public Class PruebasAviBancos
             End Sub)
         Pulsar(uc, "btnBuscar")
         Assert.Equal(CStr(Numero), Ctl(Of TextBox)(uc, "tbBanco").Text)
+        ' Con el banco a la vista su código ya no se cambia: Borrar y Modificar usan el del banco que se ve.
+        Assert.False(Ctl(Of TextBox)(uc, "tbBanco").Enabled)
         Assert.Equal("8112345678", Ctl(Of TextBox)(uc, "tbTelefono1").Text)
         Assert.True(Ctl(Of CheckBox)(uc, "chbEmisorNDC").Checked)
 
