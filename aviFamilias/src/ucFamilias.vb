@@ -542,7 +542,7 @@ Public Class ucFamilias
 
     Public Sub ControlesEnOperacion()
         cmbDepartamento.Enabled = True
-        txtNumero.Enabled = True
+        txtNumero.Enabled = False
         btnBuscar.Enabled = True
         txtDescripcion.Enabled = False
         txtObservaciones.Enabled = False

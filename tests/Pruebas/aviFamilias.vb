@@ -37,6 +37,8 @@ Public Class aviFamilias
             End Sub)
         Pulsar(uc, "btnBuscar")
         Assert.Equal(CStr(Numero), Ctl(Of TextBox)(uc, "txtNumero").Text)
+        ' Con la familia a la vista su número ya no se cambia: Borrar y Modificar usan el de la que se ve.
+        Assert.False(Ctl(Of TextBox)(uc, "txtNumero").Enabled)
         Assert.Equal("OTRO", Ctl(Of TextBox)(uc, "txtUsuario").Text)
 
         Pulsar(uc, "btnModificar")
