@@ -412,12 +412,15 @@ Public Class ucDepartamentos
         Dim rsTmp As SqlDataReader = Nothing
         Dim Resultado As Integer = 0
 
-        ' A reply without rows is treated as a failure (1), the same as a result other than "OK".
+        ' A reply without rows is treated as a failure (1), the same as a result other than "OK", except
+        ' -2147217900 in "Codigo de error": families still use the department.
         rsTmp = oMantDepartamentos.BorrarDatosDepartamento(pBaseDeDatos, pServidor, txtNumero.Text)
         If rsTmp.HasRows Then
             rsTmp.Read()
             If rsTmp.Item("Resultado") = "OK" Then
                 Resultado = 0
+            ElseIf rsTmp.Item("Codigo de error") = "-2147217900" Then
+                Resultado = -2147217900
             Else
                 Resultado = 1
             End If

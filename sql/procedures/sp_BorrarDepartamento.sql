@@ -1,5 +1,6 @@
 -- Deletes a department (evdeRia.clsMantDepartamentos.BorrarDatosDepartamento). Status row: Resultado 'OK', or 'ERROR'
--- with the reason in "Codigo de error" (no such department, or rows of other tables still use it); Llave is the department.
+-- with the reason in "Codigo de error" (no such department, -2147217900 while families
+-- still use it, or the server's message); Llave is the department.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_BorrarDepartamento(IN Departamento INT)
 BEGIN
@@ -9,6 +10,9 @@ BEGIN
         GET DIAGNOSTICS CONDITION 1 Mensaje = MESSAGE_TEXT;
         SELECT 'ERROR' AS Resultado, Departamento AS Llave, Mensaje AS `Codigo de error`;
     END;
+    -- Families (AVI008FAM) still use it: the code the caller reads as "related to other tables".
+    DECLARE EXIT HANDLER FOR 1451
+        SELECT 'ERROR' AS Resultado, Departamento AS Llave, '-2147217900' AS `Codigo de error`;
     DELETE d FROM AVI007DEP d WHERE d.Departamento = Departamento;
     IF ROW_COUNT() = 0 THEN
         SELECT 'ERROR' AS Resultado, Departamento AS Llave, 'El departamento no existe' AS `Codigo de error`;

@@ -89,5 +89,15 @@ Public Class aviDepartamentos
         Pulsar(uc, "btnBorrar")
         Assert.Equal("Ha ocurrido un error al borrar el registro. Notifique al administrador del sistema.", Mensajes.Last())
         Assert.False(uc.IsDisposed)
+
+        ' Un departamento con familias no se borra, y se dice por qué.
+        Numero = Alta("DEPTO CON FAMILIAS", "")
+        ValorDe("INSERT INTO AVI008FAM (Departamento, Descripcion) VALUES (@p0, 'CAMISAS')", Numero)
+        uc = AbrirDesdeElMenu("Catálogos", "Departamentos")
+        Escribir(uc, "txtNumero", CStr(Numero))
+        Pulsar(uc, "btnAceptar")
+        Pulsar(uc, "btnBorrar")
+        Assert.StartsWith("El registro tiene relacion con otras tablas.", Mensajes.Last())
+        Assert.Equal("DEPTO CON FAMILIAS", ValorDe("Select Descripcion from AVI007DEP where Departamento = @p0", Numero))
     End Sub
 End Class
