@@ -163,6 +163,8 @@ Public Class ucBancos
                 ControlesEnOperacion()
                 ProcesoDeOperacion = EnEspera
                 btnBorrar.Focus()
+            Else
+                MsgBox("Ha ocurrido un error al borrar el registro. Notifique al administrador del sistema.", MsgBoxStyle.Critical, "BORRAR REGISTRO")
             End If
         Else
             ControlesEnOperacion()
@@ -525,6 +527,8 @@ Public Class ucBancos
         Dim ErrorGrabacion As Integer = 0
 
         rsGrabacion = oMantBancos.BorrarDatosBanco(BaseDeDatos, Servidor, tbBanco.Text)
+        ' Only a first row whose Resultado is OK counts as deleted.
+        If rsGrabacion.Read() = False OrElse rsGrabacion.Item("Resultado") <> "OK" Then ErrorGrabacion = 1
         rsGrabacion.Close()
         BorrarRegistro = ErrorGrabacion
     End Function

@@ -94,6 +94,15 @@ Public Class PruebasAviBancos
         Pulsar(uc, "btnNuevo")
         Pulsar(uc, "btnAceptar")
         Assert.Equal({"Debe digitar un código de banco", "El registro no existe.", "Debe especificar un banco"}, Mensajes)
+
+        ' El banco desaparece entre la consulta y la baja: no se dice que se borró.
+        Pulsar(uc, "btnCancelar")
+        ValorDe("INSERT INTO AVI012BAN (Banco, Descripcion) VALUES (@p0, 'BANCO QUE DESAPARECE')", Inexistente)
+        Escribir(uc, "tbBanco", CStr(Inexistente))
+        Pulsar(uc, "btnAceptar")
+        ValorDe("DELETE FROM AVI012BAN WHERE Banco = @p0", Inexistente)
+        Pulsar(uc, "btnBorrar")
+        Assert.Equal("Ha ocurrido un error al borrar el registro. Notifique al administrador del sistema.", Mensajes.Last())
     End Sub
 
     <Fact>
