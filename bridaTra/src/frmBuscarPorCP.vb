@@ -71,7 +71,7 @@ Public Class frmBuscarPorCP
         If KeyAscii = 13 Then
             ValidaBuscaYMueveInformacion()
         Else
-            If KeyAscii = 27 Then
+            If KeyAscii = 27 Or KeyAscii = 8 Or (KeyAscii >= 48 And KeyAscii <= 57) Then
 
             Else
                 e.Handled = True

@@ -189,8 +189,14 @@ Public Class Clientes
         Dim uc = AbrirDesdeElMenu("Catálogos", "Clientes")
         Pulsar(uc, "btnNuevo")
         Escribir(uc, "txtCodigoPostal", "06600")
+        Dim Cifra As New KeyPressEventArgs("6"c), Retroceso As New KeyPressEventArgs(ChrW(8))
         CuandoSeAbra(Of bridaTra.frmBuscarPorCP)(
             Sub(f)
+                ' El código también se teclea en la ventana: sus cifras y el retroceso llegan a la caja. El MaskedTextBox
+                ' de Mono no lanza KeyPress; .NET lo lanza y no escribe la tecla que el manejador marca Handled.
+                Dim KeyPress = f.GetType().GetMethod("mtbCP_KeyPress", BindingFlags.NonPublic Or BindingFlags.Instance)
+                KeyPress.Invoke(f, {Ctl(Of MaskedTextBox)(f, "mtbCP"), Cifra})
+                KeyPress.Invoke(f, {Ctl(Of MaskedTextBox)(f, "mtbCP"), Retroceso})
                 Dim dgv = Ctl(Of DataGridView)(f, "dgvColonias")
                 dgv.CurrentCell = dgv.Rows(1).Cells(1)
                 Pulsar(f, "btnAceptar")
@@ -199,6 +205,7 @@ Public Class Clientes
 
         Assert.Equal({"Mexico", "Ciudad de México", "Cuauhtémoc", "Juarez Zona Rosa"},
                      {"cmbPais", "cmbEstado", "cmbMunicipio", "txtColonia"}.Select(Function(n) Ctl(Of Control)(uc, n).Text))
+        Assert.False(Cifra.Handled Or Retroceso.Handled)
     End Sub
 
     <Fact>
