@@ -273,8 +273,8 @@ Partial Public Class ucCapturaDeProductos
             rsData = oMantCXP.ObtenerInformacionDeProductosCXP(pBaseDeDatos, pServidor, pProveedor, pCuenta)
             If rsData.HasRows Then
                 MoverInformacionDeProductosAPantalla(rsData, dgvProductos)
-                rsData.Close()
             End If
+            rsData.Close()
             ' Runs even when the account has no products.
             ActualizaInformacionDeImpuestos()
 
@@ -282,9 +282,9 @@ Partial Public Class ucCapturaDeProductos
             'OBTENER EL DETALLE DE PAGOS.
             If rsData.HasRows Then
                 MoverInformacionDePagosAPantalla(rsData, dgvDetalleDePagos)
-                rsData.Close()
             End If
         End If
+        rsData.Close()
     End Sub
     Private Sub SumarizaImpuestosRetenidos()
         Dim TotalDeImpuestosRetenidos As Decimal = 0
