@@ -60,6 +60,7 @@ Public Class ucRptDeCompras
             Prefijo = dtrAlm("Prefijo").ToString.Trim
             mRutaReportes = dtrAlm("Ruta de reportes").ToString.Trim
         End If
+        dtrAlm.Close()
         ' The branch copy (Prefijo + rpt40c01.rpt) wins over the generic layout. If neither file
         ' exists, vResultadoProceso = 1 and no report is built.
         If Not File.Exists(Path.Combine(mRutaReportes.Trim, Prefijo.Trim + rptDC.Trim)) Then
