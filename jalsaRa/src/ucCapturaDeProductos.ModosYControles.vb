@@ -32,6 +32,7 @@ Partial Public Class ucCapturaDeProductos
 
         rsPDT = oConsPDT.ConsultaPeriodosDeTiempoPorNombre(pBaseDeDatos, pServidor)
         oProcGenerales.LlenarCombo(cmbPeriodoDeTiempo, ArrPDT, rsPDT, "Periodo", "Descripcion", ArrEquivalencias, "Equivalencia en dias")
+        rsPDT.Close()
 
         LlenarGridsDeImpuestos()
 
@@ -57,6 +58,7 @@ Partial Public Class ucCapturaDeProductos
 
         rsPDT = oConsPDT.ConsultaPeriodosDeTiempoPorNombre(pBaseDeDatos, pServidor)
         oProcGenerales.LlenarCombo(cmbPeriodoDeTiempo, ArrPDT, rsPDT, "Periodo", "Descripcion", ArrEquivalencias, "Equivalencia en dias")
+        rsPDT.Close()
         HabilitarControlesPagos(True)
 
         btnAceptar.Enabled = True
@@ -91,6 +93,7 @@ Partial Public Class ucCapturaDeProductos
 
         rsPDT = oConsPDT.ConsultaPeriodosDeTiempoPorNombre(pBaseDeDatos, pServidor)
         oProcGenerales.LlenarCombo(cmbPeriodoDeTiempo, ArrPDT, rsPDT, "Periodo", "Descripcion", ArrEquivalencias, "Equivalencia en dias")
+        rsPDT.Close()
         HabilitarControlesPagos(False)
 
         btnAceptar.Enabled = False
