@@ -448,7 +448,9 @@ Partial Public Class ucClientes
                 End If
                 drDataReader.Close()
             Else
-                Resultado = drDataReader("Resultado")
+                ' "NOK": the customer no longer exists (deleted meanwhile); the screen stays in edit mode.
+                MsgBox("El registro no existe.", vbExclamation, "REGISTRO NO ENCONTRADO")
+                Resultado = 1
                 drDataReader.Close()
             End If
         End If

@@ -274,6 +274,9 @@ Public Class Clientes
         Dim uc = AbrirCliente(Cliente)
         Pulsar(uc, "btnModificar")
         ValorDe("DELETE FROM AVI023CLI WHERE Cliente = @p0", Cliente)
+        ' Aceptar el cambio de un cliente que ya no existe lo dice, y la pantalla sigue en el cambio.
+        Pulsar(uc, "btnAceptar")
+        Assert.Equal("El registro no existe.", Mensajes.Last())
         Pulsar(uc, "btnCancelar")
         Assert.Equal("El registro no existe.", Mensajes.Last())
         Escribir(uc, "txtCliente", CStr(Otro))
