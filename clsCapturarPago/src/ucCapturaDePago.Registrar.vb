@@ -418,7 +418,7 @@ Partial Public Class ucCapturaDePago
 #End Region
 
     Private Sub dgvDocumentos_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles dgvDocumentos.CellClick
-        If e.ColumnIndex >= 0 Then
+        If e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 Then
             If dgvDocumentos.Columns(e.ColumnIndex).Name = "dgvBorrar" Then
                 ' The row is painted before the confirmation so the user sees which document will
                 ' be removed. Cancelling restores the colours.
