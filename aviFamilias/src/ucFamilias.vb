@@ -182,7 +182,7 @@ Public Class ucFamilias
     Private Sub txtNumero_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtNumero.TextChanged
         oProcGenerales.ValidaQueElTextoNoQuedeVacio(sender)
         If pProcesoDeOperacion = EnEspera Then
-            If txtNumero.Text > 0 Then
+            If IsNumeric(txtNumero.Text) AndAlso txtNumero.Text > 0 Then
             End If
         End If
     End Sub

@@ -65,6 +65,8 @@ Public Class aviFamilias
 
         Dim uc = AbrirDesdeElMenu("Catálogos", "Familias")
         Elegir(uc, Otro)
+        ' Una letra pegada en el número no es un número de familia: no hace caer el control.
+        Escribir(uc, "txtNumero", "A")
         Escribir(uc, "txtNumero", CStr(Numero))
         Pulsar(uc, "btnAceptar")
         Assert.Equal({"No se ha encontrado la familia solicitada."}, Mensajes)
