@@ -155,6 +155,8 @@ Public Class ucFamilias
 
         If KeyAscii = 13 Then
             Call btnAceptar_Click(sender, e)
+        ElseIf oProcGenerales.SoloNumeros(KeyAscii, False) = 0 Then
+            e.Handled = True
         End If
     End Sub
 

@@ -65,7 +65,10 @@ Public Class aviFamilias
 
         Dim uc = AbrirDesdeElMenu("Catálogos", "Familias")
         Elegir(uc, Otro)
-        ' Una letra pegada en el número no es un número de familia: no hace caer el control.
+        ' El número sólo admite cifras; una letra pegada no es un número de familia y no hace caer el control.
+        Dim Letra As New KeyPressEventArgs("x"c)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ctl(Of TextBox)(uc, "txtNumero"), {Letra})
+        Assert.True(Letra.Handled)
         Escribir(uc, "txtNumero", "A")
         Escribir(uc, "txtNumero", CStr(Numero))
         Pulsar(uc, "btnAceptar")
