@@ -252,9 +252,13 @@ Public Class ucAbrirCaja
   End Sub
 
   Private Sub SumarizarTotales()
-    ' Non-numeric increment text is reset to "0.00" so the CDec calls below do not throw. For
-    ' example, a float of 500 with increments of 100 and 50.5 gives "650.50". The opening float
-    ' itself is not checked here.
+    ' Non-numeric float or increment text, such as "15..", is reset to "0.00" so the CDec calls
+    ' below do not throw. For example, a float of 500 with increments of 100 and 50.5 gives "650.50".
+    ' The reset float is selected, as an emptied box is, so the next digit replaces it.
+    If Not IsNumeric(Me.txtEfectivoAlIniciarElDia.Text) Then
+      Me.txtEfectivoAlIniciarElDia.Text = Format(0, "0.00")
+      Me.txtEfectivoAlIniciarElDia.SelectAll()
+    End If
     If Not IsNumeric(Me.txtIncremento1.Text) Then Me.txtIncremento1.Text = Format(0, "0.00")
     If Not IsNumeric(Me.txtIncremento2.Text) Then Me.txtIncremento2.Text = Format(0, "0.00")
     If Not IsNumeric(Me.txtIncremento3.Text) Then Me.txtIncremento3.Text = Format(0, "0.00")

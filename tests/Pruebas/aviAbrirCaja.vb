@@ -40,6 +40,10 @@ Public Class PruebasAbrirCaja
 
         ' Sin fondo, y luego sin confirmar: la caja no se abre.
         Pulsar(uc, "btnAbrir")
+        ' Un segundo punto (la tecla lo deja pasar) no es un importe: el fondo vuelve a cero.
+        Escribir(uc, "txtEfectivoAlIniciarElDia", "15..")
+        Assert.Equal("0.00", Ctl(Of TextBox)(uc, "txtEfectivoAlIniciarElDia").Text)
+        Assert.Equal("0.00", Ctl(Of TextBox)(uc, "txtEfectivoAlIniciarElDia").SelectedText)
         Escribir(uc, "txtEfectivoAlIniciarElDia", "1500")
         Assert.Equal("1,500.00", Ctl(Of TextBox)(uc, "txtTotalDeEfectivo").Text)
         Respuestas.Enqueue(DialogResult.No)
