@@ -334,6 +334,8 @@ Public Class ucAbrirCaja
 
   Private Sub txtIncremento1_LostFocus(ByVal sender As Object,
                                        ByVal e As System.EventArgs) Handles txtIncremento1.LostFocus, txtIncremento2.LostFocus, txtIncremento3.LostFocus, txtIncremento4.LostFocus, txtIncremento5.LostFocus, txtIncremento6.LostFocus
+    ' An amount that is not a number, such as "50..", counts as zero, so the CDec calls below do not throw.
+    If Not IsNumeric(sender.Text) Then sender.Text = Format(0, "0.00")
     Select Case sender.name
       Case "txtIncremento1"
         Me.txtIncremento1.Text = Format(CDec(Me.txtIncremento1.Text), "$###,###,###,##0.00")

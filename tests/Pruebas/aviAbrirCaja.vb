@@ -86,6 +86,12 @@ Public Class PruebasAbrirCaja
         Application.DoEvents()
         Assert.Equal("$300.00", Incremento2.Text)
         Assert.Equal("1,500.00", Ctl(Of TextBox)(uc, "txtTotalDeEfectivo").Text)
+        ' Con un segundo punto el incremento no es un importe: al salir de la caja vale cero y no toma hora.
+        Escribir(uc, "txtIncremento3", "50..")
+        Ctl(Of TextBox)(uc, "txtIncremento4").Focus()
+        Application.DoEvents()
+        Assert.Equal("$0.00", Ctl(Of TextBox)(uc, "txtIncremento3").Text)
+        Assert.Equal("", Ctl(Of TextBox)(uc, "txtHoraIncremento3").Text)
 
         Pulsar(uc, "btnModificar")
         Assert.Equal({"La caja no. " & Ajustes("Caja") & " será incrementada, desea continuar...?", "Fondo de caja modificado. Incremento aplicado"}, Mensajes)
