@@ -59,6 +59,7 @@ Public Class ucRptExistencias
                 End If
             End If
         End If
+        rs.Close()
 
 
         If chkTodos.Checked = True Then

@@ -49,6 +49,14 @@ Public Class PruebasRptExistencias
         Assert.Equal({"E26M1", "E26M2"}, Generar(uc, "btnM"))
         Assert.Equal({"E26N2"}, Generar(uc, "btnÑ"))
         Assert.Empty(Mensajes)
+
+        ' Cada informe cierra el lector de la tienda: generarlo otra vez no deja conexiones abiertas.
+        Dim Conexiones = Function() CLng(ValorDe("SELECT COUNT(*) FROM information_schema.PROCESSLIST"))
+        Dim Antes = Conexiones()
+        For i = 1 To 10
+            Generar(uc, "btnM")
+        Next
+        Assert.InRange(Conexiones() - Antes, -100L, 2L)
     End Sub
 
     <Fact>
