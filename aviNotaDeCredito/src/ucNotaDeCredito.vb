@@ -1487,6 +1487,14 @@ Public Class ucNotaDeCredito
                                            }
 
             dgvFacturas.Rows.Add(RenglonDeFactura)
+            ' An invoice already in dgvFacturasS, added before paging away, comes back marked as
+            ' selected, as the Agregar click left it.
+            For Each FilaS As DataGridViewRow In dgvFacturasS.Rows
+                If CType(FilaS.Cells.Item(gfs_UUID).Value, String).ToUpper = RenglonDeFactura(gf_CUUID).ToUpper Then
+                    dgvFacturas(gf_Agregar, dgvFacturas.Rows.Count - 1).Value = ""
+                    dgvFacturas(gf_Seleccionada, dgvFacturas.Rows.Count - 1).Value = True
+                End If
+            Next
             ' DoEvents lets queued UI events, including clicks on the grid, run while rows are
             ' still being added.
             Application.DoEvents()

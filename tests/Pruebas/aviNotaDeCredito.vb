@@ -256,5 +256,11 @@ Public Class PruebasNotaDeCredito
         Assert.Equal(("2", 1), (Texto(uc, "tbPagina"), Facturas.Rows.Count))
         Pulsar(uc, "btnInicio")
         Assert.Equal(("1", 50), (Texto(uc, "tbPagina"), Facturas.Rows.Count))
+
+        ' La factura agregada sigue agregada al volver a su página.
+        Dim Seleccionadas = Ctl(Of DataGridView)(uc, "dgvFacturasS")
+        Clic(uc, "dgvFacturas", "gfAgregar", 0)
+        Assert.Equal({"No se permite agregar mas de una vez la factura seleccionada."}, Mensajes)
+        Assert.Equal((1, "116.00"), (Seleccionadas.Rows.Count, Texto(uc, "txtTotalNDC")))
     End Sub
 End Class
