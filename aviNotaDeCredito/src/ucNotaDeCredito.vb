@@ -199,8 +199,8 @@ Public Class ucNotaDeCredito
         If e.RowIndex >= 0 Then
             If e.ColumnIndex >= 0 Then
                 If dgvFacturas.Columns(e.ColumnIndex).Name = "gfAgregar" Then
-                    ' gf_Seleccionada marks an invoice that is already in dgvFacturasS. Quitar is
-                    ' the only place that clears it again.
+                    ' gf_Seleccionada marks an invoice that is already in dgvFacturasS. Quitar
+                    ' clears it again, or the page's next load once Quitar ran on another page.
                     If dgvFacturas(gf_Seleccionada, e.RowIndex).Value = False Then
                         Dim Almacen As Integer = 0
                         Dim Caja As Integer = 0
@@ -341,17 +341,17 @@ Public Class ucNotaDeCredito
                     fValor.Dispose()
 
                 ElseIf dgvFacturasS.Columns(e.ColumnIndex).Name = "gfsQuitar" Then
-                    ' The row is matched to its invoice by UUID, ignoring case, and then the
-                    ' grid's current row is removed. This relies on the clicked row being the
-                    ' current one when CellClick fires.
+                    ' The row is matched to its invoice by UUID, ignoring case, when that invoice is
+                    ' on the page shown, and then the grid's current row is removed either way.
+                    ' This relies on the clicked row being the current one when CellClick fires.
                     For Each Fila As DataGridViewRow In dgvFacturas.Rows
                         If CType(Fila.Cells.Item(gf_CUUID).Value, String).ToUpper = CType(dgvFacturasS(gfs_UUID, e.RowIndex).Value, String).ToUpper Then
                             Fila.Cells(gf_Agregar).Value = "Agregar"
                             Fila.Cells(gf_Seleccionada).Value = False
-                            dgvFacturasS.Rows.Remove(dgvFacturasS.CurrentRow)
                             Exit For
                         End If
                     Next
+                    dgvFacturasS.Rows.Remove(dgvFacturasS.CurrentRow)
                     SumarizarFacturasSeleccionadas()
                 End If
             End If

@@ -257,10 +257,16 @@ Public Class PruebasNotaDeCredito
         Pulsar(uc, "btnInicio")
         Assert.Equal(("1", 50), (Texto(uc, "tbPagina"), Facturas.Rows.Count))
 
-        ' La factura agregada sigue agregada al volver a su página.
+        ' La factura agregada sigue agregada al volver a su página, y se quita desde otra página.
         Dim Seleccionadas = Ctl(Of DataGridView)(uc, "dgvFacturasS")
         Clic(uc, "dgvFacturas", "gfAgregar", 0)
         Assert.Equal({"No se permite agregar mas de una vez la factura seleccionada."}, Mensajes)
         Assert.Equal((1, "116.00"), (Seleccionadas.Rows.Count, Texto(uc, "txtTotalNDC")))
+        Pulsar(uc, "btnAdelante")
+        Clic(uc, "dgvFacturasS", "gfsQuitar", 0)
+        Assert.Equal((0, "0.00"), (Seleccionadas.Rows.Count, Texto(uc, "txtTotalNDC")))
+        Pulsar(uc, "btnInicio")
+        Clic(uc, "dgvFacturas", "gfAgregar", 0)
+        Assert.Equal(1, Seleccionadas.Rows.Count)
     End Sub
 End Class
