@@ -131,6 +131,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
+        oComm.ExecuteNonQuery()
         ' Same rule for @RETURN_VALUE as in BorrarDatosAlmacen. ConsecutivoTraspasos and the two
         ' NivelAlmacen methods below follow it as well.
         IRegistrosAfectados = oComm.Parameters("@RETURN_VALUE").Value
