@@ -160,6 +160,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
+        oComm.ExecuteNonQuery()
         IRegistrosAfectados = oComm.Parameters("@RETURN_VALUE").Value
 
         CerrarConexion(oConn)
@@ -186,6 +187,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
+        oComm.ExecuteNonQuery()
         IRegistrosAfectados = oComm.Parameters("@RETURN_VALUE").Value
 
         CerrarConexion(oConn)
@@ -212,6 +214,7 @@ Public Class clsMantAlmacenes
 
         'Abrir la conexión y ejecutar el comando
         AbrirConexion(oConn)
+        oComm.ExecuteNonQuery()
         IRegistrosAfectados = oComm.Parameters("@RETURN_VALUE").Value
 
         CerrarConexion(oConn)
