@@ -318,7 +318,7 @@ Partial Public Class ucCapturaDeProductos
         Dim Diferencia As Decimal = 0.0
         Dim NoHayCuenta As Integer = 0
         Dim ACredito2 As Decimal = ACredito
-        Dim Pagado2 As Decimal = 0.0
+        Dim Pagado2 As Decimal = Pagado
         Dim Saldo2 As Decimal = 0.0
 
         Equivalencia = ObtenerEquivalenciaEnDias()
@@ -336,7 +336,7 @@ Partial Public Class ucCapturaDeProductos
             Diferencia = ACredito - (CRecurrente * NumeroDePagos)
             dgvDetalleDePagos.Rows.Clear()
         Else
-            For X = 0 To Grid.Rows.Count - 1
+            For X = Grid.Rows.Count - 1 To 0 Step -1
                 If IsNumeric(Grid(7, X).Value) Then
                     If Grid(7, X).Value = 0 Then
                         Grid.Rows.RemoveAt(X)
@@ -347,8 +347,11 @@ Partial Public Class ucCapturaDeProductos
                     Grid.Rows.RemoveAt(X)
                 End If
             Next
-            CRecurrente = Format((ACredito2 / (NumeroDePagos - NoHayCuenta)), "###,###,###,##0.00")
-            Diferencia = ACredito - (CRecurrente * (NumeroDePagos - NoHayCuenta))
+            ' The paid payments stay as the first rows: the balance is spread over the others,
+            ' which fall due from the period after the last paid one.
+            FechaAux = DateAdd("d", Equivalencia * NoHayCuenta, FechaAux)
+            CRecurrente = Format(((ACredito2 - Pagado2) / Math.Max(NumeroDePagos - NoHayCuenta, 1)), "###,###,###,##0.00")
+            Diferencia = ACredito2 - Pagado2 - (CRecurrente * (NumeroDePagos - NoHayCuenta))
 
         End If
 
@@ -386,7 +389,7 @@ Partial Public Class ucCapturaDeProductos
         Grid.AutoResizeColumns()
         Grid.Visible = True
         ' Pagado and Saldo are overwritten, not added to. MontoAnticipo stays 0 here, so Pagado
-        ' returns 0 and Saldo returns the full ACredito.
+        ' returns the amount passed in and Saldo returns ACredito less it.
         Saldo2 = ACredito2 - Pagado2
         Pagado = Pagado2
         Saldo = Saldo2
