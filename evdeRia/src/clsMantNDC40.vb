@@ -181,7 +181,7 @@ Public Class clsMantNDC40
                                      ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, _
                                      Version As String, UUID As String, FechaTimbrado As String, RfcProvCertif As String,
                                      Leyenda As String, SelloCFD As Object, NoCertificadoSAT As Object, SelloSAT As Object,
-                                     CodigoQR As Byte, CadenaOriginal As Object) As SqlDataReader
+                                     CodigoQR As Object, CadenaOriginal As Object) As SqlDataReader
         Dim oCnx As New SqlConnection
         Dim oCmd As New SqlCommand
         oCnx = Nothing
