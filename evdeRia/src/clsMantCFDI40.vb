@@ -646,7 +646,7 @@ Public Class clsMantCFDI40
     ''' Stores the stamp data of one comprobante. Version, UUID, FechaTimbrado, RfcProvCertif and
     ''' Leyenda each pass False to ValidaNulosCampoA.
     ''' </summary>
-    Public Function GrabarDatosComplementoTFD40(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Version As String, ByVal UUID As String, ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String, ByVal SelloCFD As Object, ByVal NoCertificadoSAT As Object, ByVal SelloSAT As Object, ByVal CodigoQR As Byte, ByVal CadenaOriginal As Object) As SqlDataReader
+    Public Function GrabarDatosComplementoTFD40(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Version As String, ByVal UUID As String, ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String, ByVal SelloCFD As Object, ByVal NoCertificadoSAT As Object, ByVal SelloSAT As Object, ByVal CodigoQR As Object, ByVal CadenaOriginal As Object) As SqlDataReader
         Dim cnnXML As New SqlConnection
         Dim cmdXML As New SqlCommand
         Dim rstXML As SqlDataReader
@@ -1497,7 +1497,7 @@ Public Class clsMantCFDI40
     End Function
 
     ''' <summary>
-    ''' Same fields as GrabarDatosComplementoTFD40, but CodigoQR is an Object here, not a Byte.
+    ''' Rewrites the same fields as GrabarDatosComplementoTFD40, under the same key.
     ''' </summary>
     Public Function RegrabarDatosComplementoTFD40(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Version As String, ByVal UUID As String, ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String, ByVal SelloCFD As Object, ByVal NoCertificadoSAT As Object, ByVal SelloSAT As Object, ByVal CodigoQR As Object, ByVal CadenaOriginal As Object) As SqlDataReader
         Dim cnnXML As New SqlConnection
