@@ -468,7 +468,7 @@ Public Class clsMantCFDI33
     Public Function GrabarDatosComplementoTFD33(ByVal BdD As String, ByVal Srvr As String, _
                            ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Version As String,
                            ByVal UUID As String, ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String,
-                           ByVal SelloCFD As Object, ByVal NoCertificadoSAT As Object, ByVal SelloSAT As Object, ByVal CodigoQR As Byte, ByVal CadenaOriginal As Object) As SqlDataReader
+                           ByVal SelloCFD As Object, ByVal NoCertificadoSAT As Object, ByVal SelloSAT As Object, ByVal CodigoQR As Object, ByVal CadenaOriginal As Object) As SqlDataReader
         Dim conexion As New SqlConnection
         Dim comando As New SqlCommand
         conexion = Nothing
