@@ -627,7 +627,7 @@ Public Class clsMantCFDI33G
     ''' <summary>
     ''' Stores the stamp data for one comprobante keyed by Almacen, Caja, Operacion and Consecutivo.
     ''' </summary>
-    Public Function GrabarDatosComplementoTFD33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Version As String, ByVal UUID As String, ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String, SelloCFD As Object, NoCertificadoSAT As Object, SelloSAT As Object, ByVal CodigoQR As Byte, ByVal CadenaOriginal As Object) As SqlDataReader
+    Public Function GrabarDatosComplementoTFD33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Version As String, ByVal UUID As String, ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String, SelloCFD As Object, NoCertificadoSAT As Object, SelloSAT As Object, ByVal CodigoQR As Object, ByVal CadenaOriginal As Object) As SqlDataReader
         Dim Conexion As New SqlConnection
         Dim Comando As New SqlCommand
 
