@@ -570,7 +570,7 @@ Public Class clsMantCFDI40PPD
     ''' RegrabarDatosComplementoTFD40PPD stores the same fields under the PPD key.
     ''' </summary>
     Function GrabarDatosComplementoTFD40(BdD As String, Srvr As String, Almacen As Integer, Caja As Integer, Operacion As Long, Consecutivo As Integer, Version As String, UUID As String, FechaTimbrado As String, _
-                                          RfcProvCertif As String, Leyenda As String, SelloCFD As Object, NoCertificadoSAT As Object, SelloSAT As Object, CodigoQR As Byte, CadenaOriginal As Object) As SqlDataReader
+                                          RfcProvCertif As String, Leyenda As String, SelloCFD As Object, NoCertificadoSAT As Object, SelloSAT As Object, CodigoQR As Object, CadenaOriginal As Object) As SqlDataReader
 
         Dim CnAcc As New SqlClient.SqlConnection
         Dim cmAcc As New SqlClient.SqlCommand
