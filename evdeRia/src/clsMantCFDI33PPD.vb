@@ -421,7 +421,7 @@ Public Class clsMantCFDI33PPD
     ''' </summary>
     Public Function GrabarDatosComplementoTFD33(ByVal BdD As String, ByVal Srvr As String, ByVal Almacen As Integer, ByVal Caja As Integer, ByVal Operacion As Long, ByVal Consecutivo As Integer, ByVal Version As String, ByVal UUID As String,
                                                 ByVal FechaTimbrado As String, ByVal RfcProvCertif As String, ByVal Leyenda As String,
-                                                ByVal SelloCFD As Object, ByVal NoCertificadoSAT As Object, ByVal SelloSAT As Object, ByVal CodigoQR As Byte, ByVal CadenaOriginal As Object) As SqlClient.SqlDataReader
+                                                ByVal SelloCFD As Object, ByVal NoCertificadoSAT As Object, ByVal SelloSAT As Object, ByVal CodigoQR As Object, ByVal CadenaOriginal As Object) As SqlClient.SqlDataReader
         Dim CnGeneral As New SqlClient.SqlConnection, CmGeneral As New SqlClient.SqlCommand
         CnGeneral = Nothing : CmGeneral = Nothing
         BaseDeDatos = BdD
