@@ -483,7 +483,7 @@ Public Class clsMantCFDI40G
     ''' </summary>
     Public Function GrabarDatosComplementoTFD40(BdD As String, Srvr As String, Almacen As Int32, Caja As Int32, Operacion As Int64, Consecutivo As Int32,
                                                  Version As String, UUID As String, FechaTimbrado As String, RfcProvCertif As String, Leyenda As String,
-                                                 SelloCFD As Object, NoCertificadoSAT As Object, SelloSAT As Object, CodigoQR As Byte, CadenaOriginal As Object) As SqlClient.SqlDataReader
+                                                 SelloCFD As Object, NoCertificadoSAT As Object, SelloSAT As Object, CodigoQR As Object, CadenaOriginal As Object) As SqlClient.SqlDataReader
         Dim oConn As New SqlClient.SqlConnection
         Dim oCmd As New SqlClient.SqlCommand
         oConn = Nothing
