@@ -452,6 +452,9 @@ Module mdlArmarYRegistrarLaFactura33
         Dim C As Integer = 0
         Dim IR As Integer = 0
         Dim IT As Integer = 0
+        ' The part, property account and complement counters run over all concepts, so each
+        ' concept keeps its own entries, found later by Secuencia.
+        Dim CPT As Integer = 0, CPTIA As Integer = 0, CNT As Integer = 0, CC As Integer = 0
 
         If dsInformacion.Tables("VentaDetalle").Rows.Count > 0 Then
 
@@ -599,19 +602,18 @@ Module mdlArmarYRegistrarLaFactura33
 
                 If InfOK Then
                     If dsInformacion.Tables("Parte").Rows.Count > 0 Then
-                        Dim CPT As Integer = 0
-                        ReDim ConPT.Secuencia(0 To CPT)
-                        ReDim ConPT.ClaveProdServ(0 To CPT)
-                        ReDim ConPT.NoIdentificacion(0 To CPT)
-                        ReDim ConPT.Cantidad(0 To CPT)
-                        ReDim ConPT.Unidad(0 To CPT)
-                        ReDim ConPT.Descripcion(0 To CPT)
-                        ReDim ConPT.ValorUnitario(0 To CPT)
-                        ReDim ConPT.Importe(0 To CPT)
+                        ReDim Preserve ConPT.Secuencia(0 To CPT)
+                        ReDim Preserve ConPT.ClaveProdServ(0 To CPT)
+                        ReDim Preserve ConPT.NoIdentificacion(0 To CPT)
+                        ReDim Preserve ConPT.Cantidad(0 To CPT)
+                        ReDim Preserve ConPT.Unidad(0 To CPT)
+                        ReDim Preserve ConPT.Descripcion(0 To CPT)
+                        ReDim Preserve ConPT.ValorUnitario(0 To CPT)
+                        ReDim Preserve ConPT.Importe(0 To CPT)
 
                         For Each drP As DataRow In dsInformacion.Tables("Parte").Rows
                             'Cargamos los valores de la parte
-                            If drP.Item("Importe") > 0 Then
+                            If drP.Item("Importe") > 0 And drP.Item("Secuencia") = dr.Item("Secuencia") Then
                                 ReDim Preserve ConPT.Secuencia(0 To CPT)
                                 ReDim Preserve ConPT.ClaveProdServ(0 To CPT)
                                 ReDim Preserve ConPT.NoIdentificacion(0 To CPT)
@@ -644,14 +646,13 @@ Module mdlArmarYRegistrarLaFactura33
 
                                 If InfOK Then
                                     If dsInformacion.Tables("ParteIA").Rows.Count > 0 Then
-                                        Dim CPTIA As Integer = 0
-                                        ReDim ConPTIA.Secuencia(0 To CPTIA)
-                                        ReDim ConPTIA.NumeroPedimento(0 To CPTIA)
+                                        ReDim Preserve ConPTIA.Secuencia(0 To CPTIA)
+                                        ReDim Preserve ConPTIA.NumeroPedimento(0 To CPTIA)
 
                                         For Each drPIA As DataRow In dsInformacion.Tables("ParteIA").Rows
                                             ' Entries with a Pedimento of zero or less are
                                             ' skipped.
-                                            If drPIA.Item("Pedimento") > 0 Then
+                                            If drPIA.Item("Pedimento") > 0 And drPIA.Item("Secuencia") = dr.Item("Secuencia") And drPIA.Item("Parte") = drP.Item("Parte") Then
                                                 ReDim Preserve ConPTIA.Secuencia(0 To CPTIA)
                                                 ReDim Preserve ConPTIA.NumeroPedimento(0 To CPTIA)
 
@@ -714,13 +715,12 @@ Module mdlArmarYRegistrarLaFactura33
 
                 If InfOK Then
                     If dsInformacion.Tables("CuentaPredial").Rows.Count > 0 Then
-                        Dim CNT As Integer = 0
-                        ReDim ConCP.Secuencia(0 To CNT)
-                        ReDim ConCP.Numero(0 To CNT)
+                        ReDim Preserve ConCP.Secuencia(0 To CNT)
+                        ReDim Preserve ConCP.Numero(0 To CNT)
 
                         For Each drCP As DataRow In dsInformacion.Tables("CuentaPredial").Rows
                             'Cargamos la información de Acuenta Predial
-                            If drCP.Item("NumeroCP") > 0 Then
+                            If drCP.Item("NumeroCP") > 0 And drCP.Item("Secuencia") = dr.Item("Secuencia") Then
                                 ReDim Preserve ConCP.Secuencia(0 To CNT)
                                 ReDim Preserve ConCP.Numero(0 To CNT)
 
@@ -742,14 +742,13 @@ Module mdlArmarYRegistrarLaFactura33
 
                 If InfOK Then
                     If dsInformacion.Tables("ComplementoConcepto").Rows.Count > 0 Then
-                        Dim CC As Integer = 0
-                        ReDim ConCC.Secuencia(0 To CC)
-                        ReDim ConCC.ComplementoConcepto(0 To CC)
+                        ReDim Preserve ConCC.Secuencia(0 To CC)
+                        ReDim Preserve ConCC.ComplementoConcepto(0 To CC)
 
                         For Each drCC As DataRow In dsInformacion.Tables("ComplementoConcepto").Rows
 
                             ' Entries with a Complemento of zero or less are skipped.
-                            If drCC.Item("Complemento") > 0 Then
+                            If drCC.Item("Complemento") > 0 And drCC.Item("Secuencia") = dr.Item("Secuencia") Then
                                 ReDim Preserve ConCC.Secuencia(0 To CC)
                                 ReDim Preserve ConCC.ComplementoConcepto(0 To CC)
 
