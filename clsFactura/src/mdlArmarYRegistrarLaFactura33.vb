@@ -452,9 +452,9 @@ Module mdlArmarYRegistrarLaFactura33
         Dim C As Integer = 0
         Dim IR As Integer = 0
         Dim IT As Integer = 0
-        ' The part, property account and complement counters run over all concepts, so each
-        ' concept keeps its own entries, found later by Secuencia.
-        Dim CPT As Integer = 0, CPTIA As Integer = 0, CNT As Integer = 0, CC As Integer = 0
+        ' The part, customs, property account and complement counters run over all concepts, so
+        ' each concept keeps its own entries, found later by Secuencia.
+        Dim CPT As Integer = 0, CPTIA As Integer = 0, CIA As Integer = 0, CNT As Integer = 0, CC As Integer = 0
 
         If dsInformacion.Tables("VentaDetalle").Rows.Count > 0 Then
 
@@ -684,13 +684,11 @@ Module mdlArmarYRegistrarLaFactura33
                     If InfOK Then
                         If dsInformacion.Tables("InformacionAduanera").Rows.Count > 0 Then
 
-                            Dim CIA As Integer = 0
-
-                            ReDim ConIA.Secuencia(0 To CIA)
-                            ReDim ConIA.NumeroPedimento(0 To CIA)
+                            ReDim Preserve ConIA.Secuencia(0 To CIA)
+                            ReDim Preserve ConIA.NumeroPedimento(0 To CIA)
 
                             For Each drIA As DataRow In dsInformacion.Tables("InformacionAduanera").Rows
-                                If drIA.Item("Pedimento") > 0 Then
+                                If drIA.Item("Pedimento") > 0 And drIA.Item("Secuencia") = dr.Item("Secuencia") Then
                                     ReDim Preserve ConIA.Secuencia(0 To CIA)
                                     ReDim Preserve ConIA.NumeroPedimento(0 To CIA)
 
