@@ -351,6 +351,9 @@ Module mdlArmarYRegistrarLaFactura40
         Dim ConcImpT As Integer = 0
         Dim ConcImpR As Integer = 0
         Dim ConcImpDet As Integer = 0
+        ' The customs counter runs over all concepts, so each concept keeps its own pedimentos,
+        ' found later by Secuencia.
+        Dim indIA As Integer = 0
         Dim TotImpDet As Decimal
         Dim NG As String
         Dim NGC As String
@@ -507,18 +510,18 @@ Module mdlArmarYRegistrarLaFactura40
                 'INFORMACION ADUANERA
                 If dsInformacion.Tables.Contains("CInformacionAduanera") Then
                     If dsInformacion.Tables("CInformacionAduanera").Rows.Count > 0 Then
-                        Dim indIA As Integer = 0
                         Dim drRenglonIA As DataRow = Nothing
-                        ' The ReDim without Preserve clears the array for every concept row. After
-                        ' the loop it holds only the entries tagged with the last row's Secuencia.
-                        ' The same applies to CuentaPredial, ComplementoConcepto, Parte and
-                        ' ParteIA.
-                        ReDim ConIA.Secuencia(indIA)
-                        ReDim ConIA.NumeroPedimento(indIA)
+                        ' ReDim Preserve keeps the entries of earlier concepts. The ReDim without
+                        ' Preserve in CuentaPredial, ComplementoConcepto, Parte and ParteIA
+                        ' clears the array for every concept row, so after the loop it holds only
+                        ' the entries tagged with the last row's Secuencia.
+                        ReDim Preserve ConIA.Secuencia(indIA)
+                        ReDim Preserve ConIA.NumeroPedimento(indIA)
                         For Each drRenglonIA In dsInformacion.Tables("CInformacionAduanera").Rows
-                            ' Only positive pedimento numbers are kept. If none are positive, the
-                            ' single element created by the ReDim above stays empty.
-                            If drRenglonIA("NumeroPedimento") > 0 Then
+                            ' Only positive pedimento numbers of this concept's Secuencia are
+                            ' kept. If there are none, the element added by the ReDim above stays
+                            ' empty.
+                            If drRenglonIA("NumeroPedimento") > 0 And drRenglonIA("Secuencia") = drRenglonConcep("Secuencia") Then
                                 ReDim Preserve ConIA.Secuencia(indIA)
                                 ReDim Preserve ConIA.NumeroPedimento(indIA)
                                 ConIA.Secuencia(indIA) = drRenglonConcep("Secuencia")
