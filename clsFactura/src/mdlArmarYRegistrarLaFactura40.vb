@@ -351,9 +351,10 @@ Module mdlArmarYRegistrarLaFactura40
         Dim ConcImpT As Integer = 0
         Dim ConcImpR As Integer = 0
         Dim ConcImpDet As Integer = 0
-        ' The customs counter runs over all concepts, so each concept keeps its own pedimentos,
-        ' found later by Secuencia.
+        ' The customs, property account, complement and part counters run over all concepts, so
+        ' each concept keeps its own entries, found later by Secuencia.
         Dim indIA As Integer = 0
+        Dim indCP As Integer = 0, indCC As Integer = 0, indPARTE As Integer = 0, indPARTEIA As Integer = 0
         Dim TotImpDet As Decimal
         Dim NG As String
         Dim NGC As String
@@ -511,10 +512,8 @@ Module mdlArmarYRegistrarLaFactura40
                 If dsInformacion.Tables.Contains("CInformacionAduanera") Then
                     If dsInformacion.Tables("CInformacionAduanera").Rows.Count > 0 Then
                         Dim drRenglonIA As DataRow = Nothing
-                        ' ReDim Preserve keeps the entries of earlier concepts. The ReDim without
-                        ' Preserve in CuentaPredial, ComplementoConcepto, Parte and ParteIA
-                        ' clears the array for every concept row, so after the loop it holds only
-                        ' the entries tagged with the last row's Secuencia.
+                        ' ReDim Preserve keeps the entries of earlier concepts. The same applies
+                        ' to CuentaPredial, ComplementoConcepto, Parte and ParteIA.
                         ReDim Preserve ConIA.Secuencia(indIA)
                         ReDim Preserve ConIA.NumeroPedimento(indIA)
                         For Each drRenglonIA In dsInformacion.Tables("CInformacionAduanera").Rows
@@ -534,12 +533,11 @@ Module mdlArmarYRegistrarLaFactura40
                 'CUENTA PREDIAL
                 If dsInformacion.Tables.Contains("CuentaPredial") Then
                     If dsInformacion.Tables("CuentaPredial").Rows.Count > 0 Then
-                        Dim indCP As Integer = 0
                         Dim drRenglonCP As DataRow
-                        ReDim ConCP.Secuencia(indCP)
-                        ReDim ConCP.Numero(indCP)
+                        ReDim Preserve ConCP.Secuencia(indCP)
+                        ReDim Preserve ConCP.Numero(indCP)
                         For Each drRenglonCP In dsInformacion.Tables("CuentaPredial").Rows
-                            If drRenglonCP("NumeroCP") > 0 Then
+                            If drRenglonCP("NumeroCP") > 0 And drRenglonCP("Secuencia") = drRenglonConcep("Secuencia") Then
                                 ReDim Preserve ConCP.Secuencia(indCP)
                                 ReDim Preserve ConCP.Numero(indCP)
                                 ConCP.Secuencia(indCP) = drRenglonConcep("Secuencia")
@@ -552,12 +550,11 @@ Module mdlArmarYRegistrarLaFactura40
                 'COMPLEMENTO DEL CONCEPTO
                 If dsInformacion.Tables.Contains("ComplementoConcepto") Then
                     If dsInformacion.Tables("ComplementoConcepto").Rows.Count > 0 Then
-                        Dim indCC As Integer = 0
                         Dim drRenglonCC As DataRow
-                        ReDim ConCC.Secuencia(indCC)
-                        ReDim ConCC.ComplementoConcepto(indCC)
+                        ReDim Preserve ConCC.Secuencia(indCC)
+                        ReDim Preserve ConCC.ComplementoConcepto(indCC)
                         For Each drRenglonCC In dsInformacion.Tables("ComplementoConcepto").Rows
-                            If drRenglonCC("Complemento") > 0 Then
+                            If drRenglonCC("Complemento") > 0 And drRenglonCC("Secuencia") = drRenglonConcep("Secuencia") Then
                                 ReDim Preserve ConCC.Secuencia(indCC)
                                 ReDim Preserve ConCC.ComplementoConcepto(indCC)
                                 ConCC.Secuencia(indCC) = drRenglonConcep("Secuencia")
@@ -570,18 +567,17 @@ Module mdlArmarYRegistrarLaFactura40
                 'DECLARACION DE LAS PARTES
                 If dsInformacion.Tables.Contains("Parte") Then
                     If dsInformacion.Tables("Parte").Rows.Count > 0 Then
-                        Dim indPARTE As Integer = 0
                         Dim drRenglonParte As DataRow
-                        ReDim ConPT.Secuencia(indPARTE)
-                        ReDim ConPT.ClaveProdServ(indPARTE)
-                        ReDim ConPT.NoIdentificacion(indPARTE)
-                        ReDim ConPT.Cantidad(indPARTE)
-                        ReDim ConPT.Unidad(indPARTE)
-                        ReDim ConPT.Descripcion(indPARTE)
-                        ReDim ConPT.ValorUnitario(indPARTE)
-                        ReDim ConPT.Importe(indPARTE)
+                        ReDim Preserve ConPT.Secuencia(indPARTE)
+                        ReDim Preserve ConPT.ClaveProdServ(indPARTE)
+                        ReDim Preserve ConPT.NoIdentificacion(indPARTE)
+                        ReDim Preserve ConPT.Cantidad(indPARTE)
+                        ReDim Preserve ConPT.Unidad(indPARTE)
+                        ReDim Preserve ConPT.Descripcion(indPARTE)
+                        ReDim Preserve ConPT.ValorUnitario(indPARTE)
+                        ReDim Preserve ConPT.Importe(indPARTE)
                         For Each drRenglonParte In dsInformacion.Tables("Parte").Rows
-                            If drRenglonParte("Importe") > 0 Then
+                            If drRenglonParte("Importe") > 0 And drRenglonParte("Secuencia") = drRenglonConcep("Secuencia") Then
                                 ReDim Preserve ConPT.Secuencia(indPARTE)
                                 ReDim Preserve ConPT.ClaveProdServ(indPARTE)
                                 ReDim Preserve ConPT.NoIdentificacion(indPARTE)
@@ -603,15 +599,14 @@ Module mdlArmarYRegistrarLaFactura40
                                 'PEDIMENTOS DE LAS PARTES DE CADA CONCEPTO
                                 If dsInformacion.Tables.Contains("ParteIA") Then
                                     If dsInformacion.Tables("ParteIA").Rows.Count > 0 Then
-                                        Dim indPARTEIA As Integer = 0
                                         Dim drRenglonParteIA As DataRow
-                                        ' The pedimentos are rebuilt for each accepted part, and
-                                        ' every ParteIA row is tagged with the Secuencia of the
-                                        ' current concept.
-                                        ReDim ConPTIA.Secuencia(indPARTEIA)
-                                        ReDim ConPTIA.NumeroPedimento(indPARTEIA)
+                                        ' The pedimentos of this part, the ParteIA rows with its
+                                        ' Secuencia and Parte, are added after those of earlier
+                                        ' parts, tagged with the Secuencia of the current concept.
+                                        ReDim Preserve ConPTIA.Secuencia(indPARTEIA)
+                                        ReDim Preserve ConPTIA.NumeroPedimento(indPARTEIA)
                                         For Each drRenglonParteIA In dsInformacion.Tables("ParteIA").Rows
-                                            If drRenglonParteIA("Pedimento") > 0 Then
+                                            If drRenglonParteIA("Pedimento") > 0 And drRenglonParteIA("Secuencia") = drRenglonConcep("Secuencia") And drRenglonParteIA("Parte") = drRenglonParte("Parte") Then
                                                 ReDim Preserve ConPTIA.Secuencia(indPARTEIA)
                                                 ReDim Preserve ConPTIA.NumeroPedimento(indPARTEIA)
 
