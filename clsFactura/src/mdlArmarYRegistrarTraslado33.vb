@@ -534,6 +534,9 @@ Module mdlArmarYRegistrarTraslado33
 
         Dim iCtrlImpuestosRetenidos As Integer = 0
         Dim iCtrlImpuestosTrasladados As Integer = 0
+        ' The part and customs counters run over all concepts, so each concept keeps its own
+        ' entries, found later by Secuencia.
+        Dim iPar As Integer = 0, iParIA As Integer = 0, iCtrlIA As Integer = 0
 
         Dim sFormatoImporteTotal As String = "##########0." & New String("0", Decimales)
         Dim sFormatoImporteUnitario As String = "##########0.000000"
@@ -721,10 +724,9 @@ Module mdlArmarYRegistrarTraslado33
                     iCtrlDetalle = iCtrlDetalle + 1
                 End If  'If (IsNumeric(drDetalleCotizacion.Item("Cantidad"))) Then
 
-                ' This block runs once for every detail row. Every Parte row with a positive
-                ' Importe is stamped with the current detail's Secuencia, since the Parte table
-                ' carries no link of its own to a concept. The part arrays start over at one slot
-                ' on each pass.
+                ' This block runs once for every detail row. The Parte rows of the current
+                ' detail's Secuencia with a positive Importe are added after the parts of earlier
+                ' concepts.
                 Dim bExisteTabla As Boolean = False
                 '----------------------------------------------------------------------------
                 ' CARGAR LAS PARTES DE CADA CONCEPTO CUANDO VIENEN DOS O MAS CONCEPTOS 
@@ -738,17 +740,16 @@ Module mdlArmarYRegistrarTraslado33
 
                 If bExisteTabla Then
                     If dsInformacion.Tables("Parte").Rows.Count > 0 Then
-                        Dim iPar As Integer = 0
-                        ReDim ConPT.Secuencia(iPar)
-                        ReDim ConPT.ClaveProdServ(iPar)
-                        ReDim ConPT.NoIdentificacion(iPar)
-                        ReDim ConPT.Cantidad(iPar)
-                        ReDim ConPT.Unidad(iPar)
-                        ReDim ConPT.Descripcion(iPar)
-                        ReDim ConPT.ValorUnitario(iPar)
-                        ReDim ConPT.Importe(iPar)
+                        ReDim Preserve ConPT.Secuencia(iPar)
+                        ReDim Preserve ConPT.ClaveProdServ(iPar)
+                        ReDim Preserve ConPT.NoIdentificacion(iPar)
+                        ReDim Preserve ConPT.Cantidad(iPar)
+                        ReDim Preserve ConPT.Unidad(iPar)
+                        ReDim Preserve ConPT.Descripcion(iPar)
+                        ReDim Preserve ConPT.ValorUnitario(iPar)
+                        ReDim Preserve ConPT.Importe(iPar)
                         For Each drParte As DataRow In dsInformacion.Tables("Parte").Rows
-                            If drParte.Item("Importe") > 0 Then
+                            If drParte.Item("Importe") > 0 And drParte.Item("Secuencia") = drDetalleCotizacion.Item("Secuencia") Then
                                 ReDim Preserve ConPT.Secuencia(iPar)
                                 ReDim Preserve ConPT.ClaveProdServ(iPar)
                                 ReDim Preserve ConPT.NoIdentificacion(iPar)
@@ -777,15 +778,15 @@ Module mdlArmarYRegistrarTraslado33
                                         Exit For
                                     End If
                                 Next
-                                ' Every ParteIA row with a positive Pedimento is stamped with the
-                                ' current detail's Secuencia, the same as its parts.
+                                ' The ParteIA rows of this part, with its Secuencia and Parte and
+                                ' a positive Pedimento, are stamped with the current detail's
+                                ' Secuencia, the same as its parts.
                                 If bExisteTabla Then
                                     If dsInformacion.Tables("ParteIA").Rows.Count > 0 Then
-                                        Dim iParIA As Integer = 0
-                                        ReDim ConPTIA.Secuencia(iParIA)
-                                        ReDim ConPTIA.NumeroPedimento(iParIA)
+                                        ReDim Preserve ConPTIA.Secuencia(iParIA)
+                                        ReDim Preserve ConPTIA.NumeroPedimento(iParIA)
                                         For Each drParteIA As DataRow In dsInformacion.Tables("ParteIA").Rows
-                                            If drParteIA.Item("Pedimento") > 0 Then
+                                            If drParteIA.Item("Pedimento") > 0 And drParteIA.Item("Secuencia") = drDetalleCotizacion.Item("Secuencia") And drParteIA.Item("Parte") = drParte.Item("Parte") Then
                                                 ReDim Preserve ConPTIA.Secuencia(iParIA)
                                                 ReDim Preserve ConPTIA.NumeroPedimento(iParIA)
                                                 ConPTIA.Secuencia(iParIA) = (drDetalleCotizacion.Item("Secuencia"))
@@ -797,7 +798,7 @@ Module mdlArmarYRegistrarTraslado33
                                 End If 'If bExisteTabla Then
 
                                 iPar = iPar + 1
-                            End If 'If drParte.Item("Importe") > 0 Then
+                            End If 'If drParte.Item("Importe") > 0 And drParte.Item("Secuencia") = drDetalleCotizacion.Item("Secuencia") Then
                         Next 'For Each drParte As DataRow In dsInformacion.Tables("Parte").Rows
                     End If 'If dsInformacion.Tables("Parte").Rows.Count > 0 Then
 
@@ -816,11 +817,10 @@ Module mdlArmarYRegistrarTraslado33
                     Next
                     If bExisteTabla Then
                         If dsInformacion.Tables("InformacionAduanera").Rows.Count > 0 Then
-                            Dim iCtrlIA As Integer = 0
-                            ReDim ConIA.Secuencia(iCtrlIA)
-                            ReDim ConIA.NumeroPedimento(iCtrlIA)
+                            ReDim Preserve ConIA.Secuencia(iCtrlIA)
+                            ReDim Preserve ConIA.NumeroPedimento(iCtrlIA)
                             For Each drInformacionAduanera As DataRow In dsInformacion.Tables("InformacionAduanera").Rows
-                                If drInformacionAduanera.Item("Pedimento") > 0 Then
+                                If drInformacionAduanera.Item("Pedimento") > 0 And drInformacionAduanera.Item("Secuencia") = drDetalleCotizacion.Item("Secuencia") Then
                                     ReDim Preserve ConIA.Secuencia(iCtrlIA)
                                     ReDim Preserve ConIA.NumeroPedimento(iCtrlIA)
                                     ConIA.Secuencia(iCtrlIA) = (drDetalleCotizacion.Item("Secuencia"))
