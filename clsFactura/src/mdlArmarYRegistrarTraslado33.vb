@@ -534,9 +534,10 @@ Module mdlArmarYRegistrarTraslado33
 
         Dim iCtrlImpuestosRetenidos As Integer = 0
         Dim iCtrlImpuestosTrasladados As Integer = 0
-        ' The part and customs counters run over all concepts, so each concept keeps its own
-        ' entries, found later by Secuencia.
+        ' The part, customs, property account and complement counters run over all concepts, so
+        ' each concept keeps its own entries, found later by Secuencia.
         Dim iPar As Integer = 0, iParIA As Integer = 0, iCtrlIA As Integer = 0
+        Dim iCtrlCP As Integer = 0, iCtrlCC As Integer = 0
 
         Dim sFormatoImporteTotal As String = "##########0." & New String("0", Decimales)
         Dim sFormatoImporteUnitario As String = "##########0.000000"
@@ -847,11 +848,10 @@ Module mdlArmarYRegistrarTraslado33
                 Next
                 If bExisteTabla Then
                     If dsInformacion.Tables("CuentaPredial").Rows.Count > 0 Then
-                        Dim iCtrlCP As Integer = 0
-                        ReDim ConCP.Secuencia(iCtrlCP)
-                        ReDim ConCP.Numero(iCtrlCP)
+                        ReDim Preserve ConCP.Secuencia(iCtrlCP)
+                        ReDim Preserve ConCP.Numero(iCtrlCP)
                         For Each drCuentaPredial As DataRow In dsInformacion.Tables("CuentaPredial").Rows
-                            If drCuentaPredial.Item("NumeroCP") > 0 Then
+                            If drCuentaPredial.Item("NumeroCP") > 0 And drCuentaPredial.Item("Secuencia") = drDetalleCotizacion.Item("Secuencia") Then
                                 ReDim Preserve ConCP.Secuencia(iCtrlCP)
                                 ReDim Preserve ConCP.Numero(iCtrlCP)
                                 ConCP.Secuencia(iCtrlCP) = (drDetalleCotizacion.Item("Secuencia"))
@@ -875,11 +875,10 @@ Module mdlArmarYRegistrarTraslado33
                 Next
                 If bExisteTabla Then
                     If dsInformacion.Tables("ComplementoConcepto").Rows.Count > 0 Then
-                        Dim iCtrlCC As Integer = 0
-                        ReDim ConCC.Secuencia(iCtrlCC)
-                        ReDim ConCC.ComplementoConcepto(iCtrlCC)
+                        ReDim Preserve ConCC.Secuencia(iCtrlCC)
+                        ReDim Preserve ConCC.ComplementoConcepto(iCtrlCC)
                         For Each drComplementoConcepto As DataRow In dsInformacion.Tables("ComplementoConcepto").Rows
-                            If drComplementoConcepto.Item("Complemento") > 0 Then
+                            If drComplementoConcepto.Item("Complemento") > 0 And drComplementoConcepto.Item("Secuencia") = drDetalleCotizacion.Item("Secuencia") Then
                                 ReDim Preserve ConCC.Secuencia(iCtrlCC)
                                 ReDim Preserve ConCC.ComplementoConcepto(iCtrlCC)
                                 ConCC.Secuencia(iCtrlCC) = (drDetalleCotizacion.Item("Secuencia"))
