@@ -493,7 +493,7 @@ Module mdlArmarYRegistrarTraslado40
                             ReDim ConPT.Importe(ptConta)
                         End If
                         For Each drImp In dsInformacion.Tables("Parte").Rows
-                            If drImp.Item("Importe") > 0 Then
+                            If drImp.Item("Importe") > 0 And drImp.Item("Secuencia") = dr.Item("Secuencia") Then
                                 ReDim Preserve ConPT.Secuencia(ptConta)
                                 ReDim Preserve ConPT.ClaveProdServ(ptConta)
                                 ReDim Preserve ConPT.NoIdentificacion(ptConta)
@@ -502,8 +502,8 @@ Module mdlArmarYRegistrarTraslado40
                                 ReDim Preserve ConPT.Descripcion(ptConta)
                                 ReDim Preserve ConPT.ValorUnitario(ptConta)
                                 ReDim Preserve ConPT.Importe(ptConta)
-                                ' Part rows are not filtered by Secuencia; each one is tagged with
-                                ' the current detail line's Secuencia.
+                                ' Only the part rows of the current detail line's Secuencia are
+                                ' taken, each tagged with that Secuencia.
                                 ConPT.Secuencia(ptConta) = dr.Item("Secuencia")
                                 ConPT.ClaveProdServ(ptConta) = drImp.Item("ClaveProdServ")
                                 ConPT.NoIdentificacion(ptConta) = drImp.Item("NoIdentificacion")
@@ -528,8 +528,9 @@ Module mdlArmarYRegistrarTraslado40
                                             ReDim ConPTIA.NumeroPedimento(ptiaConta)
                                         End If
                                         For Each drPED In dsInformacion.Tables("ParteIA").Rows
-                                            ' Rows with a zero or negative Pedimento are skipped.
-                                            If drPED.Item("Pedimento") > 0 Then
+                                            ' Rows with a zero or negative Pedimento, or of another
+                                            ' part, are skipped.
+                                            If drPED.Item("Pedimento") > 0 And drPED.Item("Secuencia") = dr.Item("Secuencia") And drPED.Item("Parte") = drImp.Item("Parte") Then
                                                 ReDim Preserve ConPTIA.Secuencia(ptiaConta)
                                                 ReDim Preserve ConPTIA.NumeroPedimento(ptiaConta)
                                                 ConPTIA.Secuencia(ptiaConta) = dr.Item("Secuencia")
@@ -561,7 +562,7 @@ Module mdlArmarYRegistrarTraslado40
                         End If
                         'se carga la informacion---------------------------------------------------------------------
                         For Each drPED In dsInformacion.Tables("InformacionAduanera").Rows
-                            If drPED.Item("Pedimento") > 0 Then
+                            If drPED.Item("Pedimento") > 0 And drPED.Item("Secuencia") = dr.Item("Secuencia") Then
                                 ReDim Preserve ConIA.Secuencia(iaConta)
                                 ReDim Preserve ConIA.NumeroPedimento(iaConta)
                                 ConIA.Secuencia(iaConta) = dr.Item("Secuencia")
@@ -587,8 +588,8 @@ Module mdlArmarYRegistrarTraslado40
                         End If
                         'se carga la informacion---------------------------------------------------------------------
                         For Each drPRED In dsInformacion.Tables("CuentaPredial").Rows
-                            ' Only rows with a positive NumeroCP are added.
-                            If drPRED.Item("NumeroCP") > 0 Then
+                            ' Only the line's rows with a positive NumeroCP are added.
+                            If drPRED.Item("NumeroCP") > 0 And drPRED.Item("Secuencia") = dr.Item("Secuencia") Then
                                 ReDim Preserve ConCP.Secuencia(cpConta)
                                 ReDim Preserve ConCP.Numero(cpConta)
                                 ConCP.Secuencia(cpConta) = dr.Item("Secuencia")
@@ -614,8 +615,8 @@ Module mdlArmarYRegistrarTraslado40
                         End If
                         'se carga la informacion---------------------------------------------------------------------
                         For Each drPRED In dsInformacion.Tables("ComplementoConcepto").Rows
-                            ' Only rows with a positive Complemento are added.
-                            If drPRED.Item("Complemento") > 0 Then
+                            ' Only the line's rows with a positive Complemento are added.
+                            If drPRED.Item("Complemento") > 0 And drPRED.Item("Secuencia") = dr.Item("Secuencia") Then
                                 ReDim Preserve ConCC.Secuencia(ccConta)
                                 ReDim Preserve ConCC.ComplementoConcepto(ccConta)
                                 ConCC.Secuencia(ccConta) = dr.Item("Secuencia")
