@@ -594,8 +594,8 @@ Partial Public Class ucCapturaDePago
         txtAcumuladoDeNDC.Text = 0
 
         For i = 0 To dgvDocumentos.Rows.Count - 1
-            ' SumaTotalEnMN adds the row value as captured. The converted amount only goes to
-            ' gd_ValorEnMN.
+            ' SumaTotalEnMN adds each row's value in pesos: a document in another currency counts at
+            ' the row's exchange rate, and that value in pesos also goes to gd_ValorEnMN.
             TipoDeCambio = dgvDocumentos.Item(gd_TipoDeCambio, i).Value
             TDM = dgvDocumentos.Item(gd_Moneda, i).Value
             If MonedaDeLaNota = "MXN" Then
@@ -605,10 +605,9 @@ Partial Public Class ucCapturaDePago
                     ImporteDelRenglon = dgvDocumentos.Item(gd_RValor, i).Value
                     SumaTotalEnMN += ImporteDelRenglon
                 Else
-                    'El documento es en otra moneda, se debe dividir entre el tc del grid
-                    ImporteDelRenglon = dgvDocumentos.Item(gd_RValor, i).Value
-                    ' A zero exchange rate in the row raises a division error here.
-                    dgvDocumentos.Item(gd_ValorEnMN, i).Value = ImporteDelRenglon / TipoDeCambio
+                    'El documento es en otra moneda, se debe multiplicar por el tc del grid
+                    ImporteDelRenglon = dgvDocumentos.Item(gd_RValor, i).Value * TipoDeCambio
+                    dgvDocumentos.Item(gd_ValorEnMN, i).Value = ImporteDelRenglon
                     SumaTotalEnMN += ImporteDelRenglon
                 End If
             Else

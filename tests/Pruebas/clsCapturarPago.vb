@@ -183,6 +183,38 @@ Public Class PruebasCapturarPago
                      Function(r) $"{CDec(r("Importe")):0.00} {CDec(r("TipoDeCambio")):0.0000} {CDec(r("ValorMXN")):0.00}"))
     End Sub
 
+    ''' <summary>En el diálogo f, agrega un documento de transferencia de Valor en la moneda Moneda ("" la que tenga).</summary>
+    Private Shared Sub AgregarDocumento(f As Form, Moneda As String, Valor As String)
+        Pestana(f, "tabDocumentos")
+        Dim Formas = Ctl(Of ComboBox)(f, "cboFormaDePago")
+        Formas.SelectedIndex = Formas.Items.IndexOf("TRANSFERENCIA ELECTRONICA DE FONDOS")
+        Dim Monedas = Ctl(Of ComboBox)(f, "cboTiposDeMonedaD")
+        If Moneda <> "" Then Monedas.SelectedIndex = Monedas.Items.IndexOf(Moneda)
+        Escribir(f, "txtValorDeDocumento", Valor)
+        Pulsar(f, "btnIr")
+    End Sub
+
+    <Fact>
+    Public Sub UnDocumentoEnDolaresCuentaEnElPagoYSeGrabaPorSuValorEnPesos()
+        Dim Dolar = PruebasAviBancos.Dolar()
+        Dim Compra = CDec(ValorDe("SELECT [Valor de cambio compra] FROM AVI011MON WHERE Clave = 'USD'"))
+        Dim uc = CajaConUnProducto(10 * Compra)
+        Dim Vista As New List(Of String)
+        EnElDialogoDePago(Vista,
+            Sub(f)
+                AgregarDocumento(f, Dolar, "10")
+                Vista.Add(Ctl(Of TextBox)(f, "txtTotalDelPago").Text)
+                Pulsar(f, "btnRegistrar")
+            End Sub)
+        CuandoSeAbra(Of brariLia.frmSeleccionDeImpresion)(Sub(f) Pulsar(f, "btnNada"))
+        Pulsar(uc, "btnRegistrar")
+
+        Assert.Equal({Format(10 * Compra, "$###,###,###,##0.00")}, Vista)
+        Dim Operacion = CLng(ValorDe("SELECT MAX(Operacion) FROM AVI028V01 WHERE Almacen = @p0 AND Caja = @p1", Almacen, Caja))
+        Assert.Equal(10 * Compra, CDec(ValorDe("SELECT Valor FROM AVI025DOC WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 AND Consecutivo = 0",
+                                               Almacen, Caja, Operacion)))
+    End Sub
+
     <Fact>
     Public Sub LasListasDePreciosMuestranElPrecioEnPesosPorLaClaveDeLaMonedaDelProducto()
         ' Catálogos → Productos graba la moneda del producto con su clave del SAT.
