@@ -1,7 +1,7 @@
 ''' <summary>
 ''' Hands a sale or a credit instalment to the payment dialog (ucCapturaDePago in frmCapturaDePago)
 ''' and reports what was paid. The control saves nothing: the caller records the payment from these
-''' values. CodigoDeFin is "NORMAL" or "CREDITO" after Registrar; a window closed without registering
+''' values. CodigoDeFin is "NORMAL", "CREDITO" or "GNDC" after Registrar; a window closed without registering
 ''' leaves TotalDelPago at 0 and CodigoDeFin at "CANCELADO", or "ERROR" after a refused Registrar.
 ''' </summary>
 Public Class clsCapturaDePago

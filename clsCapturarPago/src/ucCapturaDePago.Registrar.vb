@@ -44,10 +44,11 @@ Partial Public Class ucCapturaDePago
             pCodigoDeFin = "CREDITO"
         Else
             ' When credit notes have been accumulated and GenerarNDC is set, the shortfall check
-            ' is skipped and the control's Tag marks the case as GNDC.
+            ' is skipped and the end code, like the control's Tag, marks the case as GNDC.
             If CDec(txtAcumuladoDeNDC.Text) > 0 Then
                 If GenerarNDC Then
                     Me.Tag = "GNDC"
+                    pCodigoDeFin = "GNDC"
                 Else
                     If CDec(txtTotalDelPago.Text) < CDec(txtTotalAPagar.Text) Then
                         MsgBox("El importe no cubre el monto a pagar", MsgBoxStyle.Critical, "IMPORTE INSUFICIENTE")

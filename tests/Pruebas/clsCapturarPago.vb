@@ -216,6 +216,30 @@ Public Class PruebasCapturarPago
     End Sub
 
     <Fact>
+    Public Sub DocumentosDeUnBancoConValidacionLocalQueRebasanElTotalCierranElDialogoTrasUnIntentoCorto()
+        Dim Banco = CInt(ValorDe("SELECT COALESCE(MAX(Banco), 0) + 1 FROM AVI012BAN"))
+        ValorDe("INSERT INTO AVI012BAN (Banco, Descripcion, [Requiere validacion local]) VALUES (@p0, @p1, 1)", Banco, "BANCO NDC " & Banco)
+        Dim uc = CajaConUnProducto(1000)
+        Dim Vista As New List(Of String)
+        EnElDialogoDePago(Vista,
+            Sub(f)
+                Pestana(f, "tabDocumentos")
+                Dim Emisora = Ctl(Of ComboBox)(f, "cboInstEmisora")
+                Emisora.SelectedIndex = Emisora.Items.IndexOf("BANCO NDC " & Banco)
+                AgregarDocumento(f, "", "500")
+                Pulsar(f, "btnRegistrar")
+                AgregarDocumento(f, "", "700")
+                Pulsar(f, "btnRegistrar")
+                Vista.Add(f.Visible.ToString())
+            End Sub)
+        Pulsar(uc, "btnRegistrar")
+        Pulsar(uc, "btnCancelar")
+
+        ' El primer intento no cubre el total; el segundo rebasa el total con notas de crédito por validar y sale del diálogo.
+        Assert.Equal({"False", "El importe no cubre el monto a pagar"}, Vista)
+    End Sub
+
+    <Fact>
     Public Sub LasListasDePreciosMuestranElPrecioEnPesosPorLaClaveDeLaMonedaDelProducto()
         ' Catálogos → Productos graba la moneda del producto con su clave del SAT.
         Dim Lista = CInt(ValorDe("SELECT COALESCE(MAX(Lista), 0) + 1 FROM AVI015PLP"))
