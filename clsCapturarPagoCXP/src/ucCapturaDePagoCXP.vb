@@ -169,9 +169,9 @@ Public Class ucCapturaDePagoCXP
         ' of the chosen form of payment or bank.
         If cmbFormaDePago.SelectedIndex > -1 Then lFormaDePago = ArrFormaDePago(cmbFormaDePago.SelectedIndex)
         If cmbBanco.SelectedIndex > -1 Then lBanco = ArrBancos(cmbBanco.SelectedIndex)
-        ' A non-numeric operation number is sent as Nothing, although validation only requires
-        ' that it is not empty.
-        If IsNumeric(txtNumeroDeOperacion.Text) Then lNumeroDeOperacion = txtNumeroDeOperacion.Text
+        ' The operation number is sent as typed, letters too, as validation only requires that it
+        ' is not empty; an empty one (cash) is sent as Nothing.
+        If txtNumeroDeOperacion.Text <> "" Then lNumeroDeOperacion = txtNumeroDeOperacion.Text
         If IsNumeric(txtImporteDePago.Text) Then lImporte = txtImporteDePago.Text
         ' Date and time are both taken from the same picker value. The picker shows only the date,
         ' so the time is whatever Value already holds, such as Now set by LimpiarControles.

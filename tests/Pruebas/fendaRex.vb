@@ -72,6 +72,29 @@ Public Class PruebasCXPDiaria
     End Sub
 
     <Fact>
+    Public Sub PagaUnAbonoPorTransferenciaConSuReferenciaDeLetrasYNumeros()
+        Dim Nombre = "CXP " & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
+        Dim Proveedor = ProveedorConAbonos(Nombre, "1999-11-13")
+        Dim Banco = CInt(ValorDe("SELECT COALESCE(MAX(Banco), 0) + 1 FROM AVI012BAN"))
+        ValorDe("INSERT INTO AVI012BAN (Banco, Descripcion) VALUES (@p0, @p1)", Banco, "BANCO CXP " & Banco)
+        Dim uc = AbrirDesdeElMenu("Cuentas por pagar", "Pagos a proveedores")
+        Ctl(Of DateTimePicker)(uc, "dtpFechaActual").Value = #1999-11-13#
+        CuandoSeAbra(Of clsCapturarPagoCXP.frmCapturaDePagoCXP)(
+            Sub(f)
+                Dim cmb = Ctl(Of ComboBox)(f, "cmbFormaDePago")
+                cmb.SelectedIndex = cmb.FindStringExact("TRANSFERENCIA ELECTRONICA DE FONDOS")
+                cmb = Ctl(Of ComboBox)(f, "cmbBanco")
+                cmb.SelectedIndex = cmb.FindStringExact("BANCO CXP " & Banco)
+                Escribir(f, "txtNumeroDeOperacion", "SPEI-058A")
+                Pulsar(f, "btnAceptar")
+            End Sub)
+        PulsarAbono(uc, Nombre, Proveedor, "1999-11-13")
+
+        Assert.Equal({"SPEI-058A", CStr(Banco)}, {"Numero de operacion", "Banco"}.Select(
+                     Function(c) CStr(ValorDe("SELECT [" & c & "] FROM AVI045CDP WHERE Proveedor = @p0 AND [Numero de pago] = 1", Proveedor))))
+    End Sub
+
+    <Fact>
     Public Sub NoPagaSinConfirmarNiSaltandoseUnAbonoNiAlCerrarElDialogo()
         Dim Nombre = "CXP " & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
         Dim Proveedor = ProveedorConAbonos(Nombre, "1999-08-13", "1999-09-13")
