@@ -99,6 +99,7 @@ Partial Class ucCuentasPorCobrar
         Me.CPRFCEmisor = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.CPRFCReceptor = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.CPUUID = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.CPTotal = New System.Windows.Forms.DataGridViewTextBoxColumn()
         Me.CPSustituir = New System.Windows.Forms.DataGridViewButtonColumn()
         Me.CPCancelar = New System.Windows.Forms.DataGridViewButtonColumn()
         Me.tabCreditosSobrePagados = New C1.Win.C1Command.C1DockingTabPage()
@@ -420,7 +421,7 @@ Partial Class ucCuentasPorCobrar
         DataGridViewCellStyle10.WrapMode = System.Windows.Forms.DataGridViewTriState.[True]
         Me.dgvCreditosPagados.ColumnHeadersDefaultCellStyle = DataGridViewCellStyle10
         Me.dgvCreditosPagados.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
-        Me.dgvCreditosPagados.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.CPCancelada, Me.CPClaveDeCancelacion, Me.CPMotivoDeCancelacion, Me.CPTipoDeCancelacion, Me.CPCredito, Me.CPCCliente, Me.CPCliente, Me.CPNombre, Me.CPOrdenDeCompra, Me.CPAlmacen, Me.CPCaja, Me.CPOperacion, Me.CPSerie, Me.CPFolio, Me.CPNumeroDeAbonos, Me.CPEquivalencia, Me.CPPeriodo, Me.CPAPartirDe, Me.CPTotalACobrar, Me.CPTotalCobrado, Me.CPSaldo, Me.CPVersion, Me.CPRFCEmisor, Me.CPRFCReceptor, Me.CPUUID, Me.CPSustituir, Me.CPCancelar})
+        Me.dgvCreditosPagados.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.CPCancelada, Me.CPClaveDeCancelacion, Me.CPMotivoDeCancelacion, Me.CPTipoDeCancelacion, Me.CPCredito, Me.CPCCliente, Me.CPCliente, Me.CPNombre, Me.CPOrdenDeCompra, Me.CPAlmacen, Me.CPCaja, Me.CPOperacion, Me.CPSerie, Me.CPFolio, Me.CPNumeroDeAbonos, Me.CPEquivalencia, Me.CPPeriodo, Me.CPAPartirDe, Me.CPTotalACobrar, Me.CPTotalCobrado, Me.CPSaldo, Me.CPVersion, Me.CPRFCEmisor, Me.CPRFCReceptor, Me.CPUUID, Me.CPTotal, Me.CPSustituir, Me.CPCancelar})
         Me.dgvCreditosPagados.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dgvCreditosPagados.Location = New System.Drawing.Point(0, 0)
         Me.dgvCreditosPagados.Name = "dgvCreditosPagados"
@@ -612,6 +613,13 @@ Partial Class ucCuentasPorCobrar
         Me.CPUUID.HeaderText = "UUID"
         Me.CPUUID.Name = "CPUUID"
         Me.CPUUID.ReadOnly = True
+        '
+        'CPTotal
+        '
+        Me.CPTotal.HeaderText = "Total"
+        Me.CPTotal.Name = "CPTotal"
+        Me.CPTotal.ReadOnly = True
+        Me.CPTotal.Visible = False
         '
         'CPSustituir
         '
@@ -1187,6 +1195,7 @@ Partial Class ucCuentasPorCobrar
     Friend WithEvents CPRFCEmisor As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents CPRFCReceptor As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents CPUUID As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents CPTotal As System.Windows.Forms.DataGridViewTextBoxColumn
     Friend WithEvents CPSustituir As System.Windows.Forms.DataGridViewButtonColumn
     Friend WithEvents CPCancelar As System.Windows.Forms.DataGridViewButtonColumn
 

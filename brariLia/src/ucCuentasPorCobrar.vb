@@ -723,6 +723,7 @@ Public Class ucCuentasPorCobrar
                 Dim sRFCEmisor As String = IIf(IsDBNull(rsData.Item("EmisorRFC")) = True, "", rsData.Item("EmisorRFC").ToString.Trim)
                 Dim sRFCReceptor As String = IIf(IsDBNull(rsData.Item("ReceptorRFC")) = True, "", rsData.Item("ReceptorRFC").ToString.Trim)
                 Dim sUUID As String = IIf(IsDBNull(rsData.Item("UUID")) = True, "", rsData.Item("UUID").ToString.Trim)
+                Dim dblTotal1 As Decimal = IIf(IsNumeric(rsData.Item("Total")) = True, rsData.Item("Total"), 0)
 
 
                 Dim sDatos As String() = New String() {bCancelada, sClaveDeCancelacion, sMotivoDeCancelacion, sTipoDeCancelacion, iCredito, iCreditoCliente, iCliente, sNombreDelCliente, sOrdenDeCompra,
@@ -731,7 +732,7 @@ Public Class ucCuentasPorCobrar
                                                        Format(TotalACobrar1, ckstrFormatoDeEfectivo),
                                                        Format(dblTotalCobrado1, ckstrFormatoDeEfectivo),
                                                        Format(dblSaldo1, ckstrFormatoDeEfectivo),
-                                                       sVersionDeFactura, sRFCEmisor, sRFCReceptor, sUUID}
+                                                       sVersionDeFactura, sRFCEmisor, sRFCReceptor, sUUID, dblTotal1}
 
 
                 dblTotalACobrar += TotalACobrar1

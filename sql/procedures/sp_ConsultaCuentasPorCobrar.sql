@@ -1,6 +1,6 @@
 -- A customer's credits (evdeRia.clsMantCXC.ConsultaCuentasPorCobrar; brariLia.ucCuentasPorCobrar): TipoDeRegistro '-' those
 -- with a balance to collect, '=' those paid off, '+' those paid beyond their total. Total cobrado is what the instalments
--- (AVI044COB) paid; the invoice (series, folio, version, currency, RFCs, UUID and its cancellation) is the sale's CFDI 4.0.
+-- (AVI044COB) paid; the invoice (series, folio, version, currency, RFCs, UUID, total and its cancellation) is the sale's CFDI 4.0.
 DELIMITER //
 CREATE OR REPLACE PROCEDURE sp_ConsultaCuentasPorCobrar(IN Cliente INT, IN TipoDeRegistro CHAR(1))
 BEGIN
@@ -9,7 +9,7 @@ BEGIN
            x.`Periodo de tiempo`, p.Descripcion, x.`A partir de`, x.`Total a cobrar`, x.Cobrado AS `Total cobrado`,
            x.`Total a cobrar` - x.Cobrado AS Saldo, v.`Version de factura` AS VersionDeFactura, COALESCE(f.Moneda, 'MXN') AS Moneda,
            COALESCE(f.Cancelada, 0) AS Cancelada, f.ClaveDeCancelacion, f.MotivoDeCancelacion, f.TipoDeCancelacion,
-           f.Emisor_rfc AS EmisorRFC, f.Receptor_rfc AS ReceptorRFC, f.Complemento_UUID AS UUID
+           f.Emisor_rfc AS EmisorRFC, f.Receptor_rfc AS ReceptorRFC, f.Complemento_UUID AS UUID, f.total AS Total
     FROM (SELECT cxc.*, (SELECT COALESCE(SUM(a.`Importe de abono`), 0) FROM AVI044COB a WHERE a.Credito = cxc.Credito) AS Cobrado
           FROM AVI043CXC cxc WHERE cxc.Cliente = Cliente) x
     JOIN AVI023CLI c ON c.Cliente = x.Cliente

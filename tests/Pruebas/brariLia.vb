@@ -44,6 +44,8 @@ Public Class CuentasPorCobrar
     Public Sub ListaLosCreditosDelClienteElegidoSegunSuSaldoYLimpia()
         Dim Nombre = "CLIENTE " & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
         Dim Cliente = ClienteConCreditos(Nombre)
+        ' El crédito pagado se facturó por 348.00: con ese total se arma su cancelación.
+        ValorDe("INSERT INTO Comprobante40 (Almacen, Caja, Operacion, total) VALUES (1, 1, @p0, 348)", CLng("20240116" & Format(Cliente Mod 10000, "0000")))
 
         Dim uc = AbrirDesdeElMenu("Cuentas por cobrar", "Cuentas por cobrar")
         CuandoSeAbra(Of aviCajas.frmBuscar)(
@@ -60,6 +62,7 @@ Public Class CuentasPorCobrar
         Assert.False(Ctl(Of TextBox)(uc, "txtCliente").Enabled)
         Assert.Equal({"$500.00"}, Celdas(uc, "dgvCreditosPorPagar", "CPPSaldo"))
         Assert.Equal({"$0.00"}, Celdas(uc, "dgvCreditosPagados", "CPSaldo"))
+        Assert.Equal(348D, CDec(Celdas(uc, "dgvCreditosPagados", "CPTotal").Single()))
         Assert.Equal({"-$50.00"}, Celdas(uc, "dgvCreditosSobrePagados", "CSPSaldo"))
         Assert.Equal({"$1,000.00", "$500.00", "$500.00"}, Totales(uc))
         ' Los totales de abajo son los de la pestaña que se ve.
