@@ -546,9 +546,9 @@ Module mdlArmarYRegistrarLaFactura40PPD
                                     .BaseDR(m) = Format(Row("BaseParcial"), MascaraSegunMoneda).ToString.Trim
                                     .ImpuestoDR(m) = Row("ClaveImpuesto").ToString.Trim
                                     .TipoFactorDR(m) = Row("TipoFactor").ToString.Trim
-                                    ' Unlike TasaOCuotaP, this rate is rounded with the currency
-                                    ' mask. With Decimales = 2, a Tasa of 16 is written as "0.16".
-                                    .TasaOCuotaDR(m) = IIf(Row("Tasa") = 0, 0, Format(Row("Tasa") / 100, MascaraSegunMoneda).ToString.Trim)
+                                    ' Like TasaOCuotaP, this rate is written with six decimals
+                                    ' whatever the currency, so a Tasa of 26.5 becomes "0.265000".
+                                    .TasaOCuotaDR(m) = IIf(Row("Tasa") = 0, 0, Format(Row("Tasa") / 100, "###########0.000000").ToString.Trim)
                                     .ImporteDR(m) = Format(Row("ImpuestoParcial"), MascaraSegunMoneda).ToString.Trim
                                     .ClaveImpuestoDR(m) = Row("impuesto").ToString.Trim
                                     .PorcentajeDR(m) = Row("Tasa")
@@ -713,7 +713,7 @@ Module mdlArmarYRegistrarLaFactura40PPD
                     .BaseP(m) = Format(Row("BaseParcial"), MascaraSegunMoneda)
                     .ImpuestoP(m) = Row("ClaveImpuesto").ToString.Trim
                     .TipoFactorP(m) = Row("TipoFactor").ToString.Trim
-                    ' Uses six decimals regardless of the currency, unlike the DR rate.
+                    ' Uses six decimals regardless of the currency, as the DR rate does.
                     .TasaOCuotaP(m) = IIf(Row("Tasa") > 0, Format(Row("Tasa") / 100, "###########0.000000"), Format(0, "###########0.000000"))
                     .ImporteP(m) = Format(Row("ImpuestoParcial"), MascaraSegunMoneda)
                     .ClaveImpuestoP(m) = Row("Impuesto").ToString.Trim

@@ -251,7 +251,7 @@ Public Class PruebasCXCDiaria
     End Sub
 
     <Fact>
-    Public Sub UnaVentaConRetencionGrabaElComplementoConLaRetencionDelDocumento()
+    Public Sub UnaVentaConRetencionEIEPSGrabaElComplementoConLosImpuestosDelDocumento()
         Dim Nombre = "CXC " & Guid.NewGuid().ToString("N").Substring(0, 8).ToUpper()
         Dim c = CreditoFacturado(Nombre, "1999-03-12", "1999-04-12")
         ' Además de su IVA, la venta lleva una retención de ISR del 10 %, dada de alta como en Catálogos → Impuestos.
@@ -262,6 +262,14 @@ Public Class PruebasCXCDiaria
         End If
         ValorDe("INSERT INTO AVI028IRT SELECT Almacen, Caja, Operacion, Secuencia, @p3, Base, 100 FROM AVI028IRT WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2",
                 Almacen, Caja, c.Operacion, CInt(ValorDe(Retencion)))
+        ' Y un IEPS trasladado del 26.5 %, una tasa con tres decimales como fracción.
+        Const IEPS = "SELECT MIN(Llave) FROM AVI015IMP WHERE [Tipo de impuesto] = 'T' AND ClaveImpuesto = '003' AND Porcentaje = 26.5"
+        If ValorDe(IEPS) Is Nothing Then
+            Call New evdeRia.clsMantImpuestos().GrabarDatosImpuesto(Ajustes("BaseDeDatos"), Ajustes("Servidor"), "T", "IEPS", "IEPS 26.5%", 26.5D, "PRUEBAS",
+                                                                      Format(Now, "yyyy-MM-dd")).Close()
+        End If
+        ValorDe("INSERT INTO AVI028IRT SELECT Almacen, Caja, Operacion, Secuencia, @p3, Base, 265 FROM AVI028IRT WHERE Almacen = @p0 AND Caja = @p1 AND Operacion = @p2 " &
+                "AND Llave = @p4", Almacen, Caja, c.Operacion, CInt(ValorDe(IEPS)), IVA16())
         Dim uc = Abrir(#1999-03-12#)
         PagarEnEfectivo("580")
         Facturar()
@@ -275,6 +283,8 @@ Public Class PruebasCXCDiaria
         Assert.Matches("^[0-9A-F-]{36}$", CStr(ValorDe("SELECT Complemento_UUID FROM Comprobante40PPD WHERE Credito = @p0 AND NumeroDeAbono = 1", c.Credito)))
         Assert.Equal(1, CInt(ValorDe("SELECT COUNT(*) FROM ImpuestoPago40PPD i JOIN DoctoRelacionado40PPD d ON d.Cliente = i.Cliente " &
                                      "AND d.NumeroDePago = i.NumeroDePago WHERE d.Credito = @p0 AND i.Nivel = 'DR' AND i.TipoDeImpuesto = 'R'", c.Credito)))
+        Assert.Equal(0.265D, CDec(ValorDe("SELECT i.Tasa FROM ImpuestoPago40PPD i JOIN DoctoRelacionado40PPD d ON d.Cliente = i.Cliente " &
+                                          "AND d.NumeroDePago = i.NumeroDePago WHERE d.Credito = @p0 AND i.Nivel = 'DR' AND i.TipoDeImpuesto = 'T' AND i.Impuesto = '003'", c.Credito)))
     End Sub
 
     <Fact>
