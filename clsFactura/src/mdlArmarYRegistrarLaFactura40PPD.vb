@@ -506,10 +506,9 @@ Module mdlArmarYRegistrarLaFactura40PPD
 
                                 With ComplementoRetencionDR
                                     .Secuencia(m) = ComplementoDocumentoRelacionado.Secuencia(n)
-                                    ' The retention base is the amount paid on the document,
-                                    ' whereas the transfer block below takes BaseParcial from the
-                                    ' row.
-                                    .BaseDR(m) = Format(ComplementoDocumentoRelacionado.ImpPagado(n), MascaraSegunMoneda)
+                                    ' The retention base is the row's BaseParcial, as in the
+                                    ' transfer block below, so ImporteDR is BaseDR by the rate.
+                                    .BaseDR(m) = Format(Row("BaseParcial"), MascaraSegunMoneda)
                                     .ImpuestoDR(m) = Row("ClaveImpuesto")
                                     .TipoFactorDR(m) = Row("TipoFactor")
                                     ' Tasa is stored as a percentage and written as a fraction, so

@@ -283,6 +283,9 @@ Public Class PruebasCXCDiaria
         Assert.Matches("^[0-9A-F-]{36}$", CStr(ValorDe("SELECT Complemento_UUID FROM Comprobante40PPD WHERE Credito = @p0 AND NumeroDeAbono = 1", c.Credito)))
         Assert.Equal(1, CInt(ValorDe("SELECT COUNT(*) FROM ImpuestoPago40PPD i JOIN DoctoRelacionado40PPD d ON d.Cliente = i.Cliente " &
                                      "AND d.NumeroDePago = i.NumeroDePago WHERE d.Credito = @p0 AND i.Nivel = 'DR' AND i.TipoDeImpuesto = 'R'", c.Credito)))
+        ' La base de la retención es la parte pagada de la base (500.00 de 1000.00), no lo pagado (580.00).
+        Assert.Equal(500D, CDec(ValorDe("SELECT i.Base FROM ImpuestoPago40PPD i JOIN DoctoRelacionado40PPD d ON d.Cliente = i.Cliente " &
+                                        "AND d.NumeroDePago = i.NumeroDePago WHERE d.Credito = @p0 AND i.Nivel = 'DR' AND i.TipoDeImpuesto = 'R'", c.Credito)))
         Assert.Equal(0.265D, CDec(ValorDe("SELECT i.Tasa FROM ImpuestoPago40PPD i JOIN DoctoRelacionado40PPD d ON d.Cliente = i.Cliente " &
                                           "AND d.NumeroDePago = i.NumeroDePago WHERE d.Credito = @p0 AND i.Nivel = 'DR' AND i.TipoDeImpuesto = 'T' AND i.Impuesto = '003'", c.Credito)))
     End Sub
