@@ -423,9 +423,10 @@ Public Class ucNotaDeCredito
                         If resultado2 > 0 Then
 
                             ' The note is saved before the electronic document is generated. If
-                            ' generation fails, GenerarNotaDeCredito reverses the note itself.
-                            GenerarNotaDeCredito()
-                            MsgBox("La nota de credito se grabó con el número: " & Format(resultado2, "0000000"), MsgBoxStyle.Exclamation, "NOTA DE CREDITO REGISTRADA")
+                            ' generation fails, GenerarNotaDeCredito reverses the note itself and
+                            ' sets resultado2 to 0, so no number is reported.
+                            GenerarNotaDeCredito(resultado2)
+                            If resultado2 > 0 Then MsgBox("La nota de credito se grabó con el número: " & Format(resultado2, "0000000"), MsgBoxStyle.Exclamation, "NOTA DE CREDITO REGISTRADA")
 
                         End If
 
@@ -1286,7 +1287,7 @@ Public Class ucNotaDeCredito
         rs.Close()
     End Sub
 
-    Private Sub GenerarNotaDeCredito()
+    Private Sub GenerarNotaDeCredito(ByRef NotaDeCredito As Int64)
         Dim rs As SqlClient.SqlDataReader = Nothing
         Dim codigoError As String = ""
         Dim mensajeError As String = ""
@@ -1321,6 +1322,7 @@ Public Class ucNotaDeCredito
                     Else
                         MsgBox("Codigo de error: [" & codigoError.Trim & "]. Mensaje de error: [" & mensajeError & "]", MsgBoxStyle.OkOnly, "ERROR AL GENERAR FACTURA ELECTRONICA")
                         oNotaDeCredito40.ReversarNotaDeCredito40(pBaseDeDatos, pServidor, CType(txtNotaDeCredito.Text.Trim, Integer))
+                        NotaDeCredito = 0
                     End If
                 End If
 

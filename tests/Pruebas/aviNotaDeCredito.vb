@@ -106,7 +106,7 @@ Public Class PruebasNotaDeCredito
         Dim Nota = CInt(Texto(uc, "txtNotaDeCredito"))
         Assert.True(Nota > 0)
         Assert.Equal({"Codigo de error: [ERR.PAQUETE]. Mensaje de error: [Error al obtener las credenciales para facturacion. Notifique a su " &
-                      "administrador de sistemas. Error: [1]]", "La nota de credito se grabó con el número: " & Format(Nota, "0000000")}, Mensajes.Skip(1))
+                      "administrador de sistemas. Error: [1]]"}, Mensajes.Skip(1))
         Assert.Null(ValorDe("SELECT Cliente FROM AVI027NDC WHERE [Nota de credito] = @p0", Nota))
         Assert.Null(ValorDe("SELECT Consecutivo FROM AVI027NDD WHERE [Nota de credito] = @p0", Nota))
     End Sub
