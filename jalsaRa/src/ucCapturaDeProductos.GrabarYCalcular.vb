@@ -518,9 +518,9 @@ Partial Public Class ucCapturaDeProductos
         For Each vRow As DataGridViewRow In dgvDetalleDePagos.Rows
             If Not RegistroCorrecto(oMantCXP.RegrabarCalendarioDePagosParaProveedor(pBaseDeDatos, pServidor, pProveedor, pCuenta,
                                                                                     CInt(vRow.Cells(gdp_NumeroDePago).Value), vRow.Cells(gdp_FechaProgramada).Value,
-                                                                                    Importe(vRow.Cells(gdp_ImporteProgramado).Value), Nothing, Nothing,
+                                                                                    Importe(vRow.Cells(gdp_ImporteProgramado).Value), vRow.Cells(gdp_FormaDePago).Tag, vRow.Cells(gdp_Banco).Tag,
                                                                                     vRow.Cells(gdp_NumeroDeOperacion).Value, Importe(vRow.Cells(gdp_ImportePagado).Value),
-                                                                                    vRow.Cells(gdp_FechaDePago).Value, Nothing, vRow.Cells(gdp_Observaciones).Value,
+                                                                                    vRow.Cells(gdp_FechaDePago).Value, vRow.Cells(gdp_FechaDePago).Tag, vRow.Cells(gdp_Observaciones).Value,
                                                                                     pNombreDeUsuario, Format(Now, MascaraFechaAMD)),
                                     "Ha ocurrido un error al registrar el calendario de pagos.") Then
                 Return False

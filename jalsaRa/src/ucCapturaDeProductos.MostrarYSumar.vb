@@ -108,7 +108,12 @@ Partial Public Class ucCapturaDeProductos
                                  pFechaDeAbono, _
                                  Format(pImporteDeAbono, "###,###,###,##0.00"), _
                                  pObservaciones}
-            Grid.Rows.Add(fila)
+            Dim Renglon As Integer = Grid.Rows.Add(fila)
+            ' The grid shows the names of the form of payment and the bank; their keys and the hour of
+            ' the payment go in the cells' Tag, so that saving the calendar again keeps them.
+            Grid(gdp_FormaDePago, Renglon).Tag = rsData("Forma de pago")
+            Grid(gdp_Banco, Renglon).Tag = rsData("Banco")
+            Grid(gdp_FechaDePago, Renglon).Tag = rsData("Hora de abono")
         End While
         Grid.AutoResizeColumns()
 

@@ -288,7 +288,8 @@ Public Class PruebasCapturaDeCompras
         Dim Cuenta = CuentaDeDosPagos()
         Dim uc = Cuenta.uc, Proveedor = Cuenta.Proveedor
         ValorDe("INSERT INTO AVI045PCP (Proveedor, Cuenta, Secuencia, Producto, Descripcion, Cantidad, [Precio unitario]) VALUES (@p0, 1, 1, 'X', 'X', 3, 10)", Proveedor)
-        ValorDe("UPDATE AVI045CDP SET [Importe de abono] = 15, [Fecha de abono] = '2026-02-09' WHERE Proveedor = @p0 AND [Numero de pago] = 1", Proveedor)
+        ValorDe("UPDATE AVI045CDP SET [Importe de abono] = 15, [Fecha de abono] = '2026-02-09', [Forma de pago] = 1, Banco = 2, [Hora de abono] = '10:30:00' " &
+                "WHERE Proveedor = @p0 AND [Numero de pago] = 1", Proveedor)
         CuandoSeAbra(Of Form)(Sub(f) f.BeginInvoke(New Action(
             Sub()
                 ElegirAlmacen(f)
@@ -300,6 +301,8 @@ Public Class PruebasCapturaDeCompras
         Assert.Equal("1 2026-02-09 15.00 15.00,2 2026-03-11 7.50 0.00,3 2026-04-10 7.50 0.00",
                      ValorDe("SELECT GROUP_CONCAT(CONCAT([Numero de pago], ' ', [Fecha programada], ' ', [Importe programado], ' ', [Importe de abono]) " &
                              "ORDER BY [Numero de pago]) FROM AVI045CDP WHERE Proveedor = @p0", Proveedor))
+        ' El pago hecho conserva su forma de pago, su banco y su hora.
+        Assert.Equal("1 2 10:30:00", ValorDe("SELECT CONCAT_WS(' ', [Forma de pago], Banco, [Hora de abono]) FROM AVI045CDP WHERE Proveedor = @p0 AND [Numero de pago] = 1", Proveedor))
     End Sub
 
     <Fact>
