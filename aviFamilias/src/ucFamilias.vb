@@ -488,6 +488,7 @@ Public Class ucFamilias
         btnDepartamento.Enabled = False
         cmbDepartamento.Enabled = False
         txtNumero.Enabled = False
+        btnBuscar.Enabled = False
         txtDescripcion.Enabled = True
         txtObservaciones.Enabled = True
         btnNuevo.Enabled = False

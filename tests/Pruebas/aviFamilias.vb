@@ -14,6 +14,8 @@ Public Class aviFamilias
         Dim uc = AbrirDesdeElMenu("Catálogos", "Familias")
         Elegir(uc, Departamento)
         Pulsar(uc, "btnNuevo")
+        ' Mientras se da de alta no se busca: lo elegido se grabaría como una familia nueva.
+        Assert.False(Ctl(Of Button)(uc, "btnBuscar").Enabled)
         Pulsar(uc, "btnAceptar")
         Assert.Equal("Debe especificar una descripcion para la familia", Mensajes.Last())
         Escribir(uc, "txtDescripcion", Descripcion)
@@ -47,6 +49,17 @@ Public Class aviFamilias
         Assert.True(uc.IsDisposed)
         Assert.Equal(Descripcion & " M", ValorDe("Select Descripcion from AVI008FAM where Familia = @p0", Numero))
         Assert.Equal("Administrador", ValorDe("Select Usuario from AVI008FAM where Familia = @p0", Numero))
+
+        ' Abierto para modificar una familia, tampoco se busca: Aceptar grabaría lo elegido sobre otra familia.
+        uc = AbrirDesdeElMenu("Catálogos", "Familias")
+        With CType(uc, aviFamilias.ucFamilias)
+            .Nivel1 = Departamento
+            .Registro = Numero
+            .ProcesoDeOperacion = 3
+            .InicializarControl()
+        End With
+        Assert.Equal(Descripcion & " M", Ctl(Of TextBox)(uc, "txtDescripcion").Text)
+        Assert.False(Ctl(Of Button)(uc, "btnBuscar").Enabled)
 
         uc = AbrirDesdeElMenu("Catálogos", "Familias")
         Elegir(uc, Departamento)
