@@ -58,6 +58,8 @@ Public Class ucListasDePrecios
         rsDatos = oMantListasDePrecios.ConsultaListasDePreciosPorProducto(BaseDeDatos, Servidor, txtProducto.Text.Trim, True)
         If rsDatos.HasRows Then
             Call MoverDatosListasDePrecios(rsDatos)
+        Else
+            dgvListasDePrecios.Rows.Clear()
         End If
         rsDatos.Close()
     End Sub

@@ -87,6 +87,8 @@ Public Class aviListasDePrecios
         Escribir(uc, "txtProducto", "Z" & Guid.NewGuid().ToString("N").Substring(0, 10).ToUpper())
         Pulsar(uc, "btnBuscar")
         Assert.Empty(Mensajes)
+        ' Los precios del producto buscado antes no quedan a la vista como si fueran del código nuevo.
+        Assert.Equal(0, Ctl(Of DataGridView)(uc, "dgvListasDePrecios").Rows.Count)
     End Sub
 
     <Fact>
