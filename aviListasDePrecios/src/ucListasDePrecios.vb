@@ -71,6 +71,8 @@ Public Class ucListasDePrecios
         rsDatos = oMantListasDePrecios.ConsultaListasDePreciosPorLista(BaseDeDatos, Servidor, ArrListasDePrecios(CboListaDePrecios.SelectedIndex))
         If rsDatos.HasRows Then
             Call MoverDatosListasDePrecios(rsDatos)
+        Else
+            dgvListasDePrecios.Rows.Clear()
         End If
         rsDatos.Close()
     End Sub

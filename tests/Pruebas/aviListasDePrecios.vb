@@ -142,6 +142,7 @@ Public Class aviListasDePrecios
     <Fact>
     Public Sub PorListaMuestraCadaProductoConSuDescripcionYSuMoneda()
         Dim Lista = NuevaLista(0, "+")
+        Dim Vacia = NuevaLista(0, "+")
         Dim Pesos = NuevoProducto("Clavos", 1)
         Dim Dolares = NuevoProducto("Taladro", 51)
         Precio(Pesos, Lista, 10, 0, 0, 0, 0, False, Nothing, Nothing)
@@ -156,5 +157,10 @@ Public Class aviListasDePrecios
         Dim Vistos = Ctl(Of DataGridView)(uc, "dgvListasDePrecios").Rows.Cast(Of DataGridViewRow)().
             Select(Function(r) String.Join(" ", r.Cells("Producto").Value, r.Cells("Descripcion").Value, r.Cells("PrecioMN").Value)).ToArray()
         Assert.Equal({String.Join(" ", Pesos, "Clavos", "10.00"), String.Join(" ", Dolares, "Taladro", "1,000.00")}.OrderBy(Function(s) s), Vistos)
+
+        ' Una lista sin productos deja la rejilla vacía, no con los de la lista anterior.
+        cbo.SelectedIndex = cbo.Items.IndexOf(CStr(Vacia))
+        Inactivo()
+        Assert.Equal(0, Ctl(Of DataGridView)(uc, "dgvListasDePrecios").Rows.Count)
     End Sub
 End Class
