@@ -115,6 +115,8 @@ Public Class frmBuscarPorCP
         AsignaRegistro()
     End Sub
     Private Sub dgvColonias_CellDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles dgvColonias.CellDoubleClick
+        ' A double click on a column header gives row -1, which is no colonia.
+        If e.RowIndex < 0 Then Exit Sub
         RegistroSeleccionado = e.RowIndex
         AsignaRegistro()
     End Sub

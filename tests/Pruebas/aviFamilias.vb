@@ -52,7 +52,7 @@ Public Class aviFamilias
 
         ' Abierto para modificar una familia, tampoco se busca: Aceptar grabaría lo elegido sobre otra familia.
         uc = AbrirDesdeElMenu("Catálogos", "Familias")
-        With CType(uc, aviFamilias.ucFamilias)
+        With CType(uc, Global.aviFamilias.ucFamilias)
             .Nivel1 = Departamento
             .Registro = Numero
             .ProcesoDeOperacion = 3

@@ -198,6 +198,11 @@ Public Class Clientes
                 KeyPress.Invoke(f, {Ctl(Of MaskedTextBox)(f, "mtbCP"), Cifra})
                 KeyPress.Invoke(f, {Ctl(Of MaskedTextBox)(f, "mtbCP"), Retroceso})
                 Dim dgv = Ctl(Of DataGridView)(f, "dgvColonias")
+                ' Un doble clic en el encabezado de una columna no elige nada. La rejilla de Mono no lanza CellDoubleClick
+                ' en un encabezado; .NET lo lanza con el renglón -1.
+                f.GetType().GetMethod("dgvColonias_CellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                    Invoke(f, {dgv, New DataGridViewCellEventArgs(1, -1)})
+                Assert.True(f.Visible)
                 dgv.CurrentCell = dgv.Rows(1).Cells(1)
                 Pulsar(f, "btnAceptar")
             End Sub)
