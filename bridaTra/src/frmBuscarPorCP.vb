@@ -121,6 +121,8 @@ Public Class frmBuscarPorCP
         AsignaRegistro()
     End Sub
     Private Sub AsignaRegistro()
+        ' A postal code with no colonias leaves the grid empty: there is no row to return.
+        If dgvColonias.Rows.Count = 0 Then Exit Sub
         ' Replaces the initial "S" in the hidden txtSalir with "A" to mark that a row was
         ' accepted.
         Me.txtSalir.Text = "A"

@@ -183,7 +183,7 @@ Public Class Clientes
         ' Un código de la Ciudad de México, que empieza con 0.
         ValorDe("INSERT IGNORE INTO EMCL.Estados VALUES ('MX', '09', 'Ciudad de México')")
         ValorDe("INSERT IGNORE INTO EMCL.Municipios VALUES ('09', '015', 'Cuauhtémoc')")
-        ValorDe("DELETE FROM EMCL.Colonias WHERE CodigoPostal = '06600'")
+        ValorDe("DELETE FROM EMCL.Colonias WHERE CodigoPostal IN ('06600', '06609')")
         ValorDe("INSERT INTO EMCL.Colonias (Pais, Estado, Municipio, Nombre, CodigoPostal) VALUES ('MX', '09', '015', 'Juarez', '06600'), ('MX', '09', '015', 'Juarez Zona Rosa', '06600')")
 
         Dim uc = AbrirDesdeElMenu("Catálogos", "Clientes")
@@ -197,6 +197,13 @@ Public Class Clientes
                 Dim KeyPress = f.GetType().GetMethod("mtbCP_KeyPress", BindingFlags.NonPublic Or BindingFlags.Instance)
                 KeyPress.Invoke(f, {Ctl(Of MaskedTextBox)(f, "mtbCP"), Cifra})
                 KeyPress.Invoke(f, {Ctl(Of MaskedTextBox)(f, "mtbCP"), Retroceso})
+                ' Aceptar sin colonias encontradas no devuelve nada ni cierra la ventana.
+                Escribir(f, "mtbCP", "06609")
+                Pulsar(f, "btnBuscar")
+                Pulsar(f, "btnAceptar")
+                Assert.True(f.Visible)
+                Escribir(f, "mtbCP", "06600")
+                Pulsar(f, "btnBuscar")
                 Dim dgv = Ctl(Of DataGridView)(f, "dgvColonias")
                 ' Un doble clic en el encabezado de una columna no elige nada. La rejilla de Mono no lanza CellDoubleClick
                 ' en un encabezado; .NET lo lanza con el renglón -1.
