@@ -67,7 +67,8 @@ Public Class ucListasDePrecios
     Private Sub LlenarGridPorLista()
         Dim rsDatos As SqlClient.SqlDataReader = Nothing
         ' This needs ArrListasDePrecios to hold one entry per combo item, in the same order.
-        ' SelectedIndex -1 (nothing selected) is outside the array and throws.
+        ' SelectedIndex -1 (nothing selected) is outside the array, so there is no list to show.
+        If CboListaDePrecios.SelectedIndex < 0 Then Exit Sub
         rsDatos = oMantListasDePrecios.ConsultaListasDePreciosPorLista(BaseDeDatos, Servidor, ArrListasDePrecios(CboListaDePrecios.SelectedIndex))
         If rsDatos.HasRows Then
             Call MoverDatosListasDePrecios(rsDatos)

@@ -150,6 +150,9 @@ Public Class aviListasDePrecios
 
         Dim uc = AbrirDesdeElMenu("Catálogos", "Listas de precios")
         Ctl(Of RadioButton)(uc, "RbtnLista").Checked = True
+        ' Buscar antes de elegir una lista no muestra nada.
+        Pulsar(uc, "BtnBuscarLista")
+        Assert.Equal(0, Ctl(Of DataGridView)(uc, "dgvListasDePrecios").Rows.Count)
         Dim cbo = Ctl(Of ComboBox)(uc, "CboListaDePrecios")
         cbo.SelectedIndex = cbo.Items.IndexOf(CStr(Lista))
         Inactivo()
