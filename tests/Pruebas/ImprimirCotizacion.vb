@@ -16,7 +16,7 @@ Partial Public Class PruebasVentas
         Dim Carpeta = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim Limite = Now.AddSeconds(30)
         Do
-            For Each Archivo In Directory.GetFiles(Carpeta, "*.pdf").Where(Function(a) File.GetLastWriteTime(a) >= Desde)
+            For Each Archivo In If(Directory.Exists(Carpeta), Directory.GetFiles(Carpeta, "*.pdf"), {}).Where(Function(a) File.GetLastWriteTime(a) >= Desde)
                 Dim gs = Process.Start(New ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -sDEVICE=txtwrite -o - """ & Archivo & """") With
                                        {.RedirectStandardOutput = True, .UseShellExecute = False})
                 Dim Texto = gs.StandardOutput.ReadToEnd()
